@@ -1,0 +1,40 @@
+Imports Newtonsoft.Json
+
+''' <summary>
+''' Request body for accepting credit loans, sent as the acceptCreditLoanForms list.
+''' </summary>
+Public Class AcceptCreditLoanModel
+    Implements IDisposable
+
+#Region "Properties"
+    <JsonProperty("acceptCreditLoanForms")>
+    Public Property AcceptCreditLoanForms As DisposableList(Of CreditLoanForm)
+#End Region
+
+#Region "IDisposable Support"
+
+    Private _disposed As Boolean
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+
+    Protected Sub Dispose(disposing As Boolean)
+        If Not _disposed Then
+            If disposing Then
+                ' There is no null check, so AcceptCreditLoanForms must be assigned before
+                ' Dispose is called.
+                AcceptCreditLoanForms.Dispose()
+            End If
+
+            ' Note: free unmanaged resources here, this shouldn't be a problem since we are not doing any unmanaged allocations itself.
+            ' Note: set large fields to null, can be done elsewhere for more control.
+        End If
+        ' Set on every call, so a second Dispose does nothing.
+        _disposed = True
+    End Sub
+
+#End Region
+
+End Class

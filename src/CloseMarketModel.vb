@@ -1,0 +1,42 @@
+Imports Newtonsoft.Json
+
+''' <summary>
+''' Request body for closing open positions at market, sent as the multiCloseMarket list.
+''' </summary>
+Public Class CloseMarketModel
+    Implements IDisposable
+
+#Region "Properties"
+
+    <JsonProperty("multiCloseMarket")>
+    Public Property MultiCloseMarket As DisposableList(Of MultiCloseOpenPosition)
+
+#End Region
+
+#Region "IDisposable Support"
+
+    Private _disposed As Boolean
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+
+    Protected Sub Dispose(disposing As Boolean)
+        If Not _disposed Then
+            If disposing Then
+                ' There is no null check, so MultiCloseMarket must be assigned before Dispose is
+                ' called.
+                MultiCloseMarket.Dispose()
+            End If
+
+            ' Note: free unmanaged resources here, this shouldn't be a problem since we are not doing any unmanaged allocations itself.
+            ' Note: set large fields to null, can be done elsewhere for more control.
+        End If
+        ' Set on every call, so repeated Dispose calls do nothing.
+        _disposed = True
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,43 @@
+<Serializable>
+Public Class DisposableList(Of T As IDisposable)
+    Inherits List(Of T)
+    Implements IDisposable
+
+    Private _disposed As Boolean = False
+
+    Public Sub New(ByVal list As IEnumerable(Of T))
+        MyBase.New(list)
+    End Sub
+
+    Public Sub New()
+    End Sub
+
+#Region "IDisposable Support"
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dispose(True)
+        GC.SuppressFinalize(Me)
+    End Sub
+
+    ''' <summary>
+    ''' Items are disposed on a thread-pool task, so Dispose returns before they finish. Nothing
+    ''' entries are skipped, and repeat calls do nothing.
+    ''' </summary>
+    Private Sub Dispose(ByVal disposing As Boolean)
+        If Not Me._disposed Then
+            If disposing Then
+                Task.Run(Sub()
+                             For Each item In Me
+                                 If item IsNot Nothing Then
+                                     item.Dispose()
+                                 End If
+                             Next
+                         End Sub)
+            End If
+            Me._disposed = True
+        End If
+    End Sub
+
+#End Region
+
+End Class

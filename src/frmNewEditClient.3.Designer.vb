@@ -1,0 +1,51 @@
+Partial Class frmNewEditClient
+    Inherits Telerik.WinControls.UI.RadForm
+
+    Friend WithEvents btnEditRoboPolicies As LinkLabel
+    Friend WithEvents lblRoboPolicy As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents txtBlockTrade As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents lblBlockTrade As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents chkValidateMoneyBeforeEntry As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents chkValidateMoneyBeforeClose As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents txtPercentage4 As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents lblPercentage4 As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents txtPercentage3 As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents lblPercentage3 As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents txtPercentage2 As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents txtPercentage1 As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents lblPercentage1 As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents lblPercentage2 As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents btnAdvancedPolicyAssignment As Telerik.WinControls.UI.RadButton
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents chkClientExecution As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents chkCanTransferMoney As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents txtSecondPassword As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents lblSecondPass As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents FPCheckboxes As FlowLayoutPanel
+    Friend WithEvents DropDownCurrencyPolicy As Telerik.WinControls.UI.RadPopupEditor
+    Friend WithEvents CurrencyPolicyContainer As Telerik.WinControls.UI.RadPopupContainer
+    Friend WithEvents DropDownRoboPolicy As Telerik.WinControls.UI.RadPopupEditor
+    Friend WithEvents RoboContainer As Telerik.WinControls.UI.RadPopupContainer
+    Friend WithEvents chkCloseOnly As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents chkNoSellAtLoss As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents txtScriptSign As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents lblScriptSign As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents lblLoanPercentage As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents txtLoanPercentage As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents lblAccountPrefix As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents txtAccountPrefix As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents chkEnableCashDelivery As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents PageViewControls As Telerik.WinControls.UI.RadPageView
+    Friend WithEvents PageAccountInfo As Telerik.WinControls.UI.RadPageViewPage
+    Friend WithEvents PageYesNo As Telerik.WinControls.UI.RadPageViewPage
+    Friend WithEvents PageContactInfo As Telerik.WinControls.UI.RadPageViewPage
+    Friend WithEvents PageOthers As Telerik.WinControls.UI.RadPageViewPage
+    Friend WithEvents PagePolicies As Telerik.WinControls.UI.RadPageViewPage
+    Friend WithEvents PagePercentages As Telerik.WinControls.UI.RadPageViewPage
+    Friend WithEvents chkWithDealer As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents txtMaxUsers As Telerik.WinControls.UI.RadTextBox
+    Friend WithEvents chkIsWhitelabel As Telerik.WinControls.UI.RadCheckBox
+    Friend WithEvents lblAgentPolicy As Telerik.WinControls.UI.RadLabel
+    Friend WithEvents btnEditAgentCommissionPolicies As LinkLabel
+    Friend WithEvents DropDownAccountCopierPolicy As Telerik.WinControls.UI.RadPopupEditor
+End Class

@@ -1,0 +1,2133 @@
+Partial Class frmNewEditDealer
+    Inherits Telerik.WinControls.UI.RadForm
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmNewEditDealer))
+        Dim RadListDataItem1 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem2 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem3 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem4 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem5 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem6 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem7 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem8 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem9 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem10 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem11 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem12 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem13 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem14 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem15 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem16 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem17 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem18 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem19 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem20 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem21 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem22 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem23 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem24 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem25 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem26 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem27 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem28 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem29 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem30 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem31 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem32 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem33 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem34 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem35 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem36 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem37 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem38 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem39 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem40 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem41 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem42 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem43 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem44 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem45 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem46 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem47 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem48 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem49 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem50 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem51 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem52 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem53 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem54 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem55 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem56 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem57 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem58 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem59 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem60 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem61 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem62 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem63 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem64 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem65 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem66 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem67 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem68 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem69 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem70 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem71 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem72 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem73 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem74 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem75 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem76 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem77 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem78 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem79 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem80 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem81 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem82 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem83 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem84 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem85 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem86 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem87 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem88 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem89 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem90 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem91 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem92 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem93 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem94 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem95 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem96 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem97 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem98 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem99 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem100 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem101 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem102 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem103 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem104 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem105 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem106 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem107 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem108 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem109 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem110 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem111 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem112 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem113 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem114 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem115 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem116 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem117 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem118 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem119 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem120 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem121 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem122 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem123 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem124 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem125 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem126 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem127 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem128 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem129 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem130 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem131 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem132 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem133 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem134 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem135 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem136 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem137 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem138 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem139 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem140 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem141 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem142 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem143 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem144 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem145 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem146 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem147 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem148 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem149 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem150 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem151 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem152 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem153 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem154 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem155 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem156 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem157 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem158 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem159 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem160 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem161 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem162 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem163 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem164 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem165 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem166 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem167 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem168 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem169 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem170 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem171 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem172 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem173 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem174 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem175 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem176 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem177 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem178 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem179 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem180 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem181 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem182 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem183 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem184 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem185 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem186 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem187 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem188 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem189 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem190 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem191 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem192 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem193 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem194 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem195 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem196 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem197 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem198 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem199 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem200 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem201 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem202 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem203 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem204 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem205 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem206 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem207 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem208 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem209 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem210 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem211 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem212 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem213 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem214 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem215 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem216 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem217 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem218 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem219 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem220 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem221 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem222 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem223 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem224 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem225 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem226 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem227 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem228 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem229 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem230 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem231 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem232 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem233 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem234 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem235 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem236 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem237 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem238 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem239 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem240 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem241 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem242 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem243 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem244 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem245 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem246 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem247 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem248 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem249 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem250 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem251 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem252 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem253 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem254 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem255 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem256 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem257 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem258 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem259 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem260 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem261 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem262 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem263 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem264 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem265 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem266 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem267 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem268 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem269 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem270 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem271 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem272 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem273 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem274 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem275 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem276 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem277 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem278 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem279 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem280 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem281 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem282 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem283 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem284 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem285 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem286 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem287 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem288 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem289 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem290 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem291 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem292 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem293 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem294 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem295 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem296 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem297 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem298 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem299 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem300 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem301 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem302 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem303 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem304 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem305 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem306 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem307 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem308 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem309 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem310 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem311 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem312 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem313 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem314 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem315 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem316 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem317 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem318 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem319 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem320 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem321 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem322 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem323 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem324 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem325 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem326 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem327 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem328 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem329 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem330 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem331 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem332 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem333 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem334 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem335 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem336 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem337 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem338 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem339 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem340 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem341 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem342 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem343 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem344 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem345 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem346 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem347 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem348 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem349 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem350 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem351 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem352 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem353 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem354 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem355 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem356 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem357 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem358 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem359 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem360 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem361 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem362 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem363 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem364 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem365 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem366 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem367 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem368 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem369 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem370 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem371 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem372 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem373 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem374 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem375 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem376 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem377 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem378 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem379 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem380 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem381 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem382 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem383 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem384 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem385 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem386 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem387 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem388 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem389 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Dim RadListDataItem390 As Telerik.WinControls.UI.RadListDataItem = New Telerik.WinControls.UI.RadListDataItem()
+        Me.CurrencyPolicyContainer = New Telerik.WinControls.UI.RadPopupContainer()
+        Me.MandatoryScriptsPolicyContainer = New Telerik.WinControls.UI.RadPopupContainer()
+        Me.btnCancel = New Telerik.WinControls.UI.RadButton()
+        Me.btnSubmit = New Telerik.WinControls.UI.RadButton()
+        Me.chkForceChangePW = New Telerik.WinControls.UI.RadCheckBox()
+        Me.lblFirstName = New Telerik.WinControls.UI.RadLabel()
+        Me.txtFirstName = New Telerik.WinControls.UI.RadTextBox()
+        Me.txtLastName = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblLastName = New Telerik.WinControls.UI.RadLabel()
+        Me.txtPassword = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblPassword = New Telerik.WinControls.UI.RadLabel()
+        Me.txtUsername = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblUsername = New Telerik.WinControls.UI.RadLabel()
+        Me.chkDepartment = New Telerik.WinControls.UI.RadCheckBox()
+        Me.txtClientsTree = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblClientsTree = New Telerik.WinControls.UI.RadLabel()
+        Me.txtDealersTree = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblDealersTree = New Telerik.WinControls.UI.RadLabel()
+        Me.DropDownGenericPolicy = New Telerik.WinControls.UI.RadDropDownList()
+        Me.lblGenericPolicy = New Telerik.WinControls.UI.RadLabel()
+        Me.lblCurrencyPolicy = New Telerik.WinControls.UI.RadLabel()
+        Me.lblNote = New Telerik.WinControls.UI.RadLabel()
+        Me.btnHideNote = New System.Windows.Forms.LinkLabel()
+        Me.lblAddingTreesNote = New Telerik.WinControls.UI.RadLabel()
+        Me.btnEditGenericPolicies = New System.Windows.Forms.LinkLabel()
+        Me.btnEditCurrenciesPolicies = New System.Windows.Forms.LinkLabel()
+        Me.grpDLRGenericPoliciesCanControl = New Telerik.WinControls.UI.RadGroupBox()
+        Me.lvwDLRGenericPoliciesCanControl = New Telerik.WinControls.UI.RadListView()
+        Me.chkDlrGen = New Telerik.WinControls.UI.RadCheckBox()
+        Me.grpDLRCurrenciesPoliciesCanControl = New Telerik.WinControls.UI.RadGroupBox()
+        Me.TreeViewDealerCurrencies = New Telerik.WinControls.UI.RadTreeView()
+        Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
+        Me.txtDealerCurrenciesFilter = New Telerik.WinControls.UI.RadTextBox()
+        Me.grpCLTCurrenciesPoliciesCanControl = New Telerik.WinControls.UI.RadGroupBox()
+        Me.TreeViewClientCurrencies = New Telerik.WinControls.UI.RadTreeView()
+        Me.txtClientCurrenciesFilter = New Telerik.WinControls.UI.RadTextBox()
+        Me.grpCLTGenericPoliciesCanControl = New Telerik.WinControls.UI.RadGroupBox()
+        Me.lvwCLTGenericPoliciesCanControl = New Telerik.WinControls.UI.RadListView()
+        Me.chkCltGen = New Telerik.WinControls.UI.RadCheckBox()
+        Me.chkIsWhitelabel = New Telerik.WinControls.UI.RadCheckBox()
+        Me.txtMaxUsers = New Telerik.WinControls.UI.RadTextBox()
+        Me.chkMultiSession = New Telerik.WinControls.UI.RadCheckBox()
+        Me.grpRoboDealerPoliciesCanControl = New Telerik.WinControls.UI.RadGroupBox()
+        Me.TreeViewRobo = New Telerik.WinControls.UI.RadTreeView()
+        Me.txtRoboFilter = New Telerik.WinControls.UI.RadTextBox()
+        Me.chkValidateMoneyBeforeEntry = New Telerik.WinControls.UI.RadCheckBox()
+        Me.chkValidateMoneyBeforeClose = New Telerik.WinControls.UI.RadCheckBox()
+        Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.chk2FA = New Telerik.WinControls.UI.RadCheckBox()
+        Me.grpAccountCopierPoliciesCanControl = New Telerik.WinControls.UI.RadGroupBox()
+        Me.TreeViewCopier = New Telerik.WinControls.UI.RadTreeView()
+        Me.txtCopierFilter = New Telerik.WinControls.UI.RadTextBox()
+        Me.grpAgentCommissionPoliciesCanControl = New Telerik.WinControls.UI.RadGroupBox()
+        Me.TreeViewAgent = New Telerik.WinControls.UI.RadTreeView()
+        Me.txtAgentFilter = New Telerik.WinControls.UI.RadTextBox()
+        Me.FPCanControl = New System.Windows.Forms.FlowLayoutPanel()
+        Me.chkCanTransferMoney = New Telerik.WinControls.UI.RadCheckBox()
+        Me.FPCheckboxes = New System.Windows.Forms.FlowLayoutPanel()
+        Me.chkCanTransferPosition = New Telerik.WinControls.UI.RadCheckBox()
+        Me.chkEnableEntryOrders = New Telerik.WinControls.UI.RadCheckBox()
+        Me.DropDownCurrencyPolicy = New Telerik.WinControls.UI.RadPopupEditor()
+        Me.RadPageView1 = New Telerik.WinControls.UI.RadPageView()
+        Me.PageMandatoryFields = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.txtMandatoryUsername = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblMandatoryUsername = New Telerik.WinControls.UI.RadLabel()
+        Me.txtMandatoryPassword = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblMandatoryPassword = New Telerik.WinControls.UI.RadLabel()
+        Me.DropDownMandatoryCountry = New Telerik.WinControls.UI.RadDropDownList()
+        Me.lblMandatoryCountry = New Telerik.WinControls.UI.RadLabel()
+        Me.DropDownMandatoryGenPolicy = New Telerik.WinControls.UI.RadDropDownList()
+        Me.lblMandatoryGenPolicy = New Telerik.WinControls.UI.RadLabel()
+        Me.DropDownMandatoryScriptsPolicy = New Telerik.WinControls.UI.RadPopupEditor()
+        Me.btnMandatoryEditGenPolicy = New System.Windows.Forms.LinkLabel()
+        Me.lblMandatoryScriptsPolicy = New Telerik.WinControls.UI.RadLabel()
+        Me.btnMandatoryEditScriptsPolicy = New System.Windows.Forms.LinkLabel()
+        Me.lblMandatoryFirstName = New Telerik.WinControls.UI.RadLabel()
+        Me.txtMandatoryFirstName = New Telerik.WinControls.UI.RadTextBox()
+        Me.PageDealerInfo = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.txtMobile = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblEmail = New Telerik.WinControls.UI.RadLabel()
+        Me.txtEmail = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblMobile = New Telerik.WinControls.UI.RadLabel()
+        Me.txtAddress = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblAddress = New Telerik.WinControls.UI.RadLabel()
+        Me.PagePolicies = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.PageCanControl = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.PageYesNo = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.PageOthers = New Telerik.WinControls.UI.RadPageViewPage()
+        Me.DropDownCurrencies = New Telerik.WinControls.UI.RadDropDownList()
+        Me.lblCurrency = New Telerik.WinControls.UI.RadLabel()
+        Me.DropDownCountry = New Telerik.WinControls.UI.RadDropDownList()
+        Me.lblCountry = New Telerik.WinControls.UI.RadLabel()
+        Me.txtSecondPassword = New Telerik.WinControls.UI.RadTextBox()
+        Me.lblSecondPassword = New Telerik.WinControls.UI.RadLabel()
+        Me.grpMultiEdit = New Telerik.WinControls.UI.RadGroupBox()
+        Me.DropDownMultiEdit = New Telerik.WinControls.UI.RadCheckedDropDownList()
+        CType(Me.CurrencyPolicyContainer, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.CurrencyPolicyContainer.SuspendLayout()
+        CType(Me.MandatoryScriptsPolicyContainer, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.MandatoryScriptsPolicyContainer.SuspendLayout()
+        CType(Me.btnCancel, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.btnSubmit, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkForceChangePW, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblFirstName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtFirstName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtLastName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblLastName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtPassword, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblPassword, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtUsername, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblUsername, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkDepartment, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtClientsTree, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblClientsTree, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDealersTree, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblDealersTree, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DropDownGenericPolicy, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblGenericPolicy, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblCurrencyPolicy, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblNote, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.lblNote.SuspendLayout()
+        CType(Me.lblAddingTreesNote, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grpDLRGenericPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpDLRGenericPoliciesCanControl.SuspendLayout()
+        CType(Me.lvwDLRGenericPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkDlrGen, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grpDLRCurrenciesPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpDLRCurrenciesPoliciesCanControl.SuspendLayout()
+        CType(Me.TreeViewDealerCurrencies, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDealerCurrenciesFilter, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grpCLTCurrenciesPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpCLTCurrenciesPoliciesCanControl.SuspendLayout()
+        CType(Me.TreeViewClientCurrencies, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtClientCurrenciesFilter, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grpCLTGenericPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpCLTGenericPoliciesCanControl.SuspendLayout()
+        CType(Me.lvwCLTGenericPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkCltGen, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkIsWhitelabel, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtMaxUsers, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkMultiSession, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grpRoboDealerPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpRoboDealerPoliciesCanControl.SuspendLayout()
+        CType(Me.TreeViewRobo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtRoboFilter, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkValidateMoneyBeforeEntry, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkValidateMoneyBeforeClose, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chk2FA, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grpAccountCopierPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpAccountCopierPoliciesCanControl.SuspendLayout()
+        CType(Me.TreeViewCopier, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtCopierFilter, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grpAgentCommissionPoliciesCanControl, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpAgentCommissionPoliciesCanControl.SuspendLayout()
+        CType(Me.TreeViewAgent, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtAgentFilter, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.FPCanControl.SuspendLayout()
+        CType(Me.chkCanTransferMoney, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.FPCheckboxes.SuspendLayout()
+        CType(Me.chkCanTransferPosition, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkEnableEntryOrders, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DropDownCurrencyPolicy, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.DropDownCurrencyPolicy.SuspendLayout()
+        CType(Me.RadPageView1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.RadPageView1.SuspendLayout()
+        Me.PageMandatoryFields.SuspendLayout()
+        CType(Me.txtMandatoryUsername, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblMandatoryUsername, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtMandatoryPassword, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblMandatoryPassword, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DropDownMandatoryCountry, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblMandatoryCountry, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DropDownMandatoryGenPolicy, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblMandatoryGenPolicy, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DropDownMandatoryScriptsPolicy, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.DropDownMandatoryScriptsPolicy.SuspendLayout()
+        CType(Me.lblMandatoryScriptsPolicy, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblMandatoryFirstName, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtMandatoryFirstName, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.PageDealerInfo.SuspendLayout()
+        CType(Me.txtMobile, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblEmail, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEmail, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblMobile, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtAddress, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblAddress, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.PagePolicies.SuspendLayout()
+        Me.PageCanControl.SuspendLayout()
+        Me.PageYesNo.SuspendLayout()
+        Me.PageOthers.SuspendLayout()
+        CType(Me.DropDownCurrencies, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblCurrency, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.DropDownCountry, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblCountry, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSecondPassword, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lblSecondPassword, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grpMultiEdit, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpMultiEdit.SuspendLayout()
+        CType(Me.DropDownMultiEdit, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        'CurrencyPolicyContainer
+        resources.ApplyResources(Me.CurrencyPolicyContainer, "CurrencyPolicyContainer")
+        Me.CurrencyPolicyContainer.Name = "CurrencyPolicyContainer"
+        resources.ApplyResources(Me.CurrencyPolicyContainer.PanelContainer, "CurrencyPolicyContainer.PanelContainer")
+        'MandatoryScriptsPolicyContainer
+        resources.ApplyResources(Me.MandatoryScriptsPolicyContainer, "MandatoryScriptsPolicyContainer")
+        Me.MandatoryScriptsPolicyContainer.Name = "MandatoryScriptsPolicyContainer"
+        resources.ApplyResources(Me.MandatoryScriptsPolicyContainer.PanelContainer, "MandatoryScriptsPolicyContainer.PanelContainer")
+        'btnCancel
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        resources.ApplyResources(Me.btnCancel, "btnCancel")
+        Me.btnCancel.Name = "btnCancel"
+        Me.btnCancel.ThemeName = "ControlDefault"
+        'btnSubmit
+        resources.ApplyResources(Me.btnSubmit, "btnSubmit")
+        Me.btnSubmit.Name = "btnSubmit"
+        Me.btnSubmit.ThemeName = "ControlDefault"
+        'chkForceChangePW
+        resources.ApplyResources(Me.chkForceChangePW, "chkForceChangePW")
+        Me.chkForceChangePW.Name = "chkForceChangePW"
+        Me.chkForceChangePW.ThemeName = "ControlDefault"
+        'lblFirstName
+        resources.ApplyResources(Me.lblFirstName, "lblFirstName")
+        Me.lblFirstName.Name = "lblFirstName"
+        Me.lblFirstName.ThemeName = "ControlDefault"
+        'txtFirstName
+        resources.ApplyResources(Me.txtFirstName, "txtFirstName")
+        Me.txtFirstName.Name = "txtFirstName"
+        Me.txtFirstName.ShowClearButton = True
+        Me.txtFirstName.ThemeName = "ControlDefault"
+        'txtLastName
+        resources.ApplyResources(Me.txtLastName, "txtLastName")
+        Me.txtLastName.Name = "txtLastName"
+        Me.txtLastName.ShowClearButton = True
+        Me.txtLastName.ThemeName = "ControlDefault"
+        'lblLastName
+        resources.ApplyResources(Me.lblLastName, "lblLastName")
+        Me.lblLastName.Name = "lblLastName"
+        Me.lblLastName.ThemeName = "ControlDefault"
+        'txtPassword
+        resources.ApplyResources(Me.txtPassword, "txtPassword")
+        Me.txtPassword.Name = "txtPassword"
+        Me.txtPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
+        Me.txtPassword.ShowClearButton = True
+        Me.txtPassword.ThemeName = "ControlDefault"
+        'lblPassword
+        resources.ApplyResources(Me.lblPassword, "lblPassword")
+        Me.lblPassword.Name = "lblPassword"
+        Me.lblPassword.ThemeName = "ControlDefault"
+        'txtUsername
+        resources.ApplyResources(Me.txtUsername, "txtUsername")
+        Me.txtUsername.Name = "txtUsername"
+        Me.txtUsername.ShowClearButton = True
+        Me.txtUsername.ThemeName = "ControlDefault"
+        'lblUsername
+        resources.ApplyResources(Me.lblUsername, "lblUsername")
+        Me.lblUsername.Name = "lblUsername"
+        Me.lblUsername.ThemeName = "ControlDefault"
+        'chkDepartment
+        resources.ApplyResources(Me.chkDepartment, "chkDepartment")
+        Me.chkDepartment.Name = "chkDepartment"
+        Me.chkDepartment.ThemeName = "ControlDefault"
+        'txtClientsTree
+        resources.ApplyResources(Me.txtClientsTree, "txtClientsTree")
+        Me.txtClientsTree.Multiline = True
+        Me.txtClientsTree.Name = "txtClientsTree"
+        Me.txtClientsTree.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtClientsTree.ShowClearButton = True
+        Me.txtClientsTree.ThemeName = "ControlDefault"
+        'lblClientsTree
+        resources.ApplyResources(Me.lblClientsTree, "lblClientsTree")
+        Me.lblClientsTree.Name = "lblClientsTree"
+        Me.lblClientsTree.ThemeName = "ControlDefault"
+        'txtDealersTree
+        resources.ApplyResources(Me.txtDealersTree, "txtDealersTree")
+        Me.txtDealersTree.Multiline = True
+        Me.txtDealersTree.Name = "txtDealersTree"
+        Me.txtDealersTree.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtDealersTree.ShowClearButton = True
+        Me.txtDealersTree.ThemeName = "ControlDefault"
+        'lblDealersTree
+        resources.ApplyResources(Me.lblDealersTree, "lblDealersTree")
+        Me.lblDealersTree.Name = "lblDealersTree"
+        Me.lblDealersTree.ThemeName = "ControlDefault"
+        'DropDownGenericPolicy
+        Me.DropDownGenericPolicy.AllowShowFocusCues = True
+        Me.DropDownGenericPolicy.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.DropDownGenericPolicy.DropDownAnimationEnabled = True
+        Me.DropDownGenericPolicy.DropDownStyle = Telerik.WinControls.RadDropDownStyle.DropDownList
+        resources.ApplyResources(Me.DropDownGenericPolicy, "DropDownGenericPolicy")
+        Me.DropDownGenericPolicy.Name = "DropDownGenericPolicy"
+        Me.DropDownGenericPolicy.ThemeName = "ControlDefault"
+        'lblGenericPolicy
+        resources.ApplyResources(Me.lblGenericPolicy, "lblGenericPolicy")
+        Me.lblGenericPolicy.Name = "lblGenericPolicy"
+        Me.lblGenericPolicy.ThemeName = "ControlDefault"
+        'lblCurrencyPolicy
+        resources.ApplyResources(Me.lblCurrencyPolicy, "lblCurrencyPolicy")
+        Me.lblCurrencyPolicy.Name = "lblCurrencyPolicy"
+        Me.lblCurrencyPolicy.ThemeName = "ControlDefault"
+        'lblNote
+        resources.ApplyResources(Me.lblNote, "lblNote")
+        Me.lblNote.BackColor = System.Drawing.Color.FromArgb(CType(CType(248, Byte), Integer), CType(CType(215, Byte), Integer), CType(CType(218, Byte), Integer))
+        Me.lblNote.BorderVisible = True
+        Me.lblNote.Controls.Add(Me.btnHideNote)
+        Me.lblNote.ForeColor = System.Drawing.Color.FromArgb(CType(CType(114, Byte), Integer), CType(CType(28, Byte), Integer), CType(CType(36, Byte), Integer))
+        Me.lblNote.Image = My.Resources.Resources.Warning
+        Me.lblNote.Name = "lblNote"
+        Me.lblNote.ThemeName = "ControlDefault"
+        'btnHideNote
+        resources.ApplyResources(Me.btnHideNote, "btnHideNote")
+        Me.btnHideNote.Name = "btnHideNote"
+        Me.btnHideNote.TabStop = True
+        'lblAddingTreesNote
+        resources.ApplyResources(Me.lblAddingTreesNote, "lblAddingTreesNote")
+        Me.lblAddingTreesNote.Name = "lblAddingTreesNote"
+        Me.lblAddingTreesNote.ThemeName = "ControlDefault"
+        'btnEditGenericPolicies
+        resources.ApplyResources(Me.btnEditGenericPolicies, "btnEditGenericPolicies")
+        Me.btnEditGenericPolicies.LinkColor = System.Drawing.Color.Blue
+        Me.btnEditGenericPolicies.Name = "btnEditGenericPolicies"
+        Me.btnEditGenericPolicies.TabStop = True
+        'btnEditCurrenciesPolicies
+        resources.ApplyResources(Me.btnEditCurrenciesPolicies, "btnEditCurrenciesPolicies")
+        Me.btnEditCurrenciesPolicies.LinkColor = System.Drawing.Color.Blue
+        Me.btnEditCurrenciesPolicies.Name = "btnEditCurrenciesPolicies"
+        Me.btnEditCurrenciesPolicies.TabStop = True
+        'grpDLRGenericPoliciesCanControl
+        Me.grpDLRGenericPoliciesCanControl.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me.grpDLRGenericPoliciesCanControl.Controls.Add(Me.lvwDLRGenericPoliciesCanControl)
+        Me.grpDLRGenericPoliciesCanControl.Controls.Add(Me.chkDlrGen)
+        resources.ApplyResources(Me.grpDLRGenericPoliciesCanControl, "grpDLRGenericPoliciesCanControl")
+        Me.grpDLRGenericPoliciesCanControl.Name = "grpDLRGenericPoliciesCanControl"
+        Me.grpDLRGenericPoliciesCanControl.ThemeName = "ControlDefault"
+        'lvwDLRGenericPoliciesCanControl
+        Me.lvwDLRGenericPoliciesCanControl.AllowColumnReorder = False
+        Me.lvwDLRGenericPoliciesCanControl.AllowColumnResize = False
+        Me.lvwDLRGenericPoliciesCanControl.AllowEdit = False
+        Me.lvwDLRGenericPoliciesCanControl.AllowRemove = False
+        Me.lvwDLRGenericPoliciesCanControl.CheckOnClickMode = Telerik.WinControls.UI.CheckOnClickMode.SecondClick
+        resources.ApplyResources(Me.lvwDLRGenericPoliciesCanControl, "lvwDLRGenericPoliciesCanControl")
+        Me.lvwDLRGenericPoliciesCanControl.HorizontalScrollState = Telerik.WinControls.UI.ScrollState.AlwaysHide
+        Me.lvwDLRGenericPoliciesCanControl.KeyboardSearchEnabled = True
+        Me.lvwDLRGenericPoliciesCanControl.Name = "lvwDLRGenericPoliciesCanControl"
+        Me.lvwDLRGenericPoliciesCanControl.ShowCheckBoxes = True
+        Me.lvwDLRGenericPoliciesCanControl.ShowColumnHeaders = False
+        Me.lvwDLRGenericPoliciesCanControl.ShowGridLines = True
+        Me.lvwDLRGenericPoliciesCanControl.ThemeName = "ControlDefault"
+        'chkDlrGen
+        resources.ApplyResources(Me.chkDlrGen, "chkDlrGen")
+        Me.chkDlrGen.Name = "chkDlrGen"
+        Me.chkDlrGen.ThemeName = "ControlDefault"
+        'grpDLRCurrenciesPoliciesCanControl
+        Me.grpDLRCurrenciesPoliciesCanControl.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me.grpDLRCurrenciesPoliciesCanControl.Controls.Add(Me.TreeViewDealerCurrencies)
+        Me.grpDLRCurrenciesPoliciesCanControl.Controls.Add(Me.txtDealerCurrenciesFilter)
+        resources.ApplyResources(Me.grpDLRCurrenciesPoliciesCanControl, "grpDLRCurrenciesPoliciesCanControl")
+        Me.grpDLRCurrenciesPoliciesCanControl.Name = "grpDLRCurrenciesPoliciesCanControl"
+        Me.grpDLRCurrenciesPoliciesCanControl.ThemeName = "ControlDefault"
+        'TreeViewDealerCurrencies
+        Me.TreeViewDealerCurrencies.AllowDragDrop = True
+        Me.TreeViewDealerCurrencies.AllowDrop = True
+        Me.TreeViewDealerCurrencies.BackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(45, Byte), Integer), CType(CType(48, Byte), Integer))
+        Me.TreeViewDealerCurrencies.CheckBoxes = True
+        Me.TreeViewDealerCurrencies.Cursor = System.Windows.Forms.Cursors.Default
+        resources.ApplyResources(Me.TreeViewDealerCurrencies, "TreeViewDealerCurrencies")
+        Me.TreeViewDealerCurrencies.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.TreeViewDealerCurrencies.ImageList = Me.ImageList1
+        Me.TreeViewDealerCurrencies.KeyboardSearchEnabled = True
+        Me.TreeViewDealerCurrencies.Name = "TreeViewDealerCurrencies"
+        Me.TreeViewDealerCurrencies.ShowLines = True
+        Me.TreeViewDealerCurrencies.SortOrder = System.Windows.Forms.SortOrder.Ascending
+        Me.TreeViewDealerCurrencies.SpacingBetweenNodes = -1
+        Me.TreeViewDealerCurrencies.ThemeName = "ControlDefault"
+        Me.TreeViewDealerCurrencies.TriStateMode = True
+        'ImageList1
+        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
+        Me.ImageList1.Images.SetKeyName(0, "Group")
+        Me.ImageList1.Images.SetKeyName(1, "Policy")
+        'txtDealerCurrenciesFilter
+        resources.ApplyResources(Me.txtDealerCurrenciesFilter, "txtDealerCurrenciesFilter")
+        Me.txtDealerCurrenciesFilter.Name = "txtDealerCurrenciesFilter"
+        Me.txtDealerCurrenciesFilter.ShowClearButton = True
+        'grpCLTCurrenciesPoliciesCanControl
+        Me.grpCLTCurrenciesPoliciesCanControl.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me.grpCLTCurrenciesPoliciesCanControl.Controls.Add(Me.TreeViewClientCurrencies)
+        Me.grpCLTCurrenciesPoliciesCanControl.Controls.Add(Me.txtClientCurrenciesFilter)
+        resources.ApplyResources(Me.grpCLTCurrenciesPoliciesCanControl, "grpCLTCurrenciesPoliciesCanControl")
+        Me.grpCLTCurrenciesPoliciesCanControl.Name = "grpCLTCurrenciesPoliciesCanControl"
+        Me.grpCLTCurrenciesPoliciesCanControl.ThemeName = "ControlDefault"
+        'TreeViewClientCurrencies
+        Me.TreeViewClientCurrencies.AllowDragDrop = True
+        Me.TreeViewClientCurrencies.AllowDrop = True
+        Me.TreeViewClientCurrencies.BackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(45, Byte), Integer), CType(CType(48, Byte), Integer))
+        Me.TreeViewClientCurrencies.CheckBoxes = True
+        Me.TreeViewClientCurrencies.Cursor = System.Windows.Forms.Cursors.Default
+        resources.ApplyResources(Me.TreeViewClientCurrencies, "TreeViewClientCurrencies")
+        Me.TreeViewClientCurrencies.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.TreeViewClientCurrencies.ImageList = Me.ImageList1
+        Me.TreeViewClientCurrencies.KeyboardSearchEnabled = True
+        Me.TreeViewClientCurrencies.Name = "TreeViewClientCurrencies"
+        Me.TreeViewClientCurrencies.ShowLines = True
+        Me.TreeViewClientCurrencies.SortOrder = System.Windows.Forms.SortOrder.Ascending
+        Me.TreeViewClientCurrencies.SpacingBetweenNodes = -1
+        Me.TreeViewClientCurrencies.ThemeName = "ControlDefault"
+        Me.TreeViewClientCurrencies.TriStateMode = True
+        'txtClientCurrenciesFilter
+        resources.ApplyResources(Me.txtClientCurrenciesFilter, "txtClientCurrenciesFilter")
+        Me.txtClientCurrenciesFilter.Name = "txtClientCurrenciesFilter"
+        Me.txtClientCurrenciesFilter.ShowClearButton = True
+        'grpCLTGenericPoliciesCanControl
+        Me.grpCLTGenericPoliciesCanControl.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me.grpCLTGenericPoliciesCanControl.Controls.Add(Me.lvwCLTGenericPoliciesCanControl)
+        Me.grpCLTGenericPoliciesCanControl.Controls.Add(Me.chkCltGen)
+        resources.ApplyResources(Me.grpCLTGenericPoliciesCanControl, "grpCLTGenericPoliciesCanControl")
+        Me.grpCLTGenericPoliciesCanControl.Name = "grpCLTGenericPoliciesCanControl"
+        Me.grpCLTGenericPoliciesCanControl.ThemeName = "ControlDefault"
+        'lvwCLTGenericPoliciesCanControl
+        Me.lvwCLTGenericPoliciesCanControl.AllowColumnReorder = False
+        Me.lvwCLTGenericPoliciesCanControl.AllowColumnResize = False
+        Me.lvwCLTGenericPoliciesCanControl.AllowEdit = False
+        Me.lvwCLTGenericPoliciesCanControl.AllowRemove = False
+        Me.lvwCLTGenericPoliciesCanControl.CheckOnClickMode = Telerik.WinControls.UI.CheckOnClickMode.SecondClick
+        resources.ApplyResources(Me.lvwCLTGenericPoliciesCanControl, "lvwCLTGenericPoliciesCanControl")
+        Me.lvwCLTGenericPoliciesCanControl.HorizontalScrollState = Telerik.WinControls.UI.ScrollState.AlwaysHide
+        Me.lvwCLTGenericPoliciesCanControl.KeyboardSearchEnabled = True
+        Me.lvwCLTGenericPoliciesCanControl.Name = "lvwCLTGenericPoliciesCanControl"
+        Me.lvwCLTGenericPoliciesCanControl.ShowCheckBoxes = True
+        Me.lvwCLTGenericPoliciesCanControl.ShowColumnHeaders = False
+        Me.lvwCLTGenericPoliciesCanControl.ShowGridLines = True
+        Me.lvwCLTGenericPoliciesCanControl.ThemeName = "ControlDefault"
+        'chkCltGen
+        resources.ApplyResources(Me.chkCltGen, "chkCltGen")
+        Me.chkCltGen.Name = "chkCltGen"
+        Me.chkCltGen.ThemeName = "ControlDefault"
+        'chkIsWhitelabel
+        resources.ApplyResources(Me.chkIsWhitelabel, "chkIsWhitelabel")
+        Me.chkIsWhitelabel.Name = "chkIsWhitelabel"
+        Me.chkIsWhitelabel.ThemeName = "ControlDefault"
+        'txtMaxUsers
+        resources.ApplyResources(Me.txtMaxUsers, "txtMaxUsers")
+        Me.txtMaxUsers.Name = "txtMaxUsers"
+        Me.txtMaxUsers.ShowClearButton = True
+        Me.txtMaxUsers.ThemeName = "ControlDefault"
+        'chkMultiSession
+        resources.ApplyResources(Me.chkMultiSession, "chkMultiSession")
+        Me.chkMultiSession.Name = "chkMultiSession"
+        Me.chkMultiSession.ThemeName = "ControlDefault"
+        'grpRoboDealerPoliciesCanControl
+        Me.grpRoboDealerPoliciesCanControl.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me.grpRoboDealerPoliciesCanControl.Controls.Add(Me.TreeViewRobo)
+        Me.grpRoboDealerPoliciesCanControl.Controls.Add(Me.txtRoboFilter)
+        resources.ApplyResources(Me.grpRoboDealerPoliciesCanControl, "grpRoboDealerPoliciesCanControl")
+        Me.grpRoboDealerPoliciesCanControl.Name = "grpRoboDealerPoliciesCanControl"
+        Me.grpRoboDealerPoliciesCanControl.ThemeName = "ControlDefault"
+        'TreeViewRobo
+        Me.TreeViewRobo.AllowDragDrop = True
+        Me.TreeViewRobo.AllowDrop = True
+        Me.TreeViewRobo.BackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(45, Byte), Integer), CType(CType(48, Byte), Integer))
+        Me.TreeViewRobo.CheckBoxes = True
+        Me.TreeViewRobo.Cursor = System.Windows.Forms.Cursors.Default
+        resources.ApplyResources(Me.TreeViewRobo, "TreeViewRobo")
+        Me.TreeViewRobo.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.TreeViewRobo.ImageList = Me.ImageList1
+        Me.TreeViewRobo.KeyboardSearchEnabled = True
+        Me.TreeViewRobo.Name = "TreeViewRobo"
+        Me.TreeViewRobo.ShowLines = True
+        Me.TreeViewRobo.SortOrder = System.Windows.Forms.SortOrder.Ascending
+        Me.TreeViewRobo.SpacingBetweenNodes = -1
+        Me.TreeViewRobo.ThemeName = "ControlDefault"
+        Me.TreeViewRobo.TriStateMode = True
+        'txtRoboFilter
+        resources.ApplyResources(Me.txtRoboFilter, "txtRoboFilter")
+        Me.txtRoboFilter.Name = "txtRoboFilter"
+        Me.txtRoboFilter.ShowClearButton = True
+        'chkValidateMoneyBeforeEntry
+        resources.ApplyResources(Me.chkValidateMoneyBeforeEntry, "chkValidateMoneyBeforeEntry")
+        Me.chkValidateMoneyBeforeEntry.Name = "chkValidateMoneyBeforeEntry"
+        Me.chkValidateMoneyBeforeEntry.ThemeName = "ControlDefault"
+        Me.ToolTip1.SetToolTip(Me.chkValidateMoneyBeforeEntry, resources.GetString("chkValidateMoneyBeforeEntry.ToolTip"))
+        'chkValidateMoneyBeforeClose
+        resources.ApplyResources(Me.chkValidateMoneyBeforeClose, "chkValidateMoneyBeforeClose")
+        Me.chkValidateMoneyBeforeClose.Name = "chkValidateMoneyBeforeClose"
+        Me.chkValidateMoneyBeforeClose.ThemeName = "ControlDefault"
+        Me.ToolTip1.SetToolTip(Me.chkValidateMoneyBeforeClose, resources.GetString("chkValidateMoneyBeforeClose.ToolTip"))
+        'chk2FA
+        resources.ApplyResources(Me.chk2FA, "chk2FA")
+        Me.chk2FA.Name = "chk2FA"
+        Me.chk2FA.ThemeName = "ControlDefault"
+        Me.ToolTip1.SetToolTip(Me.chk2FA, resources.GetString("chk2FA.ToolTip"))
+        'grpAccountCopierPoliciesCanControl
+        Me.grpAccountCopierPoliciesCanControl.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me.grpAccountCopierPoliciesCanControl.Controls.Add(Me.TreeViewCopier)
+        Me.grpAccountCopierPoliciesCanControl.Controls.Add(Me.txtCopierFilter)
+        resources.ApplyResources(Me.grpAccountCopierPoliciesCanControl, "grpAccountCopierPoliciesCanControl")
+        Me.grpAccountCopierPoliciesCanControl.Name = "grpAccountCopierPoliciesCanControl"
+        Me.grpAccountCopierPoliciesCanControl.ThemeName = "ControlDefault"
+        'TreeViewCopier
+        Me.TreeViewCopier.AllowDragDrop = True
+        Me.TreeViewCopier.AllowDrop = True
+        Me.TreeViewCopier.BackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(45, Byte), Integer), CType(CType(48, Byte), Integer))
+        Me.TreeViewCopier.CheckBoxes = True
+        Me.TreeViewCopier.Cursor = System.Windows.Forms.Cursors.Default
+        resources.ApplyResources(Me.TreeViewCopier, "TreeViewCopier")
+        Me.TreeViewCopier.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.TreeViewCopier.ImageList = Me.ImageList1
+        Me.TreeViewCopier.KeyboardSearchEnabled = True
+        Me.TreeViewCopier.Name = "TreeViewCopier"
+        Me.TreeViewCopier.ShowLines = True
+        Me.TreeViewCopier.SortOrder = System.Windows.Forms.SortOrder.Ascending
+        Me.TreeViewCopier.SpacingBetweenNodes = -1
+        Me.TreeViewCopier.ThemeName = "ControlDefault"
+        Me.TreeViewCopier.TriStateMode = True
+        'txtCopierFilter
+        resources.ApplyResources(Me.txtCopierFilter, "txtCopierFilter")
+        Me.txtCopierFilter.Name = "txtCopierFilter"
+        Me.txtCopierFilter.ShowClearButton = True
+        'grpAgentCommissionPoliciesCanControl
+        Me.grpAgentCommissionPoliciesCanControl.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me.grpAgentCommissionPoliciesCanControl.Controls.Add(Me.TreeViewAgent)
+        Me.grpAgentCommissionPoliciesCanControl.Controls.Add(Me.txtAgentFilter)
+        resources.ApplyResources(Me.grpAgentCommissionPoliciesCanControl, "grpAgentCommissionPoliciesCanControl")
+        Me.grpAgentCommissionPoliciesCanControl.Name = "grpAgentCommissionPoliciesCanControl"
+        Me.grpAgentCommissionPoliciesCanControl.ThemeName = "ControlDefault"
+        'TreeViewAgent
+        Me.TreeViewAgent.AllowDragDrop = True
+        Me.TreeViewAgent.AllowDrop = True
+        Me.TreeViewAgent.BackColor = System.Drawing.Color.FromArgb(CType(CType(45, Byte), Integer), CType(CType(45, Byte), Integer), CType(CType(48, Byte), Integer))
+        Me.TreeViewAgent.CheckBoxes = True
+        Me.TreeViewAgent.Cursor = System.Windows.Forms.Cursors.Default
+        resources.ApplyResources(Me.TreeViewAgent, "TreeViewAgent")
+        Me.TreeViewAgent.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.TreeViewAgent.ImageList = Me.ImageList1
+        Me.TreeViewAgent.KeyboardSearchEnabled = True
+        Me.TreeViewAgent.Name = "TreeViewAgent"
+        Me.TreeViewAgent.ShowLines = True
+        Me.TreeViewAgent.SortOrder = System.Windows.Forms.SortOrder.Ascending
+        Me.TreeViewAgent.SpacingBetweenNodes = -1
+        Me.TreeViewAgent.ThemeName = "ControlDefault"
+        Me.TreeViewAgent.TriStateMode = True
+        'txtAgentFilter
+        resources.ApplyResources(Me.txtAgentFilter, "txtAgentFilter")
+        Me.txtAgentFilter.Name = "txtAgentFilter"
+        Me.txtAgentFilter.ShowClearButton = True
+        'FPCanControl
+        resources.ApplyResources(Me.FPCanControl, "FPCanControl")
+        Me.FPCanControl.Controls.Add(Me.grpCLTCurrenciesPoliciesCanControl)
+        Me.FPCanControl.Controls.Add(Me.grpDLRCurrenciesPoliciesCanControl)
+        Me.FPCanControl.Controls.Add(Me.grpCLTGenericPoliciesCanControl)
+        Me.FPCanControl.Controls.Add(Me.grpDLRGenericPoliciesCanControl)
+        Me.FPCanControl.Controls.Add(Me.grpRoboDealerPoliciesCanControl)
+        Me.FPCanControl.Controls.Add(Me.grpAccountCopierPoliciesCanControl)
+        Me.FPCanControl.Controls.Add(Me.grpAgentCommissionPoliciesCanControl)
+        Me.FPCanControl.Name = "FPCanControl"
+        'chkCanTransferMoney
+        resources.ApplyResources(Me.chkCanTransferMoney, "chkCanTransferMoney")
+        Me.chkCanTransferMoney.Name = "chkCanTransferMoney"
+        Me.chkCanTransferMoney.ThemeName = "ControlDefault"
+        'FPCheckboxes
+        resources.ApplyResources(Me.FPCheckboxes, "FPCheckboxes")
+        Me.FPCheckboxes.Controls.Add(Me.chkDepartment)
+        Me.FPCheckboxes.Controls.Add(Me.chkForceChangePW)
+        Me.FPCheckboxes.Controls.Add(Me.chkMultiSession)
+        Me.FPCheckboxes.Controls.Add(Me.chkCanTransferMoney)
+        Me.FPCheckboxes.Controls.Add(Me.chkCanTransferPosition)
+        Me.FPCheckboxes.Controls.Add(Me.chkValidateMoneyBeforeEntry)
+        Me.FPCheckboxes.Controls.Add(Me.chkValidateMoneyBeforeClose)
+        Me.FPCheckboxes.Controls.Add(Me.chkEnableEntryOrders)
+        Me.FPCheckboxes.Controls.Add(Me.chk2FA)
+        Me.FPCheckboxes.Name = "FPCheckboxes"
+        'chkCanTransferPosition
+        resources.ApplyResources(Me.chkCanTransferPosition, "chkCanTransferPosition")
+        Me.chkCanTransferPosition.Name = "chkCanTransferPosition"
+        Me.chkCanTransferPosition.ThemeName = "ControlDefault"
+        'chkEnableEntryOrders
+        resources.ApplyResources(Me.chkEnableEntryOrders, "chkEnableEntryOrders")
+        Me.chkEnableEntryOrders.Name = "chkEnableEntryOrders"
+        Me.chkEnableEntryOrders.ThemeName = "ControlDefault"
+        'DropDownCurrencyPolicy
+        Me.DropDownCurrencyPolicy.AssociatedControl = Me.CurrencyPolicyContainer
+        Me.DropDownCurrencyPolicy.Controls.Add(Me.CurrencyPolicyContainer)
+        resources.ApplyResources(Me.DropDownCurrencyPolicy, "DropDownCurrencyPolicy")
+        Me.DropDownCurrencyPolicy.Name = "DropDownCurrencyPolicy"
+        Me.DropDownCurrencyPolicy.ShowTextBox = False
+        'RadPageView1
+        Me.RadPageView1.Controls.Add(Me.PageMandatoryFields)
+        Me.RadPageView1.Controls.Add(Me.PageDealerInfo)
+        Me.RadPageView1.Controls.Add(Me.PagePolicies)
+        Me.RadPageView1.Controls.Add(Me.PageCanControl)
+        Me.RadPageView1.Controls.Add(Me.PageYesNo)
+        Me.RadPageView1.Controls.Add(Me.PageOthers)
+        resources.ApplyResources(Me.RadPageView1, "RadPageView1")
+        Me.RadPageView1.Name = "RadPageView1"
+        Me.RadPageView1.SelectedPage = Me.PageMandatoryFields
+        CType(Me.RadPageView1.GetChildAt(0), Telerik.WinControls.UI.RadPageViewStripElement).StripButtons = Telerik.WinControls.UI.StripViewButtons.None
+        'PageMandatoryFields
+        Me.PageMandatoryFields.Controls.Add(Me.txtMandatoryUsername)
+        Me.PageMandatoryFields.Controls.Add(Me.lblMandatoryUsername)
+        Me.PageMandatoryFields.Controls.Add(Me.txtMandatoryPassword)
+        Me.PageMandatoryFields.Controls.Add(Me.lblMandatoryPassword)
+        Me.PageMandatoryFields.Controls.Add(Me.DropDownMandatoryCountry)
+        Me.PageMandatoryFields.Controls.Add(Me.lblMandatoryCountry)
+        Me.PageMandatoryFields.Controls.Add(Me.DropDownMandatoryGenPolicy)
+        Me.PageMandatoryFields.Controls.Add(Me.lblMandatoryGenPolicy)
+        Me.PageMandatoryFields.Controls.Add(Me.DropDownMandatoryScriptsPolicy)
+        Me.PageMandatoryFields.Controls.Add(Me.btnMandatoryEditGenPolicy)
+        Me.PageMandatoryFields.Controls.Add(Me.lblMandatoryScriptsPolicy)
+        Me.PageMandatoryFields.Controls.Add(Me.btnMandatoryEditScriptsPolicy)
+        Me.PageMandatoryFields.Controls.Add(Me.lblMandatoryFirstName)
+        Me.PageMandatoryFields.Controls.Add(Me.txtMandatoryFirstName)
+        Me.PageMandatoryFields.ItemSize = New System.Drawing.SizeF(102.0!, 28.0!)
+        resources.ApplyResources(Me.PageMandatoryFields, "PageMandatoryFields")
+        Me.PageMandatoryFields.Name = "PageMandatoryFields"
+        'txtMandatoryUsername
+        resources.ApplyResources(Me.txtMandatoryUsername, "txtMandatoryUsername")
+        Me.txtMandatoryUsername.Name = "txtMandatoryUsername"
+        Me.txtMandatoryUsername.ShowClearButton = True
+        Me.txtMandatoryUsername.ThemeName = "ControlDefault"
+        'lblMandatoryUsername
+        resources.ApplyResources(Me.lblMandatoryUsername, "lblMandatoryUsername")
+        Me.lblMandatoryUsername.Name = "lblMandatoryUsername"
+        Me.lblMandatoryUsername.ThemeName = "ControlDefault"
+        'txtMandatoryPassword
+        resources.ApplyResources(Me.txtMandatoryPassword, "txtMandatoryPassword")
+        Me.txtMandatoryPassword.Name = "txtMandatoryPassword"
+        Me.txtMandatoryPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
+        Me.txtMandatoryPassword.ShowClearButton = True
+        Me.txtMandatoryPassword.ThemeName = "ControlDefault"
+        'lblMandatoryPassword
+        resources.ApplyResources(Me.lblMandatoryPassword, "lblMandatoryPassword")
+        Me.lblMandatoryPassword.Name = "lblMandatoryPassword"
+        Me.lblMandatoryPassword.ThemeName = "ControlDefault"
+        'DropDownMandatoryCountry
+        Me.DropDownMandatoryCountry.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.DropDownMandatoryCountry.DropDownAnimationEnabled = True
+        resources.ApplyResources(RadListDataItem1, "RadListDataItem1")
+        resources.ApplyResources(RadListDataItem2, "RadListDataItem2")
+        resources.ApplyResources(RadListDataItem3, "RadListDataItem3")
+        resources.ApplyResources(RadListDataItem4, "RadListDataItem4")
+        resources.ApplyResources(RadListDataItem5, "RadListDataItem5")
+        resources.ApplyResources(RadListDataItem6, "RadListDataItem6")
+        resources.ApplyResources(RadListDataItem7, "RadListDataItem7")
+        resources.ApplyResources(RadListDataItem8, "RadListDataItem8")
+        resources.ApplyResources(RadListDataItem9, "RadListDataItem9")
+        resources.ApplyResources(RadListDataItem10, "RadListDataItem10")
+        resources.ApplyResources(RadListDataItem11, "RadListDataItem11")
+        resources.ApplyResources(RadListDataItem12, "RadListDataItem12")
+        resources.ApplyResources(RadListDataItem13, "RadListDataItem13")
+        resources.ApplyResources(RadListDataItem14, "RadListDataItem14")
+        resources.ApplyResources(RadListDataItem15, "RadListDataItem15")
+        resources.ApplyResources(RadListDataItem16, "RadListDataItem16")
+        resources.ApplyResources(RadListDataItem17, "RadListDataItem17")
+        resources.ApplyResources(RadListDataItem18, "RadListDataItem18")
+        resources.ApplyResources(RadListDataItem19, "RadListDataItem19")
+        resources.ApplyResources(RadListDataItem20, "RadListDataItem20")
+        resources.ApplyResources(RadListDataItem21, "RadListDataItem21")
+        resources.ApplyResources(RadListDataItem22, "RadListDataItem22")
+        resources.ApplyResources(RadListDataItem23, "RadListDataItem23")
+        resources.ApplyResources(RadListDataItem24, "RadListDataItem24")
+        resources.ApplyResources(RadListDataItem25, "RadListDataItem25")
+        resources.ApplyResources(RadListDataItem26, "RadListDataItem26")
+        resources.ApplyResources(RadListDataItem27, "RadListDataItem27")
+        resources.ApplyResources(RadListDataItem28, "RadListDataItem28")
+        resources.ApplyResources(RadListDataItem29, "RadListDataItem29")
+        resources.ApplyResources(RadListDataItem30, "RadListDataItem30")
+        resources.ApplyResources(RadListDataItem31, "RadListDataItem31")
+        resources.ApplyResources(RadListDataItem32, "RadListDataItem32")
+        resources.ApplyResources(RadListDataItem33, "RadListDataItem33")
+        resources.ApplyResources(RadListDataItem34, "RadListDataItem34")
+        resources.ApplyResources(RadListDataItem35, "RadListDataItem35")
+        resources.ApplyResources(RadListDataItem36, "RadListDataItem36")
+        resources.ApplyResources(RadListDataItem37, "RadListDataItem37")
+        resources.ApplyResources(RadListDataItem38, "RadListDataItem38")
+        resources.ApplyResources(RadListDataItem39, "RadListDataItem39")
+        resources.ApplyResources(RadListDataItem40, "RadListDataItem40")
+        resources.ApplyResources(RadListDataItem41, "RadListDataItem41")
+        resources.ApplyResources(RadListDataItem42, "RadListDataItem42")
+        resources.ApplyResources(RadListDataItem43, "RadListDataItem43")
+        resources.ApplyResources(RadListDataItem44, "RadListDataItem44")
+        resources.ApplyResources(RadListDataItem45, "RadListDataItem45")
+        resources.ApplyResources(RadListDataItem46, "RadListDataItem46")
+        resources.ApplyResources(RadListDataItem47, "RadListDataItem47")
+        resources.ApplyResources(RadListDataItem48, "RadListDataItem48")
+        resources.ApplyResources(RadListDataItem49, "RadListDataItem49")
+        resources.ApplyResources(RadListDataItem50, "RadListDataItem50")
+        resources.ApplyResources(RadListDataItem51, "RadListDataItem51")
+        resources.ApplyResources(RadListDataItem52, "RadListDataItem52")
+        resources.ApplyResources(RadListDataItem53, "RadListDataItem53")
+        resources.ApplyResources(RadListDataItem54, "RadListDataItem54")
+        resources.ApplyResources(RadListDataItem55, "RadListDataItem55")
+        resources.ApplyResources(RadListDataItem56, "RadListDataItem56")
+        resources.ApplyResources(RadListDataItem57, "RadListDataItem57")
+        resources.ApplyResources(RadListDataItem58, "RadListDataItem58")
+        resources.ApplyResources(RadListDataItem59, "RadListDataItem59")
+        resources.ApplyResources(RadListDataItem60, "RadListDataItem60")
+        resources.ApplyResources(RadListDataItem61, "RadListDataItem61")
+        resources.ApplyResources(RadListDataItem62, "RadListDataItem62")
+        resources.ApplyResources(RadListDataItem63, "RadListDataItem63")
+        resources.ApplyResources(RadListDataItem64, "RadListDataItem64")
+        resources.ApplyResources(RadListDataItem65, "RadListDataItem65")
+        resources.ApplyResources(RadListDataItem66, "RadListDataItem66")
+        resources.ApplyResources(RadListDataItem67, "RadListDataItem67")
+        resources.ApplyResources(RadListDataItem68, "RadListDataItem68")
+        resources.ApplyResources(RadListDataItem69, "RadListDataItem69")
+        resources.ApplyResources(RadListDataItem70, "RadListDataItem70")
+        resources.ApplyResources(RadListDataItem71, "RadListDataItem71")
+        resources.ApplyResources(RadListDataItem72, "RadListDataItem72")
+        resources.ApplyResources(RadListDataItem73, "RadListDataItem73")
+        resources.ApplyResources(RadListDataItem74, "RadListDataItem74")
+        resources.ApplyResources(RadListDataItem75, "RadListDataItem75")
+        resources.ApplyResources(RadListDataItem76, "RadListDataItem76")
+        resources.ApplyResources(RadListDataItem77, "RadListDataItem77")
+        resources.ApplyResources(RadListDataItem78, "RadListDataItem78")
+        resources.ApplyResources(RadListDataItem79, "RadListDataItem79")
+        resources.ApplyResources(RadListDataItem80, "RadListDataItem80")
+        resources.ApplyResources(RadListDataItem81, "RadListDataItem81")
+        resources.ApplyResources(RadListDataItem82, "RadListDataItem82")
+        resources.ApplyResources(RadListDataItem83, "RadListDataItem83")
+        resources.ApplyResources(RadListDataItem84, "RadListDataItem84")
+        resources.ApplyResources(RadListDataItem85, "RadListDataItem85")
+        resources.ApplyResources(RadListDataItem86, "RadListDataItem86")
+        resources.ApplyResources(RadListDataItem87, "RadListDataItem87")
+        resources.ApplyResources(RadListDataItem88, "RadListDataItem88")
+        resources.ApplyResources(RadListDataItem89, "RadListDataItem89")
+        resources.ApplyResources(RadListDataItem90, "RadListDataItem90")
+        resources.ApplyResources(RadListDataItem91, "RadListDataItem91")
+        resources.ApplyResources(RadListDataItem92, "RadListDataItem92")
+        resources.ApplyResources(RadListDataItem93, "RadListDataItem93")
+        resources.ApplyResources(RadListDataItem94, "RadListDataItem94")
+        resources.ApplyResources(RadListDataItem95, "RadListDataItem95")
+        resources.ApplyResources(RadListDataItem96, "RadListDataItem96")
+        resources.ApplyResources(RadListDataItem97, "RadListDataItem97")
+        resources.ApplyResources(RadListDataItem98, "RadListDataItem98")
+        resources.ApplyResources(RadListDataItem99, "RadListDataItem99")
+        resources.ApplyResources(RadListDataItem100, "RadListDataItem100")
+        resources.ApplyResources(RadListDataItem101, "RadListDataItem101")
+        resources.ApplyResources(RadListDataItem102, "RadListDataItem102")
+        resources.ApplyResources(RadListDataItem103, "RadListDataItem103")
+        resources.ApplyResources(RadListDataItem104, "RadListDataItem104")
+        resources.ApplyResources(RadListDataItem105, "RadListDataItem105")
+        resources.ApplyResources(RadListDataItem106, "RadListDataItem106")
+        resources.ApplyResources(RadListDataItem107, "RadListDataItem107")
+        resources.ApplyResources(RadListDataItem108, "RadListDataItem108")
+        resources.ApplyResources(RadListDataItem109, "RadListDataItem109")
+        resources.ApplyResources(RadListDataItem110, "RadListDataItem110")
+        resources.ApplyResources(RadListDataItem111, "RadListDataItem111")
+        resources.ApplyResources(RadListDataItem112, "RadListDataItem112")
+        resources.ApplyResources(RadListDataItem113, "RadListDataItem113")
+        resources.ApplyResources(RadListDataItem114, "RadListDataItem114")
+        resources.ApplyResources(RadListDataItem115, "RadListDataItem115")
+        resources.ApplyResources(RadListDataItem116, "RadListDataItem116")
+        resources.ApplyResources(RadListDataItem117, "RadListDataItem117")
+        resources.ApplyResources(RadListDataItem118, "RadListDataItem118")
+        resources.ApplyResources(RadListDataItem119, "RadListDataItem119")
+        resources.ApplyResources(RadListDataItem120, "RadListDataItem120")
+        resources.ApplyResources(RadListDataItem121, "RadListDataItem121")
+        resources.ApplyResources(RadListDataItem122, "RadListDataItem122")
+        resources.ApplyResources(RadListDataItem123, "RadListDataItem123")
+        resources.ApplyResources(RadListDataItem124, "RadListDataItem124")
+        resources.ApplyResources(RadListDataItem125, "RadListDataItem125")
+        resources.ApplyResources(RadListDataItem126, "RadListDataItem126")
+        resources.ApplyResources(RadListDataItem127, "RadListDataItem127")
+        resources.ApplyResources(RadListDataItem128, "RadListDataItem128")
+        resources.ApplyResources(RadListDataItem129, "RadListDataItem129")
+        resources.ApplyResources(RadListDataItem130, "RadListDataItem130")
+        resources.ApplyResources(RadListDataItem131, "RadListDataItem131")
+        resources.ApplyResources(RadListDataItem132, "RadListDataItem132")
+        resources.ApplyResources(RadListDataItem133, "RadListDataItem133")
+        resources.ApplyResources(RadListDataItem134, "RadListDataItem134")
+        resources.ApplyResources(RadListDataItem135, "RadListDataItem135")
+        resources.ApplyResources(RadListDataItem136, "RadListDataItem136")
+        resources.ApplyResources(RadListDataItem137, "RadListDataItem137")
+        resources.ApplyResources(RadListDataItem138, "RadListDataItem138")
+        resources.ApplyResources(RadListDataItem139, "RadListDataItem139")
+        resources.ApplyResources(RadListDataItem140, "RadListDataItem140")
+        resources.ApplyResources(RadListDataItem141, "RadListDataItem141")
+        resources.ApplyResources(RadListDataItem142, "RadListDataItem142")
+        resources.ApplyResources(RadListDataItem143, "RadListDataItem143")
+        resources.ApplyResources(RadListDataItem144, "RadListDataItem144")
+        resources.ApplyResources(RadListDataItem145, "RadListDataItem145")
+        resources.ApplyResources(RadListDataItem146, "RadListDataItem146")
+        resources.ApplyResources(RadListDataItem147, "RadListDataItem147")
+        resources.ApplyResources(RadListDataItem148, "RadListDataItem148")
+        resources.ApplyResources(RadListDataItem149, "RadListDataItem149")
+        resources.ApplyResources(RadListDataItem150, "RadListDataItem150")
+        resources.ApplyResources(RadListDataItem151, "RadListDataItem151")
+        resources.ApplyResources(RadListDataItem152, "RadListDataItem152")
+        resources.ApplyResources(RadListDataItem153, "RadListDataItem153")
+        resources.ApplyResources(RadListDataItem154, "RadListDataItem154")
+        resources.ApplyResources(RadListDataItem155, "RadListDataItem155")
+        resources.ApplyResources(RadListDataItem156, "RadListDataItem156")
+        resources.ApplyResources(RadListDataItem157, "RadListDataItem157")
+        resources.ApplyResources(RadListDataItem158, "RadListDataItem158")
+        resources.ApplyResources(RadListDataItem159, "RadListDataItem159")
+        resources.ApplyResources(RadListDataItem160, "RadListDataItem160")
+        resources.ApplyResources(RadListDataItem161, "RadListDataItem161")
+        resources.ApplyResources(RadListDataItem162, "RadListDataItem162")
+        resources.ApplyResources(RadListDataItem163, "RadListDataItem163")
+        resources.ApplyResources(RadListDataItem164, "RadListDataItem164")
+        resources.ApplyResources(RadListDataItem165, "RadListDataItem165")
+        resources.ApplyResources(RadListDataItem166, "RadListDataItem166")
+        resources.ApplyResources(RadListDataItem167, "RadListDataItem167")
+        resources.ApplyResources(RadListDataItem168, "RadListDataItem168")
+        resources.ApplyResources(RadListDataItem169, "RadListDataItem169")
+        resources.ApplyResources(RadListDataItem170, "RadListDataItem170")
+        resources.ApplyResources(RadListDataItem171, "RadListDataItem171")
+        resources.ApplyResources(RadListDataItem172, "RadListDataItem172")
+        resources.ApplyResources(RadListDataItem173, "RadListDataItem173")
+        resources.ApplyResources(RadListDataItem174, "RadListDataItem174")
+        resources.ApplyResources(RadListDataItem175, "RadListDataItem175")
+        resources.ApplyResources(RadListDataItem176, "RadListDataItem176")
+        resources.ApplyResources(RadListDataItem177, "RadListDataItem177")
+        resources.ApplyResources(RadListDataItem178, "RadListDataItem178")
+        resources.ApplyResources(RadListDataItem179, "RadListDataItem179")
+        resources.ApplyResources(RadListDataItem180, "RadListDataItem180")
+        resources.ApplyResources(RadListDataItem181, "RadListDataItem181")
+        resources.ApplyResources(RadListDataItem182, "RadListDataItem182")
+        resources.ApplyResources(RadListDataItem183, "RadListDataItem183")
+        resources.ApplyResources(RadListDataItem184, "RadListDataItem184")
+        resources.ApplyResources(RadListDataItem185, "RadListDataItem185")
+        resources.ApplyResources(RadListDataItem186, "RadListDataItem186")
+        resources.ApplyResources(RadListDataItem187, "RadListDataItem187")
+        resources.ApplyResources(RadListDataItem188, "RadListDataItem188")
+        resources.ApplyResources(RadListDataItem189, "RadListDataItem189")
+        resources.ApplyResources(RadListDataItem190, "RadListDataItem190")
+        resources.ApplyResources(RadListDataItem191, "RadListDataItem191")
+        resources.ApplyResources(RadListDataItem192, "RadListDataItem192")
+        resources.ApplyResources(RadListDataItem193, "RadListDataItem193")
+        resources.ApplyResources(RadListDataItem194, "RadListDataItem194")
+        resources.ApplyResources(RadListDataItem195, "RadListDataItem195")
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem1)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem2)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem3)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem4)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem5)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem6)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem7)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem8)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem9)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem10)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem11)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem12)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem13)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem14)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem15)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem16)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem17)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem18)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem19)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem20)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem21)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem22)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem23)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem24)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem25)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem26)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem27)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem28)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem29)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem30)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem31)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem32)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem33)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem34)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem35)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem36)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem37)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem38)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem39)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem40)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem41)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem42)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem43)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem44)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem45)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem46)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem47)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem48)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem49)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem50)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem51)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem52)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem53)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem54)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem55)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem56)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem57)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem58)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem59)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem60)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem61)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem62)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem63)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem64)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem65)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem66)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem67)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem68)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem69)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem70)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem71)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem72)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem73)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem74)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem75)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem76)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem77)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem78)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem79)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem80)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem81)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem82)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem83)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem84)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem85)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem86)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem87)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem88)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem89)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem90)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem91)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem92)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem93)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem94)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem95)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem96)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem97)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem98)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem99)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem100)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem101)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem102)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem103)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem104)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem105)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem106)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem107)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem108)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem109)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem110)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem111)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem112)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem113)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem114)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem115)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem116)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem117)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem118)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem119)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem120)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem121)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem122)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem123)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem124)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem125)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem126)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem127)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem128)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem129)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem130)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem131)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem132)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem133)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem134)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem135)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem136)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem137)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem138)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem139)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem140)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem141)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem142)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem143)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem144)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem145)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem146)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem147)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem148)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem149)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem150)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem151)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem152)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem153)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem154)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem155)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem156)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem157)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem158)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem159)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem160)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem161)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem162)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem163)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem164)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem165)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem166)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem167)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem168)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem169)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem170)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem171)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem172)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem173)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem174)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem175)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem176)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem177)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem178)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem179)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem180)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem181)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem182)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem183)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem184)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem185)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem186)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem187)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem188)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem189)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem190)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem191)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem192)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem193)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem194)
+        Me.DropDownMandatoryCountry.Items.Add(RadListDataItem195)
+        resources.ApplyResources(Me.DropDownMandatoryCountry, "DropDownMandatoryCountry")
+        Me.DropDownMandatoryCountry.Name = "DropDownMandatoryCountry"
+        Me.DropDownMandatoryCountry.ThemeName = "ControlDefault"
+        'lblMandatoryCountry
+        resources.ApplyResources(Me.lblMandatoryCountry, "lblMandatoryCountry")
+        Me.lblMandatoryCountry.Name = "lblMandatoryCountry"
+        Me.lblMandatoryCountry.ThemeName = "ControlDefault"
+        'DropDownMandatoryGenPolicy
+        Me.DropDownMandatoryGenPolicy.AllowShowFocusCues = True
+        Me.DropDownMandatoryGenPolicy.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.DropDownMandatoryGenPolicy.DropDownAnimationEnabled = True
+        Me.DropDownMandatoryGenPolicy.DropDownStyle = Telerik.WinControls.RadDropDownStyle.DropDownList
+        resources.ApplyResources(Me.DropDownMandatoryGenPolicy, "DropDownMandatoryGenPolicy")
+        Me.DropDownMandatoryGenPolicy.Name = "DropDownMandatoryGenPolicy"
+        Me.DropDownMandatoryGenPolicy.ThemeName = "ControlDefault"
+        'lblMandatoryGenPolicy
+        resources.ApplyResources(Me.lblMandatoryGenPolicy, "lblMandatoryGenPolicy")
+        Me.lblMandatoryGenPolicy.Name = "lblMandatoryGenPolicy"
+        Me.lblMandatoryGenPolicy.ThemeName = "ControlDefault"
+        'DropDownMandatoryScriptsPolicy
+        Me.DropDownMandatoryScriptsPolicy.AssociatedControl = Me.MandatoryScriptsPolicyContainer
+        Me.DropDownMandatoryScriptsPolicy.Controls.Add(Me.MandatoryScriptsPolicyContainer)
+        resources.ApplyResources(Me.DropDownMandatoryScriptsPolicy, "DropDownMandatoryScriptsPolicy")
+        Me.DropDownMandatoryScriptsPolicy.Name = "DropDownMandatoryScriptsPolicy"
+        Me.DropDownMandatoryScriptsPolicy.ShowTextBox = False
+        'btnMandatoryEditGenPolicy
+        resources.ApplyResources(Me.btnMandatoryEditGenPolicy, "btnMandatoryEditGenPolicy")
+        Me.btnMandatoryEditGenPolicy.LinkColor = System.Drawing.Color.Blue
+        Me.btnMandatoryEditGenPolicy.Name = "btnMandatoryEditGenPolicy"
+        Me.btnMandatoryEditGenPolicy.TabStop = True
+        'lblMandatoryScriptsPolicy
+        resources.ApplyResources(Me.lblMandatoryScriptsPolicy, "lblMandatoryScriptsPolicy")
+        Me.lblMandatoryScriptsPolicy.Name = "lblMandatoryScriptsPolicy"
+        Me.lblMandatoryScriptsPolicy.ThemeName = "ControlDefault"
+        'btnMandatoryEditScriptsPolicy
+        resources.ApplyResources(Me.btnMandatoryEditScriptsPolicy, "btnMandatoryEditScriptsPolicy")
+        Me.btnMandatoryEditScriptsPolicy.LinkColor = System.Drawing.Color.Blue
+        Me.btnMandatoryEditScriptsPolicy.Name = "btnMandatoryEditScriptsPolicy"
+        Me.btnMandatoryEditScriptsPolicy.TabStop = True
+        'lblMandatoryFirstName
+        resources.ApplyResources(Me.lblMandatoryFirstName, "lblMandatoryFirstName")
+        Me.lblMandatoryFirstName.Name = "lblMandatoryFirstName"
+        Me.lblMandatoryFirstName.ThemeName = "ControlDefault"
+        'txtMandatoryFirstName
+        resources.ApplyResources(Me.txtMandatoryFirstName, "txtMandatoryFirstName")
+        Me.txtMandatoryFirstName.Name = "txtMandatoryFirstName"
+        Me.txtMandatoryFirstName.ShowClearButton = True
+        Me.txtMandatoryFirstName.ThemeName = "ControlDefault"
+        'PageDealerInfo
+        Me.PageDealerInfo.Controls.Add(Me.txtMobile)
+        Me.PageDealerInfo.Controls.Add(Me.lblEmail)
+        Me.PageDealerInfo.Controls.Add(Me.txtEmail)
+        Me.PageDealerInfo.Controls.Add(Me.lblMobile)
+        Me.PageDealerInfo.Controls.Add(Me.txtAddress)
+        Me.PageDealerInfo.Controls.Add(Me.lblAddress)
+        Me.PageDealerInfo.Controls.Add(Me.txtMaxUsers)
+        Me.PageDealerInfo.Controls.Add(Me.chkIsWhitelabel)
+        Me.PageDealerInfo.Controls.Add(Me.txtLastName)
+        Me.PageDealerInfo.Controls.Add(Me.lblFirstName)
+        Me.PageDealerInfo.Controls.Add(Me.txtFirstName)
+        Me.PageDealerInfo.Controls.Add(Me.lblLastName)
+        Me.PageDealerInfo.Controls.Add(Me.lblUsername)
+        Me.PageDealerInfo.Controls.Add(Me.txtUsername)
+        Me.PageDealerInfo.Controls.Add(Me.lblPassword)
+        Me.PageDealerInfo.Controls.Add(Me.txtPassword)
+        Me.PageDealerInfo.ItemSize = New System.Drawing.SizeF(71.0!, 28.0!)
+        resources.ApplyResources(Me.PageDealerInfo, "PageDealerInfo")
+        Me.PageDealerInfo.Name = "PageDealerInfo"
+        'txtMobile
+        resources.ApplyResources(Me.txtMobile, "txtMobile")
+        Me.txtMobile.Name = "txtMobile"
+        Me.txtMobile.ShowClearButton = True
+        Me.txtMobile.ThemeName = "ControlDefault"
+        'lblEmail
+        resources.ApplyResources(Me.lblEmail, "lblEmail")
+        Me.lblEmail.Name = "lblEmail"
+        Me.lblEmail.ThemeName = "ControlDefault"
+        'txtEmail
+        Me.txtEmail.CharacterCasing = System.Windows.Forms.CharacterCasing.Lower
+        resources.ApplyResources(Me.txtEmail, "txtEmail")
+        Me.txtEmail.Name = "txtEmail"
+        Me.txtEmail.ShowClearButton = True
+        Me.txtEmail.ThemeName = "ControlDefault"
+        'lblMobile
+        resources.ApplyResources(Me.lblMobile, "lblMobile")
+        Me.lblMobile.Name = "lblMobile"
+        Me.lblMobile.ThemeName = "ControlDefault"
+        'txtAddress
+        resources.ApplyResources(Me.txtAddress, "txtAddress")
+        Me.txtAddress.Multiline = True
+        Me.txtAddress.Name = "txtAddress"
+        Me.txtAddress.ShowClearButton = True
+        Me.txtAddress.ThemeName = "ControlDefault"
+        'lblAddress
+        resources.ApplyResources(Me.lblAddress, "lblAddress")
+        Me.lblAddress.Name = "lblAddress"
+        Me.lblAddress.ThemeName = "ControlDefault"
+        'PagePolicies
+        Me.PagePolicies.Controls.Add(Me.DropDownCurrencyPolicy)
+        Me.PagePolicies.Controls.Add(Me.lblGenericPolicy)
+        Me.PagePolicies.Controls.Add(Me.DropDownGenericPolicy)
+        Me.PagePolicies.Controls.Add(Me.lblCurrencyPolicy)
+        Me.PagePolicies.Controls.Add(Me.lblAddingTreesNote)
+        Me.PagePolicies.Controls.Add(Me.btnEditGenericPolicies)
+        Me.PagePolicies.Controls.Add(Me.btnEditCurrenciesPolicies)
+        Me.PagePolicies.Controls.Add(Me.txtDealersTree)
+        Me.PagePolicies.Controls.Add(Me.lblDealersTree)
+        Me.PagePolicies.Controls.Add(Me.lblClientsTree)
+        Me.PagePolicies.Controls.Add(Me.txtClientsTree)
+        Me.PagePolicies.ItemSize = New System.Drawing.SizeF(128.0!, 28.0!)
+        resources.ApplyResources(Me.PagePolicies, "PagePolicies")
+        Me.PagePolicies.Name = "PagePolicies"
+        'PageCanControl
+        Me.PageCanControl.Controls.Add(Me.FPCanControl)
+        Me.PageCanControl.ItemSize = New System.Drawing.SizeF(116.0!, 28.0!)
+        resources.ApplyResources(Me.PageCanControl, "PageCanControl")
+        Me.PageCanControl.Name = "PageCanControl"
+        'PageYesNo
+        Me.PageYesNo.Controls.Add(Me.FPCheckboxes)
+        Me.PageYesNo.ItemSize = New System.Drawing.SizeF(107.0!, 28.0!)
+        resources.ApplyResources(Me.PageYesNo, "PageYesNo")
+        Me.PageYesNo.Name = "PageYesNo"
+        'PageOthers
+        Me.PageOthers.Controls.Add(Me.DropDownCurrencies)
+        Me.PageOthers.Controls.Add(Me.lblCurrency)
+        Me.PageOthers.Controls.Add(Me.DropDownCountry)
+        Me.PageOthers.Controls.Add(Me.lblCountry)
+        Me.PageOthers.Controls.Add(Me.txtSecondPassword)
+        Me.PageOthers.Controls.Add(Me.lblSecondPassword)
+        Me.PageOthers.ItemSize = New System.Drawing.SizeF(50.0!, 28.0!)
+        resources.ApplyResources(Me.PageOthers, "PageOthers")
+        Me.PageOthers.Name = "PageOthers"
+        'DropDownCurrencies
+        Me.DropDownCurrencies.AllowShowFocusCues = True
+        Me.DropDownCurrencies.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.DropDownCurrencies.DropDownAnimationEnabled = True
+        resources.ApplyResources(Me.DropDownCurrencies, "DropDownCurrencies")
+        Me.DropDownCurrencies.Name = "DropDownCurrencies"
+        Me.DropDownCurrencies.ThemeName = "ControlDefault"
+        'lblCurrency
+        resources.ApplyResources(Me.lblCurrency, "lblCurrency")
+        Me.lblCurrency.Name = "lblCurrency"
+        Me.lblCurrency.ThemeName = "ControlDefault"
+        'DropDownCountry
+        Me.DropDownCountry.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.DropDownCountry.DropDownAnimationEnabled = True
+        resources.ApplyResources(RadListDataItem196, "RadListDataItem196")
+        resources.ApplyResources(RadListDataItem197, "RadListDataItem197")
+        resources.ApplyResources(RadListDataItem198, "RadListDataItem198")
+        resources.ApplyResources(RadListDataItem199, "RadListDataItem199")
+        resources.ApplyResources(RadListDataItem200, "RadListDataItem200")
+        resources.ApplyResources(RadListDataItem201, "RadListDataItem201")
+        resources.ApplyResources(RadListDataItem202, "RadListDataItem202")
+        resources.ApplyResources(RadListDataItem203, "RadListDataItem203")
+        resources.ApplyResources(RadListDataItem204, "RadListDataItem204")
+        resources.ApplyResources(RadListDataItem205, "RadListDataItem205")
+        resources.ApplyResources(RadListDataItem206, "RadListDataItem206")
+        resources.ApplyResources(RadListDataItem207, "RadListDataItem207")
+        resources.ApplyResources(RadListDataItem208, "RadListDataItem208")
+        resources.ApplyResources(RadListDataItem209, "RadListDataItem209")
+        resources.ApplyResources(RadListDataItem210, "RadListDataItem210")
+        resources.ApplyResources(RadListDataItem211, "RadListDataItem211")
+        resources.ApplyResources(RadListDataItem212, "RadListDataItem212")
+        resources.ApplyResources(RadListDataItem213, "RadListDataItem213")
+        resources.ApplyResources(RadListDataItem214, "RadListDataItem214")
+        resources.ApplyResources(RadListDataItem215, "RadListDataItem215")
+        resources.ApplyResources(RadListDataItem216, "RadListDataItem216")
+        resources.ApplyResources(RadListDataItem217, "RadListDataItem217")
+        resources.ApplyResources(RadListDataItem218, "RadListDataItem218")
+        resources.ApplyResources(RadListDataItem219, "RadListDataItem219")
+        resources.ApplyResources(RadListDataItem220, "RadListDataItem220")
+        resources.ApplyResources(RadListDataItem221, "RadListDataItem221")
+        resources.ApplyResources(RadListDataItem222, "RadListDataItem222")
+        resources.ApplyResources(RadListDataItem223, "RadListDataItem223")
+        resources.ApplyResources(RadListDataItem224, "RadListDataItem224")
+        resources.ApplyResources(RadListDataItem225, "RadListDataItem225")
+        resources.ApplyResources(RadListDataItem226, "RadListDataItem226")
+        resources.ApplyResources(RadListDataItem227, "RadListDataItem227")
+        resources.ApplyResources(RadListDataItem228, "RadListDataItem228")
+        resources.ApplyResources(RadListDataItem229, "RadListDataItem229")
+        resources.ApplyResources(RadListDataItem230, "RadListDataItem230")
+        resources.ApplyResources(RadListDataItem231, "RadListDataItem231")
+        resources.ApplyResources(RadListDataItem232, "RadListDataItem232")
+        resources.ApplyResources(RadListDataItem233, "RadListDataItem233")
+        resources.ApplyResources(RadListDataItem234, "RadListDataItem234")
+        resources.ApplyResources(RadListDataItem235, "RadListDataItem235")
+        resources.ApplyResources(RadListDataItem236, "RadListDataItem236")
+        resources.ApplyResources(RadListDataItem237, "RadListDataItem237")
+        resources.ApplyResources(RadListDataItem238, "RadListDataItem238")
+        resources.ApplyResources(RadListDataItem239, "RadListDataItem239")
+        resources.ApplyResources(RadListDataItem240, "RadListDataItem240")
+        resources.ApplyResources(RadListDataItem241, "RadListDataItem241")
+        resources.ApplyResources(RadListDataItem242, "RadListDataItem242")
+        resources.ApplyResources(RadListDataItem243, "RadListDataItem243")
+        resources.ApplyResources(RadListDataItem244, "RadListDataItem244")
+        resources.ApplyResources(RadListDataItem245, "RadListDataItem245")
+        resources.ApplyResources(RadListDataItem246, "RadListDataItem246")
+        resources.ApplyResources(RadListDataItem247, "RadListDataItem247")
+        resources.ApplyResources(RadListDataItem248, "RadListDataItem248")
+        resources.ApplyResources(RadListDataItem249, "RadListDataItem249")
+        resources.ApplyResources(RadListDataItem250, "RadListDataItem250")
+        resources.ApplyResources(RadListDataItem251, "RadListDataItem251")
+        resources.ApplyResources(RadListDataItem252, "RadListDataItem252")
+        resources.ApplyResources(RadListDataItem253, "RadListDataItem253")
+        resources.ApplyResources(RadListDataItem254, "RadListDataItem254")
+        resources.ApplyResources(RadListDataItem255, "RadListDataItem255")
+        resources.ApplyResources(RadListDataItem256, "RadListDataItem256")
+        resources.ApplyResources(RadListDataItem257, "RadListDataItem257")
+        resources.ApplyResources(RadListDataItem258, "RadListDataItem258")
+        resources.ApplyResources(RadListDataItem259, "RadListDataItem259")
+        resources.ApplyResources(RadListDataItem260, "RadListDataItem260")
+        resources.ApplyResources(RadListDataItem261, "RadListDataItem261")
+        resources.ApplyResources(RadListDataItem262, "RadListDataItem262")
+        resources.ApplyResources(RadListDataItem263, "RadListDataItem263")
+        resources.ApplyResources(RadListDataItem264, "RadListDataItem264")
+        resources.ApplyResources(RadListDataItem265, "RadListDataItem265")
+        resources.ApplyResources(RadListDataItem266, "RadListDataItem266")
+        resources.ApplyResources(RadListDataItem267, "RadListDataItem267")
+        resources.ApplyResources(RadListDataItem268, "RadListDataItem268")
+        resources.ApplyResources(RadListDataItem269, "RadListDataItem269")
+        resources.ApplyResources(RadListDataItem270, "RadListDataItem270")
+        resources.ApplyResources(RadListDataItem271, "RadListDataItem271")
+        resources.ApplyResources(RadListDataItem272, "RadListDataItem272")
+        resources.ApplyResources(RadListDataItem273, "RadListDataItem273")
+        resources.ApplyResources(RadListDataItem274, "RadListDataItem274")
+        resources.ApplyResources(RadListDataItem275, "RadListDataItem275")
+        resources.ApplyResources(RadListDataItem276, "RadListDataItem276")
+        resources.ApplyResources(RadListDataItem277, "RadListDataItem277")
+        resources.ApplyResources(RadListDataItem278, "RadListDataItem278")
+        resources.ApplyResources(RadListDataItem279, "RadListDataItem279")
+        resources.ApplyResources(RadListDataItem280, "RadListDataItem280")
+        resources.ApplyResources(RadListDataItem281, "RadListDataItem281")
+        resources.ApplyResources(RadListDataItem282, "RadListDataItem282")
+        resources.ApplyResources(RadListDataItem283, "RadListDataItem283")
+        resources.ApplyResources(RadListDataItem284, "RadListDataItem284")
+        resources.ApplyResources(RadListDataItem285, "RadListDataItem285")
+        resources.ApplyResources(RadListDataItem286, "RadListDataItem286")
+        resources.ApplyResources(RadListDataItem287, "RadListDataItem287")
+        resources.ApplyResources(RadListDataItem288, "RadListDataItem288")
+        resources.ApplyResources(RadListDataItem289, "RadListDataItem289")
+        resources.ApplyResources(RadListDataItem290, "RadListDataItem290")
+        resources.ApplyResources(RadListDataItem291, "RadListDataItem291")
+        resources.ApplyResources(RadListDataItem292, "RadListDataItem292")
+        resources.ApplyResources(RadListDataItem293, "RadListDataItem293")
+        resources.ApplyResources(RadListDataItem294, "RadListDataItem294")
+        resources.ApplyResources(RadListDataItem295, "RadListDataItem295")
+        resources.ApplyResources(RadListDataItem296, "RadListDataItem296")
+        resources.ApplyResources(RadListDataItem297, "RadListDataItem297")
+        resources.ApplyResources(RadListDataItem298, "RadListDataItem298")
+        resources.ApplyResources(RadListDataItem299, "RadListDataItem299")
+        resources.ApplyResources(RadListDataItem300, "RadListDataItem300")
+        resources.ApplyResources(RadListDataItem301, "RadListDataItem301")
+        resources.ApplyResources(RadListDataItem302, "RadListDataItem302")
+        resources.ApplyResources(RadListDataItem303, "RadListDataItem303")
+        resources.ApplyResources(RadListDataItem304, "RadListDataItem304")
+        resources.ApplyResources(RadListDataItem305, "RadListDataItem305")
+        resources.ApplyResources(RadListDataItem306, "RadListDataItem306")
+        resources.ApplyResources(RadListDataItem307, "RadListDataItem307")
+        resources.ApplyResources(RadListDataItem308, "RadListDataItem308")
+        resources.ApplyResources(RadListDataItem309, "RadListDataItem309")
+        resources.ApplyResources(RadListDataItem310, "RadListDataItem310")
+        resources.ApplyResources(RadListDataItem311, "RadListDataItem311")
+        resources.ApplyResources(RadListDataItem312, "RadListDataItem312")
+        resources.ApplyResources(RadListDataItem313, "RadListDataItem313")
+        resources.ApplyResources(RadListDataItem314, "RadListDataItem314")
+        resources.ApplyResources(RadListDataItem315, "RadListDataItem315")
+        resources.ApplyResources(RadListDataItem316, "RadListDataItem316")
+        resources.ApplyResources(RadListDataItem317, "RadListDataItem317")
+        resources.ApplyResources(RadListDataItem318, "RadListDataItem318")
+        resources.ApplyResources(RadListDataItem319, "RadListDataItem319")
+        resources.ApplyResources(RadListDataItem320, "RadListDataItem320")
+        resources.ApplyResources(RadListDataItem321, "RadListDataItem321")
+        resources.ApplyResources(RadListDataItem322, "RadListDataItem322")
+        resources.ApplyResources(RadListDataItem323, "RadListDataItem323")
+        resources.ApplyResources(RadListDataItem324, "RadListDataItem324")
+        resources.ApplyResources(RadListDataItem325, "RadListDataItem325")
+        resources.ApplyResources(RadListDataItem326, "RadListDataItem326")
+        resources.ApplyResources(RadListDataItem327, "RadListDataItem327")
+        resources.ApplyResources(RadListDataItem328, "RadListDataItem328")
+        resources.ApplyResources(RadListDataItem329, "RadListDataItem329")
+        resources.ApplyResources(RadListDataItem330, "RadListDataItem330")
+        resources.ApplyResources(RadListDataItem331, "RadListDataItem331")
+        resources.ApplyResources(RadListDataItem332, "RadListDataItem332")
+        resources.ApplyResources(RadListDataItem333, "RadListDataItem333")
+        resources.ApplyResources(RadListDataItem334, "RadListDataItem334")
+        resources.ApplyResources(RadListDataItem335, "RadListDataItem335")
+        resources.ApplyResources(RadListDataItem336, "RadListDataItem336")
+        resources.ApplyResources(RadListDataItem337, "RadListDataItem337")
+        resources.ApplyResources(RadListDataItem338, "RadListDataItem338")
+        resources.ApplyResources(RadListDataItem339, "RadListDataItem339")
+        resources.ApplyResources(RadListDataItem340, "RadListDataItem340")
+        resources.ApplyResources(RadListDataItem341, "RadListDataItem341")
+        resources.ApplyResources(RadListDataItem342, "RadListDataItem342")
+        resources.ApplyResources(RadListDataItem343, "RadListDataItem343")
+        resources.ApplyResources(RadListDataItem344, "RadListDataItem344")
+        resources.ApplyResources(RadListDataItem345, "RadListDataItem345")
+        resources.ApplyResources(RadListDataItem346, "RadListDataItem346")
+        resources.ApplyResources(RadListDataItem347, "RadListDataItem347")
+        resources.ApplyResources(RadListDataItem348, "RadListDataItem348")
+        resources.ApplyResources(RadListDataItem349, "RadListDataItem349")
+        resources.ApplyResources(RadListDataItem350, "RadListDataItem350")
+        resources.ApplyResources(RadListDataItem351, "RadListDataItem351")
+        resources.ApplyResources(RadListDataItem352, "RadListDataItem352")
+        resources.ApplyResources(RadListDataItem353, "RadListDataItem353")
+        resources.ApplyResources(RadListDataItem354, "RadListDataItem354")
+        resources.ApplyResources(RadListDataItem355, "RadListDataItem355")
+        resources.ApplyResources(RadListDataItem356, "RadListDataItem356")
+        resources.ApplyResources(RadListDataItem357, "RadListDataItem357")
+        resources.ApplyResources(RadListDataItem358, "RadListDataItem358")
+        resources.ApplyResources(RadListDataItem359, "RadListDataItem359")
+        resources.ApplyResources(RadListDataItem360, "RadListDataItem360")
+        resources.ApplyResources(RadListDataItem361, "RadListDataItem361")
+        resources.ApplyResources(RadListDataItem362, "RadListDataItem362")
+        resources.ApplyResources(RadListDataItem363, "RadListDataItem363")
+        resources.ApplyResources(RadListDataItem364, "RadListDataItem364")
+        resources.ApplyResources(RadListDataItem365, "RadListDataItem365")
+        resources.ApplyResources(RadListDataItem366, "RadListDataItem366")
+        resources.ApplyResources(RadListDataItem367, "RadListDataItem367")
+        resources.ApplyResources(RadListDataItem368, "RadListDataItem368")
+        resources.ApplyResources(RadListDataItem369, "RadListDataItem369")
+        resources.ApplyResources(RadListDataItem370, "RadListDataItem370")
+        resources.ApplyResources(RadListDataItem371, "RadListDataItem371")
+        resources.ApplyResources(RadListDataItem372, "RadListDataItem372")
+        resources.ApplyResources(RadListDataItem373, "RadListDataItem373")
+        resources.ApplyResources(RadListDataItem374, "RadListDataItem374")
+        resources.ApplyResources(RadListDataItem375, "RadListDataItem375")
+        resources.ApplyResources(RadListDataItem376, "RadListDataItem376")
+        resources.ApplyResources(RadListDataItem377, "RadListDataItem377")
+        resources.ApplyResources(RadListDataItem378, "RadListDataItem378")
+        resources.ApplyResources(RadListDataItem379, "RadListDataItem379")
+        resources.ApplyResources(RadListDataItem380, "RadListDataItem380")
+        resources.ApplyResources(RadListDataItem381, "RadListDataItem381")
+        resources.ApplyResources(RadListDataItem382, "RadListDataItem382")
+        resources.ApplyResources(RadListDataItem383, "RadListDataItem383")
+        resources.ApplyResources(RadListDataItem384, "RadListDataItem384")
+        resources.ApplyResources(RadListDataItem385, "RadListDataItem385")
+        resources.ApplyResources(RadListDataItem386, "RadListDataItem386")
+        resources.ApplyResources(RadListDataItem387, "RadListDataItem387")
+        resources.ApplyResources(RadListDataItem388, "RadListDataItem388")
+        resources.ApplyResources(RadListDataItem389, "RadListDataItem389")
+        resources.ApplyResources(RadListDataItem390, "RadListDataItem390")
+        Me.DropDownCountry.Items.Add(RadListDataItem196)
+        Me.DropDownCountry.Items.Add(RadListDataItem197)
+        Me.DropDownCountry.Items.Add(RadListDataItem198)
+        Me.DropDownCountry.Items.Add(RadListDataItem199)
+        Me.DropDownCountry.Items.Add(RadListDataItem200)
+        Me.DropDownCountry.Items.Add(RadListDataItem201)
+        Me.DropDownCountry.Items.Add(RadListDataItem202)
+        Me.DropDownCountry.Items.Add(RadListDataItem203)
+        Me.DropDownCountry.Items.Add(RadListDataItem204)
+        Me.DropDownCountry.Items.Add(RadListDataItem205)
+        Me.DropDownCountry.Items.Add(RadListDataItem206)
+        Me.DropDownCountry.Items.Add(RadListDataItem207)
+        Me.DropDownCountry.Items.Add(RadListDataItem208)
+        Me.DropDownCountry.Items.Add(RadListDataItem209)
+        Me.DropDownCountry.Items.Add(RadListDataItem210)
+        Me.DropDownCountry.Items.Add(RadListDataItem211)
+        Me.DropDownCountry.Items.Add(RadListDataItem212)
+        Me.DropDownCountry.Items.Add(RadListDataItem213)
+        Me.DropDownCountry.Items.Add(RadListDataItem214)
+        Me.DropDownCountry.Items.Add(RadListDataItem215)
+        Me.DropDownCountry.Items.Add(RadListDataItem216)
+        Me.DropDownCountry.Items.Add(RadListDataItem217)
+        Me.DropDownCountry.Items.Add(RadListDataItem218)
+        Me.DropDownCountry.Items.Add(RadListDataItem219)
+        Me.DropDownCountry.Items.Add(RadListDataItem220)
+        Me.DropDownCountry.Items.Add(RadListDataItem221)
+        Me.DropDownCountry.Items.Add(RadListDataItem222)
+        Me.DropDownCountry.Items.Add(RadListDataItem223)
+        Me.DropDownCountry.Items.Add(RadListDataItem224)
+        Me.DropDownCountry.Items.Add(RadListDataItem225)
+        Me.DropDownCountry.Items.Add(RadListDataItem226)
+        Me.DropDownCountry.Items.Add(RadListDataItem227)
+        Me.DropDownCountry.Items.Add(RadListDataItem228)
+        Me.DropDownCountry.Items.Add(RadListDataItem229)
+        Me.DropDownCountry.Items.Add(RadListDataItem230)
+        Me.DropDownCountry.Items.Add(RadListDataItem231)
+        Me.DropDownCountry.Items.Add(RadListDataItem232)
+        Me.DropDownCountry.Items.Add(RadListDataItem233)
+        Me.DropDownCountry.Items.Add(RadListDataItem234)
+        Me.DropDownCountry.Items.Add(RadListDataItem235)
+        Me.DropDownCountry.Items.Add(RadListDataItem236)
+        Me.DropDownCountry.Items.Add(RadListDataItem237)
+        Me.DropDownCountry.Items.Add(RadListDataItem238)
+        Me.DropDownCountry.Items.Add(RadListDataItem239)
+        Me.DropDownCountry.Items.Add(RadListDataItem240)
+        Me.DropDownCountry.Items.Add(RadListDataItem241)
+        Me.DropDownCountry.Items.Add(RadListDataItem242)
+        Me.DropDownCountry.Items.Add(RadListDataItem243)
+        Me.DropDownCountry.Items.Add(RadListDataItem244)
+        Me.DropDownCountry.Items.Add(RadListDataItem245)
+        Me.DropDownCountry.Items.Add(RadListDataItem246)
+        Me.DropDownCountry.Items.Add(RadListDataItem247)
+        Me.DropDownCountry.Items.Add(RadListDataItem248)
+        Me.DropDownCountry.Items.Add(RadListDataItem249)
+        Me.DropDownCountry.Items.Add(RadListDataItem250)
+        Me.DropDownCountry.Items.Add(RadListDataItem251)
+        Me.DropDownCountry.Items.Add(RadListDataItem252)
+        Me.DropDownCountry.Items.Add(RadListDataItem253)
+        Me.DropDownCountry.Items.Add(RadListDataItem254)
+        Me.DropDownCountry.Items.Add(RadListDataItem255)
+        Me.DropDownCountry.Items.Add(RadListDataItem256)
+        Me.DropDownCountry.Items.Add(RadListDataItem257)
+        Me.DropDownCountry.Items.Add(RadListDataItem258)
+        Me.DropDownCountry.Items.Add(RadListDataItem259)
+        Me.DropDownCountry.Items.Add(RadListDataItem260)
+        Me.DropDownCountry.Items.Add(RadListDataItem261)
+        Me.DropDownCountry.Items.Add(RadListDataItem262)
+        Me.DropDownCountry.Items.Add(RadListDataItem263)
+        Me.DropDownCountry.Items.Add(RadListDataItem264)
+        Me.DropDownCountry.Items.Add(RadListDataItem265)
+        Me.DropDownCountry.Items.Add(RadListDataItem266)
+        Me.DropDownCountry.Items.Add(RadListDataItem267)
+        Me.DropDownCountry.Items.Add(RadListDataItem268)
+        Me.DropDownCountry.Items.Add(RadListDataItem269)
+        Me.DropDownCountry.Items.Add(RadListDataItem270)
+        Me.DropDownCountry.Items.Add(RadListDataItem271)
+        Me.DropDownCountry.Items.Add(RadListDataItem272)
+        Me.DropDownCountry.Items.Add(RadListDataItem273)
+        Me.DropDownCountry.Items.Add(RadListDataItem274)
+        Me.DropDownCountry.Items.Add(RadListDataItem275)
+        Me.DropDownCountry.Items.Add(RadListDataItem276)
+        Me.DropDownCountry.Items.Add(RadListDataItem277)
+        Me.DropDownCountry.Items.Add(RadListDataItem278)
+        Me.DropDownCountry.Items.Add(RadListDataItem279)
+        Me.DropDownCountry.Items.Add(RadListDataItem280)
+        Me.DropDownCountry.Items.Add(RadListDataItem281)
+        Me.DropDownCountry.Items.Add(RadListDataItem282)
+        Me.DropDownCountry.Items.Add(RadListDataItem283)
+        Me.DropDownCountry.Items.Add(RadListDataItem284)
+        Me.DropDownCountry.Items.Add(RadListDataItem285)
+        Me.DropDownCountry.Items.Add(RadListDataItem286)
+        Me.DropDownCountry.Items.Add(RadListDataItem287)
+        Me.DropDownCountry.Items.Add(RadListDataItem288)
+        Me.DropDownCountry.Items.Add(RadListDataItem289)
+        Me.DropDownCountry.Items.Add(RadListDataItem290)
+        Me.DropDownCountry.Items.Add(RadListDataItem291)
+        Me.DropDownCountry.Items.Add(RadListDataItem292)
+        Me.DropDownCountry.Items.Add(RadListDataItem293)
+        Me.DropDownCountry.Items.Add(RadListDataItem294)
+        Me.DropDownCountry.Items.Add(RadListDataItem295)
+        Me.DropDownCountry.Items.Add(RadListDataItem296)
+        Me.DropDownCountry.Items.Add(RadListDataItem297)
+        Me.DropDownCountry.Items.Add(RadListDataItem298)
+        Me.DropDownCountry.Items.Add(RadListDataItem299)
+        Me.DropDownCountry.Items.Add(RadListDataItem300)
+        Me.DropDownCountry.Items.Add(RadListDataItem301)
+        Me.DropDownCountry.Items.Add(RadListDataItem302)
+        Me.DropDownCountry.Items.Add(RadListDataItem303)
+        Me.DropDownCountry.Items.Add(RadListDataItem304)
+        Me.DropDownCountry.Items.Add(RadListDataItem305)
+        Me.DropDownCountry.Items.Add(RadListDataItem306)
+        Me.DropDownCountry.Items.Add(RadListDataItem307)
+        Me.DropDownCountry.Items.Add(RadListDataItem308)
+        Me.DropDownCountry.Items.Add(RadListDataItem309)
+        Me.DropDownCountry.Items.Add(RadListDataItem310)
+        Me.DropDownCountry.Items.Add(RadListDataItem311)
+        Me.DropDownCountry.Items.Add(RadListDataItem312)
+        Me.DropDownCountry.Items.Add(RadListDataItem313)
+        Me.DropDownCountry.Items.Add(RadListDataItem314)
+        Me.DropDownCountry.Items.Add(RadListDataItem315)
+        Me.DropDownCountry.Items.Add(RadListDataItem316)
+        Me.DropDownCountry.Items.Add(RadListDataItem317)
+        Me.DropDownCountry.Items.Add(RadListDataItem318)
+        Me.DropDownCountry.Items.Add(RadListDataItem319)
+        Me.DropDownCountry.Items.Add(RadListDataItem320)
+        Me.DropDownCountry.Items.Add(RadListDataItem321)
+        Me.DropDownCountry.Items.Add(RadListDataItem322)
+        Me.DropDownCountry.Items.Add(RadListDataItem323)
+        Me.DropDownCountry.Items.Add(RadListDataItem324)
+        Me.DropDownCountry.Items.Add(RadListDataItem325)
+        Me.DropDownCountry.Items.Add(RadListDataItem326)
+        Me.DropDownCountry.Items.Add(RadListDataItem327)
+        Me.DropDownCountry.Items.Add(RadListDataItem328)
+        Me.DropDownCountry.Items.Add(RadListDataItem329)
+        Me.DropDownCountry.Items.Add(RadListDataItem330)
+        Me.DropDownCountry.Items.Add(RadListDataItem331)
+        Me.DropDownCountry.Items.Add(RadListDataItem332)
+        Me.DropDownCountry.Items.Add(RadListDataItem333)
+        Me.DropDownCountry.Items.Add(RadListDataItem334)
+        Me.DropDownCountry.Items.Add(RadListDataItem335)
+        Me.DropDownCountry.Items.Add(RadListDataItem336)
+        Me.DropDownCountry.Items.Add(RadListDataItem337)
+        Me.DropDownCountry.Items.Add(RadListDataItem338)
+        Me.DropDownCountry.Items.Add(RadListDataItem339)
+        Me.DropDownCountry.Items.Add(RadListDataItem340)
+        Me.DropDownCountry.Items.Add(RadListDataItem341)
+        Me.DropDownCountry.Items.Add(RadListDataItem342)
+        Me.DropDownCountry.Items.Add(RadListDataItem343)
+        Me.DropDownCountry.Items.Add(RadListDataItem344)
+        Me.DropDownCountry.Items.Add(RadListDataItem345)
+        Me.DropDownCountry.Items.Add(RadListDataItem346)
+        Me.DropDownCountry.Items.Add(RadListDataItem347)
+        Me.DropDownCountry.Items.Add(RadListDataItem348)
+        Me.DropDownCountry.Items.Add(RadListDataItem349)
+        Me.DropDownCountry.Items.Add(RadListDataItem350)
+        Me.DropDownCountry.Items.Add(RadListDataItem351)
+        Me.DropDownCountry.Items.Add(RadListDataItem352)
+        Me.DropDownCountry.Items.Add(RadListDataItem353)
+        Me.DropDownCountry.Items.Add(RadListDataItem354)
+        Me.DropDownCountry.Items.Add(RadListDataItem355)
+        Me.DropDownCountry.Items.Add(RadListDataItem356)
+        Me.DropDownCountry.Items.Add(RadListDataItem357)
+        Me.DropDownCountry.Items.Add(RadListDataItem358)
+        Me.DropDownCountry.Items.Add(RadListDataItem359)
+        Me.DropDownCountry.Items.Add(RadListDataItem360)
+        Me.DropDownCountry.Items.Add(RadListDataItem361)
+        Me.DropDownCountry.Items.Add(RadListDataItem362)
+        Me.DropDownCountry.Items.Add(RadListDataItem363)
+        Me.DropDownCountry.Items.Add(RadListDataItem364)
+        Me.DropDownCountry.Items.Add(RadListDataItem365)
+        Me.DropDownCountry.Items.Add(RadListDataItem366)
+        Me.DropDownCountry.Items.Add(RadListDataItem367)
+        Me.DropDownCountry.Items.Add(RadListDataItem368)
+        Me.DropDownCountry.Items.Add(RadListDataItem369)
+        Me.DropDownCountry.Items.Add(RadListDataItem370)
+        Me.DropDownCountry.Items.Add(RadListDataItem371)
+        Me.DropDownCountry.Items.Add(RadListDataItem372)
+        Me.DropDownCountry.Items.Add(RadListDataItem373)
+        Me.DropDownCountry.Items.Add(RadListDataItem374)
+        Me.DropDownCountry.Items.Add(RadListDataItem375)
+        Me.DropDownCountry.Items.Add(RadListDataItem376)
+        Me.DropDownCountry.Items.Add(RadListDataItem377)
+        Me.DropDownCountry.Items.Add(RadListDataItem378)
+        Me.DropDownCountry.Items.Add(RadListDataItem379)
+        Me.DropDownCountry.Items.Add(RadListDataItem380)
+        Me.DropDownCountry.Items.Add(RadListDataItem381)
+        Me.DropDownCountry.Items.Add(RadListDataItem382)
+        Me.DropDownCountry.Items.Add(RadListDataItem383)
+        Me.DropDownCountry.Items.Add(RadListDataItem384)
+        Me.DropDownCountry.Items.Add(RadListDataItem385)
+        Me.DropDownCountry.Items.Add(RadListDataItem386)
+        Me.DropDownCountry.Items.Add(RadListDataItem387)
+        Me.DropDownCountry.Items.Add(RadListDataItem388)
+        Me.DropDownCountry.Items.Add(RadListDataItem389)
+        Me.DropDownCountry.Items.Add(RadListDataItem390)
+        resources.ApplyResources(Me.DropDownCountry, "DropDownCountry")
+        Me.DropDownCountry.Name = "DropDownCountry"
+        Me.DropDownCountry.ThemeName = "ControlDefault"
+        'lblCountry
+        resources.ApplyResources(Me.lblCountry, "lblCountry")
+        Me.lblCountry.Name = "lblCountry"
+        Me.lblCountry.ThemeName = "ControlDefault"
+        'txtSecondPassword
+        resources.ApplyResources(Me.txtSecondPassword, "txtSecondPassword")
+        Me.txtSecondPassword.Name = "txtSecondPassword"
+        Me.txtSecondPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
+        Me.txtSecondPassword.ShowClearButton = True
+        Me.txtSecondPassword.ThemeName = "ControlDefault"
+        'lblSecondPassword
+        resources.ApplyResources(Me.lblSecondPassword, "lblSecondPassword")
+        Me.lblSecondPassword.Name = "lblSecondPassword"
+        Me.lblSecondPassword.ThemeName = "ControlDefault"
+        'grpMultiEdit
+        Me.grpMultiEdit.AccessibleRole = System.Windows.Forms.AccessibleRole.Grouping
+        Me.grpMultiEdit.Controls.Add(Me.DropDownMultiEdit)
+        resources.ApplyResources(Me.grpMultiEdit, "grpMultiEdit")
+        Me.grpMultiEdit.ForeColor = System.Drawing.Color.Red
+        Me.grpMultiEdit.Name = "grpMultiEdit"
+        'DropDownMultiEdit
+        resources.ApplyResources(Me.DropDownMultiEdit, "DropDownMultiEdit")
+        Me.DropDownMultiEdit.DropDownAnimationEnabled = True
+        Me.DropDownMultiEdit.Name = "DropDownMultiEdit"
+        'frmNewEditDealer
+        Me.AcceptButton = Me.btnSubmit
+        resources.ApplyResources(Me, "$this")
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.CancelButton = Me.btnCancel
+        Me.Controls.Add(Me.RadPageView1)
+        Me.Controls.Add(Me.grpMultiEdit)
+        Me.Controls.Add(Me.lblNote)
+        Me.Controls.Add(Me.btnCancel)
+        Me.Controls.Add(Me.btnSubmit)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmNewEditDealer"
+        Me.ShowIcon = False
+        Me.ShowInTaskbar = False
+        Me.SizeGripStyle = System.Windows.Forms.SizeGripStyle.Hide
+        Me.ThemeName = "ControlDefault"
+        CType(Me.CurrencyPolicyContainer, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.CurrencyPolicyContainer.ResumeLayout(False)
+        CType(Me.MandatoryScriptsPolicyContainer, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.MandatoryScriptsPolicyContainer.ResumeLayout(False)
+        CType(Me.btnCancel, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.btnSubmit, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkForceChangePW, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblFirstName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtFirstName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtLastName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblLastName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtPassword, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblPassword, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtUsername, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblUsername, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkDepartment, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtClientsTree, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblClientsTree, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDealersTree, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblDealersTree, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DropDownGenericPolicy, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblGenericPolicy, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblCurrencyPolicy, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblNote, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.lblNote.ResumeLayout(False)
+        Me.lblNote.PerformLayout()
+        CType(Me.lblAddingTreesNote, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grpDLRGenericPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpDLRGenericPoliciesCanControl.ResumeLayout(False)
+        Me.grpDLRGenericPoliciesCanControl.PerformLayout()
+        CType(Me.lvwDLRGenericPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkDlrGen, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grpDLRCurrenciesPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpDLRCurrenciesPoliciesCanControl.ResumeLayout(False)
+        Me.grpDLRCurrenciesPoliciesCanControl.PerformLayout()
+        CType(Me.TreeViewDealerCurrencies, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDealerCurrenciesFilter, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grpCLTCurrenciesPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpCLTCurrenciesPoliciesCanControl.ResumeLayout(False)
+        Me.grpCLTCurrenciesPoliciesCanControl.PerformLayout()
+        CType(Me.TreeViewClientCurrencies, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtClientCurrenciesFilter, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grpCLTGenericPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpCLTGenericPoliciesCanControl.ResumeLayout(False)
+        Me.grpCLTGenericPoliciesCanControl.PerformLayout()
+        CType(Me.lvwCLTGenericPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkCltGen, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkIsWhitelabel, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtMaxUsers, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkMultiSession, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grpRoboDealerPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpRoboDealerPoliciesCanControl.ResumeLayout(False)
+        Me.grpRoboDealerPoliciesCanControl.PerformLayout()
+        CType(Me.TreeViewRobo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtRoboFilter, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkValidateMoneyBeforeEntry, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkValidateMoneyBeforeClose, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chk2FA, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grpAccountCopierPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpAccountCopierPoliciesCanControl.ResumeLayout(False)
+        Me.grpAccountCopierPoliciesCanControl.PerformLayout()
+        CType(Me.TreeViewCopier, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtCopierFilter, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grpAgentCommissionPoliciesCanControl, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpAgentCommissionPoliciesCanControl.ResumeLayout(False)
+        Me.grpAgentCommissionPoliciesCanControl.PerformLayout()
+        CType(Me.TreeViewAgent, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtAgentFilter, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FPCanControl.ResumeLayout(False)
+        CType(Me.chkCanTransferMoney, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.FPCheckboxes.ResumeLayout(False)
+        Me.FPCheckboxes.PerformLayout()
+        CType(Me.chkCanTransferPosition, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkEnableEntryOrders, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DropDownCurrencyPolicy, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.DropDownCurrencyPolicy.ResumeLayout(False)
+        Me.DropDownCurrencyPolicy.PerformLayout()
+        CType(Me.RadPageView1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.RadPageView1.ResumeLayout(False)
+        Me.PageMandatoryFields.ResumeLayout(False)
+        Me.PageMandatoryFields.PerformLayout()
+        CType(Me.txtMandatoryUsername, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblMandatoryUsername, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtMandatoryPassword, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblMandatoryPassword, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DropDownMandatoryCountry, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblMandatoryCountry, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DropDownMandatoryGenPolicy, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblMandatoryGenPolicy, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DropDownMandatoryScriptsPolicy, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.DropDownMandatoryScriptsPolicy.ResumeLayout(False)
+        Me.DropDownMandatoryScriptsPolicy.PerformLayout()
+        CType(Me.lblMandatoryScriptsPolicy, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblMandatoryFirstName, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtMandatoryFirstName, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PageDealerInfo.ResumeLayout(False)
+        Me.PageDealerInfo.PerformLayout()
+        CType(Me.txtMobile, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblEmail, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEmail, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblMobile, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtAddress, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblAddress, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.PagePolicies.ResumeLayout(False)
+        Me.PagePolicies.PerformLayout()
+        Me.PageCanControl.ResumeLayout(False)
+        Me.PageYesNo.ResumeLayout(False)
+        Me.PageOthers.ResumeLayout(False)
+        Me.PageOthers.PerformLayout()
+        CType(Me.DropDownCurrencies, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblCurrency, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.DropDownCountry, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblCountry, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSecondPassword, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lblSecondPassword, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grpMultiEdit, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpMultiEdit.ResumeLayout(False)
+        Me.grpMultiEdit.PerformLayout()
+        CType(Me.DropDownMultiEdit, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
