@@ -71,8 +71,8 @@ Partial Public Class AdminService
             ' An Empty enum selection is sent as Nothing instead of its numeric value. IIf
             ' evaluates both branches before choosing, so each branch must be safe to compute.
             Dim address = String.Concat(_url, "/pendingPositions/getAllPendingOrders", GetQueryParameters(
-                "handlingModeType", IIf(handlingModeType = General.RoboHandling_Enum.Empty, Nothing, CInt(handlingModeType)),
-                "posType", IIf(posType = General.NewOrClose_Enum.Empty, Nothing, posType),
+                "handlingModeType", IIf(handlingModeType = Nothing, Nothing, CInt(handlingModeType)),
+                "posType", IIf(posType = Nothing, Nothing, posType),
                 "withDemo", withDemo
                 )
             )

@@ -8,7 +8,7 @@ Partial Public Class AdminService : Inherits BaseService : Implements IAdminServ
     ''' the caller only as Nothing, never as a thrown error. Callers must check for Nothing before
     ''' using the result.
     ''' </summary>
-    Public Async Function UpdateSpacestationSettingsAsync(model As UpdateSpacestationSettingsModel) As Task(Of Row(Of Dummy))
+    Public Async Function UpdateSpacestationSettingsAsync(model As UpdateSpacestationSettingsModel) As Task(Of Row(Of Dummy)) Implements IAdminService.UpdateSpacestationSettingsAsync
         Try
             Dim p = $"{_url}/publicSettings"
             ' The last argument repeats the method name. Keep the two in step when renaming.
@@ -22,7 +22,7 @@ Partial Public Class AdminService : Inherits BaseService : Implements IAdminServ
         Return Nothing
     End Function
 
-    Public Async Function UpdateMailsReadAsync(model As UpdateMailsReadModel) As Task(Of Row(Of Dummy))
+    Public Async Function UpdateMailsReadAsync(model As UpdateMailsReadModel) As Task(Of Row(Of Dummy)) Implements IAdminService.UpdateMailsReadAsync
         Try
             Dim p = $"{_url}/email"
             Dim res = Await RestClient.Put(p, SerializeObject(model), False, "UpdateMailsReadAsync")
@@ -33,7 +33,7 @@ Partial Public Class AdminService : Inherits BaseService : Implements IAdminServ
         Return Nothing
     End Function
 
-    Public Async Function UpdateMoneyTransactionAsync(trxId As Long, model As MultiMoneyTransaction) As Task(Of Row(Of Dummy))
+    Public Async Function UpdateMoneyTransactionAsync(trxId As Long, model As MultiMoneyTransaction) As Task(Of Row(Of Dummy)) Implements IAdminService.UpdateMoneyTransactionAsync
         Try
             ' trxId is a Long, so the path segment is digits only, with a leading minus sign for
             ' negative values.
@@ -48,7 +48,7 @@ Partial Public Class AdminService : Inherits BaseService : Implements IAdminServ
         Return Nothing
     End Function
 
-    Public Async Function TransferMoneyAsync(model As TransferMoneyModel) As Task(Of Row(Of Dummy))
+    Public Async Function TransferMoneyAsync(model As TransferMoneyModel) As Task(Of Row(Of Dummy)) Implements IAdminService.TransferMoneyAsync
         Try
             ' This is the same base path as UpdateMoneyTransactionAsync but without an id.
             Dim p = $"{_url}/money/transaction"
@@ -60,7 +60,7 @@ Partial Public Class AdminService : Inherits BaseService : Implements IAdminServ
         Return Nothing
     End Function
 
-    Public Async Function UpdateProfileAsync(model As UpdateUserProfileModel) As Task(Of Row(Of Dummy))
+    Public Async Function UpdateProfileAsync(model As UpdateUserProfileModel) As Task(Of Row(Of Dummy)) Implements IAdminService.UpdateProfileAsync
         Try
             Dim p = $"{_url}/user/profile"
             Dim res = Await RestClient.Put(p, SerializeObject(model), True, "UpdateProfileAsync")
@@ -71,7 +71,7 @@ Partial Public Class AdminService : Inherits BaseService : Implements IAdminServ
         Return Nothing
     End Function
 
-    Public Async Function CreateDealerCurrenciesPolicyAsync(model As CreateDealersCurrencyPolicyModel) As Task(Of Row(Of CreateDealersCurrencyPolicyResult))
+    Public Async Function CreateDealerCurrenciesPolicyAsync(model As CreateDealersCurrencyPolicyModel) As Task(Of Row(Of CreateDealersCurrencyPolicyResult)) Implements IAdminService.CreateDealerCurrenciesPolicyAsync
         Try
             Dim p = $"{_url}/dealer/currency/policy"
             Dim res = Await RestClient.Post(p, SerializeObject(model), False, "CreateDealerCurrenciesPolicyAsync")
@@ -82,7 +82,7 @@ Partial Public Class AdminService : Inherits BaseService : Implements IAdminServ
         Return Nothing
     End Function
 
-    Public Async Function UpdateDealerCurrenciesPolicyAsync(model As UpdateDealerCurrencyPolicyModel) As Task(Of Row(Of Dummy))
+    Public Async Function UpdateDealerCurrenciesPolicyAsync(model As UpdateDealerCurrencyPolicyModel) As Task(Of Row(Of Dummy)) Implements IAdminService.UpdateDealerCurrenciesPolicyAsync
         Try
             ' This is the same URL as CreateDealerCurrenciesPolicyAsync. Only PUT versus POST
             ' tells the server whether to update or create.
@@ -95,7 +95,7 @@ Partial Public Class AdminService : Inherits BaseService : Implements IAdminServ
         Return Nothing
     End Function
 
-    Public Async Function CreateClientCurrenciesPolicyAsync(model As CreateClientCurrencyPolicyModel) As Task(Of Row(Of CreateClientCurrenciesPolicyResult))
+    Public Async Function CreateClientCurrenciesPolicyAsync(model As CreateClientCurrencyPolicyModel) As Task(Of Row(Of CreateClientCurrenciesPolicyResult)) Implements IAdminService.CreateClientCurrenciesPolicyAsync
         Try
             Dim p = $"{_url}/client/currency/policy"
             Dim res = Await RestClient.Post(p, SerializeObject(model), False, "CreateClientCurrenciesPolicyAsync")

@@ -7,7 +7,7 @@ Partial Public Class AdminService
     ''' response that cannot be read as the expected type. Callers must check for Nothing; no
     ''' exception reaches them.
     ''' </summary>
-    Async Function GetMoneyTransactionsReportAsync(userId As List(Of Long), FromDate As Date, ToDate As Date, WithDemo As Boolean) As Task(Of MultiRows(Of MoneyTransactionsReportItem))
+    Async Function GetMoneyTransactionsReportAsync(userId As List(Of Long), FromDate As Date, ToDate As Date, WithDemo As Boolean) As Task(Of MultiRows(Of MoneyTransactionsReportItem)) Implements IAdminService.GetMoneyTransactionsReportAsync
         Try
             ' User ids go into one path segment, separated by commas: ids 5 and 12 give
             ' ".../transaction/5,12". An empty list leaves that segment empty. A Nothing list
@@ -22,7 +22,7 @@ Partial Public Class AdminService
             Return Nothing
         End Try
     End Function
-    Async Function GetCashRequestsReportAsync(userId As List(Of Long), FromDate As Date, ToDate As Date, status As String) As Task(Of MultiRows(Of CashRequestReportItem))
+    Async Function GetCashRequestsReportAsync(userId As List(Of Long), FromDate As Date, ToDate As Date, status As String) As Task(Of MultiRows(Of CashRequestReportItem)) Implements IAdminService.GetCashRequestsReportAsync
         Try
             ' In VB, status = "" is also True when status is Nothing, so an empty status and a
             ' missing one are both sent as Nothing, never as an empty string.
@@ -35,7 +35,7 @@ Partial Public Class AdminService
             Return Nothing
         End Try
     End Function
-    Async Function GetJournalReportAsync(userId As List(Of Long), FromDate As Date, ToDate As Date, action As String, actionType As String, ip As String, withDemo As Boolean) As Task(Of MultiRows(Of JournalReportItem))
+    Async Function GetJournalReportAsync(userId As List(Of Long), FromDate As Date, ToDate As Date, action As String, actionType As String, ip As String, withDemo As Boolean) As Task(Of MultiRows(Of JournalReportItem)) Implements IAdminService.GetJournalReportAsync
         Try
             ' The three optional filters are mapped the same way, with empty or Nothing becoming
             ' Nothing. The query keys differ from the parameter names: action is sent as
@@ -49,7 +49,7 @@ Partial Public Class AdminService
             Return Nothing
         End Try
     End Function
-    Async Function GetCreditLoansReportAsync(userId As List(Of Long), FromDate As Date, ToDate As Date, status As String) As Task(Of MultiRows(Of CreditLoanReportItem))
+    Async Function GetCreditLoansReportAsync(userId As List(Of Long), FromDate As Date, ToDate As Date, status As String) As Task(Of MultiRows(Of CreditLoanReportItem)) Implements IAdminService.GetCreditLoansReportAsync
         Try
             Dim path As String = $"{_url}/report/creditLoan/{String.Join(",", userId)}{GetQueryParameters("fromDate", mGeneral.FormatSystemDateTime(FromDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "toDate", mGeneral.FormatSystemDateTime(ToDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "status", IIf(status = "", Nothing, status))}"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetCreditLoansReportAsync")
@@ -60,7 +60,7 @@ Partial Public Class AdminService
             Return Nothing
         End Try
     End Function
-    Async Function GetClientGenericPoliciesAsync(withDetails As Boolean) As Task(Of MultiRows(Of ClientGenericPolicy))
+    Async Function GetClientGenericPoliciesAsync(withDetails As Boolean) As Task(Of MultiRows(Of ClientGenericPolicy)) Implements IAdminService.GetClientGenericPoliciesAsync
         Try
             ' Client and dealer policies use the same endpoint and differ only in the role in the
             ' path, so keep this in step with GetDealerGenericPoliciesAsync.
@@ -72,7 +72,7 @@ Partial Public Class AdminService
             Return Nothing
         End Try
     End Function
-    Async Function GetCurrenciesAsync() As Task(Of MultiRows(Of Currency))
+    Async Function GetCurrenciesAsync() As Task(Of MultiRows(Of Currency)) Implements IAdminService.GetCurrenciesAsync
         Try
             Dim path As String = $"{_url}/currency"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetCurrenciesAsync")
@@ -82,7 +82,7 @@ Partial Public Class AdminService
             Return Nothing
         End Try
     End Function
-    Async Function GetDealerGenericPoliciesAsync(withDetails As Boolean) As Task(Of MultiRows(Of DealerGenericPolicy))
+    Async Function GetDealerGenericPoliciesAsync(withDetails As Boolean) As Task(Of MultiRows(Of DealerGenericPolicy)) Implements IAdminService.GetDealerGenericPoliciesAsync
         Try
             Dim path As String = $"{_url}/dealer/policy/{Integer.Parse(General.BackOfficeRoles.Dealer)}{GetQueryParameters("withDetail", withDetails)}"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetDealerGenericPoliciesAsync")

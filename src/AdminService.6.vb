@@ -15,7 +15,7 @@ Partial Public Class AdminService
     ''' or reading the response is logged and returned as Nothing. The task completes instead of
     ''' faulting, so callers must check for Nothing.
     ''' </summary>
-    Public Async Function GetDealerCurrenciesPoliciesAsync() As Task(Of MultiRows(Of DealerCurrenciesPolicy))
+    Public Async Function GetDealerCurrenciesPoliciesAsync() As Task(Of MultiRows(Of DealerCurrenciesPolicy)) Implements IAdminService.GetDealerCurrenciesPoliciesAsync
         Try
             ' The dealer and client lists share the /currency/policy endpoint and differ only by
             ' the policy type segment.
@@ -30,7 +30,7 @@ Partial Public Class AdminService
     End Function
 
 
-    Public Async Function GetClientCurrenciesPoliciesAsync() As Task(Of MultiRows(Of ClientCurrenciesPolicy))
+    Public Async Function GetClientCurrenciesPoliciesAsync() As Task(Of MultiRows(Of ClientCurrenciesPolicy)) Implements IAdminService.GetClientCurrenciesPoliciesAsync
         Try
             Dim uri As String = String.Concat(_url, $"/currency/policy/{Integer.Parse(WhiteLabelPolicyType.CLIENT_CURRENCIES_POLICY)}")
             Dim response = Await RestClient.Get(uri, False, "GetClientCurrenciesPoliciesAsync")
@@ -42,7 +42,7 @@ Partial Public Class AdminService
     End Function
 
 
-    Public Async Function GetRoboDealerPoliciesAsync() As Task(Of MultiRows(Of RoboDealerPolicy))
+    Public Async Function GetRoboDealerPoliciesAsync() As Task(Of MultiRows(Of RoboDealerPolicy)) Implements IAdminService.GetRoboDealerPoliciesAsync
         Try
             Dim uri As String = String.Concat(_url, "/roboDealerPolicy")
             Dim response = Await RestClient.Get(uri, False, "GetRoboDealerPoliciesAsync")
@@ -54,7 +54,7 @@ Partial Public Class AdminService
     End Function
 
 
-    Public Async Function GetAccountCopierPoliciesAsync() As Task(Of MultiRows(Of AccountCopierPolicy))
+    Public Async Function GetAccountCopierPoliciesAsync() As Task(Of MultiRows(Of AccountCopierPolicy)) Implements IAdminService.GetAccountCopierPoliciesAsync
         Try
             Dim uri As String = String.Concat(_url, "/accountMirroringPolicy")
             Dim response = Await RestClient.Get(uri, False, "GetAccountCopierPoliciesAsync")
@@ -66,7 +66,7 @@ Partial Public Class AdminService
     End Function
 
 
-    Public Async Function GetAgentCommissionPoliciesAsync() As Task(Of MultiRows(Of AgentCommissionPolicy))
+    Public Async Function GetAgentCommissionPoliciesAsync() As Task(Of MultiRows(Of AgentCommissionPolicy)) Implements IAdminService.GetAgentCommissionPoliciesAsync
         Try
             Dim uri As String = String.Concat(_url, "/agentCommissionPolicy")
             Dim response = Await RestClient.Get(uri, False, "GetAgentCommissionPoliciesAsync")
@@ -82,7 +82,7 @@ Partial Public Class AdminService
     ''' matched by exact type with Is, so a derived type or any other T returns Nothing without a
     ''' request or a log entry.
     ''' </summary>
-    Public Async Function GetCurrenciesPolicyDetailsAsync(Of T As IDisposable)(policyId As Long) As Task(Of MultiRows(Of T))
+    Public Async Function GetCurrenciesPolicyDetailsAsync(Of T As IDisposable)(policyId As Long) As Task(Of MultiRows(Of T)) Implements IAdminService.GetCurrenciesPolicyDetailsAsync
         Try
             Dim uri As String = ""
 
@@ -109,7 +109,7 @@ Partial Public Class AdminService
     ''' <summary>
     ''' Even for a single policy id, the result is wrapped in MultiRows.
     ''' </summary>
-    Public Async Function GetRoboDealerPolicyDetailsAsync(policyId As Long) As Task(Of MultiRows(Of RoboDealerPolicyDetails))
+    Public Async Function GetRoboDealerPolicyDetailsAsync(policyId As Long) As Task(Of MultiRows(Of RoboDealerPolicyDetails)) Implements IAdminService.GetRoboDealerPolicyDetailsAsync
         Try
             Dim uri As String = String.Concat(_url, $"/roboDealerPolicy/{policyId}")
             Dim response = Await RestClient.Get(uri, False, "GetRoboDealerPolicyDetailsAsync")
@@ -121,7 +121,7 @@ Partial Public Class AdminService
     End Function
 
 
-    Public Async Function GetAccountCopierPolicyDetailsAsync(policyId As Long) As Task(Of MultiRows(Of AccountCopierPolicyDetails))
+    Public Async Function GetAccountCopierPolicyDetailsAsync(policyId As Long) As Task(Of MultiRows(Of AccountCopierPolicyDetails)) Implements IAdminService.GetAccountCopierPolicyDetailsAsync
         Try
             Dim uri As String = String.Concat(_url, $"/accountMirroringPolicy/{policyId}")
             Dim response = Await RestClient.Get(uri, False, "GetAccountCopierPolicyDetailsAsync")

@@ -12,7 +12,7 @@ Partial Public Class AdminService
     ''' Like every method in this class, failures are logged and come back as Nothing. Callers must
     ''' test for Nothing, because no exception reaches them.
     ''' </summary>
-    Public Async Function GetAgentCommissionPolicyDetailsAsync(policyId As Long) As Task(Of MultiRows(Of AgentCommissionPolicyDetails))
+    Public Async Function GetAgentCommissionPolicyDetailsAsync(policyId As Long) As Task(Of MultiRows(Of AgentCommissionPolicyDetails)) Implements IAdminService.GetAgentCommissionPolicyDetailsAsync
         Try
             Dim url As String = String.Concat(_url, String.Format("/agentCommissionPolicy/{0}", policyId))
             Dim resp = Await RestClient.Get(url, False, "GetAgentCommissionPolicyDetailsAsync")

@@ -7,7 +7,7 @@ Partial Public Class AdminService
     ''' Fetches live transaction logs for the given users and date range. Each empty string filter
     ''' is left out of the query.
     ''' </summary>
-    Public Async Function GetLiveTransactionsReportAsync(userId As List(Of Long), fromDate As Date, toDate As Date, ticketOrderId As String, trxLogActionTypeId As String, trxLogTransTypeId As String, trxSubTypeId As String, currencyId As String, ipAddress As String, createdById As String, withDemo As Boolean, method As String) As Task(Of MultiRows(Of LiveTransaction))
+    Public Async Function GetLiveTransactionsReportAsync(userId As List(Of Long), fromDate As Date, toDate As Date, ticketOrderId As String, trxLogActionTypeId As String, trxLogTransTypeId As String, trxSubTypeId As String, currencyId As String, ipAddress As String, createdById As String, withDemo As Boolean, method As String) As Task(Of MultiRows(Of LiveTransaction)) Implements IAdminService.GetLiveTransactionsReportAsync
         Try
             Dim currencyIds As New List(Of Long)
             ' A non-numeric or unknown currencyId leaves currencyIds empty, so no currency filter
@@ -63,7 +63,7 @@ Partial Public Class AdminService
     ''' Fetches open-position history. posType goes into the path unchanged, so an empty value
     ''' leaves an empty segment.
     ''' </summary>
-    Public Async Function GetOpenHistoryReportAsync(userId As List(Of Long), currencyId As String, posType As String, fromDate As Date, toDate As Date, withDemo As Boolean) As Task(Of MultiRows(Of OpenHistoryReportItem))
+    Public Async Function GetOpenHistoryReportAsync(userId As List(Of Long), currencyId As String, posType As String, fromDate As Date, toDate As Date, withDemo As Boolean) As Task(Of MultiRows(Of OpenHistoryReportItem)) Implements IAdminService.GetOpenHistoryReportAsync
         Try
             Dim currencyIds As New List(Of Long)
             ' Same currency expansion as GetLiveTransactionsReportAsync. An empty result sends no
@@ -100,7 +100,7 @@ Partial Public Class AdminService
     ''' <summary>
     ''' Fetches closed positions for the users and date range. It returns Nothing on any failure.
     ''' </summary>
-    Public Async Function GetClosedPositionsReportAsync(userId As List(Of Long), currencyId As String, fromDate As Date, toDate As Date, withDemo As Boolean) As Task(Of MultiRows(Of ClosedPositionsReportItem))
+    Public Async Function GetClosedPositionsReportAsync(userId As List(Of Long), currencyId As String, fromDate As Date, toDate As Date, withDemo As Boolean) As Task(Of MultiRows(Of ClosedPositionsReportItem)) Implements IAdminService.GetClosedPositionsReportAsync
         Try
             Dim currencyIds As New List(Of Long)
             ' Same currency expansion as GetLiveTransactionsReportAsync.
@@ -136,7 +136,7 @@ Partial Public Class AdminService
     ''' <summary>
     ''' Fetches orders of the given orderType, which is placed in the path as a number.
     ''' </summary>
-    Public Async Function GetOrdersReportAsync(userId As List(Of Long), fromDate As Date, toDate As Date, currencyId As String, orderType As Long, withDemo As Boolean) As Task(Of MultiRows(Of OrdersReportItem))
+    Public Async Function GetOrdersReportAsync(userId As List(Of Long), fromDate As Date, toDate As Date, currencyId As String, orderType As Long, withDemo As Boolean) As Task(Of MultiRows(Of OrdersReportItem)) Implements IAdminService.GetOrdersReportAsync
         Try
 
             Dim currencyIds As New List(Of Long)

@@ -15,7 +15,7 @@ Partial Public Class AdminService
     End Sub
 
 #Region "Implement new standards - 12/22/2023"
-    Public Overrides Sub Dispose() Implements IDisposable.Dispose
+    Public Overrides Sub Dispose() Implements IDisposable.Dispose, IAdminService.Dispose
         Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub

@@ -170,7 +170,7 @@ Public Class CloseMarketHistoryReportItem
             ' character and ")". Zero commission or PerMillion adds no rate suffix.
             Return mGeneral.FormatMoney(CloseCommission * -1) &
                 IIf(CloseCommission = 0, "",
-                IIf(PolicyCommissionType = General.CommissionType_Enum.PerMillion, "",
+                IIf(PolicyCommissionType = Nothing, "",
                     $" @({PolicyCommissionValue}{commissionChar})"))
         End Get
     End Property

@@ -335,7 +335,7 @@ Public Class PendingPositionItem : Implements IDisposable, INotifyPropertyChange
                 ' @(value char)" suffix appears only when commission is nonzero and the policy
                 ' type is not _None. IIf evaluates every argument, so the suffix is built even
                 ' when discarded.
-                Return FormatMoney(Me.Commission * -1) & IIf(Me.Commission = 0, "", IIf(PolicyCommissionType = CommissionType_Enum._None, "", String.Format(" @({0}{1})", Me.PolicyCommissionValue, _ch)))
+                Return FormatMoney(Me.Commission * -1) & IIf(Me.Commission = 0, "", IIf(PolicyCommissionType = Nothing, "", String.Format(" @({0}{1})", Me.PolicyCommissionValue, _ch)))
             Catch ex As Exception
                 AddLog(String.Format("Error in {0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) + ex.Message, LogType_Enum._Error, ex)
             End Try

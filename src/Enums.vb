@@ -221,17 +221,8 @@ Public Class frmCashRequestsColumns
     Public Shared Comment As String = "Comment"
     Public Shared RequestDate As String = "RequestDate"
 End Class
-Public Class frmPendingCashRequestsColumns
-    Public Shared RequestId As String = "RequestId"
-    Public Shared Selected As String = "cSelected"
-    Public Shared UserId As String = "UserId"
-    Public Shared StringAccount As String = "StringAccount"
-    Public Shared Amount As String = "Amount"
+Partial Public Class frmPendingCashRequestsColumns
     Public Shared Status As String = "Status"
-    Public Shared Comment As String = "Comment"
-    Public Shared AdminComment As String = "AdminComment"
-    Public Shared BranchId As String = "BranchId"
-    Public Shared RequestDate As String = "RequestDate"
 End Class
 
 Public Class frmCreditLoansColumns

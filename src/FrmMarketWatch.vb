@@ -363,7 +363,7 @@ Public Class FrmMarketWatch
     Private Sub dgrdSymbols_CellDoubleClick(sender As Object, e As Telerik.WinControls.UI.GridViewCellEventArgs) Handles dgrdSymbols.CellDoubleClick
         ' Negative row indexes, such as header rows, do not open a trade.
         If (e.RowIndex > -1) Then
-            CreateMarketTradingInstance(New_Update_Enum._New, "", NewOrClose_Enum._Open, 0)
+            CreateMarketTradingInstance(New_Update_Enum._New, "", NewOrClose_Enum._New, 0)
         End If
     End Sub
 
@@ -497,7 +497,7 @@ Public Class FrmMarketWatch
         End If
     End Sub
     Private Sub RadMenuItemNewPosition_Click(sender As Object, e As EventArgs) Handles RadMenuItemNewPosition.Click
-        CreateMarketTradingInstance(New_Update_Enum._New, "", NewOrClose_Enum._Open, 0)
+        CreateMarketTradingInstance(New_Update_Enum._New, "", NewOrClose_Enum._New, 0)
     End Sub
 
     Private Sub RadMenuItemNewPendingOrder_Click(sender As Object, e As EventArgs) Handles RadMenuItemNewPendingOrder.Click

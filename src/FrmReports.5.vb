@@ -416,8 +416,8 @@ Partial Public Class FrmReports
                 mGeneral.ShowGeneralMessage(My.Resources.GeneralStrings.CouldNotLoadSettlementList)
                 Exit Sub
             End If
-            Dim manualMarketModel As New Dictionaries.ManualNewMarketModel
-            manualMarketModel.ManualMultiNewMarketForm = New DisposableLists.DisposableList(Of Dictionaries.MultiManualNewPosition)
+            Dim manualMarketModel As New ManualNewMarketModel
+            manualMarketModel.ManualMultiNewMarketForm = New DisposableList(Of MultiManualNewPosition)
             ' Each settled position becomes one new manual position for the same user, currency,
             ' type and amount. Its settlement commission becomes the open commission, it opens at
             ' the settlement's close price, and it is dated now in server format.

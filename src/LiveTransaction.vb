@@ -290,7 +290,7 @@ Public Class LiveTransaction
             ' type character)" is appended. For example, openCommission 2.5 with
             ' OpenCommissionValue 0.1 gives FormatMoney(-2.5) followed by " @(0.1" plus the
             ' character and ")".
-            Return FormatMoney(openCommission * -1) & IIf(openCommission = 0, "", IIf(OpenCommissionType = CommissionType_Enum.Flat, "", String.Format(" @({0}{1})", OpenCommissionValue, sComm)))
+            Return FormatMoney(openCommission * -1) & IIf(openCommission = 0, "", IIf(OpenCommissionType = CommissionType_Enum.Fixed, "", String.Format(" @({0}{1})", OpenCommissionValue, sComm)))
         End Get
     End Property
 
@@ -412,7 +412,7 @@ Public Class LiveTransaction
     Public ReadOnly Property closeCommissionString As String
         Get
             Dim sComm = GetCommissionCharacter(CloseCommissionType)
-            Return FormatMoney(closeCommission * -1) & IIf(closeCommission = 0, "", IIf(CloseCommissionType = CommissionType_Enum.Flat, "", String.Format(" @({0}{1})", CloseCommissionValue, sComm)))
+            Return FormatMoney(closeCommission * -1) & IIf(closeCommission = 0, "", IIf(CloseCommissionType = CommissionType_Enum.Fixed, "", String.Format(" @({0}{1})", CloseCommissionValue, sComm)))
         End Get
     End Property
 

@@ -1,3 +1,5 @@
+Namespace Models
+
 ''' <summary>
 ''' Open and close commission totals. Unlike MoneyTotals, a change here notifies nothing; the
 ''' inequality checks only skip redundant assignments.
@@ -28,3 +30,5 @@ Public Class LiveTransactionsTotals
         End Set
     End Property
 End Class
+
+End Namespace

@@ -142,7 +142,7 @@ Imports System.ComponentModel
         Dim netNH As NetTradeRecord = Nothing
         ' For a Decimal, Nothing is 0, so a New record never has an unhedged amount and leaves the
         ' opposite record untouched.
-        If netType = General.NewPosition_Enum.[New] Then
+        If netType = Nothing Then
             Return Nothing
         ElseIf netType = General.NewPosition_Enum.Buy Then
             netKey = netCurrencyId & "_" & 2
@@ -466,7 +466,7 @@ Imports System.ComponentModel
             If value <> _netRequiredMargin Then
                 ' While the type is New, assignments are ignored and the previous margin stays in
                 ' place.
-                If NetType <> General.NewPosition_Enum.[New] Then
+                If NetType <> Nothing Then
                     _netRequiredMargin = MathRound(value, 2, False)
                     NotifyPropertyChanged("NetRequiredMarginString")
 

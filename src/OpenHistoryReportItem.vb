@@ -198,7 +198,7 @@ Public Class OpenHistoryReportItem
             Dim commchar As String = GetCommissionCharacter(PolicyCommType)
             ' The suffix is blank when there is no commission or no policy type. Otherwise a value
             ' of 2.5 gives " @(2.5" followed by the type character and ")".
-            Return IIf(OpenCommission = 0D, "", IIf(PolicyCommType = General.CommissionType_Enum.None_Type, "", String.Format(" @({0}{1})", PolicyCommValue, commchar)))
+            Return IIf(OpenCommission = 0D, "", IIf(PolicyCommType = Nothing, "", String.Format(" @({0}{1})", PolicyCommValue, commchar)))
         End Get
     End Property
     Public ReadOnly Property posPnl As Decimal

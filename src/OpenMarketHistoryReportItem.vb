@@ -157,7 +157,7 @@ Public Class OpenMarketHistoryReportItem
             ' The negated amount and the policy suffix are combined into one string. A commission
             ' of 3 at policy value 1.5 gives the formatted -3 followed by " @(1.5", the type
             ' character and ")". With a commission of 0 only the amount appears.
-            Return FormatMoney(OpenCommission * -1) & IIf(OpenCommission = 0D, "", IIf(PolicyCommissionType = General.CommissionType_Enum.None_Type, "", String.Format(" @({0}{1})", PolicyCommissionValue, commchar)))
+            Return FormatMoney(OpenCommission * -1) & IIf(OpenCommission = 0D, "", IIf(PolicyCommissionType = Nothing, "", String.Format(" @({0}{1})", PolicyCommissionValue, commchar)))
         End Get
     End Property
     <JsonProperty("policyCommissionValue")>

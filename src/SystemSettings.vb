@@ -1,5 +1,7 @@
 Imports Newtonsoft.Json
 
+Namespace Models
+
 ''' <summary>
 ''' Saved console preferences. The theme, price-alert and DDE setters act as soon as they are
 ''' assigned, so loading saved settings through the property setters also repaints windows and
@@ -207,3 +209,5 @@ Imports Newtonsoft.Json
     Public Property LiveDeleteSoundPath As String = generalSoundsPath & "LiveDelete.wav"
     Public Property NewPolicyAmountUnitSoundPath As String = generalSoundsPath & "AddPolicy.wav"
 End Class
+
+End Namespace

@@ -171,7 +171,7 @@ Public Class SystemShortcuts
                 End If
             ElseIf e.Shortcut.GetDisplayText.ToUpper = "F9" Then
                 ' F9, INS and CTRL+M act in any view type, not only PriroVel.
-                CreateMarketTradingInstance(New_Update_Enum._New, "", NewOrClose_Enum.New_, 0)
+                CreateMarketTradingInstance(New_Update_Enum._New, "", NewOrClose_Enum._New, 0)
             ElseIf e.Shortcut.GetDisplayText.ToUpper = "INS" Then
                 frmShowHideSymbols.ShowForm()
             ElseIf e.Shortcut.GetDisplayText.ToUpper = "CTRL+M" Then

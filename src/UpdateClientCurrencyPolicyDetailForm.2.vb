@@ -4,7 +4,7 @@ Imports Newtonsoft.Json
 ''' Request body for a client's per-currency settings. Each nullable property is left out of the
 ''' JSON when Nothing, so the server receives only the fields that were set.
 ''' </summary>
-Public Class UpdateClientCurrencyPolicyDetailForm
+Partial Public Class UpdateClientCurrencyPolicyDetailForm
     Implements IDisposable
 
     <JsonProperty("closeCommissionType", NullValueHandling:=NullValueHandling.Ignore)>

@@ -45,6 +45,35 @@ Public Class frmCreditLoansReport
         btnRequestReport.Enabled = Not Freeze
     End Sub
 
+    ''' <summary>
+    ''' Takes the rows CallGetCreditLoansReport fetched, as CallGetCashRequestsReport does for the
+    ''' cash requests report: rows close this form and fill the reports screen, none leave a note.
+    ''' </summary>
+    Public Sub FillCreditLoanReportGridView(result As MultiRows(Of CreditLoanReportItem))
+        If result IsNot Nothing Then
+            If result.Success Then
+                If result.Data IsNot Nothing Then
+                    creditLoansReportDic = result.Data
+                End If
+
+                If creditLoansReportDic.Count > 0 Then
+                    Me.Close()
+                Else
+                    mGeneral.SetNote(lblNote, My.Resources.GeneralStrings.NoDataToDisplay, False)
+                End If
+                BindCreditLoansReport()
+            Else
+                mGeneral.SetNote(lblNote, result.Message, False)
+            End If
+
+            result.Dispose()
+        Else
+            mGeneral.SetNote(lblNote, "Unable To Get Loan Requests Report, Please Try Again Later.", False)
+        End If
+
+        FreezeUnFreezeControls(False)
+    End Sub
+
     Private Sub BtnRequestReport_Click(sender As Object, e As EventArgs) Handles btnRequestReport.Click
         If ReportDropDownObj?.usersList.Count = 0 Then
             mGeneral.SetNote(lblNote, My.Resources.GeneralStrings.SelectUserFromNavigator, False)

@@ -637,7 +637,7 @@ Partial Public Class frmMDI
     End Sub
 
     Private Sub BtnElementNewPosition_Click(sender As Object, e As EventArgs) Handles btnElementNewPosition.Click
-        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", General.NewOrClose_Enum._None, 0L)
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 0L)
     End Sub
 
     Private Sub BtnElementAmountUnits_Click(sender As Object, e As EventArgs) Handles btnElementAmountUnits.Click

@@ -678,7 +678,7 @@ Partial Public Class frmMDI
                             Dim openPositionsDic = vSelectedUser.OpenPositionsDic
                             ' A new model is created each time a rule fires, so two firings never
                             ' share the list handed to the worker thread.
-                            Dim closedMarketForm As New CloseMarketModel With {.MultiCloseMarket = New Model.Utils.DisposableList(Of MultiCloseOpenPosition)}
+                            Dim closedMarketForm As New CloseMarketModel With {.MultiCloseMarket = New DisposableList(Of MultiCloseOpenPosition)}
                             ' The order forms are prepared on a background thread so the caller is
                             ' not blocked. IsBackground lets the process exit without waiting for
                             ' this thread.
@@ -692,7 +692,7 @@ Partial Public Class frmMDI
                             ' are used to build new orders. The reference is read now for the same
                             ' reason as in the close branch.
                             Dim netTradeDic = vSelectedUser.netTradeDic
-                            Dim newMarketForm As New NewMarketModel With {.MultiNewMarketForm = New Model.Utils.DisposableList(Of MultiNewOpenPosition)}
+                            Dim newMarketForm As New NewMarketModel With {.MultiNewMarketForm = New DisposableList(Of MultiNewOpenPosition)}
                             Dim thrd = New Thread(
                             Sub()
                                 mImportExportData.PrepareLiquidationCockpitNewMarketForms(netTradeDic, newMarketForm)
@@ -721,7 +721,7 @@ Partial Public Class frmMDI
                         End If
                         If rule.Action = General.LiquidationCockpitAction_Enum.ClosePositions Then
                             Dim openPositionsDic = vSelectedUser.OpenPositionsDic
-                            Dim closedMarketForm As New CloseMarketModel With {.MultiCloseMarket = New Model.Utils.DisposableList(Of MultiCloseOpenPosition)}
+                            Dim closedMarketForm As New CloseMarketModel With {.MultiCloseMarket = New DisposableList(Of MultiCloseOpenPosition)}
                             Dim thrd = New Thread(
                             Sub()
                                 mImportExportData.PrepareLiquidationCockpitCloseMarketForms(openPositionsDic, closedMarketForm)
@@ -729,7 +729,7 @@ Partial Public Class frmMDI
                             thrd.Start()
                         Else
                             Dim netTradeDic = vSelectedUser.netTradeDic
-                            Dim newMarketForm As New NewMarketModel With {.MultiNewMarketForm = New Model.Utils.DisposableList(Of MultiNewOpenPosition)}
+                            Dim newMarketForm As New NewMarketModel With {.MultiNewMarketForm = New DisposableList(Of MultiNewOpenPosition)}
                             Dim thrd = New Thread(
                             Sub()
                                 mImportExportData.PrepareLiquidationCockpitNewMarketForms(netTradeDic, newMarketForm)

@@ -405,7 +405,7 @@ Partial Public Class frmMarketTrading
         Try
             ' Only pending sell orders in this currency priced exactly at the level are summed; an
             ' order even one digit off is not counted.
-            Dim ordersAmount = FormatAmount(mGeneral.vSelectedUser?.OrdersDic.Values.Where(Function(x) x.OrderType = General.OrderType_Enum.Sell AndAlso
+            Dim ordersAmount = FormatAmount(mGeneral.vSelectedUser?.OrdersDic.Values.Where(Function(x) (x.OrderType = General.OrderType_Enum.SellLimit OrElse x.OrderType = General.OrderType_Enum.SellStop) AndAlso
                                                                   x.OrderCurrencyId = OneClickCurrencyId AndAlso
                                                                   CDec(Val(x.OrderPrice)) = price).Sum(Function(x) x.OrderAmount))
             If ordersAmount > 0 Then
@@ -420,7 +420,7 @@ Partial Public Class frmMarketTrading
     Private Function GetOneClickBuyOrders(price As Decimal) As String
         Try
             ' Only pending buy orders in this currency priced exactly at the level are summed.
-            Dim ordersAmount = FormatAmount(mGeneral.vSelectedUser?.OrdersDic.Values.Where(Function(x) x.OrderType = General.OrderType_Enum.Buy AndAlso
+            Dim ordersAmount = FormatAmount(mGeneral.vSelectedUser?.OrdersDic.Values.Where(Function(x) (x.OrderType = General.OrderType_Enum.BuyLimit OrElse x.OrderType = General.OrderType_Enum.BuyStop) AndAlso
                                             x.OrderCurrencyId = OneClickCurrencyId AndAlso
                                             CDec(Val(x.OrderPrice)) = price).Sum(Function(x) x.OrderAmount))
             If ordersAmount > 0 Then

@@ -521,5 +521,4 @@ Partial Public Class frmMarketTrading
 
 #End Region
 
-    Private Property selectedCurrency As Currency
 End Class

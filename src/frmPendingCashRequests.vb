@@ -309,7 +309,7 @@ End Class
 ''' strings. Selected maps to "cSelected", and RequestDate matches the column Name even though that
 ''' column binds RequestDateString.
 ''' </summary>
-Public NotInheritable Class frmPendingCashRequestsColumns
+Partial Public NotInheritable Class frmPendingCashRequestsColumns
 #Region "Database"
     Public Const RequestId As String = "RequestId"
     Public Const AuthentcatedBy As String = "AuthenticatedBy"

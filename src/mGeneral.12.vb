@@ -11,7 +11,7 @@ Imports Newtonsoft.Json
 Partial Module mGeneral
 #Region " Bind Dictionaries To Data Grids "
 
-    Public Sub BindMarketWatchGridView(ByVal BindGridView As Boolean, Optional initialDic As Dictionary(Of Long, Currency) = Nothing, Optional ByVal sortOrder As SortOrder = SortOrder.None, Optional ByVal propertyName As General.MWSortProperty = General.MWSortProperty.CurrencyName)
+    Public Sub BindMarketWatchGridView(ByVal BindGridView As Boolean, Optional initialDic As Dictionary(Of Long, Currency) = Nothing, Optional ByVal sortOrder As Windows.Forms.SortOrder = Windows.Forms.SortOrder.None, Optional ByVal propertyName As General.MWSortProperty = General.MWSortProperty.CurrencyName)
 
         ' Every binder in this region returns at once while finalizingSystem is set, so no grid or
         ' binding source is touched during shutdown.

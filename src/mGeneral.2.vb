@@ -14,10 +14,6 @@ Partial Module mGeneral
 
     Public WithEvents connection As ConnectionMultiplexer
 
-    Public Property EnableDDEServerUserIds As String
-
-    Public Property EnableSignalServerUserIds As String
-
     Public Property SelectedBroker As Broker
         Get
             Return _selectedBroker

@@ -59,7 +59,7 @@ Partial Module mGeneral
             Return $"{GetUserNodeName(userIds.First, False, False)} {My.Resources.GeneralStrings._And} {userIds.Count - 1} {My.Resources.GeneralStrings.Others}"
         End If
     End Function
-    Public Function GetPoliciesCheckedNodesConfirmationText(policyIds As List(Of Long), Dic) As String
+    Public Function GetPoliciesCheckedNodesConfirmationText(policyIds As List(Of Long), Dic As Object) As String
         If policyIds.Count = 0 Then
             Return String.Empty
         ElseIf policyIds.Count = 1 Then
@@ -69,7 +69,7 @@ Partial Module mGeneral
         End If
     End Function
 
-    Public Function GetPolicyName(policyId As Long, Dic) As String
+    Public Function GetPolicyName(policyId As Long, Dic As Object) As String
         Try
             ' Dic is untyped and late-bound; its values must expose PolicyName. A Nothing Dic or
             ' missing id yields the NoPrivPolicy text.
@@ -82,7 +82,7 @@ Partial Module mGeneral
         Return My.Resources.GeneralStrings.NoPrivPolicy
     End Function
 
-    Public Function GetPolicyType(policyId As Long, Dic) As PolicyTypeEnum
+    Public Function GetPolicyType(policyId As Long, Dic As Object) As PolicyTypeEnum
         Try
             If Dic?.ContainsKey(policyId) Then
                 Return CType(Dic.Item(policyId).PolicyTypeId, PolicyTypeEnum)

@@ -52,15 +52,8 @@ Partial Module mGeneral
 
 #Region "Signal"
 
-    ''' <summary>
-    ''' Declared without a type, so it holds an Object.
-    ''' </summary>
-    Public signalObj
-    Public SignalBroadcastingEnabled As Boolean
 
 #End Region
-
-    Public systemSettings As SystemSettings
 
 #Region "Methods"
 
@@ -252,10 +245,6 @@ NewObject:
         End If
     End Function
 
-    Public loggedUserID As Long
-    Public loggedUserUsername As String
-    Public SuperRootUserID As Long
-
     ''' <summary>
     ''' The username is lowered before the compare and RootUsername is not, so RootUsername must be
     ''' stored in lower case to match. An empty or Nothing username is never root.
@@ -276,8 +265,6 @@ NewObject:
     Public Function IsSuperRootUser() As Boolean
         Return loggedUserID = SuperRootUserID
     End Function
-
-    Public RootUsername As String
 
     ''' <summary>
     ''' Clipboard.SetText throws on Nothing or an empty string. The error is then logged and no

@@ -17,7 +17,7 @@ Partial Module mReflections
                 For Each j In row?.Data.PendingOpenPositions
                     ' Only ByRobotsManagers goes to the managers' chat queue; every other handling
                     ' mode goes to the robot order queue.
-                    If j.HandlingModeType = RoboHandling_Enum.ByRobotsManagers Then
+                    If j.HandlingModeType = RoboHandling_Enum.Manual Then
                         AddChattingItem(GeneratePendingPositionItemFromOpenForm(j))
                     Else
                         AddPendingRoboOrderItem(GeneratePendingPositionItemFromOpenForm(j))
@@ -31,7 +31,7 @@ Partial Module mReflections
             End If
             If row?.Data.PendingClosePositions IsNot Nothing Then
                 For Each j In row?.Data.PendingClosePositions
-                    If j.HandlingModeType = RoboHandling_Enum.ByRobotsManagers Then
+                    If j.HandlingModeType = RoboHandling_Enum.Manual Then
                         AddChattingItem(GeneratePendingPositionItemFromCloseForm(j))
                     Else
                         AddPendingRoboOrderItem(GeneratePendingPositionItemFromCloseForm(j))
@@ -62,8 +62,8 @@ Partial Module mReflections
                 For Each j In row?.Data.PendingOpenPositions
                     ' One key removes the entry from the queue and from the selected trader's
                     ' orders; Id must have a value.
-                    Dim key = GeneratePendingPositionKey(NewOrClose_Enum.OpenPosition, j.Id.Value)
-                    If j.HandlingModeType = RoboHandling_Enum.ByRobotsManagers Then
+                    Dim key = GeneratePendingPositionKey(NewOrClose_Enum._New, j.Id.Value)
+                    If j.HandlingModeType = RoboHandling_Enum.Manual Then
                         DeleteChattingItem(key)
                     Else
                         DeletePendingRoboOrderItem(key)
@@ -75,8 +75,8 @@ Partial Module mReflections
             End If
             If row?.Data.PendingClosePositions IsNot Nothing Then
                 For Each j In row?.Data.PendingClosePositions
-                    Dim key = GeneratePendingPositionKey(NewOrClose_Enum.ClosePosition, j.Id.Value)
-                    If j.HandlingModeType = RoboHandling_Enum.ByRobotsManagers Then
+                    Dim key = GeneratePendingPositionKey(NewOrClose_Enum._Close, j.Id.Value)
+                    If j.HandlingModeType = RoboHandling_Enum.Manual Then
                         DeleteChattingItem(key)
                     Else
                         DeletePendingRoboOrderItem(key)

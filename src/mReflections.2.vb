@@ -22,8 +22,8 @@ Partial Module mReflections
         Dim level4 As Decimal = usersDictionary(affectedUserId).PercentageLevel4
 
         'USER INFO REFLECTION
-        Dim userRow As Row(Of General.UpdateUserRef)
-        userRow = _LannoVia.ExctractReflection(Of Row(Of General.UpdateUserRef))(message)
+        Dim userRow As Row(Of UpdateUserRef)
+        userRow = _LannoVia.ExctractReflection(Of Row(Of UpdateUserRef))(message)
 
         'Check end updated criterias
         If userRow.Data.CurrencyPolicyId IsNot Nothing Then usersDictionary(affectedUserId).CurrenciesPolicyId = userRow.Data.CurrencyPolicyId
@@ -197,8 +197,8 @@ Partial Module mReflections
             Return
         End If
 
-        Dim userRow As Row(Of General.LiveUser)
-        userRow = _LannoVia.ExctractReflection(Of Row(Of General.LiveUser))(message)
+        Dim userRow As Row(Of LiveUser)
+        userRow = _LannoVia.ExctractReflection(Of Row(Of LiveUser))(message)
         ' Sessions are keyed by RedisKey, so several sessions of one user are kept apart. A known
         ' key is updated in place instead of being added again.
         If Not liveUsersDictionaryyy.ContainsKey(userRow.Data.RedisKey) Then
@@ -217,8 +217,8 @@ Partial Module mReflections
         If usersDictionary Is Nothing Then Return
         If Not usersDictionary.ContainsKey(affectedUserId) Then Return
 
-        Dim userRow As Row(Of General.UserLogoutRef)
-        userRow = _LannoVia.ExctractReflection(Of Row(Of General.UserLogoutRef))(message)
+        Dim userRow As Row(Of UserLogoutRef)
+        userRow = _LannoVia.ExctractReflection(Of Row(Of UserLogoutRef))(message)
         ' An unknown session key is ignored.
         If liveUsersDictionaryyy.ContainsKey(userRow.Data.RedisKey) Then DeleteLiveUserFromDictionary(liveUsersDictionaryyy(userRow.Data.RedisKey))
         userRow.Dispose()
@@ -229,8 +229,8 @@ Partial Module mReflections
         If Not usersDictionary.ContainsKey(affectedUserId) Then Return
 
 
-        Dim userRow As Row(Of General.UserLogoutRef)
-        userRow = _LannoVia.ExctractReflection(Of Row(Of General.UserLogoutRef))(message)
+        Dim userRow As Row(Of UserLogoutRef)
+        userRow = _LannoVia.ExctractReflection(Of Row(Of UserLogoutRef))(message)
 
         'Handle logged user session expired 1)Same User multisession 2)different users multiSession
         If affectedUserId = loggedUserID And (userRow.Data Is Nothing OrElse userRow.Data.RedisKey Is Nothing OrElse userRow.Data.RedisKey = loggedUserRedisKey) Then
@@ -271,8 +271,8 @@ Partial Module mReflections
         If Not usersDictionary.ContainsKey(affectedUserId) Then Return
 
 
-        Dim userRow As Row(Of General.UserLogoutRef)
-        userRow = _LannoVia.ExctractReflection(Of Row(Of General.UserLogoutRef))(message)
+        Dim userRow As Row(Of UserLogoutRef)
+        userRow = _LannoVia.ExctractReflection(Of Row(Of UserLogoutRef))(message)
 
         'Handle logged user session expired 1)Same User multisession 2)different users multiSession
         If affectedUserId = loggedUserID And (userRow.Data Is Nothing OrElse userRow.Data.RedisKey Is Nothing OrElse userRow.Data.RedisKey = loggedUserRedisKey) Then
@@ -310,8 +310,8 @@ Partial Module mReflections
     ''' </summary>
     Public Sub TransferUserReflection(ByVal affectedUserId As Long, ByVal message As String, ByVal CallerForm As Form)
         If finalizingSystem Then Return
-        Dim userRow As Row(Of General.TransferRef)
-        userRow = _LannoVia.ExctractReflection(Of Row(Of General.TransferRef))(message)
+        Dim userRow As Row(Of TransferRef)
+        userRow = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
         If usersDictionary.ContainsKey(affectedUserId) And usersDictionary.ContainsKey(userRow.Data.newParentId) Then
 
 
@@ -372,8 +372,8 @@ Partial Module mReflections
 #End Region
 #Region "New Policies Assigments"
     Public Sub NewClientCurrenciesPolicyReflection(ByVal affectedPolicyId As Long, ByVal message As String)
-        Dim policyRow As Row(Of General.NewPolicyRef)
-        policyRow = _LannoVia.ExctractReflection(Of Row(Of General.NewPolicyRef))(message)
+        Dim policyRow As Row(Of NewPolicyRef)
+        policyRow = _LannoVia.ExctractReflection(Of Row(Of NewPolicyRef))(message)
         ' The new policy joins the logged user's list when its creator is a known user (0 means no
         ' creator) or its parent policy is permissioned.
         If (policyRow.Data.CreatedBy <> 0 AndAlso usersDictionary IsNot Nothing AndAlso usersDictionary.ContainsKey(policyRow.Data.CreatedBy)) Or
@@ -384,8 +384,8 @@ Partial Module mReflections
     End Sub
 
     Public Sub NewRoboDealerPolicyReflection(ByVal affectedPolicyId As Long, ByVal message As String)
-        Dim policyRow As Row(Of General.NewPolicyRef)
-        policyRow = _LannoVia.ExctractReflection(Of Row(Of General.NewPolicyRef))(message)
+        Dim policyRow As Row(Of NewPolicyRef)
+        policyRow = _LannoVia.ExctractReflection(Of Row(Of NewPolicyRef))(message)
         ' Same rule as for currency policies, using the robo dealer permission list.
         If (policyRow.Data.CreatedBy <> 0 AndAlso usersDictionary IsNot Nothing AndAlso usersDictionary.ContainsKey(policyRow.Data.CreatedBy)) Or
            (permessionedRoboDealerPoliciesDicc IsNot Nothing AndAlso permessionedRoboDealerPoliciesDicc.ContainsKey(policyRow.Data.ParentId)) Then
@@ -394,8 +394,8 @@ Partial Module mReflections
         policyRow.Dispose()
     End Sub
     Public Sub NewAccountCopierPolicyReflection(ByVal affectedPolicyId As Long, ByVal message As String)
-        Dim policyRow As Row(Of General.NewPolicyRef)
-        policyRow = _LannoVia.ExctractReflection(Of Row(Of General.NewPolicyRef))(message)
+        Dim policyRow As Row(Of NewPolicyRef)
+        policyRow = _LannoVia.ExctractReflection(Of Row(Of NewPolicyRef))(message)
         ' Same rule as for currency policies, using the account copier permission list.
         If (policyRow.Data.CreatedBy <> 0 AndAlso usersDictionary IsNot Nothing AndAlso usersDictionary.ContainsKey(policyRow.Data.CreatedBy)) Or
                 (permessionedAccountCopierPoliciesDicc IsNot Nothing AndAlso permessionedAccountCopierPoliciesDicc.ContainsKey(policyRow.Data.ParentId)) Then
@@ -404,8 +404,8 @@ Partial Module mReflections
         policyRow.Dispose()
     End Sub
     Public Sub NewAgentCommissionPolicyReflection(ByVal affectedPolicyId As Long, ByVal message As String)
-        Dim policyRow As Row(Of General.NewPolicyRef)
-        policyRow = _LannoVia.ExctractReflection(Of Row(Of General.NewPolicyRef))(message)
+        Dim policyRow As Row(Of NewPolicyRef)
+        policyRow = _LannoVia.ExctractReflection(Of Row(Of NewPolicyRef))(message)
         ' Same rule as for currency policies, using the agent commission permission list.
         If (policyRow.Data.CreatedBy <> 0 AndAlso usersDictionary IsNot Nothing AndAlso usersDictionary.ContainsKey(policyRow.Data.CreatedBy)) Or
                 (permessionedAgentCommissionPoliciesDicc IsNot Nothing AndAlso permessionedAgentCommissionPoliciesDicc.ContainsKey(policyRow.Data.ParentId)) Then

@@ -154,9 +154,9 @@ Partial Module mServer
 
     Public Async Sub CallGetOpenedSummary(ByVal openedSummary As MultiRows(Of GetOpenedSummaryResult))
         ' The openedSummary argument is not read; the data comes only from this call.
-        Dim qResult As MultiRows(Of GetOpenedSummaryResult) = Await _LannoVia.FinanceService.GetOpenedSummaryAsync
+        Dim qResult As MultiRows(Of GetOpenedSummaryResult) = Await _LannoVia.TradingService.GetOpenedSummaryAsync(LastRequestedOpenedSummaryUserId)
         ' The result is handled on the main form's thread, not on a caller form.
-        formManager.Form.InvokeIfRequired(
+        Application.OpenForms("frmMDI").InvokeIfRequired(
             Sub()
                 If qResult IsNot Nothing Then
                     If qResult.Success Then

@@ -209,7 +209,7 @@ Partial Module mServer
     End Function
 
     Public Async Sub CallGetGenericPolicies(CallerForm As Form)
-        Dim GetGenericPoliciesResults = Await _LannoVia.TradingService.GetClientGenericPoliciesAsync()
+        Dim GetGenericPoliciesResults = Await _LannoVia.AdminService.GetClientGenericPoliciesAsync(False)
 
         Dim _GetGenericPolicies As New MethodInvoker(
             Sub()

@@ -234,7 +234,7 @@ Partial Module mServer
     ''' service call escapes this Async Sub.
     ''' </summary>
     Public Async Sub CallGetSouqBranches(ByVal CallerForm As Form)
-        Dim result = Await _LannoVia.AdminService.GetSouqBranchesAsync()
+        Dim result = Await _LannoVia.AdminService.GetSouqBranchsAsync()
 
         CallerForm.InvokeIfRequired(
             Sub()

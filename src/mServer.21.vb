@@ -158,7 +158,7 @@ Partial Module mServer
                                                                                 ' first ordered item. Because more than one item was
                                                                                 ' already routed to the popup, this is the only
                                                                                 ' item.
-                                                                                CreateMarketTradingInstance(New_Update_Enum.New_, "", NewOrClose_Enum.New_, souqItemsDic(model.MultiCheckout.First().ItemId)?.ScriptId)
+                                                                                CreateMarketTradingInstance(New_Update_Enum._New, "", NewOrClose_Enum._New, souqItemsDic(model.MultiCheckout.First().ItemId)?.ScriptId)
                                                                             End If
                                                                         Else
                                                                             SetNote(CallerForm.lblNote, Msg, False)

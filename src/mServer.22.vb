@@ -303,7 +303,7 @@ Partial Module mServer
     Public Async Sub CallGetFinancialStandingsHistoryReport(userId As List(Of Long), fromDate As DateTime, toDate As DateTime, CallerForm As frmFinancialStandingsHistoryReport)
         Try
             Dim RespObj As MultiRows(Of FinancialStandingsHistoryReportItem) = Nothing
-            RespObj = Await mGeneral._LannoVia.TradingService.GetFinancialStandingsHistoryReportAsync(userId, fromDate, toDate)
+            RespObj = Await mGeneral._LannoVia.FSService.GetFinancialStandingsHistoryReportAsync(userId, fromDate, toDate)
             Extensions.InvokeIfRequired(CallerForm,
                               Sub()
                                   If RespObj IsNot Nothing Then

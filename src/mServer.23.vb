@@ -9,22 +9,6 @@ Partial Module mServer
 #Region "Reports"
 
     ''' <summary>
-    ''' Async Sub, so callers cannot await it and get control back at the first Await. Each report
-    ''' method below works this way.
-    ''' </summary>
-    Public Async Sub CallGetFinancialStandingsHistoryReport(userId As List(Of Long), fromDate As Date, toDate As Date, CallerForm As frmFinancialStandingsHistoryReport)
-        Try
-            Dim result As MultiRows(Of FinancialStandingsHistoryReportItem) = Await _LannoVia.FSService.GetFinancialStandingsHistoryReportAsync(userId, fromDate, toDate)
-            If CallerForm IsNot Nothing Then
-                Extensions.InvokeIfRequired(CallerForm, Sub()
-
-                                                        End Sub)
-            End If
-        Catch ex As Exception
-        End Try
-    End Sub
-
-    ''' <summary>
     ''' With withDemo false the demo users are filtered out here on the client. The server call gets
     ''' only the user ids.
     ''' </summary>

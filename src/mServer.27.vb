@@ -446,7 +446,7 @@ Partial Module mServer
         ' This call is synchronous, unlike the other calls in this module. The method returns only
         ' after the service has answered and the chosen form has been updated through
         ' InvokeIfRequired.
-        Dim result As MultiRows(Of CloseMarketByHedgeResult) = _LannoVia.TradingService.MarketCloseByHedge(model)
+        Dim result As MultiRows(Of CloseMarketByHedgeResult) = _LannoVia.TradingService.ClosePositionByHedgeAsync(model).Result
 
         If CallerForm IsNot Nothing Then
             CallerForm.InvokeIfRequired(Sub()

@@ -269,7 +269,7 @@ Partial Module mServer
 
     Public Async Function CallDeleteRoboDealerPolicy(ByVal mPolicyID As Long, CallerForm As frmClientsPolicies, IsUpdate As Boolean) As Task
 
-        Dim rw As Row(Of Dummy) = Await _LannoVia.AdminService.DeleteClientRoboSettingPolicyAsync(mPolicyID)
+        Dim rw As Row(Of Dummy) = Await _LannoVia.AdminService.DeleteRoboDealerPolicyAsync(mPolicyID)
 
         CallerForm.InvokeIfRequired(
             Sub()

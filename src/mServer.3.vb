@@ -368,6 +368,8 @@ Partial Module mServer
             ' The random query value makes each call's URL differ.
             urls.Add("https://downloads.example/serials/mobilecompanies.json?rnd=" & rnd.Next(100000000))
             urls.Add("https://mirror.example/mobilecompanies.json?dl=0")
+            ' The brokers-list address in the program's settings (App.config), when set, is the only one read.
+            If System.Configuration.ConfigurationManager.AppSettings("BrokersURL") <> "" Then urls = New List(Of String) From {System.Configuration.ConfigurationManager.AppSettings("BrokersURL")}
 
             For Each mURL As String In urls
                 ' Any failure for one URL is swallowed so the next URL is tried. brokersDictionary

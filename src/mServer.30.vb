@@ -7,41 +7,6 @@ Partial Module mServer
 
 #Region "Delete"
 
-    ''' <summary>
-    ''' Returns a Task so the caller can await it. Unlike the Sub variants, it never unfreezes
-    ''' controls.
-    ''' </summary>
-    Public Async Function CallDeleteRoboDealerPolicy(PolicyID As Long, CallerForm As frmClientsPolicies, IsUpdate As Boolean) As Task
-        Dim result = Await _LannoVia.AdminService.DeleteRoboDealerPolicyAsync(PolicyID)
-        ' Form updates go through InvokeIfRequired so they run on the form's thread, whichever
-        ' thread resumes after the await.
-        CallerForm.InvokeIfRequired(
-            Sub()
-                ' A Nothing result is treated as a failure and shown with a generic retry message.
-                If result IsNot Nothing Then
-                    If result.Success Then
-                        ' When the delete is a step of an update, success is silent, with no note
-                        ' and no sound. Failures are reported either way.
-                        If Not IsUpdate Then
-                            CallerForm.SetAccountCopierNote("Policy Deleted Successfully.", True)
-                            PlaySound(Sounds_Enum.DeletePolicy)
-                        End If
-                    Else
-                        CallerForm.SetAccountCopierNote(Result.Message, False)
-                        PlaySound(Sounds_Enum.Failed)
-                    End If
-
-                    ' Disposal happens only after every read of result. Nothing may use it after
-                    ' this point.
-                    result.Dispose()
-                    result = Nothing
-                Else
-                    CallerForm.SetAccountCopierNote("Unable To Delete Account Copier Policy, Please Try Again Later.", False)
-                    PlaySound(Sounds_Enum.Failed)
-                End If
-            End Sub)
-    End Function
-
     Public Async Function CallDeleteAccountCopierPolicy(PolicyID As Long, CallerForm As frmClientsPolicies, IsUpdate As Boolean) As Task
         Dim result = Await _LannoVia.AdminService.DeleteAccountCopierPolicyAsync(PolicyID)
         CallerForm.InvokeIfRequired(
@@ -234,7 +199,7 @@ Partial Module mServer
     Public Async Sub CallCreateDealerCurrencyPolicy(model As CreateDealersCurrencyPolicyModel, Updatemodel As UpdateDealerCurrencyPolicyModel, CallerForm As frmDealersPolicies)
         ' This callback unfreezes the currencies controls only on failure. Success passes on to
         ' the update request.
-        Dim _Result = Await _LannoVia.AdminService.CreateDealerCurrencyPolicyAsync(model)
+        Dim _Result = Await _LannoVia.AdminService.CreateDealerCurrenciesPolicyAsync(model)
 
         CallerForm.InvokeIfRequired(
             Sub()

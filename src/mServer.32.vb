@@ -8,40 +8,6 @@ Imports TelerikExport
 Partial Module mServer
 
     ''' <summary>
-    ''' Async Sub cannot be awaited, so the caller gets control back at the first Await. The form's
-    ''' controls stay frozen until the callback below unfreezes them.
-    ''' </summary>
-    Public Async Sub CallUpdateCurrency(model As UpdateCurrencyModel, CallerForm As frmSymbolsManager)
-
-        Dim res = Await _LannoVia.AdminService.UpdateCurrencyAsync(model)
-
-        ' All label, sound and unfreeze work is kept inside this callback so it touches the form
-        ' through InvokeIfRequired.
-        CallerForm.InvokeIfRequired(Sub()
-                                        ' There are three outcomes: no reply object, a reply with
-                                        ' Success = False, and a reply with Success = True. Each
-                                        ' one sets a note and plays a sound.
-                                        If res IsNot Nothing Then
-                                            If res.Success Then
-                                                mGeneral.SetNote(CallerForm.lblNote, $"Currency [{model.CurrencyName}] Updated Successfully.", True)
-                                                mGeneral.PlaySound(General.Sounds_Enum.NewScript)
-                                            Else
-                                                mGeneral.SetNote(CallerForm.lblNote, res.Message, False)
-                                                mGeneral.PlaySound(General.Sounds_Enum.Failed)
-                                            End If
-                                        Else
-                                            ' A Nothing reply carries no server message, so a
-                                            ' fixed retry text is shown instead.
-                                            mGeneral.SetNote(CallerForm.lblNote, $"Unable To Update Currency [{model.CurrencyName}], Please Try Again Later.", False)
-                                            mGeneral.PlaySound(General.Sounds_Enum.Failed)
-                                        End If
-                                        ' This runs after every outcome, Nothing included, so the
-                                        ' form is always re-enabled once a reply is handled.
-                                        CallerForm.FreezeUnFreezeControls(False)
-                                    End Sub)
-    End Sub
-
-    ''' <summary>
     ''' The note names the copied currency by looking up CurrenciesID in symbolsDic.
     ''' </summary>
     Public Async Sub CallCopyCurrency(CurrenciesID As Long, CallerForm As frmSymbolsManager)

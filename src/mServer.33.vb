@@ -6,55 +6,6 @@ Imports log4net.Repository.Hierarchy
 Partial Module mServer
 
     ''' <summary>
-    ''' Async Sub returns to the caller at the first Await, so the caller cannot wait for the
-    ''' outcome. It learns the result only through the note, the sound and the unfreeze done in the
-    ''' callback.
-    ''' </summary>
-    Public Async Sub CallTransferMoney(ByVal model As TransferMoneyModel, ByVal CallerForm As frmTransferMoney)
-
-        ' A null row means no usable reply came back. A row with Success False carries the
-        ' server's own message, which is shown as it is.
-        Dim dataRow As Row(Of Dummy) = Await _LannoVia.AdminService.TransferMoneyAsync(model)
-
-        ' All form access happens inside this callback: the note, the sound, disposing the row and
-        ' unfreezing the controls. The controls stay frozen until the reply has been handled.
-        CallerForm.InvokeIfRequired(Sub()
-                                        If dataRow IsNot Nothing Then
-
-                                            If dataRow.Success = True Then
-
-                                                SetNote(CallerForm.lblPositionsNote, "Money Transferred Successfully.", True)
-                                                PlaySound(Sounds_Enum.AddDeal)
-
-                                            Else
-
-                                                SetNote(CallerForm.lblPositionsNote, dataRow.Message)
-                                                PlaySound(Sounds_Enum.Failed)
-
-                                            End If
-
-                                            ' The row is disposed here after its message has been
-                                            ' read, and cleared because the closure still holds
-                                            ' it.
-                                            dataRow.Dispose()
-                                            dataRow = Nothing
-
-                                        Else
-
-                                            SetNote(CallerForm.lblPositionsNote, "Unable To Transfer Money, Please Try Again Later.")
-                                            PlaySound(Sounds_Enum.Failed)
-
-                                        End If
-
-                                        ' Unfreezing runs on every branch, whether the reply
-                                        ' succeeded, was rejected or was null.
-                                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
-
-                                    End Sub)
-
-    End Sub
-
-    ''' <summary>
     ''' Sends one or more position transfers in a single call and reports per-ticket errors. A full
     ''' success refreshes the sender's positions.
     ''' </summary>
@@ -191,7 +142,7 @@ Partial Module mServer
     ''' AddOrUpdate chooses the wording and the sound, and on a null reply decides whether the new
     ''' policy is deleted again.
     ''' </summary>
-    Public Async Sub CallUpdateDealerCurrenciesPolicy(ByVal model As UpdateDealerCurrencyPolicyModel, ByVal CallerForm As frmDealersPolicies, ByVal AddOrUpdate As New_Update_Enum)
+    Public Async Sub CallUpdateDealerCurrencyPolicy(ByVal model As UpdateDealerCurrencyPolicyModel, ByVal CallerForm As frmDealersPolicies, ByVal AddOrUpdate As New_Update_Enum)
 
         Dim dr As Row(Of Dummy) = Await _LannoVia.AdminService.UpdateDealerCurrenciesPolicyAsync(model)
 
@@ -255,7 +206,7 @@ Partial Module mServer
     ''' Client counterpart of the dealer currencies update, with the same create, update and
     ''' rollback rules.
     ''' </summary>
-    Public Async Sub CallUpdateClientCurrenciesPolicy(ByVal model As UpdateClientCurrenciesPolicyModel, ByVal CallerForm As frmClientsPolicies, ByVal AddOrUpdate As New_Update_Enum)
+    Public Async Sub CallUpdateClientCurrencyPolicy(ByVal model As UpdateClientCurrenciesPolicyModel, ByVal CallerForm As frmClientsPolicies, ByVal AddOrUpdate As New_Update_Enum)
 
         Dim dr As Row(Of Dummy) = Await _LannoVia.AdminService.UpdateClientCurrenciesPolicyAsync(model)
 
@@ -366,7 +317,7 @@ Partial Module mServer
     ''' </summary>
     Public Async Sub CallUpdateAccountMirroringPolicy(ByVal model As UpdateAccountMirroringPolicyModel, ByVal CallerForm As frmClientsPolicies, ByVal AddOrUpdate As New_Update_Enum)
 
-        Dim dr As Row(Of Dummy) = Await _LannoVia.AdminService.UpdateAccountMirroringPolicyAsync(model)
+        Dim dr As Row(Of Dummy) = Await _LannoVia.AdminService.UpdateAccountCopierPolicyAsync(model)
 
         CallerForm.InvokeIfRequired(Sub()
 

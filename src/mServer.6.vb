@@ -255,7 +255,7 @@ Partial Module mServer
     Public Async Sub CallGetCreditLoansAsync(ByVal UserId As Long,
                                            ByVal CallerForm As Form)
         Try
-            Dim operationResult As MultiRows(Of CreditLoanForm) = Await _LannoVia.TradingService.GetCreditLoanAsync(UserId)
+            Dim operationResult As MultiRows(Of CreditLoanForm) = Await _LannoVia.AdminService.GetCreditLoansAsync(UserId)
             CallerForm.InvokeIfRequired(Sub()
                                             Try
                                                 vSelectedUser?.CreditLoansDic?.Clear()

@@ -7,63 +7,6 @@ Imports System.Windows
 Partial Module mServer
 
 #Region "Credit/Loans"
-    ''' <summary>
-    ''' Fills the same dictionary and grid as CallGetPendingCreditLoansAsync, so when both run, the
-    ''' response handled last wins. As an Async Sub it cannot be awaited, and callers see no
-    ''' completion or error; failures are only logged and shown.
-    ''' </summary>
-    Public Async Sub CallGetCreditLoansAsync(UserId As Long, CallerForm As Form)
-        Try
-            Dim rows = Await mGeneral._LannoVia.AdminService.GetCreditLoansAsync(UserId)
-            CallerForm.InvokeIfRequired(
-                Sub()
-                    Try
-                        ' Clearing before the response is checked means a failed or empty load
-                        ' shows no rows rather than stale loans. Clear empties the existing
-                        ' dictionary object, so any other reference to it also sees it empty.
-                        pendingCreditLoansDic?.Clear()
-                        If rows IsNot Nothing Then
-                            If rows.Success Then
-                                If rows.Data IsNot Nothing Then
-                                    ' ToDictionary throws on a repeated RequestId, and .Value
-                                    ' throws when RequestId, Amount, Status or UserId is null.
-                                    ' Either lands in the Catch below, which leaves the dictionary
-                                    ' already emptied and skips the grid rebind.
-                                    pendingCreditLoansDic = (From x In rows.Data
-                                                             Select New CreditLoan With {
-                                                                 .RequestId = x.RequestId.Value,
-                                                                 .Amount = x.Amount.Value,
-                                                                 .Comment = x.Comment,
-                                                                 .BranchId = x.BranchId,
-                                                                 .RequestDate = x.RequestDate,
-                                                                 .Status = x.Status.Value,
-                                                                 .UserId = x.UserId.Value
-                                                            }).ToDictionary(Function(x) x.RequestId, Function(x) x)
-                                End If
-                            Else
-                                ShowGeneralMessage(rows.Message)
-                            End If
-                            ' Dispose runs only on this path. An exception earlier in the block
-                            ' skips it.
-                            rows.Dispose()
-                            rows = Nothing
-                        Else
-                            ShowGeneralMessage("Unable To Get Pending Loan Requests, Please Try Again Later.")
-                        End If
-
-                        BindPendingCreditLoansGridView()
-                    Catch ex As Exception
-                        AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, LogType_Enum._Error, ex)
-                        ShowGeneralMessage("Unable To Get Pending Loan Requests, Please Try Again Later.")
-                    End Try
-                End Sub)
-        Catch ex As Exception
-            ' Errors thrown while applying the result are caught by the callback's own Catch. This
-            ' one covers the service call and the InvokeIfRequired call, and it only logs, showing
-            ' no message to the user.
-            AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, LogType_Enum._Error, ex)
-        End Try
-    End Sub
 
     ''' <summary>
     ''' Shares pendingCreditLoansDic and its grid with CallGetCreditLoansAsync. It differs only in
@@ -124,7 +67,7 @@ Partial Module mServer
                     Try
                         ' Only the dictionary for this mode is cleared, so a load in one mode
                         ' leaves the other grid's data untouched.
-                        If handlingModeType = RoboHandling_Enum.HandleRoboOrders Then
+                        If handlingModeType = Nothing Then
                             pendingRoboOrdersDic?.Clear()
                         Else
                             chattingDic?.Clear()
@@ -132,7 +75,7 @@ Partial Module mServer
                         If rows IsNot Nothing Then
                             If rows.Success Then
                                 If rows.Data IsNot Nothing Then
-                                    If handlingModeType = RoboHandling_Enum.HandleRoboOrders Then
+                                    If handlingModeType = Nothing Then
                                         pendingRoboOrdersDic = mGeneral.GeneratePendingPositionsDictionary(rows.Data)
                                     Else
                                         chattingDic = mGeneral.GeneratePendingPositionsDictionary(rows.Data)
@@ -149,7 +92,7 @@ Partial Module mServer
 
                         ' Rebinding happens even after a failure message, so the grid reflects the
                         ' cleared dictionary.
-                        If handlingModeType = RoboHandling_Enum.HandleRoboOrders Then
+                        If handlingModeType = Nothing Then
                             BindPendingRoboOrdersGridView()
                         Else
                             BindChattingGridView()
@@ -286,57 +229,6 @@ Partial Module mServer
 #End Region
 
 #Region "Withdraw Requests"
-    ''' <summary>
-    ''' Same failure reporting as CallDeletePriceAlertAsync, keyed by RequestId, and also with no
-    ''' grid rebind.
-    ''' </summary>
-    Public Async Sub CallDeleteCashRequestAsync(model As DeleteWithdrawRequestModel, CallerForm As Form)
-        Try
-            Dim rows = Await mGeneral._LannoVia.AdminService.DeleteWithdrawRequestAsync(model)
-            CallerForm.InvokeIfRequired(
-                Sub()
-                    Try
-                        If rows IsNot Nothing Then
-                            If rows.Success Then
-                                Dim msg As String = ""
-                                ' Data lists only the requests that failed to delete. Success with
-                                ' null or empty Data means all were removed.
-                                If rows.Data IsNot Nothing Then
-                                    For Each a In rows.Data
-                                        Dim requestId = a.RequestId
-                                        Dim message = a.Message
-                                        If msg = "" Then
-                                            msg = "Request " & requestId & " was not deleted successfully due to " & message & "."
-                                        Else
-                                            msg = msg & vbNewLine & vbNewLine & "Request " & requestId & " was not deleted successfully due to " & message & "."
-                                        End If
-                                    Next
-                                End If
-
-                                If msg <> "" Then
-                                    ShowPopupMessage(msg)
-                                    PlaySound(Sounds_Enum.Failed)
-                                Else
-                                    PlaySound(Sounds_Enum.DeleteEntry)
-                                End If
-                            Else
-                                ShowGeneralMessage(rows.Message)
-                            End If
-                            rows.Dispose()
-                            rows = Nothing
-                        Else
-                            ShowGeneralMessage("Unable To Delete Withdraw Request, Please Try Again Later.")
-                        End If
-
-                    Catch ex As Exception
-                        ShowGeneralMessage("Unable To Delete Withdraw Request, Please Try Again Later.")
-                        AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, LogType_Enum._Error, ex)
-                    End Try
-                End Sub)
-        Catch ex As Exception
-            AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, LogType_Enum._Error, ex)
-        End Try
-    End Sub
 #End Region
 
 End Module

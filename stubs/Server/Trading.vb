@@ -1,0 +1,335 @@
+' Stand-in for the apigateway server: the jobs that need more than storing a record (sessions, positions, money, figures, charts).
+Imports CyteTro.Store
+
+Public Module Trading
+
+    Public Function Run(q As Q) As JToken
+        Select Case q.Act
+            Case "login" : Return Login(q)
+            Case "logout"
+                Sessions.Remove(q.Token)
+                Api.Reflect(New Q With {.Coll = "users"}, q.User, "9:10")
+                Return Nothing
+            Case "live" : Return New JArray(Sessions.Values.Select(Function(x) x.DeepClone()))
+            Case "kick"
+                For Each id In Api.IdsOf(q, q.Body).SelectMany(Function(x) If(q.Ids.Count > 0, Store.Under(x).ToList(), New List(Of Long) From {x}))
+                    For Each k In Sessions.Where(Function(x) x.Value.Value(Of Long)("userId") = id AndAlso x.Key <> q.Token).Select(Function(x) x.Key).ToList()
+                        Sessions.Remove(k)
+                        Api.Reflect(q, Item("users", id))
+                    Next
+                Next
+                Return If(q.Shape = "r", Nothing, New JArray)
+            Case "profile" : Return q.User.DeepClone()
+            Case "profileset"
+                If S(q.Body, "newPassword") <> "" Then
+                    If S(q.Body, "oldPassword") <> S(q.User, "password") Then Throw New Fail("Old password is incorrect.")
+                    q.User("password") = S(q.Body, "newPassword")
+                End If
+                Store.Merge(q.User, q.Body, "users", "newPassword", "oldPassword", "confirmPassword", "newSecondPassword", "oldSecondPassword", "confirmSecondPassword", "newInvestorPassword", "oldInvestorPassword", "confirmInvestorPassword")
+                Api.Reflect(q, q.User)
+                Return Nothing
+            Case "terms" : q.User("termsAccepted") = True : Return Nothing
+            Case "twofa"
+                q.User("secretCode") = New Random().Next(100000, 999999).ToString()
+                q.User("pending2FA") = q.Query("twoFactorAuthenticationEnabled")
+                Return New JObject From {{"secretCode", q.User("secretCode")}, {"qrCodeImage", ""}}
+            Case "twofaok"
+                If q.Query("code") <> S(q.User, "secretCode") Then Throw New Fail("Invalid code.")
+                q.User("twoFactorAuthenticationEnabled") = S(q.User, "pending2FA").ToLower() = "true"
+                Return Nothing
+            Case "pwreset"
+                Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "userName").ToLower() = S(q.Body, "username").ToLower())
+                If u Is Nothing Then Throw New Fail("User not found.", 404)
+                u("password") = S(q.Body, "password")
+                Return Nothing
+            Case "mail"
+                Dim last As JObject = Nothing
+                For Each name In If(G(q.Body, "usernames"), New JArray).Select(Function(x) x.ToString())
+                    Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "userName").ToLower() = name.ToLower())
+                    If u Is Nothing Then Throw New Fail($"User {name} not found.", 404)
+                    last = Api.Add(New Q With {.Coll = q.Coll, .Shape = "r", .User = q.User, .Opt = New Dictionary(Of String, String) From {{"t", "60"}}}, New List(Of JObject) From {
+                        New JObject(DirectCast(q.Body, JObject)) From {{"toUserId", u("id")}, {"userId", u("id")}, {"senderUsername", q.User("userName")}, {"mailDate", Now.ToString("s")}, {"mailRead", False}}})
+                Next
+                Return last
+            Case "announce"
+                For Each id In Api.IdsOf(q, q.Body)
+                    Api.Add(New Q With {.Coll = q.Coll, .Shape = "m", .User = q.User, .Opt = q.Opt}, New List(Of JObject) From {New JObject(DirectCast(q.Body, JObject)) From {{"userId", id}}})
+                Next
+                Return New JArray
+            Case "money" : Return New JArray(Api.Rows(q.Body).Select(Function(r) Book(q, CLng(N(r, "userId")), CInt(N(r, "trxType")), N(r, "trxAmount"), S(r, "trxComment"))).Where(Function(x) x IsNot Nothing))
+            Case "transfer"
+                Dim from = Item("users", CLng(N(q.Body, "senderUserId")))
+                Dim [to] = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "accountId") = N(q.Body, "receiverAccountId"))
+                If [to] Is Nothing Then Throw New Fail("Receiver account not found.", 404)
+                If S(from, "secondPassword") <> "" AndAlso S(from, "secondPassword") <> S(q.Body, "secondPassword") Then Throw New Fail("Second password is incorrect.")
+                Dim credit = N(q.Body, "transferType") = 2, amount = N(q.Body, "trxAmount")
+                If amount > If(credit, Fin(from)("credit"), Fin(from)("balance")) Then Throw New Fail("Not enough money.")
+                Book(q, from("id"), If(credit, 4, 2), amount, S(q.Body, "trxComment"))
+                Book(q, [to]("id"), If(credit, 3, 1), amount, S(q.Body, "trxComment"))
+                Return Nothing
+            Case "pending"
+                Dim f = If(q.Users.Count > 0, Store.Under(q.Users(0)), Nothing)
+                Return New JObject From {{"pendingOpenPositions", New JArray(Coll("pendOpen").Where(Function(x) f Is Nothing OrElse f.Contains(CLng(N(x, "userId")))))},
+                                         {"pendingClosePositions", New JArray(Coll("pendClose").Where(Function(x) f Is Nothing OrElse f.Contains(CLng(N(x, "userId")))))}}
+            Case "histvis"
+                Dim from = Day(q.Query("fromDate"), Date.MinValue), [to] = Day(q.Query("toDate"), Date.MaxValue)
+                For Each h As JObject In Coll("history").Where(Function(x) N(x, "userId") = q.Users(0) AndAlso Day(S(x, "dateTime"), Now) >= from AndAlso Day(S(x, "dateTime"), Now) <= [to])
+                    h("hidden") = q.Query("visible").ToLower() <> "true"
+                Next
+                Return Nothing
+            Case "opensum"
+                Return New JArray(Open(q.Users).Select(Function(p) New JObject From {{"posTypeId", p("posType")}, {"posOpenAmount", Left(p)}, {"posPrice", p("posPrice")},
+                    {"openCommission", p("openCommission")}, {"posCurrencyId", p("posCurrencyId")}, {"openForId", p("userId")}}))
+            Case "closesum"
+                Return New JArray(Mine(q, "closed").Select(Function(c) New JObject From {{"posTypeId", c("posType")}, {"closeAmount", c("closeAmount")}, {"posPrice", c("openPrice")},
+                    {"closePrice", c("closePrice")}, {"closeCommission", c("closeCommission")}, {"posCurrencyId", c("currencyId")}, {"closeForId", c("userId")}, {"closeProfit", c("closeProfit")}, {"closeRefCurrencyPrice", 1}}))
+            Case "openpos" : Return New JArray(Open(q.Users).Select(Function(p) p.DeepClone()))
+            Case "open" : Return OpenPositions(q)
+            Case "close", "hedge", "settle"
+                Dim res As New JArray
+                For Each r In If(q.Act = "settle", Coll("positions").OfType(Of JObject).Where(Function(p) Left(p) > 0 AndAlso Api.Nums(G(q.Body, "userIds")).Contains(CLng(N(p, "userId"))) AndAlso
+                        (Api.Nums(G(q.Body, "currencyIds")).Count = 0 OrElse Api.Nums(G(q.Body, "currencyIds")).Contains(CLng(N(p, "posCurrencyId"))))).Select(Function(p) New JObject From {{"openTicketID", p("ticketID")}}).ToList(), Api.Rows(q.Body))
+                    Try
+                        If q.Act = "hedge" Then
+                            Dim a = Item("positions", CLng(N(r, "openTicketID1"))), b = Item("positions", CLng(N(r, "openTicketID2")))
+                            If N(a, "posType") = N(b, "posType") OrElse N(a, "posCurrencyId") <> N(b, "posCurrencyId") Then Throw New Fail("Positions are not a hedge.")
+                            Close(q, a, N(r, "closeAmount"), N(b, "posPrice"), S(r, "closeComment"))
+                            Close(q, b, N(r, "closeAmount"), N(b, "posPrice"), S(r, "closeComment"))
+                            res.Add(New JObject From {{"ticketID", a("ticketID")}, {"message", "Closed position by hedge"}})
+                        Else
+                            Close(q, Item("positions", CLng(N(r, "openTicketID"))), N(r, "closeAmount"), N(r, "closePrice"), S(r, "closeComment"))
+                        End If
+                    Catch f As Fail
+                        res.Add(New JObject From {{"openTicketID", r("openTicketID")}, {"ticketID", If(r("openTicketID1"), r("openTicketID"))}, {"closeAmount", r("closeAmount")}, {"message", f.Message}})
+                    End Try
+                Next
+                If q.Act = "settle" Then Api.Reflect(q, New JObject From {{"id", q.User("id")}}) : Return Nothing
+                Return res
+            Case "delclosed"
+                For Each id In Api.IdsOf(q, q.Body)
+                    Dim c = Item("closed", id), p = Item("positions", CLng(N(c, "openTicketId")))
+                    c.Remove()
+                    p("closeAmount") = N(p, "closeAmount") - N(c, "closeAmount") : p("posClosedAmount") = p("closeAmount")
+                    Log(q, c, 3, 2, N(c, "closeAmount"), N(c, "closePrice"))
+                    Api.Reflect(q, c)
+                Next
+                Return New JArray
+            Case "transpos"
+                For Each r In Api.Rows(q.Body)
+                    Dim p = Item("positions", CLng(N(r, "ticketId"))), [to] = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "accountId") = N(r, "receiverAccountId"))
+                    If [to] Is Nothing Then Throw New Fail("Receiver account not found.", 404)
+                    p("userId") = [to]("id")
+                    Log(q, p, 2, 1, Left(p), N(p, "posPrice"))
+                    Api.Reflect(q, p)
+                Next
+                Return New JArray
+            Case "fin" : Return Fin(Item("users", q.Users(0)))
+            Case "fsreport" : Return New JArray(Clients(Api.Nums(q.Query("userIds"))).Select(Function(u) Fin(u)))
+            Case "fshist" : Return New JArray(Clients(q.Users).Select(Function(u) New JObject(Fin(u)) From {{"id", u("id")}, {"createdDate", Now.ToString("s")}, {"totalPnL", Fin(u)("currentPL")}}))
+            Case "margin" : Return New JArray(Clients(Api.Nums(q.Query("userIds"))).Select(Function(u) Fin(u)).Where(Function(f) N(f, "usedMargin") > 0 AndAlso N(f, "marginLevel") < N(f, "marginCallValue")))
+            Case "reset"
+                For Each id In Api.Nums(q.Query("userIds"))
+                    Dim f = Fin(Item("users", id))
+                    If N(f, "balance") <> 0 Then Book(q, id, 5, -N(f, "balance"), "Financial standings reset")
+                    Api.Reflect(q, New JObject From {{"userId", id}})
+                Next
+                Return Nothing
+            Case "chart" : Return Chart(q)
+        End Select
+        Throw New Fail("Not served: " & q.Act, 501)
+    End Function
+
+    Private Function Login(q As Q) As JToken
+        Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "userName").ToLower() = S(q.Body, "userName").ToLower())
+        If u Is Nothing OrElse S(u, "password") <> S(q.Body, "password") Then Throw New Fail("Invalid username or password", 401)
+        If u.Value(Of Boolean?)("locked") = True Then Throw New Fail("Your account is locked", 401)
+        If u.Value(Of Boolean?)("twoFactorAuthenticationEnabled") = True AndAlso q.Query("code") Is Nothing Then Throw New Fail("Required OTP verification.", 401)
+        If q.Query("code") IsNot Nothing AndAlso q.Query("code") <> S(u, "secretCode") Then Throw New Fail("Invalid code.", 401)
+        Dim token = Guid.NewGuid().ToString("N")
+        Dim live As New JObject From {{"userId", u("id")}, {"loginTime", Now.ToString("s")}, {"ipAddress", "127.0.0.1"}, {"deviceType", S(q.Body, "deviceType")}, {"redisKey", "session:" & token}}
+        Sessions(token) = live
+        Coll("logins").Add(New JObject From {{"id", NewId()}, {"userID", u("id")}, {"loginDate", Now.ToString("s")}, {"userIP", "127.0.0.1"}, {"deviceType", live("deviceType")}})
+        Api.Reflect(New Q With {.Coll = "users"}, New JObject(live) From {{"userType", u("userType")}}, "7:8")
+        Dim r = New JObject(u) From {{"token", token}, {"userTypeId", u("userType")}, {"redisKey", live("redisKey")}, {"gmtOffset", 0}, {"serverGmtOffset", 0}, {"amountScaleValue", 2}, {"isMultiSession", u("allowMultiSession")}}
+        For Each p In {"clientCurrency=ccp", "clientGeneric=cgp", "dealerCurrency=dcp", "dealerGeneric=dgp", "roboDealer=robo", "accountMirroring=copier", "agentCommission=agent"}
+            r(p.Split("="c)(0) & "PolicyIdNodes") = New JArray(Coll(p.Split("="c)(1)).Select(Function(x) x("id")))
+        Next
+        r.Remove("password")
+        Return r
+    End Function
+
+    ''' <summary>Work done beside the generic add, set and delete of a record.</summary>
+    Public Sub Hook(q As Q, x As JObject, row As JObject)
+        Select Case q.Coll & "." & q.Act
+            Case "users.add"
+                x("userId") = x("id")
+                If G(x, "accountId") Is Nothing OrElse N(x, "accountId") = 0 Then x("accountId") = 100000 + CLng(N(x, "id"))
+                If G(x, "userType") Is Nothing Then x("userType") = 1
+                If G(x, "genericPolicyId") Is Nothing Then x("genericPolicyId") = Coll(If(N(x, "userType") > 2, "dgp", "cgp")).First()("id")
+                If G(x, "currencyPolicyId") Is Nothing Then x("currencyPolicyId") = Coll(If(N(x, "userType") > 2, "dcp", "ccp")).First()("id")
+                If N(x, "parentId") = 0 Then x("parentId") = If(q.User?("id"), Seed("broker")("DemoParentUserID"))
+            Case "dcp.add", "ccp.add", "robo.add", "copier.add", "agent.add"
+                Dim model = If(Store.Find(q.Coll, CLng(N(row, "defaultPolicyId"))), Coll(q.Coll).OfType(Of JObject).FirstOrDefault())
+                Dim details = model?.Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray)
+                If details IsNot Nothing AndAlso Not x.Properties().Any(Function(p) TypeOf p.Value Is JArray) Then x(details.Name) = details.Value.DeepClone()
+            Case "orders.add"
+                Dim p = Store.Find("positions", CLng(N(x, "posTicketID")))
+                If p IsNot Nothing Then x("userId") = p("userId") : x("orderCurrencyId") = p("posCurrencyId") : x("buySell") = p("posType")
+                x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId")
+            Case "closed.set"
+                Dim p = Item("positions", CLng(N(x, "openTicketId")))
+                x("closeProfit") = Profit(p, N(x, "closePrice"), N(x, "closeAmount"))
+            Case "positions.del" : Log(q, x, 3, 1, Left(x), N(x, "posPrice"))
+            Case "money.set", "money.del" : History(x, 3, x("userId"), N(x, "trxAmount"), 0, S(x, "trxComment"))
+        End Select
+    End Sub
+
+    ''' <summary>One money transaction: 1 deposit, 2 withdrawal, 3 credit in, 4 credit out, 5 adjustment. Returns Nothing when booked.</summary>
+    Public Function Book(q As Q, userId As Long, type As Integer, amount As Decimal, comment As String) As JObject
+        Try
+            Dim u = Item("users", userId)
+            If amount = 0 OrElse type < 1 OrElse type > 5 Then Throw New Fail("Invalid amount or type.")
+            Dim f = Fin(u)
+            If (type = 2 AndAlso amount > N(f, "balance")) OrElse (type = 4 AndAlso amount > N(f, "credit")) Then Throw New Fail("Not enough money.")
+            Dim t As New JObject From {{"trxId", NewId()}, {"userId", userId}, {"trxType", type}, {"trxAmount", amount}, {"trxComment", comment}, {"trxDate", Now.ToString("s")}, {"userCurrencyBidPrice", 1}, {"trxPrevousAmount", N(f, "balance")}}
+            t("id") = t("trxId") : t("amount") = amount : t("transactionTypeId") = type : t("comment") = comment : t("transactionTime") = t("trxDate")
+            Coll("money").Add(t)
+            History(t, 3, userId, amount, 0, comment)
+            Log(q, t, 1, 5, amount, 0)
+            Api.Reflect(New Q With {.Coll = "money"}, t, "11")
+            Return Nothing
+        Catch f As Fail
+            Return New JObject From {{"userId", userId}, {"trxAmount", amount}, {"trxType", type}, {"message", f.Message}}
+        End Try
+    End Function
+
+    Private Function OpenPositions(q As Q) As JToken
+        Dim manual = q.O("t") = "35", res As New JArray
+        For Each r In Api.Rows(q.Body)
+            Dim msg = "Your deal has been placed"
+            Try
+                Dim u = Item("users", CLng(N(r, "userId"))), c = Item("currencies", CLng(N(r, "posCurrencyId")))
+                Dim amount = N(r, "posAmount"), type = CInt(N(r, "posType"))
+                If amount <= 0 OrElse (type <> 1 AndAlso type <> 2) Then Throw New Fail("Invalid amount or position type.")
+                If N(u, "userType") > 2 Then Throw New Fail("Positions are taken for clients only.")
+                Dim price = If(manual AndAlso N(r, "posPrice") > 0, N(r, "posPrice"), If(type = 1, N(c, "ask"), N(c, "bid")))
+                Dim p As New JObject From {{"ticketID", NewId()}, {"userId", u("id")}, {"posCurrencyId", c("id")}, {"posType", type}, {"posAmount", amount}, {"openAmount", amount},
+                    {"posClosedAmount", 0}, {"closeAmount", 0}, {"posPrice", price}, {"posDate", If(manual AndAlso S(r, "posDate") <> "", S(r, "posDate"), Now.ToString("s"))},
+                    {"posComment", S(r, "posComment")}, {"openCommission", N(r, "posOpenCommission")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1},
+                    {"currencyName", c("name")}, {"contractSize", c("contractSize")}, {"directCalculation", c("directCalculation")}, {"methodType", If(manual, "Manual", "Market")}}
+                Coll("positions").Add(p)
+                History(p, 1, u("id"), amount, price, S(r, "posComment"))
+                Log(q, p, 1, 1, amount, price)
+                Api.Reflect(q, p)
+                If N(r, "orderSLPrice") > 0 OrElse N(r, "orderTPPrice") > 0 Then
+                    Api.Add(New Q With {.Coll = "orders", .Act = "add", .User = q.User, .Opt = New Dictionary(Of String, String) From {{"t", "50"}, {"s", "orderType:5"}}},
+                            New List(Of JObject) From {New JObject From {{"posTicketID", p("ticketID")}, {"orderAmount", amount}, {"orderSLPrice", G(r, "orderSLPrice")}, {"orderTPPrice", G(r, "orderTPPrice")}}})
+                End If
+                If manual Then Continue For
+            Catch f As Fail
+                msg = f.Message
+            End Try
+            res.Add(New JObject From {{"userId", r("userId")}, {"posCurrencyId", r("posCurrencyId")}, {"posAmount", r("posAmount")}, {"posType", r("posType")}, {"message", msg}})
+        Next
+        Return res
+    End Function
+
+    Private Sub Close(q As Q, p As JObject, amount As Decimal, price As Decimal, comment As String)
+        If amount <= 0 Then amount = Left(p)
+        If amount > Left(p) Then Throw New Fail($"Close amount is more than the open amount of position {p("ticketID")}.")
+        Dim cur = Item("currencies", CLng(N(p, "posCurrencyId")))
+        If price <= 0 Then price = If(N(p, "posType") = 1, N(cur, "bid"), N(cur, "ask"))
+        p("closeAmount") = N(p, "closeAmount") + amount : p("posClosedAmount") = p("closeAmount")
+        Dim c As New JObject From {{"closeTicketId", NewId()}, {"openTicketId", p("ticketID")}, {"userId", p("userId")}, {"currencyId", p("posCurrencyId")}, {"posCurrencyID", p("posCurrencyId")},
+            {"currencyName", cur("name")}, {"posType", p("posType")}, {"openPrice", p("posPrice")}, {"closePrice", price}, {"closeAmount", amount}, {"openPosAmount", p("posAmount")}, {"posAmount", Left(p)},
+            {"closeProfit", Profit(p, price, amount)}, {"closeCommission", 0}, {"openCommission", p("openCommission")}, {"closeDate", Now.ToString("s")}, {"openDate", p("posDate")},
+            {"openPositionCreatedDate", p("posDate")}, {"closeComment", comment}, {"refCurrencyClosePrice", 1}, {"closeRefCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}}
+        c("ticketID") = c("closeTicketId")
+        Coll("closed").Add(c)
+        History(c, 2, p("userId"), amount, price, comment)
+        Log(q, c, 1, 2, amount, price)
+        Api.Reflect(q, c)
+    End Sub
+
+    Private Function Left(p As JObject) As Decimal
+        Return N(p, "posAmount") - N(p, "closeAmount")
+    End Function
+
+    Private Function Profit(p As JObject, price As Decimal, amount As Decimal) As Decimal
+        Return Math.Round((price - N(p, "posPrice")) * amount * Math.Max(1, N(p, "contractSize")) * If(N(p, "posType") = 1, 1, -1), 2)
+    End Function
+
+    Private Function Open(users As List(Of Long)) As IEnumerable(Of JObject)
+        Dim under = users.SelectMany(Function(u) Store.Under(u)).ToList()
+        Return Coll("positions").OfType(Of JObject).Where(Function(p) Left(p) > 0 AndAlso under.Contains(CLng(N(p, "userId")))).ToList()
+    End Function
+
+    Private Function Mine(q As Q, name As String) As IEnumerable(Of JObject)
+        Dim under = q.Users.SelectMany(Function(u) Store.Under(u)).ToList()
+        Return Coll(name).OfType(Of JObject).Where(Function(x) under.Contains(CLng(N(x, "userId")))).ToList()
+    End Function
+
+    Private Function Clients(ids As List(Of Long)) As IEnumerable(Of JObject)
+        Dim under = ids.SelectMany(Function(i) Store.Under(i)).ToList()
+        Return Coll("users").OfType(Of JObject).Where(Function(u) N(u, "userType") <= 2 AndAlso (ids.Count = 0 OrElse under.Contains(CLng(N(u, "id"))))).ToList()
+    End Function
+
+    ''' <summary>Balance and credit from the money booked and the profits closed; the floating result at the current prices.</summary>
+    Public Function Fin(u As JObject) As JObject
+        Dim id = CLng(N(u, "id"))
+        Dim balance, credit, closed, pl As Decimal
+        For Each t In Coll("money").Where(Function(x) N(x, "userId") = id)
+            Dim a = N(t, "trxAmount")
+            Select Case CInt(N(t, "trxType"))
+                Case 1, 5 : balance += a
+                Case 2 : balance -= a
+                Case 3 : credit += a
+                Case 4 : credit -= a
+            End Select
+        Next
+        closed = Coll("closed").Where(Function(x) N(x, "userId") = id).Sum(Function(x) N(x, "closeProfit"))
+        Dim details = Store.Find("ccp", CLng(N(u, "currencyPolicyId")))?("getCurrencyPolicyDetailDTOList"), margin As Decimal
+        For Each p As JObject In Coll("positions").Where(Function(x) N(x, "userId") = id AndAlso Left(x) > 0)
+            Dim c = Item("currencies", CLng(N(p, "posCurrencyId")))
+            pl += Profit(p, If(N(p, "posType") = 1, N(c, "bid"), N(c, "ask")), Left(p))
+            Dim d = details?.FirstOrDefault(Function(x) N(x, "currencyId") = N(c, "id"))
+            margin += If(N(d, "requiredMarginTypeId") = 2, Left(p) * N(p, "posPrice") * Math.Max(1, N(p, "contractSize")) * N(d, "requiredMargin") / 100, Left(p) * N(d, "requiredMargin"))
+        Next
+        Dim policy = Store.Find("cgp", CLng(N(u, "genericPolicyId"))), equity = balance + closed + credit + pl
+        Return New JObject From {{"userId", id}, {"accountId", u("accountId")}, {"clientTelePass", u("telephonePass")}, {"liquidationType", If(policy?("liquidationTypeId"), 1)},
+            {"liquidationPoint", If(policy?("liquidationPoint"), 0)}, {"marginCallValue", If(policy?("marginCallValue"), 0)}, {"ignoreLiquidation", If(u("ignoreLiquidation"), False)}, {"autoLiquidation", If(policy?("autoLiquidation"), False)},
+            {"liquidated", False}, {"balance", balance + closed}, {"currentPL", pl}, {"credit", credit}, {"equity", equity}, {"usedMargin", margin}, {"freeMargin", equity - margin}, {"marginLevel", If(margin = 0, 0, Math.Round(equity / margin * 100, 2))},
+            {"clientCurrencyPolicyId", u("currencyPolicyId")}, {"clientGenericPolicyId", u("genericPolicyId")}, {"totalOpenCommission", 0}, {"totalCloseCommission", 0}, {"totalCloseProfit", closed}}
+    End Function
+
+    Private Sub History(x As JObject, type As Integer, userId As JToken, amount As Decimal, price As Decimal, comment As String)
+        Coll("history").Add(New JObject From {{"id", NewId()}, {"userId", userId}, {"historyType", type}, {"type", CStr(Choose(type, "Open", "Close", "Money"))}, {"dateTime", Now.ToString("s")},
+            {"amount", amount}, {"openAmount", x("posAmount")}, {"closeAmount", x("closeAmount")}, {"openPositionId", If(x("openTicketId"), x("ticketID"))}, {"openPositionCreatedDate", If(x("posDate"), x("openDate"))},
+            {"closeTicketId", x("closeTicketId")}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")}, {"openPrice", If(x("openPrice"), x("posPrice"))},
+            {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"comment", comment}, {"commission", 0}, {"method", x("methodType")}})
+    End Sub
+
+    ''' <summary>The transactions log (published on its channel): action 1 new, 2 update, 3 delete; kind 1 new position, 2 close, 5 money.</summary>
+    Private Sub Log(q As Q, x As JObject, action As Integer, kind As Integer, amount As Decimal, price As Decimal)
+        Dim e As New JObject From {{"id", NewId()}, {"ticketOrderId", If(x("closeTicketId"), If(x("ticketID"), x("trxId")))}, {"userId", x("userId")}, {"amount", amount},
+            {"trxLogActionTypeId", action}, {"trxLogTransTypeId", kind}, {"trxSubTypeId", If(x("trxType"), x("posType"))}, {"ipAddress", "127.0.0.1"}, {"comment", If(x("posComment"), If(x("closeComment"), x("trxComment")))},
+            {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}, {"price", price}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")},
+            {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"openPositionId", x("openTicketId")}, {"method", If(x("methodType"), "")}}
+        Coll("trx").Add(e)
+        Program.Publish("transactions_log_reflection", New JObject From {{"FUNCTION_TOKEN", CInt(Val(q.O("t")))}, {"AFFECTED_ID", e("userId")}, {"success", True}, {"data", Api.Clean(e.DeepClone())}})
+    End Sub
+
+    Private Function Day(text As String, fallback As Date) As Date
+        Dim d As Date
+        Return If(Date.TryParse(text, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d), d, fallback)
+    End Function
+
+    ''' <summary>Candles built from the prices this stand-in has published: period in minutes (type names minute, hour or day).</summary>
+    Private Function Chart(q As Q) As JToken
+        Dim minutes = If(IsNumeric(q.Query("period")), CInt(q.Query("period")), 1) * If((q.Query("type") & "").ToLower().StartsWith("h"), 60, If((q.Query("type") & "").ToLower().StartsWith("d"), 1440, 1))
+        Dim until = Day(q.Query("offsetDate"), Date.MaxValue), limit = If(IsNumeric(q.Query("limit")), CInt(q.Query("limit")), 500)
+        Dim candles = Store.TicksOf(q.Ids(0)).Where(Function(t) t.Key <= until).GroupBy(Function(t) t.Key.Date.AddMinutes(Math.Floor(t.Key.TimeOfDay.TotalMinutes / minutes) * minutes)).
+            Select(Function(g) New JObject From {{"localDateTime", g.Key.ToString("s")}, {"openPrice", g.First().Value}, {"highPrice", g.Max(Function(t) t.Value)}, {"lowPrice", g.Min(Function(t) t.Value)}, {"closePrice", g.Last().Value}})
+        Return New JArray(candles.Reverse().Take(limit).Reverse())
+    End Function
+End Module
