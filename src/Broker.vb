@@ -138,6 +138,13 @@ Public Class Broker
         Return Encryption.decryptString(RedisPW)
     End Function
 
+    ''' <summary>
+    ''' The most agent users the server allows (CheckServerMaxUsersLimitation); without the key
+    ''' there is no limit.
+    ''' </summary>
+    <Newtonsoft.Json.JsonProperty("MaxUsersAllowed")>
+    Public Property MaxUsersAllowed As Long = Long.MaxValue
+
     <Newtonsoft.Json.JsonProperty("EnableAccountCopier")>
     Public Property EnableAccountCopier As Boolean = True
 

@@ -27,7 +27,7 @@ Public Class DisposableList(Of T As IDisposable)
         If Not Me._disposed Then
             If disposing Then
                 Task.Run(Sub()
-                             For Each item In Me
+                             For Each item As T In Me
                                  If item IsNot Nothing Then
                                      item.Dispose()
                                  End If

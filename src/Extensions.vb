@@ -28,6 +28,14 @@ Public Module Extensions
 
     End Function
 
+    ''' <summary>
+    ''' The same for AddressOf, which needs a delegate type to convert to.
+    ''' </summary>
+    <Extension()>
+    Function InvokeIfRequired(ByVal Control As Control, ByVal Method As Action) As Object
+        Return InvokeIfRequired(Control, CType(Method, [Delegate]))
+    End Function
+
     <Extension()>
     Public Function ToString(ByVal address As PhysicalAddress, ByVal separator As String) As String
         Try

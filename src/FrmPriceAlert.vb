@@ -263,6 +263,37 @@ Public Class FrmPriceAlert
 
     End Sub
 
+    ''' <summary>
+    ''' Takes the answer to a price alert update (CallUpdatePriceAlert), as the frequent alert update
+    ''' does: a row message keeps the form open with it, none closes the form.
+    ''' </summary>
+    Public Sub BindData(oReturn As MultiRows(Of PriceAlertResult))
+        If oReturn IsNot Nothing Then
+            If oReturn.Success Then
+                Dim strMessage As String = ""
+                If oReturn.Data IsNot Nothing Then
+                    For Each item As PriceAlertResult In oReturn.Data
+                        strMessage = item.Message & "."
+                    Next
+                End If
+                If strMessage <> "" Then
+                    mGeneral.SetNote(lblNote, strMessage, False)
+                    mGeneral.PlaySound(General.Sounds_Enum.Failed)
+                Else
+                    Me.Close()
+                End If
+            Else
+                mGeneral.SetNote(lblNote, oReturn.Message, False)
+                mGeneral.PlaySound(General.Sounds_Enum.Failed)
+            End If
+            oReturn.Dispose()
+        Else
+            mGeneral.SetNote(lblNote, "Unable To Update Alert, Please Try Again Later.", False)
+            mGeneral.PlaySound(General.Sounds_Enum.Failed)
+        End If
+        FreezeUnFreezeControls(False)
+    End Sub
+
     Public Sub FillCurrencies(Optional currencyId As Long = 0)
 
         Try

@@ -770,6 +770,7 @@ Public Class General
         Office = 2
         Dealer = 3
         Department = 4
+        Agent = 5
     End Enum
 
     Public Enum closeOrHedgeOrDuplicate_Enum

@@ -80,6 +80,9 @@ Public Class User
     <JsonProperty("locked")>
     Public Property Locked As Boolean
 
+    <JsonProperty("isDeleted")>
+    Public Property IsDeleted As Boolean
+
     <JsonProperty("userCurrencyId")>
     Public Property UserCurrencyId As Long
 

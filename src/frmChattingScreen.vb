@@ -215,7 +215,7 @@ Public Class frmChattingScreen
             ' Ticked rows take priority. The current row is used only when none are ticked.
             ' CBool(Nothing) is False, so cells that were never ticked count as unticked.
             cspw = dgrdItems.Rows.Where(Function(T) CBool(T.Cells(frmPendingPositionsColumns.Selected).Value) = True).ToList
-            Dim chattingInfo As MarketPositionInfo
+            Dim chattingInfo As PendingPositionItem
             If cspw.Count > 0 Then
                 For Each i In cspw
                     Dim requestedPrice As Decimal? = Nothing

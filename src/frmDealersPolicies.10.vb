@@ -15,6 +15,9 @@ Partial Public Class frmDealersPolicies
 
     Partial NotInheritable Class jr
 
+        Public crh As List(Of Long)
+        Public cri As frmDealersPolicies
+
         Friend Async Sub DeleteGenericPolicies()
             For Each Webid In crh
                 ' Each deletion is awaited before the next starts, so the server receives them one
@@ -50,6 +53,20 @@ Partial Public Class frmDealersPolicies
         End Sub
 
     End Class
+
+    ''' <summary>
+    ''' Releases the generic policy controls once jr has deleted every selected policy.
+    ''' </summary>
+    Friend Sub cpq()
+        FreezeUnFreezeGenericControls(False)
+    End Sub
+
+    ''' <summary>
+    ''' Releases the currencies policy controls once CurrenciesPoliciesDeletion is done.
+    ''' </summary>
+    Friend Sub cpr()
+        FreezeUnFreezeCurrenciesControls(False)
+    End Sub
 
     NotInheritable Class PolicyIdMatcher
 

@@ -27,7 +27,7 @@ Partial Public Class frmDealersPolicies
         ' comparison is late bound. The query is deferred and only runs when the loop below
         ' enumerates it.
         Dim selectedRowQuery = From row As GridViewRowInfo In dgrdDealerGenericPolicies.Rows
-                               Where row.Cells(Defs_MovedControlsColumns.Id).Value = vDealerGenPolicy.PolicyId
+                               Where row.Cells(PoliciesColumns.PolicyId).Value = vDealerGenPolicy.PolicyId
                                Select row
 
         ' set selected

@@ -41,9 +41,8 @@ Partial Public Class frmDealersPolicies
             Dim delGenericThread As New Task(
       Sub()
 
-          For Each PolicyId In LOCAL_SelectedIds
-              Database.DeleteGenericPolicy(PolicyId)
-          Next
+          Dim deletion As New jr With {.crh = LOCAL_SelectedIds, .cri = Me}
+          deletion.DeleteGenericPolicies()
 
       End Sub)
             delGenericThread.Start()

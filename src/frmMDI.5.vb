@@ -476,7 +476,7 @@ Partial Public Class frmMDI
                     Case Else
                         ' Any other form is treated as a chart window. Chart entries whose Key is
                         ' this same host window are disposed and removed from ChartsDic.
-                        Dim charts = mGeneral.ChartsDic.Where(Function(ch) ch.Key Is hou).ToList()
+                        Dim charts = mGeneral.ChartsDic.Where(Function(ch) ch.chartHost Is hou).ToList()
                         For Each ch In charts
                             ch.Dispose()
                             mGeneral.ChartsDic.Remove(ch)

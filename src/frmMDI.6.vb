@@ -395,7 +395,7 @@ Partial Public Class frmMDI
             mGeneral.systemSettings.PriroVelType = General.PriroVelEnum.None
         End If
 
-        ApplyRibbonExpanding()
+        LoadLayoutMode()
 
         mGeneral.ApplyWindowsCaptionVisiblity()
 
@@ -650,6 +650,17 @@ Partial Public Class frmMDI
 
     Private Sub btnElementPriroVel_Click(sender As System.Object, e As EventArgs) Handles btnElementPriroVel.Click
         mGeneral.DoPriroVelProcess(General.PriroVelEnum.PriroVel, False)
+    End Sub
+
+    ''' <summary>
+    ''' The PriroVel buy and sell buttons do what F1 and F2 do in that view.
+    ''' </summary>
+    Private Sub btnElementPriroVelBuyOrder_Click(sender As System.Object, e As EventArgs) Handles btnElementPriroVelBuyOrder.Click
+        mGeneral.ShowPriroVelTradingForm(General.NewPosition_Enum.Buy, 0, 0)
+    End Sub
+
+    Private Sub btnElementPriroVelSellOrder_Click(sender As System.Object, e As EventArgs) Handles btnElementPriroVelSellOrder.Click
+        mGeneral.ShowPriroVelTradingForm(General.NewPosition_Enum.Sell, 0, 0)
     End Sub
 
     Private Sub btnElementArkSilverView_Click(sender As System.Object, e As EventArgs) Handles btnElementArkSilverView.Click

@@ -150,6 +150,18 @@ Partial Public Class frmMDI
     End Sub
 
     ''' <summary>
+    ''' The market order history report, as the reports panel opens it; the start menu item does
+    ''' the same.
+    ''' </summary>
+    Private Sub RadMenuItemOpenMarketHistory_Click(sender As Object, e As EventArgs) Handles RadMenuItemOpenMarketHistory.Click, RadMenuItemStartMenuOpenMarketHistory.Click
+        frmMarketOrderHistoryReport.ShowForm(Me, True)
+    End Sub
+
+    Private Sub RadMenuItemCloseMarketHistory_Click(sender As Object, e As EventArgs) Handles RadMenuItemCloseMarketHistory.Click, RadMenuItemStartMenuCloseMarketHistory.Click
+        frmMarketOrderHistoryReport.ShowForm(Me, False)
+    End Sub
+
+    ''' <summary>
     ''' Event First form method
     ''' </summary>
     ''' <param name="sender"></param>
@@ -637,6 +649,32 @@ Partial Public Class frmMDI
         frmSignalBroadcaster.ShowForm(Me)
     End Sub
 
+    Private Sub btnElementSessionMonitorCockpit_Click(sender As Object, e As EventArgs) Handles btnElementSessionMonitorCockpit.Click
+        FrmSessionMonitorCockpit.ShowForm()
+    End Sub
+
+    Private Sub btnElementShortcuts_Click(sender As Object, e As EventArgs) Handles btnElementShortcuts.Click
+        frmShortcuts.ShowForm(Me)
+    End Sub
+
+    Private Sub btnElementPriroVelShortcuts_Click(sender As Object, e As EventArgs) Handles btnElementPriroVelShortcuts.Click
+        frmPriroVelShortcuts.ShowForm(Me)
+    End Sub
+
+    ''' <summary>
+    ''' The statement of the account selected in the navigator, as its menu opens it.
+    ''' </summary>
+    Private Sub btnElementStatement_Click(sender As Object, e As EventArgs) Handles btnElementStatement.Click
+        mGeneral.ShowStatementForm()
+    End Sub
+
+    ''' <summary>
+    ''' A new mail, as the mailbox menu opens it.
+    ''' </summary>
+    Private Sub btnElementSendMail_Click(sender As Object, e As EventArgs) Handles btnElementSendMail.Click
+        frmMailEditor.ShowForm(Me, String.Empty, String.Empty, String.Empty, False, 0L)
+    End Sub
+
 #End Region
 
     ''' <summary>
@@ -832,6 +870,14 @@ Partial Public Class frmMDI
         Else
             args.Cancel = True
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The view toggles show the applied view only: BoldSelectedView sets them while it raises
+    ''' PriroVelTooglesEnabled, and a click's own change is cancelled.
+    ''' </summary>
+    Private Sub btnElementViews_ToggleStateChanging(sender As Object, args As StateChangingEventArgs) Handles btnElementPriroVel.ToggleStateChanging, btnElementArkSilverView.ToggleStateChanging, btnElementArkProView.ToggleStateChanging
+        If Not mGeneral.PriroVelTooglesEnabled Then args.Cancel = True
     End Sub
 
     Private Sub btnElementChangePassword_Click(sender As Object, e As EventArgs) Handles btnElementChangePassword.Click

@@ -65,7 +65,7 @@ Partial Public Class frmMarketTrading
 
         ' Close-step buttons use AliceBlue text only in the VS2012Dark theme outside the
         ' silver view, and black everywhere else.
-        If systemSettings.vCurrentTheme = CStr(CurrentTheme.VS2012Dark) Then
+        If systemSettings.vCurrentTheme = CStr(Current_Theme_Enum.Dark) Then
             If systemSettings.PriroVelType <> PriroVelEnum.ArkSilverView Then
                 btnClosePlusTen.ForeColor = Color.AliceBlue
                 btnClosePlusHundred.ForeColor = Color.AliceBlue

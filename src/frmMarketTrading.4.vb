@@ -262,9 +262,9 @@ Partial Public Class frmMarketTrading
             ' Hedge candidates are positions in the opposite direction with the same currency and
             ' the exact same open amount, excluding the position itself and any with a nonzero
             ' Hedgedticket.
-            openPositionComps = (From x As OpenPosition In vSelectedUser.OpenPositionsDic.Values Where x.PosCurrencyId = openPosition.PosCurrencyId AndAlso x.PosType = General.NewPosition_Enum.Sell AndAlso x.PosOpenAmount = openPosition.PosOpenAmount AndAlso x.PosId <> openPosition.PosId AndAlso x.Hedgedticket = 0).ToDictionary(Function(x) x.PosId)
+            openPositionComps = (From x As OpenPosition In vSelectedUser.OpenPositionsDic.Values Where x.PosCurrencyId = openPosition.PosCurrencyId AndAlso x.PosType = General.NewPosition_Enum.Sell AndAlso x.PosOpenAmount = openPosition.PosOpenAmount AndAlso x.PosId <> openPosition.PosId).ToDictionary(Function(x) x.PosId)
         Else
-            openPositionComps = (From x As OpenPosition In vSelectedUser.OpenPositionsDic.Values Where x.PosCurrencyId = openPosition.PosCurrencyId AndAlso x.PosType = General.NewPosition_Enum.Buy AndAlso x.PosOpenAmount = openPosition.PosOpenAmount AndAlso x.PosId <> openPosition.PosId AndAlso x.Hedgedticket = 0).ToDictionary(Function(x) x.PosId)
+            openPositionComps = (From x As OpenPosition In vSelectedUser.OpenPositionsDic.Values Where x.PosCurrencyId = openPosition.PosCurrencyId AndAlso x.PosType = General.NewPosition_Enum.Buy AndAlso x.PosOpenAmount = openPosition.PosOpenAmount AndAlso x.PosId <> openPosition.PosId).ToDictionary(Function(x) x.PosId)
         End If
 
         ' When nothing matches, the hedge dropdown is left with its previous binding.

@@ -345,7 +345,7 @@ Partial Public Class frmMarketTrading
         ' while this one runs.
         FreezeUnFreezeExitMarketControls(True)
 
-        Dim myThread As New System.Threading.Thread(Sub() CloseAllPositionsInMarketView(OpenedBuyCLones, OpenedSellCLones))
+        Dim myThread As New System.Threading.Thread(Sub() CloseAllByHedgeForSelectedUsers(OpenedBuyCLones, OpenedSellCLones, "", Me))
         ' As a background thread it does not keep the process alive if the application exits
         ' mid-run.
         myThread.IsBackground = True

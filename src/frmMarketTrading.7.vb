@@ -11,7 +11,7 @@ Partial Public Class frmMarketTrading
             Dim columnName As String = CStr(IIf(SLTPOneClickOpenPosition.PosType = General.NewPosition_Enum.Buy, OneClickColumns.SellTrade, OneClickColumns.BuyTrade))
             ' Only the first matching row is selected. Nothing happens if no row matches the
             ' position's rate.
-            Dim row = dgrdSLTPOneClick.Rows.Where(Function(x) x.Cells(columnName).Value = SLTPOneClickOpenPosition.Rate).FirstOrDefault()
+            Dim row = dgrdSLTPOneClick.Rows.Where(Function(x) x.Cells(columnName).Value = SLTPOneClickOpenPosition.PosPrice).FirstOrDefault()
             If row IsNot Nothing Then
                 row.IsCurrent = True
                 row.EnsureVisible()

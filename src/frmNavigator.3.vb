@@ -348,12 +348,12 @@ Partial Public Class frmNavigator
                                         ' Invoke blocks until the UI thread runs the delegate, so
                                         ' the wait cursor is cleared before the search box is
                                         ' restored and re-enabled.
-                                        mMDI.Invoke(Sub()
-                                                        mMDI.navigatorHost.Text = My.Resources.GeneralStrings.Navigator
+                                        frmMDI.Invoke(Sub()
+                                                        frmMDI.navigatorHost.Text = My.Resources.GeneralStrings.Navigator
                                                         TreeViewAccounts.UseWaitCursor = False
                                                     End Sub)
 
-                                        mMDI.Invoke(Sub()
+                                        frmMDI.Invoke(Sub()
                                                         txtSelectAccount.Text = searchText
                                                         txtSelectAccount.Enabled = True
                                                     End Sub)

@@ -415,6 +415,34 @@ Partial Public Class frmNewEditClient
         btnSubmit.Enabled = Not Freeze
     End Sub
 
+    ''' <summary>
+    ''' Takes the answer to a multi-user update (CallUpdateUsers). Each row names a user the server
+    ''' did not update and why; with none the form closes, otherwise they stay in the note.
+    ''' </summary>
+    Public Sub HandleSuccessfulLoad(result As MultiRows(Of UserIdMessageResult))
+        If result IsNot Nothing Then
+            Dim errMsgs As String = ""
+            If result.Success AndAlso result.Data IsNot Nothing Then
+                For Each row As UserIdMessageResult In result.Data
+                    errMsgs &= If(errMsgs = "", "", vbNewLine) & String.Format("{0} was not updated successfully due to {1}", GetUserNodeName(row.UserId, False, False), row.Message)
+                Next
+            ElseIf Not result.Success Then
+                errMsgs = result.Message
+            End If
+            result.Dispose()
+            If errMsgs = "" Then
+                Me.Close()
+                PlaySound(General.Sounds_Enum.UpdateUser)
+                Exit Sub
+            End If
+            SetNote(lblNote, errMsgs, False)
+        Else
+            SetNote(lblNote, "Unable To Update Users, Please Try Again Later.", False)
+        End If
+        PlaySound(General.Sounds_Enum.Failed)
+        FreezeUnFreezeControls(False)
+    End Sub
+
     Private Sub BtnHideNote_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles btnHideNote.LinkClicked
         HideNoteLabel(lblNote)
     End Sub

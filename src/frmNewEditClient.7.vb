@@ -415,9 +415,9 @@ Partial Public Class frmNewEditClient
         ' the window stays responsive. The await resumes on the UI thread, so the dropdown calls
         ' below may touch controls. Nothing below runs until all three loads finish.
         Await Task.WhenAll(New List(Of Task) From {
-            Task.Run(AddressOf mClientRelatedData.GetCurrency),
-            Task.Run(AddressOf mClientRelatedData.GetwwwAuth),
-            Task.Run(AddressOf mClientRelatedData.GetRoboDealers)
+            Task.Run(Sub() FillCurrencyPolicies(0)),
+            Task.Run(Sub() FillAccountCopierPolicies(0)),
+            Task.Run(Sub() FillRoboDealerPolicies(0))
         })
 
         If NewOrUpdate = General.New_Update_Enum._New Then

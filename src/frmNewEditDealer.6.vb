@@ -282,11 +282,11 @@ Partial Public Class frmNewEditDealer
 
         ' Execute independent methods concurrently
         Dim tasks As New List(Of Task) From {
-            Task.Run(AddressOf GetLegalEntities),
-            Task.Run(AddressOf FillClientGenericPoliciesCanControl),
-            Task.Run(AddressOf FillDealerGenericPoliciesCanControl),
-            Task.Run(AddressOf FillRoboGenericPoliciesCanControl),
-            Task.Run(AddressOf FillCopierGenericPoliciesCanControl),
+            Task.Run(AddressOf FillDLRCurrenciesPoliciesCanControl),
+            Task.Run(AddressOf FillCLTCurrenciesPoliciesCanControl),
+            Task.Run(AddressOf FillDLRGenericPoliciesCanControl),
+            Task.Run(AddressOf FillRoboDealerPoliciesCanControl),
+            Task.Run(AddressOf FillAccountCopierPoliciesCanControl),
             Task.Run(AddressOf FillAgentCommissionPoliciesCanControl)
         }
 

@@ -39,6 +39,35 @@ Public Class frmOpenPositionsReport
 
     End Sub
 
+    ''' <summary>
+    ''' Takes the report CallGetOpenPositionsReport fetched, as the orders report does: rows close
+    ''' this form and fill the reports screen, none leave a note.
+    ''' </summary>
+    Public WriteOnly Property reportResult As MultiRows(Of OpenPositionsReportItem)
+        Set(result As MultiRows(Of OpenPositionsReportItem))
+            If result IsNot Nothing Then
+                If result.Success Then
+                    If result.Data IsNot Nothing Then openPositionsReportDic = result.Data
+
+                    If openPositionsReportDic IsNot Nothing AndAlso openPositionsReportDic.Count > 0 Then
+                        Me.Close()
+                    Else
+                        mGeneral.SetNote(lblNote, My.Resources.GeneralStrings.NoDataToDisplay, False)
+                    End If
+
+                    BindOpenPositionsReport()
+                Else
+                    mGeneral.SetNote(lblNote, result.Message, False)
+                End If
+                result.Dispose()
+            Else
+                mGeneral.SetNote(lblNote, "Unable To Get Open Positions Report, Please Try Again Later.", False)
+            End If
+
+            FreezeUnFreezeControls(False)
+        End Set
+    End Property
+
 
     Private Sub BtnRequestReport_Click(sender As Object, e As EventArgs) Handles btnRequestReport.Click
         ' An empty user selection stops here, before anything is sent or saved.

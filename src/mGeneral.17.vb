@@ -528,7 +528,7 @@ Partial Module mGeneral
 
             ' UI state is saved only in the normal view and only when the language was not
             ' changed.
-            If systemSettings IsNot Nothing AndAlso systemSettings.PriroVelType = General.PriroVelEnum.ArkNormalView AndAlso Not languageChanged Then
+            If systemSettings IsNot Nothing AndAlso systemSettings.PriroVelType = General.PriroVelEnum.None AndAlso Not languageChanged Then
                 frmMDI.SaveUIState("")
             End If
 

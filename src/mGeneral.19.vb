@@ -10,7 +10,7 @@ Partial Module mGeneral
 
 #Region "Users"
 
-	Public Function GetUserNodeName(ByVal userId As Long, ByVal withType As Boolean, ByVal withDemoLocked As Boolean) As String
+	Public Function GetUserNodeName(ByVal userId As Long, Optional ByVal withType As Boolean = False, Optional ByVal withDemoLocked As Boolean = False) As String
 		Dim vReturn As String
 		Dim vNoPrivToSeeClientNames As Boolean = False
 

@@ -183,7 +183,7 @@ Partial Module mGeneral
             frmMDI.btnElementPriroVelBuyOrder.Visibility = ElementVisibility.Collapsed
             frmMDI.btnElementPriroVelSellOrder.Visibility = ElementVisibility.Collapsed
         End If
-        frmMDI.ApplyRibbonExpanding()
+        frmMDI.LoadLayoutMode()
         ApplyWindowsCaptionVisiblity()
 
         BoldSelectedView()

@@ -165,7 +165,7 @@ Partial Module mGeneral
     Public Sub MarkMailRead(mail As Mail, isRead As Boolean)
         ' Rows are matched by comparing the DBId cell value with mail.Id. Only the first matching
         ' row is restyled, and if nothing matches the grid is left unchanged.
-        Dim currentMailRow As IEnumerable(Of GridViewRowInfo) = FrmMailBox.dgrdMailbox.Rows.Where(Function(x) x.Cells(frmMailBoxColumns.DBId).Value = mail.Id)
+        Dim currentMailRow As IEnumerable(Of GridViewRowInfo) = FrmMailBox.dgrdMailbox.Rows.Where(Function(x) x.Cells(frmMailBoxColumns.Id).Value = mail.MailId)
         If currentMailRow.Count > 0 Then
             If isRead Then
                 For cellIndex As Integer = 0 To currentMailRow.First.Cells.Count - 1
@@ -184,7 +184,7 @@ Partial Module mGeneral
                         ' Both conditions are evaluated because And does not short-circuit. Text
                         ' is white only in the dark theme outside the silver view, and black
                         ' everywhere else. systemSettings must be loaded before this runs.
-                        .ForeColor = IIf(systemSettings.vCurrentTheme = General.ArkTheme.Dark And systemSettings.PriroVelType <> General.PriroVelEnum.ArkSilverView, Color.White, Color.Black)
+                        .ForeColor = IIf(systemSettings.vCurrentTheme = General.Current_Theme_Enum.Dark And systemSettings.PriroVelType <> General.PriroVelEnum.ArkSilverView, Color.White, Color.Black)
                         st = st Or FontStyle.Bold
                     End With
                     ' A new Font is built for each cell from the grid's own font name and size, so

@@ -184,7 +184,7 @@ Partial Module mGeneral
     ''' image. The control is changed directly, so this should run on the thread that owns the
     ''' label. An empty Text still makes the label visible.
     ''' </summary>
-    Public Sub SetNote(lblNote As RadLabel, Text As String, IsSuccess As Boolean)
+    Public Sub SetNote(lblNote As RadLabel, Text As String, Optional IsSuccess As Boolean = False)
         Try
             ' A Nothing label is ignored silently and nothing is logged.
             If lblNote Is Nothing Then Exit Sub

@@ -29,7 +29,7 @@ Partial Module mGeneral
         ' Without a caller form the close still runs and only the notification is skipped.
         If CallerForm IsNot Nothing Then
             CallerForm.InvokeIfRequired(Sub()
-                                            Common.ShowTradeNotification(tc)
+                                            If tc <> "" Then SetNote(CallerForm.lblCloseNote, tc, False) : CallerForm.FreezeUnFreezeExitMarketControls(False)
                                         End Sub)
         End If
 

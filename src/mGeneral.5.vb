@@ -103,7 +103,7 @@ Partial Module mGeneral
             frmMDI.WindowState = FormWindowState.Minimized
 
             'Save current UI (if login screen disconnected, do not save the UI xml, just the state (width/...) )
-            If UiStateLoaded AndAlso systemSettings IsNot Nothing AndAlso systemSettings.PriroVelType = PriroVelType_Enum.Layout Then
+            If UiStateLoaded AndAlso systemSettings IsNot Nothing AndAlso systemSettings.PriroVelType = PriroVelEnum.None Then
                 frmMDI.SaveUIState("")
             End If
 

@@ -17,7 +17,7 @@ Partial Module mGeneral
     ''' </summary>
     Public Sub ConfigureSystemAccordingToLoggedGenericUserPolicy()
         ' With no user type nothing is changed, and every control keeps its current visibility.
-        If loggedUserTypeID = General.UsersTypes_Enum.None Then Exit Sub
+        If loggedUserTypeID = Nothing Then Exit Sub
         ' Only Client and Office take this branch; every other type, not just dealers, goes to the
         ' dealer branch and needs a dealer policy. This branch touches only the broker trade items
         ' and the galdaRix button. Reports, navigator menus, policy and admin groups, and the

@@ -550,6 +550,35 @@ Partial Module mGeneral
         mainForm?.InvokeIfRequired(Sub() Message(body, subject, MessageBoxButtons.OK, Telerik.WinControls.RadMessageIcon.Exclamation))
     End Sub
 
+    'The selected user's policy values of one symbol, in the market watch's columns; blank when the policy lacks the symbol
+    Public Sub FillAvailableCurrency(currency As Currency, currencyPolicy As ClientCurrenciesPolicy)
+        Dim details As ClientCurrenciesPolicyDetails = Nothing
+        If currencyPolicy IsNot Nothing AndAlso currencyPolicy.CurrenciesPropsDic.ContainsKey(currency.CurrencyId) Then details = currencyPolicy.CurrenciesPropsDic(currency.CurrencyId)
+        currency.StringOpenCommission = If(details Is Nothing, "", CStr(details.OpenCommissionValue))
+        currency.StringIntradayCommission = If(details Is Nothing, "", CStr(details.IntraDayCommissionValue))
+        currency.StringCloseCommission = If(details Is Nothing, "", CStr(details.ClosedCommissionValue))
+        currency.StringMinimumAmount = If(details Is Nothing, "", CStr(details.MinimumAmountPerDeal))
+        currency.StringMaximumAmount = If(details Is Nothing, "", CStr(details.MaximumAmountPerDeal))
+        currency.StringMaximumQuantity = If(details Is Nothing, "", CStr(details.MaximumQuantity))
+        currency.StringInitialMargin = If(details Is Nothing, "", CStr(details.RequiredMargin))
+    End Sub
+
+    'Loads the chart library that frmChart downloaded (its type with InitializeControls becomes chObj), then opens the chart again
+    Public Sub InitChartingObjects(scriptName As String, isFSCharting As Boolean, callerForm As Form)
+        Try
+            chObj = Activator.CreateInstance(Reflection.Assembly.LoadFrom(ChartDllPath).GetExportedTypes().First(Function(x) x.GetMethod("InitializeControls") IsNot Nothing))
+            callerForm.InvokeIfRequired(Sub() frmMDI.NewChartWindow(isFSCharting, scriptName))
+        Catch ex As Exception
+            AddLog("Error while loading the chart library: " & ex.Message, LogType_Enum._Error, ex)
+        End Try
+        callerForm.InvokeIfRequired(Sub() StopWaitingBar())
+    End Sub
+
+    'After an export, on the grid's thread
+    Public Sub ShowExportNotification()
+        PlaySound(Sounds_Enum.Popup)
+    End Sub
+
     'The newest event goes first
     Public Sub AddTextSubOnTop(TextEventLog As RichTextBox, EventText As String)
         TextEventLog.Text = EventText & vbNewLine & TextEventLog.Text

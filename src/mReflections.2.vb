@@ -255,7 +255,7 @@ Partial Module mReflections
         End If
 
         'Delete children and self
-        Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) x.BelongToDealerTree = affectedUserId).ToDictionary(Function(x) x.RedisKey)
+        Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
 
         ' The matching sessions are first copied into their own dictionary, so deleting from
         ' liveUsersDictionaryyy does not change the collection being looped over.
@@ -292,7 +292,7 @@ Partial Module mReflections
 
         ' Same removal as for dealers, but it matches sessions under the client tree of the
         ' affected user.
-        Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) x.BelongToClientTree = affectedUserId).ToDictionary(Function(x) x.RedisKey)
+        Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
 
         For Each DICUSER As LiveUser In disconnectedUsers.Values
             DeleteLiveUserFromDictionary(DICUSER)
@@ -352,7 +352,7 @@ Partial Module mReflections
                 End If
 
                 'Remove users of this dealer tree
-                Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) x.BelongToDealerTree = affectedUserId).ToDictionary(Function(x) x.RedisKey)
+                Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
                 For Each DICUSER As LiveUser In disconnectedUsers.Values
                     DeleteLiveUserFromDictionary(DICUSER)
                 Next

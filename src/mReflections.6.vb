@@ -17,8 +17,8 @@ Partial Module mReflections
         ' the summary untouched.
         If st.Data.OldPosType <> st.Data.NewPosType Or st.Data.OldPosAmount <> st.Data.NewPosAmount Or st.Data.OldPosPrice <> st.Data.NewPosPrice Then
             'update Open summary!
-            AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.OldPosType, st.Data.PosCurrencyId, st.Data.OldPosAmount, st.Data.OldPosPrice, General.TrxLogAction_Enum._Delete)
-            AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.NewPosType, st.Data.PosCurrencyId, st.Data.NewPosAmount, st.Data.NewPosPrice, General.TrxLogAction_Enum._New)
+            AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.OldPosType, st.Data.PosCurrencyId, st.Data.OldPosAmount, st.Data.OldPosPrice, General.TrxLogAction_Enum._Delete, False)
+            AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.NewPosType, st.Data.PosCurrencyId, st.Data.NewPosAmount, st.Data.NewPosPrice, General.TrxLogAction_Enum._New, False)
         End If
 
         If vSelectedUser.UserId = affectedUserId Then
@@ -113,7 +113,7 @@ Partial Module mReflections
 
 
         'update Open summary!
-        AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.PosOpenAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._Delete)
+        AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.PosOpenAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._Delete, False)
 
 
         If vSelectedUser.UserId = affectedUserId Then
@@ -148,10 +148,10 @@ Partial Module mReflections
         Dim st As Row(Of ManualCloseMarketRef) = _LannoVia.ExctractReflection(Of Row(Of ManualCloseMarketRef))(message)
 
         'update Open summary!
-        AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.CloseAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._Delete)
+        AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.CloseAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._Delete, False)
 
         'update closed summary
-        AddUpdateClosedSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.CloseAmount, st.Data.OpenPrice, st.Data.ClosePrice, st.Data.RefCurrencyClosePrice, General.TrxLogAction_Enum._New)
+        AddUpdateClosedSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.CloseAmount, st.Data.OpenPrice, st.Data.ClosePrice, st.Data.RefCurrencyClosePrice, General.TrxLogAction_Enum._New, False)
 
 
         If vSelectedUser.UserId = affectedUserId Then
@@ -244,14 +244,14 @@ Partial Module mReflections
         If st.Data.OldCloseAmount <> st.Data.NewCloseAmount Then
             ' The direction is reversed from a close. The old close amount goes back into the open
             ' summary and the new one is taken out again.
-            AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.OldCloseAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._New)
-            AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.NewCloseAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._Delete)
+            AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.OldCloseAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._New, False)
+            AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.NewCloseAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._Delete, False)
         End If
 
         'update closed summary
         If st.Data.OldCloseAmount <> st.Data.NewCloseAmount Or st.Data.OldClosePrice <> st.Data.NewClosePrice Or st.Data.OldRefCurrencyClosePrice <> st.Data.NewRefCurrencyClosePrice Then
-            AddUpdateClosedSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.OldCloseAmount, st.Data.OpenPrice, st.Data.OldClosePrice, st.Data.OldRefCurrencyClosePrice, General.TrxLogAction_Enum._Delete)
-            AddUpdateClosedSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.NewCloseAmount, st.Data.OpenPrice, st.Data.NewClosePrice, st.Data.NewRefCurrencyClosePrice, General.TrxLogAction_Enum._New)
+            AddUpdateClosedSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.OldCloseAmount, st.Data.OpenPrice, st.Data.OldClosePrice, st.Data.OldRefCurrencyClosePrice, General.TrxLogAction_Enum._Delete, False)
+            AddUpdateClosedSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.NewCloseAmount, st.Data.OpenPrice, st.Data.NewClosePrice, st.Data.NewRefCurrencyClosePrice, General.TrxLogAction_Enum._New, False)
         End If
 
         If vSelectedUser.UserId = affectedUserId Then
@@ -341,10 +341,10 @@ Partial Module mReflections
         Dim st As Row(Of DeleteCloseMarketRef) = _LannoVia.ExctractReflection(Of Row(Of DeleteCloseMarketRef))(message)
 
         'update Open summary!
-        AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.CloseAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._New)
+        AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.CloseAmount, st.Data.OpenPrice, General.TrxLogAction_Enum._New, False)
 
         'update closed summary
-        AddUpdateClosedSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.CloseAmount, st.Data.OpenPrice, st.Data.ClosePrice, st.Data.RefCurrencyClosePrice, General.TrxLogAction_Enum._Delete)
+        AddUpdateClosedSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.CurrencyId, st.Data.CloseAmount, st.Data.OpenPrice, st.Data.ClosePrice, st.Data.RefCurrencyClosePrice, General.TrxLogAction_Enum._Delete, False)
 
 
 
@@ -529,7 +529,7 @@ Partial Module mReflections
         Dim st As Row(Of NewMarketRef) = _LannoVia.ExctractReflection(Of Row(Of NewMarketRef))(message)
 
         'update Open summary!
-        AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.PosCurrencyId, st.Data.PosAmount, st.Data.PosPrice, General.TrxLogAction_Enum._New)
+        AddUpdateOpenSummaryRecord(Val(affectedUserId), st.Data.PosType, st.Data.PosCurrencyId, st.Data.PosAmount, st.Data.PosPrice, General.TrxLogAction_Enum._New, False)
 
 
         If vSelectedUser.UserId = affectedUserId Then

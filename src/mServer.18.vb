@@ -5,55 +5,6 @@ Imports System.Collections.Concurrent
 Imports Telerik.WinControls.UI
 Partial Module mServer
 
-    ''' <summary>
-    ''' Async Sub, so callers cannot await it or see its exceptions. The entry, exit and robo
-    ''' variants return a Task instead.
-    ''' </summary>
-    Public Async Sub CallGetOpenedSummary(UserId As Long, CallerForm As Form)
-        Dim GetOpenedSummaryResults = Await _LannoVia.TradingService.GetOpenedSummaryAsync(UserId)
-
-        Dim _BindExUsersGridView As New MethodInvoker(
-            Sub()
-                If GetOpenedSummaryResults IsNot Nothing Then
-                    If GetOpenedSummaryResults.Success Then
-                        ' The selected user can change while the fetch is awaited. Results for any
-                        ' other user are dropped, but they are still disposed below.
-                        If vSelectedUser IsNot Nothing AndAlso vSelectedUser.UserId = UserId AndAlso GetOpenedSummaryResults.Data IsNot Nothing Then
-
-                            Dim Comparer As New OrdersComparer
-
-                            Dim Orders As New List(Of Order)
-
-                            Orders = (From x In GetOpenedSummaryResults.Data
-                                      Select New Order With {.OrderId = x.OrderID, .OrderCurrencyId = x.OrderCurrencyId, .OrderDate = x.OrderDate, .ExpiryDate = x.ExpiryDate, .OrderAmount = x.OrderAmount,
-                                      .OrderPrice = x.OrderPrice, .OrderSl = x.OrderSLPrice, .OrderTp = x.OrderTPPrice, .OrderComment = x.OrderComment, .OrderType = x.OrderType}).ToList
-
-                            ' The existing orders go after the fetched ones. Distinct keeps the
-                            ' first of equal items, so a fetched order replaces the stored copy.
-                            Orders.AddRange(vSelectedUser.OrdersDic.Values)
-
-                            ' Grouping by OrderId and taking the first keeps one order per id even
-                            ' where the comparer treats them as different. Fetched orders still
-                            ' win because they come first.
-                            vSelectedUser.OrdersDic = (From Order In Orders.Distinct(Comparer) Group By Key = Order.OrderId Into g = Group).ToDictionary(Function(p) p.Key, Function(p) p.g(0))
-
-                        End If
-                    Else
-                        ShowGeneralMessage(GetOpenedSummaryResults.Message)
-                    End If
-                    ' Disposed on both the success and the failure path. Clearing it stops the
-                    ' closure from holding the disposed result.
-                    GetOpenedSummaryResults.Dispose()
-                    GetOpenedSummaryResults = Nothing
-                Else
-                    ShowGeneralMessage("Unable To Get Pending Orders, Please Try Again Later.")
-                End If
-            End Sub)
-
-        CallerForm.InvokeIfRequired(_BindExUsersGridView)
-
-    End Sub
-
     Public Async Function CallGetEntryOrders(UserId As Long, CallerForm As Form) As Task
         Dim GetEntryOrdersResults = Await _LannoVia.TradingService.GetEntryOrdersAsync(UserId)
 

@@ -340,7 +340,7 @@ Partial Module mServer
                                                 ' the login window is shown with a note. The verify
                                                 ' form is still unfrozen below.
                                                 frmDemoAccount.Close()
-                                                frmLogin.ShowForm()
+                                                frmLogin.ShowForm("")
                                                 frmLogin.lblNote.Text = "Demo account has been verified successfully, you can login now using your email and password you have entered."
                                             Else
                                                 SetNote(CallerForm.lblNote, row.Message)

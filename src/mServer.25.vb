@@ -222,7 +222,7 @@ Partial Friend Module mServer
                         ' a recognised success message, or a single order whose message starts
                         ' with MarketActionSuccessMessage. With no entries in Data the text stays
                         ' empty and counts as failure.
-                        If IsErrorContainsSuccessMessage(errorMessage) OrElse ((model.MultiNewMarketForm.Count = 1 AndAlso model.MultiNewMarketForm.Count > 0) AndAlso errorMessage.StartsWith(General.MarketActionSuccessMessage)) Then
+                        If IsErrorContainsSuccessMessage(errorMessage) OrElse ((model.MultiNewMarketForm.Count = 1 AndAlso model.MultiNewMarketForm.Count > 0) AndAlso errorMessage.StartsWith(cGeneralStrings.roboSuccessMessage)) Then
                             Dim errorMessageResult = ""
                             If IsErrorContainsSuccessMessage(errorMessage) Then
                                 errorMessageResult = errorMessage

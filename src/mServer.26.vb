@@ -72,7 +72,7 @@ Partial Module mServer
                                                         ' can only match if
                                                         ' PhysicalCloseMarketSuccessMessage is itself in
                                                         ' lower case.
-                                                        If message.ToLower.Contains(PhysicalCloseMarketSuccessMessage) Then
+                                                        If message.ToLower.Contains(cGeneralStrings.PhysicalCloseMarketSuccessMessage) Then
                                                             ' Only the first leg's currency is used, even when
                                                             ' several legs were sent. First throws on an empty
                                                             ' list, so MultiNewMarketForm must hold at least one
@@ -157,7 +157,7 @@ Partial Module mServer
                                                                PlaySound(Sounds_Enum.AddDeal)
 
 
-                                                               If message.ToLower.Contains(PhysicalCloseMarketSuccessMessage) Then
+                                                               If message.ToLower.Contains(cGeneralStrings.PhysicalCloseMarketSuccessMessage) Then
                                                                    ProccessPhysicalAfterTradeMessage(model?.MultiNewMarketForm?.First?.PosCurrencyId, PhysicalAfterTradeAction_Enum.CloseFromOutside, generalCallerForm)
                                                                Else
                                                                    ProccessPhysicalAfterTradeMessage(model?.MultiNewMarketForm?.First?.PosCurrencyId, PhysicalAfterTradeAction_Enum.NewTrade, generalCallerForm)
@@ -259,7 +259,7 @@ Partial Module mServer
                                                                ' PhysicalCloseMarketSuccessMessage is itself in
                                                                ' lower case. This view passes CloseTrade, whereas
                                                                ' the two branches above pass CloseFromOutside.
-                                                               If message.ToLower.Contains(PhysicalCloseMarketSuccessMessage) Then
+                                                               If message.ToLower.Contains(cGeneralStrings.PhysicalCloseMarketSuccessMessage) Then
                                                                    ProccessPhysicalAfterTradeMessage(model?.MultiNewMarketForm?.First?.PosCurrencyId, PhysicalAfterTradeAction_Enum.CloseTrade, PriroVelCallerForm)
                                                                Else
                                                                    ProccessPhysicalAfterTradeMessage(model?.MultiNewMarketForm?.First?.PosCurrencyId, PhysicalAfterTradeAction_Enum.NewTrade, PriroVelCallerForm)
@@ -351,7 +351,7 @@ Partial Module mServer
                                                                   SetNote(LegacyViewCallerForm.lblNote, finalMessage, True)
                                                                   PlaySound(Sounds_Enum.AddDeal)
 
-                                                                  If message.ToLower.Contains(PhysicalCloseMarketSuccessMessage) Then
+                                                                  If message.ToLower.Contains(cGeneralStrings.PhysicalCloseMarketSuccessMessage) Then
                                                                       ProccessPhysicalAfterTradeMessage(model?.MultiNewMarketForm?.First?.PosCurrencyId, PhysicalAfterTradeAction_Enum.CloseTrade, LegacyViewCallerForm)
                                                                   Else
                                                                       ProccessPhysicalAfterTradeMessage(model?.MultiNewMarketForm?.First?.PosCurrencyId, PhysicalAfterTradeAction_Enum.NewTrade, LegacyViewCallerForm)

@@ -4,7 +4,86 @@ Partial Module mServer
 
     Partial Friend Class acq
         Public ggb As MultiRows(Of CloseMarketByHedgeResult)
+        Public ggc As frmMarketTrading
         Public ggd As frmLegacyViewMarketTrading
+
+        ''' <summary>
+        ''' Copies the fields of other; Nothing leaves them unset.
+        ''' </summary>
+        Public Sub New(ByVal other As acq)
+            If other IsNot Nothing Then
+                ggb = other.ggb
+                ggc = other.ggc
+                ggd = other.ggd
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' The failed pairs of ggb, one sentence each, separated by a blank line; "" when none failed.
+        ''' </summary>
+        Private Function FailedPairs() As String
+            Dim msg As String = ""
+            If ggb.Data IsNot Nothing Then
+                For Each rsp As CloseMarketByHedgeResult In ggb.Data
+                    msg = msg & IIf(msg = "", "", vbCrLf & vbCrLf) & "Positions " & rsp.OpenTicketID1 & " & " & rsp.OpenTicketID2 & " were not closed by hedge successfully due to " & rsp.Message & "."
+                Next
+            End If
+            Return msg
+        End Function
+
+        ''' <summary>
+        ''' Shows a close-by-hedge response on the trading form, as CallMarketCloseByHedge does.
+        ''' </summary>
+        Friend Sub gge()
+            If ggb IsNot Nothing Then
+                If ggb.Success = True Then
+                    Dim msg As String = FailedPairs()
+                    If msg = "" Then
+                        SetNote(ggc.lblCloseNote, "Positions closed by hedge successfully.", True)
+                        PlaySound(General.Sounds_Enum.CloseDeal)
+                        If CloseMarketTradingOnSuccess = True Then ggc.HandleSuccessCloseButton("Positions closed by hedge successfully.")
+                    Else
+                        ShowPopupMessage(msg, "", False)
+                        PlaySound(General.Sounds_Enum.Failed)
+                    End If
+                Else
+                    SetNote(ggc.lblCloseNote, ggb.Message, False)
+                    PlaySound(General.Sounds_Enum.Failed)
+                End If
+                ggb.Dispose()
+                ggb = Nothing
+            Else
+                SetNote(ggc.lblCloseNote, "Unable To Make Close Positions By Hedge, Please Try Again Later.", False)
+                PlaySound(General.Sounds_Enum.Failed)
+            End If
+            ggc.FreezeUnFreezeExitMarketControls(False)
+        End Sub
+
+        ''' <summary>
+        ''' Shows a close-by-hedge response from any other form: a sound on success, a popup or a
+        ''' general message on failure.
+        ''' </summary>
+        Friend Sub ggf()
+            If ggb IsNot Nothing Then
+                If ggb.Success = True Then
+                    Dim msg As String = FailedPairs()
+                    If msg = "" Then
+                        PlaySound(General.Sounds_Enum.CloseDeal)
+                    Else
+                        ShowPopupMessage(msg, "", False)
+                        PlaySound(General.Sounds_Enum.Failed)
+                    End If
+                Else
+                    ShowGeneralMessage(ggb.Message)
+                    PlaySound(General.Sounds_Enum.Failed)
+                End If
+                ggb.Dispose()
+                ggb = Nothing
+            Else
+                ShowGeneralMessage("Unable To Make Close Positions By Hedge, Please Try Again Later.")
+                PlaySound(General.Sounds_Enum.Failed)
+            End If
+        End Sub
 
 
         ''' <summary>

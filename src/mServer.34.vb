@@ -35,7 +35,7 @@ Partial Module mServer
 
                                         ' Controls are unfrozen on every outcome, so the form can
                                         ' be used again after success or failure.
-                                        CallerForm.FreezeUnFreezeCopierControls(False)
+                                        CallerForm.FreezeUnFreezeAccountCopierControls(False)
                                     End Sub)
     End Sub
 

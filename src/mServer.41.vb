@@ -13,8 +13,8 @@ Partial Module mServer
     Public Async Sub CallGetDealerCurrenciesPolicyDetails(ByVal policyId As Long, ByVal selectedUserId As Long, ByVal CallerForm As Form)
         ' Async Sub cannot be awaited, so the caller returns before the details arrive. All cache
         ' and screen work waits until after the fetch.
-        Dim result As MultiRows(Of Melviria.Entities.DealerCurrenciesPolicyDetails) = Nothing
-        result = Await _LannoVia.AdminService.GetCurrenciesPolicyDetailsAsync(Of Melviria.Entities.DealerCurrenciesPolicyDetails)(policyId)
+        Dim result As MultiRows(Of DealerCurrenciesPolicyDetails) = Nothing
+        result = Await _LannoVia.AdminService.GetCurrenciesPolicyDetailsAsync(Of DealerCurrenciesPolicyDetails)(policyId)
 
         ' Cache, form and user-selection steps run only inside this callback, after the await.
         CallerForm.InvokeIfRequired(
@@ -69,8 +69,8 @@ Partial Module mServer
     '''  Gets the Client Currencies Policy Details
     ''' </summary>
     Public Async Sub CallGetClientCurrenciesPolicyDetails(ByVal policyId As Long, ByVal selectedUserId As Long, ByVal CallerForm As Form)
-        Dim result As MultiRows(Of Melviria.Entities.ClientCurrenciesPolicyDetails) = Nothing
-        result = Await _LannoVia.AdminService.GetCurrenciesPolicyDetailsAsync(Of Melviria.Entities.ClientCurrenciesPolicyDetails)(policyId)
+        Dim result As MultiRows(Of ClientCurrenciesPolicyDetails) = Nothing
+        result = Await _LannoVia.AdminService.GetCurrenciesPolicyDetailsAsync(Of ClientCurrenciesPolicyDetails)(policyId)
 
         CallerForm.InvokeIfRequired(
             Sub()

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Requests that act on several items at once. Each starts one background thread that goes
-''' through the items one after another with FrmLoading, or hands them to a single-item request.
+''' Requests that act on several items at once. The policy deletes go one after another through
+''' FrmLoading on one background thread, then unfreeze the controls that the form froze.
 ''' </summary>
 Partial Module mServer
 
@@ -14,32 +14,38 @@ Partial Module mServer
         RequestDeleteEntryOrder(model, newMarketModel IsNot Nothing, newMarketModel, CallerForm)
     End Sub
 
-    'The controls that the form froze are unfrozen once every policy has answered
-    Public Sub RequestDeleteCurrenciesPolicy(ByVal PolicyIDs As List(Of Long), ByVal CallerForm As frmClientsPolicies)
+    Private Sub RequestDeletePolicies(ByVal PolicyIDs As List(Of Long), ByVal CallerForm As Form, ByVal Delete As Action(Of Long), ByVal Done As Action)
         Dim DeletePolicyThread As New Threading.Thread(Sub()
-                                                           PolicyIDs.ForEach(Sub(PolicyID) FrmLoading.DeleteClientsCurrencyPolicy(PolicyID, CallerForm, False))
-                                                           CallerForm.InvokeIfRequired(Sub() CallerForm.FreezeUnFreezeCurrenciesControls(False))
+                                                           PolicyIDs.ForEach(Delete)
+                                                           CallerForm.InvokeIfRequired(Done)
                                                        End Sub)
         DeletePolicyThread.IsBackground = True
         DeletePolicyThread.Start()
+    End Sub
+
+    Public Sub RequestDeleteCurrenciesPolicy(ByVal PolicyIDs As List(Of Long), ByVal CallerForm As frmClientsPolicies)
+        RequestDeletePolicies(PolicyIDs, CallerForm, Sub(PolicyID) FrmLoading.DeleteClientsCurrencyPolicy(PolicyID, CallerForm, False), Sub() CallerForm.FreezeUnFreezeCurrenciesControls(False))
     End Sub
 
     Public Sub RequestDeleteCurrenciesPolicy(ByVal PolicyIDs As List(Of Long), ByVal CallerForm As frmDealersPolicies)
-        Dim DeletePolicyThread As New Threading.Thread(Sub()
-                                                           PolicyIDs.ForEach(Sub(PolicyID) FrmLoading.DeleteDealersCurrencyPolicy(PolicyID, CallerForm, False))
-                                                           CallerForm.InvokeIfRequired(Sub() CallerForm.FreezeUnFreezeCurrenciesControls(False))
-                                                       End Sub)
-        DeletePolicyThread.IsBackground = True
-        DeletePolicyThread.Start()
+        RequestDeletePolicies(PolicyIDs, CallerForm, Sub(PolicyID) FrmLoading.DeleteDealersCurrencyPolicy(PolicyID, CallerForm, False), Sub() CallerForm.FreezeUnFreezeCurrenciesControls(False))
     End Sub
 
     Public Sub RequestDeleteSelectedClientGenericPolicies(ByVal PolicyIDs As List(Of Long), ByVal CallerForm As frmClientsPolicies)
-        Dim DeletePolicyThread As New Threading.Thread(Sub()
-                                                           PolicyIDs.ForEach(Sub(PolicyID) FrmLoading.DeleteClientsGenericPolicy(CStr(PolicyID), CallerForm))
-                                                           CallerForm.InvokeIfRequired(Sub() CallerForm.FreezeUnFreezeGenericControls(False))
-                                                       End Sub)
-        DeletePolicyThread.IsBackground = True
-        DeletePolicyThread.Start()
+        RequestDeletePolicies(PolicyIDs, CallerForm, Sub(PolicyID) FrmLoading.DeleteClientsGenericPolicy(CStr(PolicyID), CallerForm), Sub() CallerForm.FreezeUnFreezeGenericControls(False))
+    End Sub
+
+    'Skipped silently when the feature is disabled, like the single-policy deletes
+    Public Sub RequestDeleteRoboDealerPolicy(ByVal PolicyIDs As List(Of Long), ByVal CallerForm As frmClientsPolicies)
+        If mGeneral.EnableRobo Then RequestDeletePolicies(PolicyIDs, CallerForm, Sub(PolicyID) FrmLoading.DeleteRoboDealersPolicy(PolicyID, CallerForm, False), Sub() CallerForm.FreezeUnFreezeRoboControls(False))
+    End Sub
+
+    Public Sub RequestDeleteAccountCopierPolicy(ByVal PolicyIDs As List(Of Long), ByVal CallerForm As frmClientsPolicies)
+        If mGeneral.EnableAccountCopier Then RequestDeletePolicies(PolicyIDs, CallerForm, Sub(PolicyID) FrmLoading.DeleteAccountCopierPolicy(PolicyID, CallerForm, False), Sub() CallerForm.FreezeUnFreezeAccountCopierControls(False))
+    End Sub
+
+    Public Sub RequestDeleteAgentCommissionPolicy(ByVal PolicyIDs As List(Of Long), ByVal CallerForm As frmClientsPolicies)
+        If mGeneral.EnableAgentCommission Then RequestDeletePolicies(PolicyIDs, CallerForm, Sub(PolicyID) FrmLoading.DeleteAgentCommissionPolicy(PolicyID, CallerForm, False), Sub() CallerForm.FreezeUnFreezeAgentCommissionControls(False))
     End Sub
 
 End Module

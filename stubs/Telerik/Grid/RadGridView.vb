@@ -354,8 +354,11 @@ Namespace Telerik.WinControls.UI
             updateLevel += 1
         End Sub
         Public Sub EndUpdate()
+            EndUpdate(True)
+        End Sub
+        Public Sub EndUpdate(performUpdate As Boolean)
             updateLevel = Math.Max(0, updateLevel - 1)
-            If updateLevel = 0 Then RequestSync()
+            If updateLevel = 0 AndAlso performUpdate Then RequestSync()
         End Sub
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
             BeginUpdate()

@@ -432,6 +432,7 @@ Namespace Telerik.WinControls.UI
         ''' <summary>Raises NodeCheckedChanged; with AutoCheckChildNodes the children follow, with TriStateMode the parent too.</summary>
         Protected Overrides Sub OnAfterCheck(e As TreeViewEventArgs)
             MyBase.OnAfterCheck(e)
+            RaiseEvent NodeCheckedChanged(Me, New TreeNodeCheckedEventArgs(TryCast(e.Node, RadTreeNode)))
             If checking Then Return
             checking = True
             Try
@@ -446,7 +447,6 @@ Namespace Telerik.WinControls.UI
             Finally
                 checking = False
             End Try
-            RaiseEvent NodeCheckedChanged(Me, New TreeNodeCheckedEventArgs(TryCast(e.Node, RadTreeNode)))
         End Sub
 
         Private Shared Sub SetChildren(n As TreeNode, value As Boolean)
