@@ -28,7 +28,10 @@ Partial Module mGeneral
     Sub CallBroadcastPrices(ByVal message As String, ByVal callerForm As System.Windows.Forms.Form)
 
         callerForm.InvokeIfRequired(Sub()
-
+                                        For Each price As Newtonsoft.Json.Linq.JObject In Newtonsoft.Json.Linq.JArray.Parse(message)
+                                            Dim symbol As Currency = Nothing
+                                            If symbolsDic IsNot Nothing AndAlso symbolsDic.TryGetValue(price.Value(Of Long)("id"), symbol) Then JsonConvert.PopulateObject(price.ToString(), symbol)
+                                        Next
                                     End Sub)
     End Sub
 
@@ -263,18 +266,19 @@ Partial Module mGeneral
     End Sub
     Private Sub TrxLogReflectionAction(ByVal message As String, ByVal CallerForm As System.Windows.Forms.Form)
         CallerForm.InvokeIfRequired(Sub()
-
+                                        Dim trx As Row(Of LiveTransaction) = _LannoVia.ExctractReflection(Of Row(Of LiveTransaction))(message)
+                                        If trx?.Data IsNot Nothing Then TransactionLogReflection(trx.Data, message)
                                     End Sub)
     End Sub
     Sub DealersReflectionAction(ByVal message As String, ByVal CallerForm As System.Windows.Forms.Form)
         CallerForm.InvokeIfRequired(Sub()
-
+                                        UpdateReflectionProcessing(message, CallerForm)
                                     End Sub)
     End Sub
 
     Sub ClientsReflectionAction(ByVal message As String, ByVal CallerForm As System.Windows.Forms.Form)
         CallerForm.InvokeIfRequired(Sub()
-
+                                        InsertReflectionProcessing(message, CallerForm)
                                     End Sub)
     End Sub
 

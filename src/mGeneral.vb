@@ -41,7 +41,7 @@ Partial Module mGeneral
     ''' that backslash. For example, "C:\Apps\Dealer" gives "\Dealer". The startup path must contain
     ''' a backslash: with none, InStrRev returns 0 and Mid rejects a start of 0.
     ''' </summary>
-    Public registryAppName As String = Mid(Application.StartupPath, InStrRev(Application.StartupPath, "\"))
+    Public registryAppName As String = Mid(Application.StartupPath, InStrRev(Application.StartupPath, IO.Path.DirectorySeparatorChar))
     ''' <summary>
     ''' ApplicationData is the per-user roaming folder, not a machine-wide one. Because the install
     ''' folder's last name is appended, two installs in folders with the same last name share these

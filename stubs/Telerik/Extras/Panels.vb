@@ -14,7 +14,24 @@ Namespace Telerik.WinControls.UI
 
     ''' <summary>How a split panel takes its share of its container.</summary>
     Public Class SplitPanelSizeInfo
-        Friend Owner As Control
+        Private Shared ReadOnly owners As New Runtime.CompilerServices.ConditionalWeakTable(Of Control, SplitPanelSizeInfo)
+        Private _owner As Control
+        ''' <summary>The control sized by this; a RadSplitContainer finds it by its control.</summary>
+        Friend Property Owner As Control
+            Get
+                Return _owner
+            End Get
+            Set(value As Control)
+                _owner = value
+                owners.Remove(value)
+                owners.Add(value, Me)
+            End Set
+        End Property
+        Friend Shared Function [Of](c As Control) As SplitPanelSizeInfo
+            Dim info As SplitPanelSizeInfo = Nothing
+            owners.TryGetValue(c, info)
+            Return info
+        End Function
         Private _mode As Docking.SplitPanelSizeMode = Docking.SplitPanelSizeMode.Auto
         Private _absolute As New Size(200, 200)
         Private _scale As SizeF
@@ -120,7 +137,7 @@ Namespace Telerik.WinControls.UI
             Dim weights(panes.Count - 1) As Single
             Dim left As Single = total
             For i = 0 To panes.Count - 1
-                Dim info = TryCast(panes(i), SplitPanel)?.SizeInfo
+                Dim info = SplitPanelSizeInfo.Of(panes(i))
                 Dim m = ModeOf(panes(i))
                 If m = Docking.SplitPanelSizeMode.Absolute OrElse (m = Docking.SplitPanelSizeMode.Auto AndAlso hasFill) Then
                     Dim a = If(info Is Nothing, panes(i).Size, info.AbsoluteSize)
@@ -147,8 +164,8 @@ Namespace Telerik.WinControls.UI
         End Sub
 
         Private Shared Function ModeOf(c As Control) As Docking.SplitPanelSizeMode
-            Dim p = TryCast(c, SplitPanel)
-            Return If(p Is Nothing, Docking.SplitPanelSizeMode.Auto, p.SizeInfo.SizeMode)
+            Dim info = SplitPanelSizeInfo.Of(c)
+            Return If(info Is Nothing, Docking.SplitPanelSizeMode.Auto, info.SizeMode)
         End Function
     End Class
 
