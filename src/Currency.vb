@@ -662,6 +662,15 @@ Public Class Currency
     <Newtonsoft.Json.JsonProperty("tickDigits")>
     Public Property TickDigits As Integer
 
+    <Newtonsoft.Json.JsonProperty("activated")>
+    Public Property Activated As Boolean
+
+    <Newtonsoft.Json.JsonProperty("isVisible")>
+    Public Property IsVisible As Boolean
+
+    <Newtonsoft.Json.JsonProperty("priceFormula")>
+    Public Property PriceFormula As String
+
     Private _used As Boolean
     <Newtonsoft.Json.JsonProperty("used")>
     Public Property Used As Boolean

@@ -102,6 +102,8 @@ Public Class General
     Public Enum CurrencyType_Enum
         Currency = 1
         Group = 2
+        PriceCreator = 3
+        Portfolio = 4
     End Enum
 
     Public Enum CurrentLanguage_Enum

@@ -340,20 +340,19 @@ Partial Public Class frmNavigator
 
                                         For Each vUser In mGeneral.usersDictionary.Values
 
-                                            Dim vUsres As New System.Collections.Concurrent.ConcurrentBag(Of User)
-                                            vUsres.Add(vUser)
+                                            Me.Invoke(Sub() FillUserIntoTree(vUser))
 
                                         Next
 
                                         ' Invoke blocks until the UI thread runs the delegate, so
                                         ' the wait cursor is cleared before the search box is
                                         ' restored and re-enabled.
-                                        frmMDI.Invoke(Sub()
+                                        Me.Invoke(Sub()
                                                         frmMDI.navigatorHost.Text = My.Resources.GeneralStrings.Navigator
                                                         TreeViewAccounts.UseWaitCursor = False
                                                     End Sub)
 
-                                        frmMDI.Invoke(Sub()
+                                        Me.Invoke(Sub()
                                                         txtSelectAccount.Text = searchText
                                                         txtSelectAccount.Enabled = True
                                                     End Sub)

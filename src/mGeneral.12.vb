@@ -38,13 +38,13 @@ Partial Module mGeneral
             ' index. propertyName is fixed for the whole call, so every key in one sort has the
             ' same type and the default comparer can compare them.
             If sortOrder = SortOrder.Ascending Then
-                MarketWatchBindingSource.DataSource = _shownSymbolsDic.Values.OrderBy(Function(c) If(propertyName = General.MWSortProperty.CurrencyName, CObj(c.CurrencyName), CObj(c.IndexInMarketWatch)))
+                MarketWatchBindingSource.DataSource = _shownSymbolsDic.Values.OrderBy(Function(c) If(propertyName = General.MWSortProperty.CurrencyName, CObj(c.CurrencyName), CObj(c.IndexInMarketWatch))).ToList()
             ElseIf sortOrder = SortOrder.Descending Then
-                MarketWatchBindingSource.DataSource = _shownSymbolsDic.Values.OrderByDescending(Function(c) If(propertyName = General.MWSortProperty.CurrencyName, CObj(c.CurrencyName), CObj(c.IndexInMarketWatch)))
+                MarketWatchBindingSource.DataSource = _shownSymbolsDic.Values.OrderByDescending(Function(c) If(propertyName = General.MWSortProperty.CurrencyName, CObj(c.CurrencyName), CObj(c.IndexInMarketWatch))).ToList()
             Else
                 ' SortOrder.None ignores propertyName and always falls back to ascending
                 ' IndexInMarketWatch, the user's own arrangement.
-                MarketWatchBindingSource.DataSource = _shownSymbolsDic.Values.OrderBy(Function(l) l.IndexInMarketWatch)
+                MarketWatchBindingSource.DataSource = _shownSymbolsDic.Values.OrderBy(Function(l) l.IndexInMarketWatch).ToList()
             End If
 
             lastMwSortOrder = sortOrder

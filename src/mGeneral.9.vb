@@ -202,8 +202,10 @@ Partial Module mGeneral
                 newShownCurrencies = shownCurrenciesDic
             Else
                 newShownCurrencies = (From x In symbolsDic.Values
-                                      Where x.ParentId <> 0 AndAlso x.Used AndAlso shownCurrenciesDic.ContainsKey(x.CurrencyId) AndAlso
-                                               x.CurrencyTypeId = CurrencyType_Enum.Currency
+                                      Where x.ParentId <> 0 AndAlso x.Used AndAlso x.Activated AndAlso x.IsVisible AndAlso
+                                      (x.PriceFormula IsNot Nothing AndAlso x.PriceFormula <> String.Empty OrElse
+                                               x.CurrencyTypeId = CurrencyType_Enum.PriceCreator OrElse
+                                               x.CurrencyTypeId = CurrencyType_Enum.Portfolio)
                                       Select x).ToDictionary(Function(x) x.CurrencyId)
             End If
 

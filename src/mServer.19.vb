@@ -17,6 +17,9 @@ Partial Module mServer
         If loggedUserTypeID = UsersTypes_Enum.Client Or loggedUserTypeID = UsersTypes_Enum.Office Then
             CallerForm.InvokeIfRequired(
                 Sub()
+                    If usersDictionary.ContainsKey(loggedUserID) Then
+                        RequestGetGenericPolicyDetails(usersDictionary(loggedUserID).GenericPolicyId, General.UsersTypes_Enum.Client, 0, True, CallerForm)
+                    End If
                 End Sub)
             Exit Sub
         End If
@@ -25,6 +28,26 @@ Partial Module mServer
 
         CallerForm.InvokeIfRequired(
             Sub()
+                If clientGenericPolicies IsNot Nothing Then
+                    If clientGenericPolicies.Success Then
+                        If clientGenericPolicies.Data IsNot Nothing Then
+                            clientGenericPoliciesDicc = (From x In clientGenericPolicies.Data Order By x.PolicyName).ToDictionary(Function(x) x.PolicyId)
+                        End If
+                        If loggedUserClientGenericPoliciesIds IsNot Nothing Then
+                            permessionedClientGenericPoliciesDicc = (From policy In clientGenericPoliciesDicc.Values Where loggedUserClientGenericPoliciesIds.Contains(-1) OrElse (loggedUserClientGenericPoliciesIds.Contains(policy.PolicyId))).ToDictionary(Function(x) x.PolicyId)
+                        End If
+                        If frmClientsPolicies.Visible Then BindClientGenericPoliciesGridView()
+                        clientGenericPoliciesIsReady = True
+                        CheckWaitingBarStatus()
+                        SelectSavedUser(CallerForm)
+                    Else
+                        ShowGeneralMessage(clientGenericPolicies.Message)
+                    End If
+                    clientGenericPolicies.Dispose()
+                    clientGenericPolicies = Nothing
+                Else
+                    ShowGeneralMessage("Unable To Get Client Generic Policies, Please Try Again Later.")
+                End If
             End Sub)
     End Sub
 

@@ -6,21 +6,10 @@ Imports log4net
 Partial Module mServer
 
     ''' <summary>
-    ''' This is an Async Sub, so callers cannot await it; results are applied through the form
-    ''' callback.
+    ''' The loading and the screen work are done by the overload without a form, through frmMDI.
     ''' </summary>
-    Public Async Sub CallGetSpacestationSettings(CallerForm As Form)
-        Try
-            Dim respObj As MultiRows(Of SpacestationSetting) = Nothing
-            respObj = Await mGeneral._LannoVia.AdminService.GetSpacestationSettingsAsync
-            ' UI work goes through InvokeIfRequired so the form's controls are touched on the
-            ' form's thread.
-            Extensions.InvokeIfRequired(CallerForm, Sub()
-
-
-                                                    End Sub)
-        Catch ex As Exception
-        End Try
+    Public Sub CallGetSpacestationSettings(CallerForm As Form)
+        CallGetSpacestationSettings()
     End Sub
 
     ''' <summary>

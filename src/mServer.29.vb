@@ -13,13 +13,10 @@ Partial Module mServer
 
         ' Controls are touched only inside this callback so the work runs on the form's thread,
         ' whichever thread the await resumed on.
-        CallerForm.InvokeIfRequired(Sub()
-                                        If rw IsNot Nothing Then
-
-                                        Else
-
-                                        End If
-                                    End Sub)
+        With New ada(Nothing)
+            .gik = rw
+            CallerForm.InvokeIfRequired(AddressOf .gil)
+        End With
 
     End Function
 

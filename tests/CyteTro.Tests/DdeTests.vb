@@ -2,9 +2,13 @@ Imports NDde.Client
 
 Public Class DdeTests
 
+    Public Sub New()
+        ProgramStart.Ensure()
+    End Sub
+
     <Fact>
     Public Sub ClientRequestGetsTheProgramsQuote()
-        Dim eurusd As New Currency With {.CurrencyId = 901, .CurrencyName = "EURUSD", .Bid = 1.0851D, .Ask = 1.0853D}
+        Dim eurusd As New Currency With {.CurrencyId = 901, .CurrencyName = "EURUSD", .DecimalDigits = 5, .Bid = 1.0851D, .Ask = 1.0853D}
         mGeneral.symbolsDic = New Dictionary(Of Long, Currency) From {{901, eurusd}}
         mGeneral.EnableDDEServer = True
         mGeneral.RegisterDDEServer()

@@ -2,6 +2,10 @@ Imports System.Net.Http
 
 Public Class ServiceTests
 
+    Public Sub New()
+        ProgramStart.Ensure()
+    End Sub
+
     <Fact>
     Public Sub QueryParametersSkipNothingValuesAndEncode()
         Assert.Equal("?page=2&name=a+b", BaseService.GetQueryParameters("page", 2, "q", Nothing, "name", "a b"))

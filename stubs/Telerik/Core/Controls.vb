@@ -454,6 +454,21 @@ Namespace Telerik.WinControls.UI
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public ReadOnly Property DateTimePickerElement As New RadDateTimePickerElement(Me)
+        ''' <summary>A value outside the range the picker can show (the designer's New Date(0)) is kept as set and shown clamped, until the value changes.</summary>
+        Private outside As Date?
+        Public Shadows Property Value As Date
+            Get
+                Return If(outside, MyBase.Value)
+            End Get
+            Set(value As Date)
+                MyBase.Value = If(value < MinDate, MinDate, If(value > MaxDate, MaxDate, value))
+                outside = If(value < MinDate OrElse value > MaxDate, value, CType(Nothing, Date?))
+            End Set
+        End Property
+        Protected Overrides Sub OnValueChanged(e As EventArgs)
+            outside = Nothing
+            MyBase.OnValueChanged(e)
+        End Sub
         Public Event Opened As EventHandler
         Public Event Closed As RadPopupClosedEventHandler
         Protected Overrides Sub OnDropDown(e As EventArgs)

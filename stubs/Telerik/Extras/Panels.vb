@@ -173,9 +173,13 @@ Namespace Telerik.WinControls.UI
     Public Class RadCollapsiblePanel
         Inherits Panel
         Implements ISupportInitialize
+        ''' <summary>Between BeginInit and EndInit the designer's state is taken without raising Expanded or Collapsed.</summary>
+        Private initializing As Boolean
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            initializing = True
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            initializing = False
         End Sub
         Private ReadOnly header As New Button With {.FlatStyle = FlatStyle.Flat, .TabStop = False}
         Private _expanded As Boolean = True
@@ -221,7 +225,7 @@ Namespace Telerik.WinControls.UI
             PanelContainer.Visible = True
             If Not OwnerBoundsCache.IsEmpty Then Size = OwnerBoundsCache.Size
             PlaceHeader()
-            RaiseEvent Expanded(Me, EventArgs.Empty)
+            If Not initializing Then RaiseEvent Expanded(Me, EventArgs.Empty)
         End Sub
 
         Public Sub Collapse()
@@ -231,7 +235,7 @@ Namespace Telerik.WinControls.UI
             PanelContainer.Visible = False
             If Sideways() Then Width = header.Width Else Height = header.Height
             PlaceHeader()
-            RaiseEvent Collapsed(Me, EventArgs.Empty)
+            If Not initializing Then RaiseEvent Collapsed(Me, EventArgs.Empty)
         End Sub
 
         Private Function Sideways() As Boolean

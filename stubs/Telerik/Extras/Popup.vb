@@ -97,10 +97,10 @@ Namespace Telerik.WinControls.UI
 
         Public Overrides Property Text As String
             Get
-                Return box.Text
+                Return If(box Is Nothing, MyBase.Text, box.Text) ' the base constructor asks before the box exists
             End Get
             Set(value As String)
-                box.Text = value
+                If box IsNot Nothing Then box.Text = value
                 MyBase.Text = value
             End Set
         End Property

@@ -78,6 +78,9 @@ Namespace Telerik.WinControls.UI
     ''' <summary>A button control that drops down a menu of its Items.</summary>
     Public Class RadDropDownButton
         Inherits Button
+        Implements ISupportInitialize
+        Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
+        End Sub
         Public ReadOnly Property DropDownButtonElement As New RadDropDownButtonElement()
         Public Property SvgImageXml As String
         Public Property ThemeName As String

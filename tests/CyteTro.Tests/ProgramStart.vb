@@ -1,0 +1,11 @@
+''' <summary>What the program's start sets up before any screen works: the settings (frmSplash) and the log (frmMDI_Load).</summary>
+Public Module ProgramStart
+    Private started As Boolean
+
+    Public Sub Ensure()
+        If started Then Return
+        mGeneral.LoadSystemSettings("")
+        Logger.InitializeObject(mGeneral.registryAppName)
+        started = True
+    End Sub
+End Module
