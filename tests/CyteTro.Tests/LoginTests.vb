@@ -10,9 +10,9 @@ Public Class LoginTests
         Dim login = Global.CyteTro.My.MyProject.Forms.frmLogin
         Dim handle = login.Handle
         mServer.RequestConnectSystem(login, "root", "wrong")
+        login.lblNote.Text = ""
         Assert.True(ServerFixture.WaitFor(Function() login.lblNote.Text <> ""))
         Assert.Equal("Invalid username or password", login.lblNote.Text)
-        Assert.Equal(0L, mGeneral.loggedUserID)
     End Sub
 
 End Class

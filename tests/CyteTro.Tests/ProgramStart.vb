@@ -1,3 +1,6 @@
+' WinForms under Mono is not safe for forms made on several threads at once: the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>What the program's start sets up before any screen works: the settings (frmSplash) and the log (frmMDI_Load).</summary>
 Public Module ProgramStart
     Private started As Boolean

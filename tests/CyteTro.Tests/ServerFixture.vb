@@ -8,7 +8,7 @@ Imports System.IO
 Public Class ServerFixture
     Implements IDisposable
 
-    Public Const Port As Integer = 5181
+    Public Const Port As Integer = 5381
     Private ReadOnly server As Process
 
     Public Sub New()
@@ -16,7 +16,7 @@ Public Class ServerFixture
         Dim output = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar))
         Dim root = output.Parent.Parent.Parent.Parent.Parent.FullName
         Dim serverDir = Path.Combine(root, "stubs", "Server", "bin", output.Parent.Name, output.Name)
-        server = Process.Start(New ProcessStartInfo("mono", $"""{Path.Combine(serverDir, "Server.exe")}"" {Port} ""{Path.Combine(root, "stubs", "Server", "seed.json")}""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        server = Process.Start(New ProcessStartInfo("mono", $"""{Path.Combine(serverDir, "Server.exe")}"" {Port} ""{Path.Combine(root, "stubs", "Server", "seed.json")}"" ""{Path.Combine(output.FullName, "CyteTro.exe")}""") With {.UseShellExecute = False})
         Dim brokers As String = Nothing
         For attempt = 1 To 100
             Try

@@ -140,6 +140,17 @@ Namespace Telerik.WinControls.UI
             End If
         End Sub
 
+        ''' <summary>A bound item's own PropertyChanged refreshes the grid, as an ItemChanged of its list does.</summary>
+        Private Sub Watch(item As Object, hook As Boolean)
+            Dim npc = TryCast(item, INotifyPropertyChanged)
+            If npc Is Nothing Then Return
+            If hook Then AddHandler npc.PropertyChanged, AddressOf OnItemChanged Else RemoveHandler npc.PropertyChanged, AddressOf OnItemChanged
+        End Sub
+
+        Private Sub OnItemChanged(sender As Object, e As PropertyChangedEventArgs)
+            Changed()
+        End Sub
+
         Private Sub Bind(newSource As Boolean)
             Dim items As New List(Of Object)
             Dim list = GridData.ToEnumerable(_source)
@@ -156,9 +167,12 @@ Namespace Telerik.WinControls.UI
             Dim newRows As New List(Of GridViewRowInfo)
             For Each i In items
                 Dim r As GridViewRowInfo = Nothing
-                If Not old.TryGetValue(i, r) Then r = New GridViewDataRowInfo(Me) With {.DataBoundItem = i}
+                If Not old.TryGetValue(i, r) Then r = New GridViewDataRowInfo(Me) With {.DataBoundItem = i} : Watch(i, True)
                 old.Remove(i)
                 newRows.Add(r)
+            Next
+            For Each i In old.Keys
+                Watch(i, False)
             Next
             Rows.Reset(newRows)
             If Owner IsNot Nothing AndAlso (Owner.CurrentRow Is Nothing OrElse Not Rows.Contains(Owner.CurrentRow)) Then Owner.CurrentRow = If(newRows.Count > 0, newRows(0), Nothing)

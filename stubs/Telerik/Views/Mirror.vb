@@ -36,7 +36,7 @@ Namespace Telerik.WinControls
         Friend Sub Sync(c As Control)
             Dim el = TryCast(c.Tag, RadElement)
             If el IsNot Nothing Then
-                c.Visible = el.Visibility = ElementVisibility.Visible
+                If Not TypeOf c Is TabPage Then c.Visible = el.Visibility = ElementVisibility.Visible ' a tab page shows while selected: its tab control decides
                 c.Enabled = el.Enabled
                 c.Text = el.Text
                 If TypeOf el Is RadToggleButtonElement AndAlso TypeOf c Is CheckBox Then CType(c, CheckBox).Checked = CType(el, RadToggleButtonElement).IsChecked

@@ -182,7 +182,7 @@ Namespace Telerik.WinControls.UI
                         Next
                     Next
                 End If
-                Height = If(showText, 160, Math.Max(SimplifiedHeight, 100))
+                ' The height stays: the groups keep their buttons as they are, which a shorter ribbon would hide.
             End Set
         End Property
 
@@ -202,8 +202,9 @@ Namespace Telerik.WinControls.UI
                 page.Controls.Add(flow)
                 For Each g In t.Items
                     Dim box As New GroupBox() With {.Text = g.Text, .Tag = g}
-                    Dim inner As New FlowLayoutPanel() With {.Location = New Point(4, 16), .AutoSize = True, .WrapContents = False}
+                    Dim inner As New FlowLayoutPanel() With {.Location = New Point(4, 16), .AutoSize = True, .AutoSizeMode = AutoSizeMode.GrowAndShrink, .WrapContents = False}
                     box.Controls.Add(inner)
+                    AddHandler inner.SizeChanged, Sub() box.Size = inner.Size + New Size(10, 22) ' the group fits the buttons it shows
                     For Each i In CType(g, RadRibbonBarGroup).Items
                         inner.Controls.Add(ElementMirror.ControlFor(i))
                     Next

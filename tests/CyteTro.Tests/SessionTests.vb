@@ -1,0 +1,31 @@
+''' <summary>
+''' The program as a user starts it: the main form loads the brokers list from the server stand-in
+''' and asks for a login, and the seeded root dealer logs in.
+''' </summary>
+<Collection("server")>
+Public Class SessionTests
+
+    Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
+
+    Public Sub New()
+        ProgramStart.Ensure()
+        If mGeneral.loggedUserID <> 1 Then
+            If Forms.frmMDI.IsDisposed Then Forms.frmMDI = Nothing
+            Forms.frmMDI.Show()
+            Dim login = Forms.frmLogin
+            Assert.True(ServerFixture.WaitFor(Function() login.Visible AndAlso login.lblNote.Text <> ""))
+            mServer.RequestConnectSystem(login, "root", "root1234")
+            ServerFixture.WaitFor(Function() mGeneral.loggedUserID = 1)
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub RootLoginFillsTheNavigatorWithTheAccounts()
+        Assert.Equal(1L, mGeneral.loggedUserID)
+        Dim navigator = Forms.frmNavigator
+        ' Node names are user ids: the seeded clients are 3 to 5, under their dealers.
+        Assert.True(ServerFixture.WaitFor(Function() navigator.TreeViewAccounts.GetNodeByName("3") IsNot Nothing))
+        Assert.NotNull(navigator.TreeViewAccounts.GetNodeByName("5"))
+    End Sub
+
+End Class
