@@ -4,4 +4,5 @@ set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 redis-cli -h 127.0.0.1 ping >/dev/null 2>&1 || redis-server --bind 127.0.0.1 --daemonize yes --save "" >/dev/null
-xvfb-run -a dotnet test CyteTro.sln
+dotnet build CyteTro.sln -nologo -v q
+xvfb-run -a dotnet test CyteTro.sln --no-build

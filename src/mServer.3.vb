@@ -358,6 +358,9 @@ Partial Module mServer
     ''' Tries each URL in order and stops at the first OK response with a non-empty body. Returns
     ''' True only then, and False if every URL fails.
     ''' </summary>
+    ' Read once, at the module's first use: under Mono, System.Web's first use replaces the settings that ConfigurationManager reads.
+    Private ReadOnly BrokersURLSetting As String = System.Configuration.ConfigurationManager.AppSettings("BrokersURL")
+
     Public Function CallLoadBrokers() As Boolean
         Dim MyRes As Boolean = False
 
@@ -369,7 +372,7 @@ Partial Module mServer
             urls.Add("https://downloads.example/serials/mobilecompanies.json?rnd=" & rnd.Next(100000000))
             urls.Add("https://mirror.example/mobilecompanies.json?dl=0")
             ' The brokers-list address in the program's settings (App.config), when set, is the only one read.
-            If System.Configuration.ConfigurationManager.AppSettings("BrokersURL") <> "" Then urls = New List(Of String) From {System.Configuration.ConfigurationManager.AppSettings("BrokersURL")}
+            If BrokersURLSetting <> "" Then urls = New List(Of String) From {BrokersURLSetting}
 
             For Each mURL As String In urls
                 ' Any failure for one URL is swallowed so the next URL is tried. brokersDictionary

@@ -1,7 +1,10 @@
 ' WinForms under Mono is not safe for forms made on several threads at once: the tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>What the program's start sets up before any screen works: the settings (frmSplash) and the log (frmMDI_Load).</summary>
+''' <summary>
+''' What the program's start does before any screen works: the settings (frmSplash), the log and the
+''' brokers list's address (frmMDI_Load).
+''' </summary>
 Public Module ProgramStart
     Private started As Boolean
 
@@ -9,6 +12,7 @@ Public Module ProgramStart
         If started Then Return
         mGeneral.LoadSystemSettings("")
         Logger.InitializeObject(mGeneral.registryAppName)
+        mServer.CallLoadBrokers()
         started = True
     End Sub
 End Module
