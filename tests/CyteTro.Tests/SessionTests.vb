@@ -28,4 +28,15 @@ Public Class SessionTests
         Assert.NotNull(navigator.TreeViewAccounts.GetNodeByName("5"))
     End Sub
 
+    <Fact>
+    Public Sub DealersReflectionOfANewClientAddsItToTheNavigator()
+        Dim navigator = Forms.frmNavigator
+        Assert.True(ServerFixture.WaitFor(Function() navigator.TreeViewAccounts.GetNodeByName("2") IsNot Nothing))
+        ' What the server publishes on the dealers' channel when dealer 2 gets a new client.
+        Dim message = "{""FUNCTION_TOKEN"":1,""AFFECTED_ID"":2,""success"":true,""data"":{""id"":77,""parentId"":2,""userType"":1,""userName"":""client77"",""firstName"":""New""}}"
+        mGeneral.DealersReflectionAction(message, navigator)
+        Assert.True(ServerFixture.WaitFor(Function() navigator.TreeViewAccounts.GetNodeByName("77") IsNot Nothing))
+        Assert.True(mGeneral.usersDictionary.ContainsKey(77))
+    End Sub
+
 End Class
