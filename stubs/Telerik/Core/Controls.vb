@@ -66,15 +66,6 @@ Namespace Telerik.WinControls.UI
         Inherits Label
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public Sub New()
@@ -94,15 +85,6 @@ Namespace Telerik.WinControls.UI
         Inherits Button
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
     End Class
@@ -111,15 +93,6 @@ Namespace Telerik.WinControls.UI
         Inherits TextBox
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public Property ShowClearButton As Boolean
@@ -131,15 +104,6 @@ Namespace Telerik.WinControls.UI
         Inherits CheckBox
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public Event ToggleStateChanged As StateChangedEventHandler
@@ -170,15 +134,6 @@ Namespace Telerik.WinControls.UI
         Inherits RadioButton
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public Event ToggleStateChanged As StateChangedEventHandler
@@ -216,15 +171,6 @@ Namespace Telerik.WinControls.UI
         Inherits GroupBox
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public Property HeaderAlignment As HeaderAlignment
@@ -234,15 +180,6 @@ Namespace Telerik.WinControls.UI
         Inherits Panel
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
     End Class
@@ -250,30 +187,12 @@ Namespace Telerik.WinControls.UI
     Partial Public Class RadPictureBox
         Inherits PictureBox
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
     End Class
 
     ''' <summary>A numeric box; ValueChanging is raised before the arrows or typed text change the value, and can cancel it.</summary>
     Partial Public Class RadSpinEditor
         Inherits NumericUpDown
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Public Event ValueChanging As ValueChangingEventHandler
         Private lastValue As Decimal
         Private reading As Boolean
@@ -314,15 +233,6 @@ Namespace Telerik.WinControls.UI
         Inherits CheckBox
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Private _onText As String = "ON"
@@ -442,15 +352,6 @@ Namespace Telerik.WinControls.UI
         Inherits DateTimePicker
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public ReadOnly Property DateTimePickerElement As New RadDateTimePickerElement(Me)

@@ -177,15 +177,6 @@ Namespace Telerik.WinControls.UI
         Inherits ComboBox
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
 

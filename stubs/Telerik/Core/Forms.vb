@@ -14,15 +14,6 @@ Namespace Telerik.WinControls.UI
         Inherits Form
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public Property AllowAero As Boolean
@@ -83,15 +74,6 @@ Namespace Telerik.WinControls.UI
         Inherits TabControl
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
-        Public ReadOnly Property ElementTree As New ComponentThemableElementTree(Me)
-        Public ReadOnly Property RootElement As RootRadElement
-            Get
-                Return ElementTree.RootElement
-            End Get
-        End Property
-        Public Function GetChildAt(index As Integer) As RadElement
-            Return RootElement.GetChildAt(index)
-        End Function
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Private ReadOnly allTabs As New List(Of RadTabbedFormControlTab)
