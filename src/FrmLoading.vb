@@ -260,6 +260,7 @@ Public NotInheritable Class FrmLoading
     End Sub
     Public Shared Sub GetFinancialStandings(userId As Long, CallerForm As Form)
         RunTask(CallerForm, Function() CallGetFinancialStandings(userId, CallerForm))
+        GetOpenPositions(userId, CallerForm)
     End Sub
     Public Shared Sub GetPriceAlerts(userId As Long, CallerForm As Form)
         RunTask(CallerForm, Function() CallGetPriceAlertsAsync(userId, CallerForm))
