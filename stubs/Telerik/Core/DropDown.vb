@@ -353,9 +353,16 @@ Namespace Telerik.WinControls.UI
             If index >= 0 AndAlso index < MyBase.Items.Count Then RefreshItem(index)
         End Sub
 
+        ''' <summary>A pick by the user or the code raises SelectedIndexChanged, then TextChanged when the shown text moves (Mono's ComboBox raises no TextChanged for a pick).</summary>
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             RaiseEvent SelectedIndexChanged(Me, New PositionChangedEventArgs(SelectedIndex))
+            If Text <> _raisedText Then OnTextChanged(EventArgs.Empty)
+        End Sub
+        Private _raisedText As String = ""
+        Protected Overrides Sub OnTextChanged(e As EventArgs)
+            _raisedText = Text
+            MyBase.OnTextChanged(e)
         End Sub
         Protected Overrides Sub OnMouseEnter(e As EventArgs)
             MyBase.OnMouseEnter(e)
