@@ -1,6 +1,7 @@
 ' Stand-in for Telerik UI for WinForms: button, toggle, check box and label elements.
 ' A host that shows one of these elements calls PerformClick when the user clicks it: Click is raised,
-' then a toggle element changes its state (ToggleStateChanging can cancel that).
+' then a toggle element changes its state. Every change of state, by a click or by the code, raises
+' ToggleStateChanging first, which can cancel it.
 Imports Telerik.WinControls
 Imports Telerik.WinControls.Enumerations
 
@@ -32,6 +33,9 @@ Namespace Telerik.WinControls.UI
             End Get
             Set(value As ToggleState)
                 If value = _state Then Return
+                Dim args As New StateChangingEventArgs(_state, value, False)
+                RaiseEvent ToggleStateChanging(Me, args)
+                If args.Cancel Then Return
                 _state = value
                 OnToggleStateChanged()
             End Set
@@ -50,10 +54,7 @@ Namespace Telerik.WinControls.UI
         Protected Overrides Sub OnClick(e As EventArgs)
             MyBase.OnClick(e)
             If [ReadOnly] OrElse Not Enabled Then Return
-            Dim nextState = If(_state = ToggleState.On, ToggleState.Off, ToggleState.On)
-            Dim args As New StateChangingEventArgs(_state, nextState, False)
-            RaiseEvent ToggleStateChanging(Me, args)
-            If Not args.Cancel Then ToggleState = nextState
+            ToggleState = If(_state = ToggleState.On, ToggleState.Off, ToggleState.On)
         End Sub
     End Class
 
