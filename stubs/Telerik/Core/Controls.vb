@@ -87,6 +87,27 @@ Namespace Telerik.WinControls.UI
         Public Property ThemeName As String = ""
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
+        ''' <summary>On a modal form the Click handlers run first and may set the form's DialogResult;
+        ''' the button's own DialogResult closes the form only when they set none (Mono would close
+        ''' it with the button's result before the handlers run).</summary>
+        Protected Overrides Sub OnClick(e As EventArgs)
+            Dim form = FindForm()
+            If DialogResult = DialogResult.None OrElse form Is Nothing OrElse Not form.Modal Then
+                MyBase.OnClick(e)
+                Return
+            End If
+            Dim result = DialogResult, handled = False
+            Dim closing As FormClosingEventHandler = Sub() handled = True
+            AddHandler form.FormClosing, closing
+            DialogResult = DialogResult.None
+            Try
+                MyBase.OnClick(e)
+            Finally
+                DialogResult = result
+                RemoveHandler form.FormClosing, closing
+            End Try
+            If Not handled Then form.DialogResult = result
+        End Sub
     End Class
 
     Partial Public Class RadTextBox
