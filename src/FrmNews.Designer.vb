@@ -118,6 +118,7 @@
         '
         'RefreshTimer
         '
+        Me.RefreshTimer.Enabled = True
         Me.RefreshTimer.Interval = 60000
         '
         'RadContextMenuNews

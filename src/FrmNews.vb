@@ -203,9 +203,9 @@ Public Class FrmNews
                         CurrentProviderTitle = CStr(DropDownNewsProvider.SelectedItem.Text)
                     End If
                     RefreshNewsAccordingToItem(CurrentProviderURL, CurrentProviderTitle, Exited)
-                    ' Grid binding runs on the UI thread and is skipped when the fetch reported
-                    ' Exited.
-                    dgrdNews.InvokeIfRequired(
+                    ' Grid binding runs on the main form's thread (the grid has no handle while the
+                    ' panel is hidden) and is skipped when the fetch reported Exited.
+                    Application.OpenForms("frmMDI").InvokeIfRequired(
                         Sub()
                             If Not Exited Then
                                 BindNewsGridView()

@@ -79,6 +79,7 @@ Public Class frmSignalBroadcaster
 
         Try
             mGeneral.StopSignalServer()
+            ManageConnectionUI(mGeneral.IsSignalConnected())
             SetCurrentSettings()
 
         Catch ex As Exception

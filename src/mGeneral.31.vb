@@ -360,8 +360,21 @@ NewObject:
         If EnableSignalServer Then
 
             frmMDI.SetSignalStatus(True)
+            Dim mdi As frmMDI = frmMDI
 
             Task.Run(Sub()
+                         Try
+                             signalObj.Start(CInt(port))
+                             SignalBroadcastingEnabled = True
+                             mdi.srediReq = connection.GetSubscriber()
+                             mdi.srediReq.Subscribe("slOpenPositions:*", Sub(channel, message) BroadcastSignalMessage(channel, message))
+                             AddLog("Signal Server Started on port " & port, General.LogType_Enum._Info, Nothing)
+                         Catch ex As Exception
+                             mdi.SetSignalStatus(False)
+                             AddLog(String.Format("Error in {0}: ", Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, General.LogType_Enum._Error, ex)
+                         End Try
+                         Dim broadcaster As frmSignalBroadcaster = Application.OpenForms("frmSignalBroadcaster")
+                         broadcaster?.InvokeIfRequired(Sub() broadcaster.ManageConnectionUI(IsSignalConnected()))
                      End Sub)
 
         End If
@@ -372,6 +385,10 @@ NewObject:
     Public Sub StopSignalServer()
 
         Try
+            frmMDI.srediReq?.Unsubscribe("slOpenPositions:*")
+            frmMDI.srediReq = Nothing
+            signalObj?.Stop()
+            SignalBroadcastingEnabled = False
             frmMDI.SetSignalStatus(False)
             AddLog("Signal Server Stopped", General.LogType_Enum._Info, Nothing)
         Catch ex As Exception
@@ -382,8 +399,7 @@ NewObject:
 
     Public Sub BroadcastSignalMessage(channel As String, message As String)
         If IsSignalConnected() Then
-            Task.Run(Sub()
-                     End Sub)
+            Task.Run(Sub() signalObj.Broadcast(channel, message))
         End If
     End Sub
 

@@ -276,8 +276,8 @@ Partial Module mServer
         Dim Res As MultiRows(Of SpacestationSetting)
         Try
             Res = Await _LannoVia.AdminService().GetSpacestationSettingsAsync()
-            ' There is no caller form here, so frmMDI is used to reach the UI thread.
-            Extensions.InvokeIfRequired(frmMDI, Sub()
+            ' There is no caller form here, so the open main form is used to reach the UI thread.
+            Extensions.InvokeIfRequired(Application.OpenForms("frmMDI"), Sub()
                                                     If Res IsNot Nothing Then
                                                         If (Res.Success) Then
                                                             If (Res.Data IsNot Nothing) Then

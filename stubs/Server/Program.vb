@@ -32,6 +32,7 @@ Module Program
 
     Private Sub Serve(ctx As HttpListenerContext)
         Dim status = 200, reply As JToken
+        If Feeds.Serve(ctx) Then Return
         Try
             Dim body = New IO.StreamReader(ctx.Request.InputStream).ReadToEnd()
             Dim path = ctx.Request.Url.AbsolutePath
@@ -83,6 +84,7 @@ Module Program
                 Store.Ticks(c.Value(Of Long)("id"), Now, bid)
                 quotes.Add(New JObject(From n In {"id", "bid", "ask", "high", "low", "open", "close", "time", "lastPrice"} Select New JProperty(n, c(n))))
             Next
+            Feeds.PublishOpenPositions()
         End SyncLock
         Publish("messageQueue", quotes)
     End Sub
