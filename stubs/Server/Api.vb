@@ -251,7 +251,10 @@ GET F/report/finance/margin/call margin - m"
     Private Function Run(q As Q) As JToken
         Select Case q.Act
             Case "list" : Return New JArray(Filter(q, Store.Coll(q.Coll)).Select(Function(x) x.DeepClone()))
-            Case "get" : Return Item(q.Coll, q.Ids.FirstOrDefault()).DeepClone()
+            Case "get"
+                Dim x = Item(q.Coll, q.Ids.FirstOrDefault()).DeepClone()
+                If q.Coll = "users" Then x("currenciesPolicyId") = x("currencyPolicyId")
+                Return x
             Case "sub" : Return If(Item(q.Coll, q.Ids.FirstOrDefault()).Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray)?.Value.DeepClone(), New JArray)
             Case "add" : Return Add(q, Rows(q.Body))
             Case "set" : Return [Set](q)
@@ -267,7 +270,7 @@ GET F/report/finance/margin/call margin - m"
         If TypeOf body Is JArray Then Return body.OfType(Of JObject).ToList()
         Dim o = TryCast(body, JObject)
         If o Is Nothing Then Return New List(Of JObject)
-        Dim list = o.Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray AndAlso p.Value.FirstOrDefault()?.Type = JTokenType.Object)
+        Dim list = o.Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray AndAlso TypeOf p.Value.FirstOrDefault() Is JObject)
         Return If(list IsNot Nothing, list.Value.OfType(Of JObject).ToList(), New List(Of JObject) From {o})
     End Function
 
@@ -285,7 +288,7 @@ GET F/report/finance/margin/call margin - m"
             r.AddRange(Nums(q.Query(k)))
         Next
         If r.Count > 0 OrElse body Is Nothing Then Return r
-        If TypeOf body Is JArray AndAlso body.FirstOrDefault()?.Type <> JTokenType.Object Then Return Nums(body)
+        If TypeOf body Is JArray AndAlso TypeOf body.FirstOrDefault() IsNot JObject Then Return Nums(body)
         For Each name In {q.O("by"), Store.Key(q.Coll)}
             If Store.G(body, name) IsNot Nothing Then Return Nums(Store.G(body, name))
         Next
@@ -317,7 +320,16 @@ GET F/report/finance/margin/call margin - m"
             Dim f = q.O("w").Split(":"c), neg = f(1).StartsWith("!"), vals = f(1).TrimStart("!"c).Split("|"c)
             r = r.Where(Function(x) vals.Contains(Store.S(x, f(0))) <> neg)
         End If
-        Return r.ToList()
+        Return r.Where(Function(x) InRange(q, x)).ToList()
+    End Function
+
+    ''' <summary>A report's rows between its fromDate and toDate, by the row's own date.</summary>
+    Public Function InRange(q As Q, x As JObject) As Boolean
+        Dim field = {"trxDate", "requestDate", "closeDate", "posDate", "orderDate", "loginDate", "dateTime", "createdDate"}.FirstOrDefault(Function(f) Store.G(x, f) IsNot Nothing)
+        Dim d, bound As Date
+        If q.Query Is Nothing OrElse field Is Nothing OrElse Not Date.TryParse(Store.S(x, field), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return True
+        If Date.TryParse(q.Query("fromDate"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, bound) AndAlso d < bound Then Return False
+        Return Not (Date.TryParse(q.Query("toDate"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, bound) AndAlso d > bound)
     End Function
 
     ''' <summary>A change, as the program's reflection handlers read it, on both the dealers' and the clients' channels.</summary>
@@ -359,6 +371,7 @@ GET F/report/finance/margin/call margin - m"
         For Each row In rows
             Dim x As New JObject From {{Store.Key(q.Coll), Store.NewId()}, {"createdBy", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}}
             Store.Merge(x, row, q.Coll, Store.Key(q.Coll))
+            If q.Coll = "cash" OrElse q.Coll = "loans" Then x("requestDate") = x("createdDate")
             Trading.Hook(q, x, row)
             Stamp(q, x)
             Store.Coll(q.Coll).Add(x)
@@ -431,7 +444,7 @@ GET F/report/finance/margin/call margin - m"
             Return Reply(q, x)
         End If
         Journal(q, 2, x)
-        Reflect(q, x)
+        Reflect(q, If(q.Act = "move", New JObject(x) From {{"newParentId", x("parentId")}}, x))
         Return Reply(q, x)
     End Function
 End Module

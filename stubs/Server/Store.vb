@@ -9,7 +9,7 @@ Public Module Store
 
     ''' <summary>Each collection's key field and the names under which a field sent by the program is stored (a=b+c stores a as b and c).</summary>
     Private ReadOnly Collections As String = "
-users id username=userName;isDemo=demo;isLocked=locked;isWhiteLabel=whiteLabel;currenciesPolicyID=currencyPolicyId+currenciesPolicyId;forceChangePassword=forceChangePW;isAllowMultiSession=allowMultiSession
+users id username=userName;isDemo=demo;isLocked=locked;isWhiteLabel=whiteLabel;currenciesPolicyID=currencyPolicyId+currenciesPolicyId;forceChangePassword=forceChangePW;isAllowMultiSession=allowMultiSession;clientsTreeUserIDNodes=clientTreeUserIdNode;dealersTreeUserIDNodes=dealerTreeUserIdNode
 currencies id currencyName=name;currencyFeederName=feederName;currencyType=currencyTypeId;parentCurrencyID=parentId;amountUnitsUnitId=amountUnitId
 cgp id calculateCloseCommissionType=calculateCloseCommissionTypeId;calculateOpenCommissionType=calculateOpenCommissionTypeId;hedgeCalculationType=hedgeCalculationTypeId;liquidationType=liquidationTypeId;marginCallType=marginCallTypeId
 dcp id updateDealerCurrencyPolicyDetailForm=getCurrencyPolicyDetailDTOList
@@ -120,7 +120,7 @@ closed closeTicketId"
         Return If(tickLog.ContainsKey(currencyId), tickLog(currencyId), New List(Of KeyValuePair(Of Date, Decimal)))
     End Function
 
-    ''' <summary>The user and every account under it in the tree.</summary>
+    ''' <summary>The user and every account under it in the tree, with the account trees (clientTreeUserIdNode) that a dealer sees.</summary>
     Public Function Under(userId As Long) As HashSet(Of Long)
         Dim r As New HashSet(Of Long) From {userId}
         Dim grew = True
@@ -128,6 +128,11 @@ closed closeTicketId"
             grew = False
             For Each u As JObject In Coll("users")
                 If r.Contains(CLng(N(u, "parentId"))) AndAlso r.Add(CLng(N(u, "id"))) Then grew = True
+                If r.Contains(CLng(N(u, "id"))) Then
+                    For Each a In If(G(u, "clientTreeUserIdNode"), New JArray)
+                        If r.Add(CLng(a)) Then grew = True
+                    Next
+                End If
             Next
         Loop
         Return r

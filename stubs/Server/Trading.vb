@@ -83,7 +83,7 @@ Public Module Trading
             Case "closesum"
                 Return New JArray(Mine(q, "closed").Select(Function(c) New JObject From {{"posTypeId", c("posType")}, {"closeAmount", c("closeAmount")}, {"posPrice", c("openPrice")},
                     {"closePrice", c("closePrice")}, {"closeCommission", c("closeCommission")}, {"posCurrencyId", c("currencyId")}, {"closeForId", c("userId")}, {"closeProfit", c("closeProfit")}, {"closeRefCurrencyPrice", 1}}))
-            Case "openpos" : Return New JArray(Open(q.Users).Select(Function(p) p.DeepClone()))
+            Case "openpos" : Return New JArray(Open(q.Users).Where(Function(p) Api.InRange(q, p)).Select(Function(p) p.DeepClone()))
             Case "open" : Return OpenPositions(q)
             Case "close", "hedge", "settle"
                 Dim res As New JArray
@@ -168,6 +168,11 @@ Public Module Trading
                 If G(x, "genericPolicyId") Is Nothing Then x("genericPolicyId") = Coll(If(N(x, "userType") > 2, "dgp", "cgp")).First()("id")
                 If G(x, "currencyPolicyId") Is Nothing Then x("currencyPolicyId") = Coll(If(N(x, "userType") > 2, "dcp", "ccp")).First()("id")
                 If N(x, "parentId") = 0 Then x("parentId") = If(q.User?("id"), Seed("broker")("DemoParentUserID"))
+                Dim dealer = Store.Find("users", CLng(N(x, "parentId")))
+                If N(x, "userType") <= 2 AndAlso N(dealer, "userType") >= 3 Then
+                    x("parentId") = x("id")
+                    dealer("clientTreeUserIdNode") = New JArray(If(G(dealer, "clientTreeUserIdNode"), New JArray).Concat({x("id")}))
+                End If
             Case "dcp.add", "ccp.add", "robo.add", "copier.add", "agent.add"
                 Dim model = If(Store.Find(q.Coll, CLng(N(row, "defaultPolicyId"))), Coll(q.Coll).OfType(Of JObject).FirstOrDefault())
                 Dim details = model?.Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray)
