@@ -287,10 +287,11 @@ Partial Public Class frmNewEditDealer
             Task.Run(AddressOf FillDLRGenericPoliciesCanControl),
             Task.Run(AddressOf FillRoboDealerPoliciesCanControl),
             Task.Run(AddressOf FillAccountCopierPoliciesCanControl),
-            Task.Run(AddressOf FillAgentCommissionPoliciesCanControl)
+            Task.Run(AddressOf FillAgentCommissionPoliciesCanControl),
+            Task.Run(Sub() FillCurrencyPolicies(0))
         }
 
-        ' Everything after this point relies on all six loaders having completed, including the
+        ' Everything after this point relies on all seven loaders having completed, including the
         ' checking of existing grants against the list and tree items.
         Await Task.WhenAll(tasks)
 

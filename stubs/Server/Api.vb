@@ -254,6 +254,7 @@ GET F/report/finance/margin/call margin - m"
             Case "get"
                 Dim x = Item(q.Coll, q.Ids.FirstOrDefault()).DeepClone()
                 If q.Coll = "users" Then x("currenciesPolicyId") = x("currencyPolicyId")
+                If q.Coll = "users" AndAlso Store.N(x, "userType") >= 3 Then x("dealerCurrencyPolicy") = x("currencyPolicyId") : x("dealerGenericPolicy") = x("genericPolicyId")
                 Return x
             Case "sub" : Return If(Item(q.Coll, q.Ids.FirstOrDefault()).Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray)?.Value.DeepClone(), New JArray)
             Case "add" : Return Add(q, Rows(q.Body))
