@@ -174,7 +174,7 @@ POST T/client/trading/close/market close positions m t=42
 POST T/client/trading/close/market/hedge hedge positions m t=43
 DELETE T/trading/deleteCloseMarket delclosed closed m t=40 by=ticketIDs
 DELETE T/trading del positions m t=37 by=ticketIDs
-PUT T/trading/update/new/market set positions r t=36 by=ticketId
+PUT T/trading/update/new/market posset positions r t=36
 PUT T/trading/update/close/market set closed r t=39 by=closeTicketId
 PUT T/trading/transfer/position transpos positions m t=36
 POST T/entryOrder add orders m t=47

@@ -114,6 +114,16 @@ Public Module Trading
                     Api.Reflect(q, c)
                 Next
                 Return New JArray
+            Case "posset"
+                Dim p = Item("positions", CLng(N(q.Body, "ticketId"))), was = p.DeepClone()
+                Store.Merge(p, q.Body, "positions", "ticketId")
+                Log(q, p, 2, 1, Left(p), N(p, "posPrice"))
+                Dim r As New JObject From {{"ticketId", p("ticketID")}, {"posCurrencyId", p("posCurrencyId")}, {"userId", p("userId")}}
+                For Each f In {"PosDate=posDate", "PosAmount=posAmount", "PosPrice=posPrice", "PosType=posType", "PosComment=posComment", "PosOpenCommission=openCommission"}.Select(Function(x) x.Split("="c))
+                    r("old" & f(0)) = was(f(1)) : r("new" & f(0)) = p(f(1))
+                Next
+                Api.Reflect(q, r)
+                Return p
             Case "transpos"
                 For Each r In Api.Rows(q.Body)
                     Dim p = Item("positions", CLng(N(r, "ticketId"))), [to] = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "accountId") = N(r, "receiverAccountId"))
