@@ -128,9 +128,10 @@ Public Module Trading
                 For Each r In Api.Rows(q.Body)
                     Dim p = Item("positions", CLng(N(r, "ticketId"))), [to] = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "accountId") = N(r, "receiverAccountId"))
                     If [to] Is Nothing Then Throw New Fail("Receiver account not found.", 404)
-                    p("userId") = [to]("id")
-                    Log(q, p, 2, 1, Left(p), N(p, "posPrice"))
-                    Api.Reflect(q, p)
+                    Dim amount = If(N(r, "trxAmount") > 0, N(r, "trxAmount"), Left(p))
+                    Close(New Q With {.User = q.User, .Coll = q.Coll, .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, amount, N(p, "posPrice"), S(r, "trxComment"))
+                    OpenPositions(New Q With {.User = q.User, .Coll = q.Coll, .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {{"userId", [to]("id")},
+                        {"posCurrencyId", p("posCurrencyId")}, {"posType", p("posType")}, {"posAmount", amount}, {"posPrice", p("posPrice")}, {"posComment", S(r, "trxComment")}})})
                 Next
                 Return New JArray
             Case "fin" : Return Fin(Item("users", q.Users(0)))
