@@ -251,6 +251,10 @@ Namespace Telerik.WinControls.UI
         Inherits GridViewDataColumn
         Public Property TextImageRelation As TextImageRelation
         Public Property ImageLayout As ImageLayout
+        ''' <summary>An image has no text: its cell's text, and its field in an export, is empty.</summary>
+        Public Overrides Function FormatValue(value As Object) As String
+            Return If(TypeOf value Is Image, "", MyBase.FormatValue(value))
+        End Function
     End Class
 
     Public Class GridViewBrowseColumn
