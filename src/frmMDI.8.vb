@@ -9,6 +9,7 @@ Partial Public Class frmMDI
             Try
                 CancelToken.ThrowIfCancellationRequested()
                 Dim keepRunning As Boolean = True
+                Dim recordedMinute As Long = -1
                 Do While keepRunning
                     ' No token is passed here, so cancellation takes effect only after this second
                     ' elapses.
@@ -24,6 +25,13 @@ Partial Public Class frmMDI
                     Next
 
                     mGeneral.ManageCurrentFSOCHL(OhlcContext)
+
+                    ' Once a minute the record built so far is stored (when it changed) and the
+                    ' next one begins.
+                    If Date.UtcNow.Ticks \ TimeSpan.TicksPerMinute <> recordedMinute Then
+                        recordedMinute = Date.UtcNow.Ticks \ TimeSpan.TicksPerMinute
+                        mGeneral.InsertFSChartRecord(OhlcContext)
+                    End If
                 Loop
             Catch ex As OperationCanceledException
             End Try
