@@ -37,8 +37,8 @@ PUT L/resend/verify/email/* ok - r pub
 GET A/currencyType list currencyTypes m
 POST A/client/generic/policy add cgp r t=23
 PUT A/client/generic/policy set cgp r t=24
-DELETE A/client/generic/policy/{id}/1 del cgp r t=25
-DELETE A/client/generic/policy/{id}/3 del dgp r t=25
+DELETE A/client/generic/policy/{id}/1 del cgp r t=25 s=userTypeId:1
+DELETE A/client/generic/policy/{id}/3 del dgp r t=25 s=userTypeId:3
 PUT A/client/generic/policy/override/{id} override users r by=genericPolicyId w=userType:1|2 t=3:4
 POST A/dealer/generic/policy add dgp r t=28
 PUT A/dealer/generic/policy set dgp r t=29
@@ -65,8 +65,8 @@ POST A/client/currency/policy add ccp r t=20 as=ClientCurrecnyPolicyId
 PUT A/client/currency/policy set ccp r t=21 by=policyIds
 PUT A/client/currency/policy/transfer move ccp r t=74 by=policyId to=toParentID
 PUT A/client/currency/policy/override/{id} override users r by=currencyPolicyId w=userType:1|2 t=3:4
-DELETE A/client/currency/policy/{id}/1 del ccp r t=22
-DELETE A/client/currency/policy/{id}/3 del dcp r t=22
+DELETE A/client/currency/policy/{id}/1 del ccp r t=22 s=userTypeId:1
+DELETE A/client/currency/policy/{id}/3 del dcp r t=22 s=userTypeId:3
 GET A/roboDealerPolicy list robo m
 GET A/roboDealerPolicy/{id} sub robo m
 POST A/roboDealerPolicy add robo r t=54 as=RoboDealerPolicyId
@@ -406,6 +406,7 @@ GET F/report/finance/margin/call margin - m"
             x.Remove()
             Trading.Hook(q, x, Nothing)
             Journal(q, 3, x)
+            Stamp(q, x)
             Reflect(q, x)
         Next
         Return If(q.Shape = "r", Nothing, failed)
