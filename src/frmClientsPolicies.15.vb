@@ -142,15 +142,7 @@ Partial Public Class frmClientsPolicies
         FillDefaultSelectedGenericPolicy(selectedGenericPolicyId)
         ValidateGenericData()
 
-        taskList.Add(Task.Run(Sub()
-                                  Call MapColumnsWithDataSources()
-                                  FillDefaultSelectedCurrenciesPolicy(selectedCurrenciesPolicyId)
-                                  Call PolicyGrouping.FillParentsInsideDropDown(Me.DropDownParent, permessionedClientCurrenciesPoliciesDicc.Where(Function(item) item.Value.PolicyTypeId = General.PolicyTypeEnum.Group).ToDictionary(Function(p) p.Key, Function(p) p.Value))
-
-                                  FillMultiEditRow()
-
-                                  ValidateCurrenciesData()
-                              End Sub))
+        taskList.Add(Task.Run(Sub() FillClientCurrenciesTree(selectedCurrenciesPolicyId)))
 
         Call MapColumnsWithDataSources()
         FillDefaultSelectedCurrenciesPolicy(selectedCurrenciesPolicyId)
@@ -161,15 +153,7 @@ Partial Public Class frmClientsPolicies
         ValidateCurrenciesData()
 
         If EnableRobo Then
-            taskList.Add(Task.Run(Sub()
-                                      Call MapRoboColumnsWithDataSources()
-                                      FillDefaultSelectedRoboPolicy(selectedRoboPolicyId)
-                                      Call PolicyGrouping.FillParentsInsideDropDown(Me.DropDownRoboParent, permessionedRoboDealerPoliciesDicc.Where(Function(item) item.Value.PolicyTypeId = General.PolicyTypeEnum.Group).ToDictionary(Function(p) p.Key, Function(p) p.Value))
-
-                                      FillRoboMultiEditRow()
-
-                                      ValidateRoboData()
-                                  End Sub))
+            taskList.Add(Task.Run(Sub() FillRoboTree(selectedRoboPolicyId)))
 
             Call MapRoboColumnsWithDataSources()
             FillDefaultSelectedRoboPolicy(selectedRoboPolicyId)
@@ -181,15 +165,7 @@ Partial Public Class frmClientsPolicies
         End If
 
         If EnableAccountCopier Then
-            taskList.Add(Task.Run(Sub()
-                                      Call MapAccountCopierColumnsWithDataSources()
-                                      FillDefaultSelectedAccountCopierPolicy(selectedAccountCopierPolicyId)
-                                      Call PolicyGrouping.FillParentsInsideDropDown(Me.DropDownCopierParent, permessionedAccountCopierPoliciesDicc.Where(Function(item) item.Value.PolicyTypeId = General.PolicyTypeEnum.Group).ToDictionary(Function(p) p.Key, Function(p) p.Value))
-
-                                      FillAccountCopierMultiEditRow()
-
-                                      ValidateAccountCopierData()
-                                  End Sub))
+            taskList.Add(Task.Run(Sub() FillCopierTree(selectedAccountCopierPolicyId)))
 
             Call MapAccountCopierColumnsWithDataSources()
             FillDefaultSelectedAccountCopierPolicy(selectedAccountCopierPolicyId)
@@ -201,21 +177,7 @@ Partial Public Class frmClientsPolicies
         End If
 
         If EnableAgentCommission Then
-            taskList.Add(Task.Run(Sub()
-                                      Call MapAgentCommissionColumnsWithDataSources()
-                                      ' Only the first id in the agent commission list preselects
-                                      ' a policy; Nothing or an empty list gives 0.
-                                      Dim FirstAgentCommissionPolicy As Int64 = 0
-                                      If selectedAgentCommissionPolicyId IsNot Nothing AndAlso selectedAgentCommissionPolicyId.Count > 0 Then
-                                          FirstAgentCommissionPolicy = selectedAgentCommissionPolicyId.First
-                                      End If
-                                      FillDefaultSelectedAgentCommissionPolicy(FirstAgentCommissionPolicy)
-                                      Call PolicyGrouping.FillParentsInsideDropDown(Me.DropDownAgentParent, permessionedAgentCommissionPoliciesDicc.Where(Function(item) item.Value.PolicyTypeId = General.PolicyTypeEnum.Group).ToDictionary(Function(p) p.Key, Function(p) p.Value))
-
-                                      FillAgentCommissionMultiEditRow()
-
-                                      ValidateAgentCommissionData()
-                                  End Sub))
+            taskList.Add(Task.Run(Sub() FillAgentTree(selectedAgentCommissionPolicyId)))
 
             Call MapAgentCommissionColumnsWithDataSources()
             ' Only the first id in the agent commission list preselects a policy; Nothing or an

@@ -104,11 +104,20 @@ closed closeTicketId"
                     Next
                 Else
                     old?.Remove()
-                    item(name) = p.Value.DeepClone()
+                    item(name) = Whole(p.Value)
                 End If
             Next
         Next
     End Sub
+
+    ''' <summary>A copy whose numbers without a fraction (0.0) are integers (0), as a server's integer columns give them back.</summary>
+    Private Function Whole(v As JToken) As JToken
+        Dim c = v.DeepClone()
+        For Each f In c.SelectTokens("..*").Concat({c}).OfType(Of JValue).Where(Function(x) x.Type = JTokenType.Float AndAlso CDec(x) = Decimal.Truncate(CDec(x))).ToList()
+            f.Value = CLng(CDec(f))
+        Next
+        Return c
+    End Function
 
     Public Sub Ticks(currencyId As Long, time As Date, price As Decimal)
         If Not tickLog.ContainsKey(currencyId) Then tickLog(currencyId) = New List(Of KeyValuePair(Of Date, Decimal))
