@@ -339,6 +339,8 @@ GET F/report/finance/margin/call margin - m"
         If token = "" Then Return
         Dim t = token.Split(":"c)
         Dim affected = If(q.Coll <> "users" AndAlso Store.G(item, "userId") IsNot Nothing, Store.G(item, "userId"), If(Store.G(item, Store.Key(q.Coll)), Store.G(item, "userId")))
+        ' A new account is announced to the account it was created under (the creating dealer for a root account), which the program already knows.
+        If q.Coll = "users" AndAlso q.Act = "add" Then affected = If(Store.N(item, "parentId") = Store.N(item, "id"), If(q.User?("id"), affected), item("parentId"))
         Dim message As New JObject From {{"FUNCTION_TOKEN", CInt(If(t.Length > 1 AndAlso Store.N(item, "userType") >= 3, t(1), t(0)))}, {"AFFECTED_ID", affected}, {"success", True}, {"timestamp", Now.ToString("s")}, {"data", Clean(item.DeepClone())}}
         Program.Publish("dealers_reflection", message)
         Program.Publish("clients_reflection", message)

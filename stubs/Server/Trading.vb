@@ -163,7 +163,7 @@ Public Module Trading
         Select Case q.Coll & "." & q.Act
             Case "users.add"
                 x("userId") = x("id")
-                If G(x, "accountId") Is Nothing OrElse N(x, "accountId") = 0 Then x("accountId") = 100000 + CLng(N(x, "id"))
+                If N(x, "accountId") <= 0 Then x("accountId") = 100000 + CLng(N(x, "id"))
                 If G(x, "userType") Is Nothing Then x("userType") = 1
                 If G(x, "genericPolicyId") Is Nothing Then x("genericPolicyId") = Coll(If(N(x, "userType") > 2, "dgp", "cgp")).First()("id")
                 If G(x, "currencyPolicyId") Is Nothing Then x("currencyPolicyId") = Coll(If(N(x, "userType") > 2, "dcp", "ccp")).First()("id")
