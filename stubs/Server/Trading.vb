@@ -226,7 +226,7 @@ Public Module Trading
                 Dim price = If(manual AndAlso N(r, "posPrice") > 0, N(r, "posPrice"), If(type = 1, N(c, "ask"), N(c, "bid")))
                 Dim p As New JObject From {{"ticketID", NewId()}, {"userId", u("id")}, {"posCurrencyId", c("id")}, {"posType", type}, {"posAmount", amount}, {"openAmount", amount},
                     {"posClosedAmount", 0}, {"closeAmount", 0}, {"posPrice", price}, {"posDate", If(manual AndAlso S(r, "posDate") <> "", S(r, "posDate"), Now.ToString("s"))},
-                    {"posComment", S(r, "posComment")}, {"openCommission", N(r, "posOpenCommission")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1},
+                    {"posComment", S(r, "posComment")}, {"openCommission", Math.Max(0, N(r, "posOpenCommission"))}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1},
                     {"currencyName", c("name")}, {"contractSize", c("contractSize")}, {"directCalculation", c("directCalculation")}, {"methodType", If(manual, "Manual", "Market")}}
                 Coll("positions").Add(p)
                 History(p, 1, u("id"), amount, price, S(r, "posComment"))
