@@ -176,11 +176,17 @@ Public Module Trading
                 Dim p = Store.Find("positions", CLng(N(x, "posTicketID")))
                 If p IsNot Nothing Then x("userId") = p("userId") : x("orderCurrencyId") = p("posCurrencyId") : x("buySell") = p("posType")
                 x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId")
+            Case "orders.del" : x("orderHitDate") = Now.ToString("s")
             Case "closed.set"
                 Dim p = Item("positions", CLng(N(x, "openTicketId")))
                 x("closeProfit") = Profit(p, N(x, "closePrice"), N(x, "closeAmount"))
             Case "positions.del" : Log(q, x, 3, 1, Left(x), N(x, "posPrice"))
-            Case "money.set", "money.del" : History(x, 3, x("userId"), N(x, "trxAmount"), 0, S(x, "trxComment"))
+            Case "money.set", "money.del"
+                Dim h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(r) N(r, "historyType") = 3 AndAlso N(r, "id") = N(x, "trxId"))
+                If h Is Nothing Then Return
+                x("trxPrevousAmount") = h("amount")
+                If q.Act = "del" Then h.Remove() : Return
+                h("amount") = x("trxAmount") : h("comment") = x("trxComment") : h("type") = TrxName(x)
         End Select
     End Sub
 
@@ -191,7 +197,7 @@ Public Module Trading
             If amount = 0 OrElse type < 1 OrElse type > 5 Then Throw New Fail("Invalid amount or type.")
             Dim f = Fin(u)
             If (type = 2 AndAlso amount > N(f, "balance")) OrElse (type = 4 AndAlso amount > N(f, "credit")) Then Throw New Fail("Not enough money.")
-            Dim t As New JObject From {{"trxId", NewId()}, {"userId", userId}, {"trxType", type}, {"trxAmount", amount}, {"trxComment", comment}, {"trxDate", Now.ToString("s")}, {"userCurrencyBidPrice", 1}, {"trxPrevousAmount", N(f, "balance")}}
+            Dim t As New JObject From {{"trxId", NewId()}, {"userId", userId}, {"trxType", type}, {"trxAmount", amount}, {"trxComment", comment}, {"trxDate", Now.ToString("s")}, {"userCurrencyBidPrice", 1}, {"trxPrevousAmount", 0}}
             t("id") = t("trxId") : t("amount") = amount : t("transactionTypeId") = type : t("comment") = comment : t("transactionTime") = t("trxDate")
             Coll("money").Add(t)
             History(t, 3, userId, amount, 0, comment)
@@ -303,11 +309,17 @@ Public Module Trading
     End Function
 
     Private Sub History(x As JObject, type As Integer, userId As JToken, amount As Decimal, price As Decimal, comment As String)
-        Coll("history").Add(New JObject From {{"id", NewId()}, {"userId", userId}, {"historyType", type}, {"type", CStr(Choose(type, "Open", "Close", "Money"))}, {"dateTime", Now.ToString("s")},
+        ' A row carries its record's own id (ticket, close ticket or transaction) and type, as the program updates and deletes it by them.
+        Coll("history").Add(New JObject From {{"id", If(x("trxId"), If(x("closeTicketId"), x("ticketID")))}, {"userId", userId}, {"historyType", type},
+            {"type", If(type = 3, TrxName(x), If(N(x, "posType") = 2, "Sell", "Buy"))}, {"dateTime", If(x("trxDate"), Now.ToString("s"))},
             {"amount", amount}, {"openAmount", x("posAmount")}, {"closeAmount", x("closeAmount")}, {"openPositionId", If(x("openTicketId"), x("ticketID"))}, {"openPositionCreatedDate", If(x("posDate"), x("openDate"))},
             {"closeTicketId", x("closeTicketId")}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")}, {"openPrice", If(x("openPrice"), x("posPrice"))},
             {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"comment", comment}, {"commission", 0}, {"method", x("methodType")}})
     End Sub
+
+    Private Function TrxName(t As JObject) As String
+        Return CStr(Choose(CInt(N(t, "trxType")), "Deposit", "Withdrawal", "CreditIn", "CreditOut", "Adjustment"))
+    End Function
 
     ''' <summary>The transactions log (published on its channel): action 1 new, 2 update, 3 delete; kind 1 new position, 2 close, 5 money.</summary>
     Private Sub Log(q As Q, x As JObject, action As Integer, kind As Integer, amount As Decimal, price As Decimal)
