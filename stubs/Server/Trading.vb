@@ -177,6 +177,7 @@ Public Module Trading
                 If p IsNot Nothing Then x("userId") = p("userId") : x("orderCurrencyId") = p("posCurrencyId") : x("buySell") = p("posType")
                 x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId")
             Case "orders.del" : x("orderHitDate") = Now.ToString("s")
+            Case "alerts.add", "falerts.add" : If G(x, "enable") Is Nothing Then x("enable") = True
             Case "closed.set"
                 Dim p = Item("positions", CLng(N(x, "openTicketId")))
                 x("closeProfit") = Profit(p, N(x, "closePrice"), N(x, "closeAmount"))

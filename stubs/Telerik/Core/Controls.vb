@@ -195,7 +195,7 @@ Namespace Telerik.WinControls.UI
         Public Property ThemeName As String = ""
         Public Event ValueChanging As ValueChangingEventHandler
         Private lastValue As Decimal
-        Private reading As Boolean
+        Private reading, settingText As Boolean
         Private Function Allowed(newValue As Decimal, oldValue As Decimal) As Boolean
             Dim e As New ValueChangingEventArgs(newValue, oldValue)
             RaiseEvent ValueChanging(Me, e)
@@ -222,6 +222,19 @@ Namespace Telerik.WinControls.UI
             reading = False
             MyBase.OnValueChanged(e)
         End Sub
+        ''' <summary>Text set by the program is taken as the value, before the control is shown too.</summary>
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(value As String)
+                Dim v As Decimal
+                If settingText OrElse Not Decimal.TryParse(value, v) OrElse v = Me.Value Then MyBase.Text = value : Return
+                settingText = True
+                Me.Value = Math.Max(Minimum, Math.Min(Maximum, v))
+                settingText = False
+            End Set
+        End Property
     End Class
 
     Partial Public Class ToggleSwitchElement
