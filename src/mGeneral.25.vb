@@ -170,6 +170,8 @@ Partial Module mGeneral
             Return
         End If
 
+        Dim statementFile As New IO.FileInfo(StatementFilePath)
+        If Not statementFile.Directory.Exists Then IO.Directory.CreateDirectory(statementFile.DirectoryName)
         IO.File.WriteAllText(StatementFilePath, StatementHTML)
 
         ' The process is started only when the file exists after writing.
