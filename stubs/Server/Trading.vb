@@ -178,6 +178,7 @@ Public Module Trading
                 x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId")
             Case "orders.del" : x("orderHitDate") = Now.ToString("s")
             Case "alerts.add", "falerts.add" : If G(x, "enable") Is Nothing Then x("enable") = True
+            Case "cash.add", "loans.add" : x("requestDate") = Now.ToString("s")
             Case "closed.set"
                 Dim p = Item("positions", CLng(N(x, "openTicketId")))
                 x("closeProfit") = Profit(p, N(x, "closePrice"), N(x, "closeAmount"))
