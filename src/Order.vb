@@ -125,9 +125,9 @@ Imports Newtonsoft.Json
         End Get
         Set(ByVal Value As String)
             If Not (Value = _orderSl) Then
-                ' This is a clear only when the new value is empty and an SL existed. Setting
-                ' "0" also stores "" but isClear stays False.
-                Dim isClear As Boolean = ((Value = "") And (_orderSl <> ""))
+                ' This is a clear when the new value is empty or 0 (both store "") and an SL
+                ' existed.
+                Dim isClear As Boolean = ((Val(Value) = 0) And (_orderSl <> ""))
                 ' Val returns 0 for text with no leading number, so "abc" is stored as "".
                 ' "12abc" gives 12 and is kept raw, and OrderSlString then shows "" because
                 ' IsNumeric fails.
@@ -158,9 +158,9 @@ Imports Newtonsoft.Json
         End Get
         Set(ByVal Value As String)
             If Not (Value = _orderTp) Then
-                ' Same rules as OrderSl: only an empty value replacing an existing TP counts
+                ' Same rules as OrderSl: an empty or 0 value replacing an existing TP counts
                 ' as a clear.
-                Dim isClear As Boolean = ((Value = "") And (_orderTp <> ""))
+                Dim isClear As Boolean = ((Val(Value) = 0) And (_orderTp <> ""))
                 _orderTp = IIf(Val(Value) = 0, "", Value)
                 SetOpenPositionSLTP(Me, False, isClear)
                 NotifyPropertyChanged("OrderTpString")
