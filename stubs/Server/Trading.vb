@@ -32,6 +32,8 @@ Public Module Trading
             Case "twofa"
                 q.User("secretCode") = New Random().Next(100000, 999999).ToString()
                 q.User("pending2FA") = q.Query("twoFactorAuthenticationEnabled")
+                ' Turning it off needs no code: only turning it on waits for the enabled2FA check.
+                If S(q.User, "pending2FA").ToLower() = "false" Then q.User("twoFactorAuthenticationEnabled") = False
                 Return New JObject From {{"secretCode", q.User("secretCode")}, {"qrCodeImage", ""}}
             Case "twofaok"
                 If q.Query("code") <> S(q.User, "secretCode") Then Throw New Fail("Invalid code.")
