@@ -326,8 +326,10 @@ Namespace Telerik.WinControls.UI
         ''' <summary>The current cell as an element holding its value and text.</summary>
         Public ReadOnly Property CurrentCell As GridDataCellElement
             Get
-                If _currentRow Is Nothing OrElse _currentColumn Is Nothing Then Return Nothing
-                Dim el As New GridDataCellElement(_currentColumn, Nothing) With {.RowInfo = _currentRow}
+                ' A row made current by the binding has no column yet: the view's current column stands for it.
+                Dim column = If(_currentColumn, ColAt(View.CurrentCellAddress.X))
+                If _currentRow Is Nothing OrElse column Is Nothing Then Return Nothing
+                Dim el As New GridDataCellElement(column, Nothing) With {.RowInfo = _currentRow}
                 el.SetContent()
                 Return el
             End Get
