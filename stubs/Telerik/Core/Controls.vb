@@ -237,23 +237,6 @@ Namespace Telerik.WinControls.UI
             End If
             MyBase.ValidateEditText()
         End Sub
-        ''' <summary>Text set by the code is taken as the value before the shown text is formatted again (as when DecimalPlaces changes).</summary>
-        Private formatting As Boolean
-        Protected Overrides Sub UpdateEditText()
-            If UserEdit Then ParseEditText()
-            formatting = True
-            MyBase.UpdateEditText()
-            formatting = False
-        End Sub
-        Public Overrides Property Text As String
-            Get
-                Return MyBase.Text
-            End Get
-            Set(value As String)
-                MyBase.Text = value
-                If Not formatting Then UserEdit = True
-            End Set
-        End Property
         Protected Overrides Sub OnValueChanged(e As EventArgs)
             reading = True
             lastValue = Value
