@@ -1,0 +1,118 @@
+''' <summary>
+''' Trading for a selected client with money (client2, account 100004): the market ticket, the edit, the
+''' transfer and the manual close of an open position, each started as the program starts it.
+''' </summary>
+<Collection("server")>
+Public Class TradingTests
+
+    Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
+
+    Public Sub New()
+        ' Logged in as root, as SessionTests' constructor does.
+        ProgramStart.Ensure()
+        If mGeneral.loggedUserID <> 1 Then
+            If Forms.frmMDI.IsDisposed Then Forms.frmMDI = Nothing
+            Forms.frmMDI.Show()
+            Assert.True(WaitFor(Function() Forms.frmLogin.Visible AndAlso Forms.frmLogin.lblNote.Text <> ""))
+            mServer.RequestConnectSystem(Forms.frmLogin, "root", "root1234")
+            WaitFor(Function() mGeneral.loggedUserID = 1)
+        End If
+        If mGeneral.vSelectedUser?.UserId <> 4 Then
+            Assert.True(WaitFor(Function() mGeneral.systemIsReady))
+            ' What Enter in the navigator's search box does with account 100004.
+            mGeneral.SelectUser(4, False, False, Forms.frmNavigator)
+            Assert.True(WaitFor(Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Lets the forms' threads run until the condition holds or a minute passes. The loop of a modal
+    ''' form that closes itself takes one message at a time, where Application.DoEvents keeps going while
+    ''' the grids ask to be painted again and again.
+    ''' </summary>
+    Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
+        Dim deadline = Date.Now.AddSeconds(60)
+        While Not condition() AndAlso Date.Now < deadline
+            Using pump As New Windows.Forms.Form With {.ShowInTaskbar = False, .Opacity = 0, .Size = New Drawing.Size(1, 1)}
+                Using timer As New Windows.Forms.Timer With {.Interval = 50}
+                    AddHandler timer.Tick, Sub() pump.Close()
+                    timer.Start()
+                    pump.ShowDialog()
+                End Using
+            End Using
+        End While
+        Return condition()
+    End Function
+
+    ''' <summary>Buys one lot of the currency from the ticket that New Position (ribbon, F9) opens; returns the new position.</summary>
+    Private Shared Function BuyFromTicket(currencyId As Long) As OpenPosition
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, currencyId)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        Assert.True(ticket.btnBuy.Visible)
+        ticket.btnBuy.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        ticket.Close()
+        Return mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First())
+    End Function
+
+    <Fact>
+    Public Sub MarketBuyFromTheTicketShowsADealWithItsProfitOrLoss()
+        Dim position = BuyFromTicket(11)
+        Assert.Equal(General.NewPosition_Enum.Buy, position.PosType)
+        Assert.Equal(1D, position.PosOpenAmount)
+        ' Bought at the ask, valued at the bid: the spread of one lot (100,000) is a loss shown at once.
+        Assert.True(WaitFor(Function() position.PosPnL < 0))
+        Assert.Contains(Forms.FrmTrade.dgrdOpenPositions.Rows, Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+    End Sub
+
+    <Fact>
+    Public Sub EditingAnOpenPositionStoresTheNewPriceAndComment()
+        Dim position = BuyFromTicket(10)
+        ' What Update Position in the Trade panel's menu opens.
+        Forms.frmManualNewPosition.ShowForm("4", 10, mGeneral.lastSelectedUserName, General.New_Update_Enum._Update, position.PosId)
+        Dim form = Forms.frmManualNewPosition
+        Assert.Equal(General.NewPosition_Enum.Buy, form.DropDownBuySell.SelectedValue)
+        Assert.True(form.btnAdd.Enabled)
+        form.txtPrice.Text = "1.07"
+        form.txtComment.Text = "edited"
+        form.btnAdd.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(position.PosId) AndAlso mGeneral.vSelectedUser.OpenPositionsDic(position.PosId).PosPrice = 1.07D))
+        Assert.Equal("edited", mGeneral.vSelectedUser.OpenPositionsDic(position.PosId).PosComment)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TransferringAPositionMovesItToTheReceiver()
+        Dim position = BuyFromTicket(12)
+        ' What Transfer Position in the Trade panel's menu opens: the tab of the selected net position.
+        Forms.frmTransferMoney.ShowForm(4, 0, $"12_{position.PosType}")
+        Dim form = Forms.frmTransferMoney
+        Assert.True(WaitFor(Function() CStr(form.DropDownPositionsTicketId.SelectedValue) = $"12_{position.PosType}"))
+        form.txtPositionsReceiverAccId.Text = "100005"
+        form.txtPositionsAmount.Text = CStr(position.PosOpenAmount)
+        form.txtPositionsSecondPassword.Text = "any"
+        form.txtPositionsComment.Text = "moved"
+        form.btnPositionsAdd.PerformClick()
+        Assert.True(WaitFor(Function() Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(position.PosId)))
+        Dim received = _LannoVia.TradingService.GetOpenPositionsAsync(5)
+        Assert.True(WaitFor(Function() received.IsCompleted))
+        Assert.Contains(received.Result.Data, Function(p) p.PosCurrencyId = 12 AndAlso p.PosPrice = position.PosPrice AndAlso p.PosComment = "moved")
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ManualCloseStartsAtTheCurrentPriceAndClosesThePosition()
+        Dim position = BuyFromTicket(13)
+        ' What Manual Close in the Trade panel's menu opens.
+        Forms.frmManualClosePosition.ShowForm(position.PosId, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, 13, "")
+        Dim form = Forms.frmManualClosePosition
+        Assert.Equal(mGeneral.symbolsDic(13).Bid, form.txtPrice.Value)
+        Assert.Equal("1.00", form.DropDownAmount.Text)
+        form.btnAdd.PerformClick()
+        Assert.True(WaitFor(Function() Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(position.PosId)))
+        Assert.DoesNotContain(Forms.FrmTrade.dgrdOpenPositions.Rows, Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+        form.Close()
+    End Sub
+
+End Class
