@@ -115,4 +115,40 @@ Public Class TradingTests
         form.Close()
     End Sub
 
+    <Fact>
+    Public Sub ArkSilverTicketSellsAtTheMarket()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        ' What New Position opens in the Ark Silver view.
+        Forms.frmLegacyViewMarketTrading.ShowForm(mGeneral.lastSelectedUserName, 11, General.New_Update_Enum._New)
+        Dim ticket = Forms.frmLegacyViewMarketTrading
+        Assert.True(ticket.btnSell.Visible)
+        ticket.btnSell.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        Assert.Equal(General.NewPosition_Enum.Sell, mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First()).PosType)
+        ticket.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PriroVelSubmitAsksAndPlacesTheDeal()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        ' What the PriroVel view's Buy (F1) opens.
+        Forms.frmPriroVelBuySellOrders.ShowForm(13, General.NewPosition_Enum.Buy)
+        Dim ticket = Forms.frmPriroVelBuySellOrders
+        Assert.True(ticket.btnSubmit.Enabled)
+        ' The "Are you sure?" box is answered Yes from the UI thread's own loop.
+        Dim answer As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    For Each f As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+                                        Dim yes = f.Controls.OfType(Of Windows.Forms.Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+                                        If f.GetType().Name.Contains("MessageBox") AndAlso yes IsNot Nothing Then answer.Stop() : yes.PerformClick() : Exit For
+                                    Next
+                                End Sub
+        answer.Start()
+        ticket.btnSubmit.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        Assert.Equal(13L, mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First()).PosCurrencyId)
+        answer.Dispose()
+        ticket.Close()
+    End Sub
+
 End Class
