@@ -1,0 +1,139 @@
+Imports Telerik.WinControls.UI
+
+''' <summary>
+''' The report criteria and settlement forms, the lock screen, the ribbon's status toggles and the grid
+''' export, each started as the program starts it, against the server stand-in.
+''' </summary>
+<Collection("server")>
+Public Class ReportCriteriaTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
+
+    ''' <summary>The market watch is hidden meanwhile: its live repaints keep Application.DoEvents (in WaitFor) from returning.</summary>
+    Public Sub New()
+        Dim session As New SessionTests()
+        Forms.FrmMarketWatch.Hide()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Forms.FrmMarketWatch.Show()
+    End Sub
+
+    ''' <summary>A manual position for the user, sent as frmManualNewPosition sends it; returns its comment.</summary>
+    Private Shared Function OpenPosition(userId As Long, currencyId As Long) As String
+        Dim comment = "h17 " & Guid.NewGuid().ToString("N")
+        Dim model As New ManualNewMarketModel With {.ManualMultiNewMarketForm = New DisposableList(Of MultiManualNewPosition)}
+        model.ManualMultiNewMarketForm.Add(New MultiManualNewPosition With {.UserId = userId, .PosCurrencyId = currencyId, .PosAmount = 2, .PosPrice = 1.5D,
+            .PosType = General.NewPosition_Enum.Buy, .PosOpenCommission = -1, .PosComment = comment,
+            .PosDate = mGeneral.FormatSystemDateTime(mGeneral.AppNow, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, True, False, True)})
+        mServer.RequestCreateManualNewPosition(model, False, Forms.frmManualNewPosition, Nothing)
+        Assert.True(ServerFixture.WaitFor(Function() Forms.frmManualNewPosition.lblNote.Text <> ""))
+        Forms.frmManualNewPosition.lblNote.Text = ""
+        Return comment
+    End Function
+
+    Private Shared Function ReportHolds(comment As String) As Boolean
+        Dim grid = Forms.FrmReports.dgrdReport
+        Return Forms.FrmReports.Visible AndAlso grid.Rows.Any(Function(r) grid.Columns.Any(Function(c) Convert.ToString(r.Cells(c.Name).Value) = comment))
+    End Function
+
+    <Fact>
+    Public Sub OpenPositionsReportFromItsMenuItemListsAPositionMadeFirst()
+        Dim comment = OpenPosition(3, 10)
+        Forms.frmMDI.RadMenuItemDetailedOpenPositions.PerformClick()
+        Dim criteria = Forms.frmOpenPositionsReport
+        Assert.True(criteria.btnRequestReport.Enabled)
+        ' An emptied list disables the request; picking its first item again enables it.
+        criteria.DropDownType.SelectedIndex = -1
+        Assert.False(criteria.btnRequestReport.Enabled)
+        criteria.DropDownType.SelectedIndex = 0
+        Assert.True(criteria.btnRequestReport.Enabled)
+        ' What a click on the account in the navigator does while the criteria form is open.
+        criteria.ReportDropDownObj.AddUserItemToReportDropDown(3)
+        criteria.btnRequestReport.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() ReportHolds(comment)))
+        Forms.FrmReports.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PositionsSettlementFromItsMenuItemClosesTheUsersPositions()
+        Dim comment = OpenPosition(5, 13)
+        Forms.frmMDI.RadMenuItemPositionsSettlement.PerformClick()
+        Dim settlement = Forms.frmSettlement
+        Assert.True(ServerFixture.WaitFor(Function() settlement.btnRequestReport.Enabled))
+        settlement.DropDownCurrencies.SelectedValue = 13L
+        settlement.ReportDropDownObj.AddUserItemToReportDropDown(5)
+        settlement.btnRequestReport.PerformClick()
+        ServerFixture.WaitFor(Function() Not settlement.Visible)
+        ' The open positions report of the user no longer lists the settled position.
+        Forms.frmMDI.RadMenuItemDetailedOpenPositions.PerformClick()
+        Dim open = Forms.frmOpenPositionsReport
+        open.ReportDropDownObj.AddUserItemToReportDropDown(5)
+        open.btnRequestReport.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() If(open.Visible, open.lblNote.Text.StartsWith("No data"), Forms.FrmReports.Visible AndAlso Not ReportHolds(comment))))
+        If Forms.FrmReports.Visible Then Forms.FrmReports.Close()
+        If open.Visible Then open.Close()
+        If settlement.Visible Then settlement.Close()
+    End Sub
+
+    <Fact>
+    Public Sub LockScreenCountsAWrongPasswordAndUnlocksOnTheRightOne()
+        Dim lock = Forms.frmLock
+        Dim note As String = Nothing
+        Dim answer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler answer.Tick, Sub()
+                                    If Not lock.Visible Then Return
+                                    If note Is Nothing Then
+                                        lock.txtPassword.Text = "wrong"
+                                        lock.AcceptButton.PerformClick()
+                                        note = lock.lblNote.Text
+                                    Else
+                                        answer.Stop()
+                                        lock.txtPassword.Text = "root1234"
+                                        lock.AcceptButton.PerformClick()
+                                    End If
+                                End Sub
+        answer.Start()
+        Forms.frmMDI.btnElementLockSystem.PerformClick()
+        answer.Dispose()
+        Assert.Contains("(2)", note)
+        Assert.Equal(Windows.Forms.DialogResult.OK, mGeneral.lockDialogResult)
+        Assert.False(mGeneral.systemIsLocked)
+        Assert.Equal(1L, mGeneral.loggedUserID)
+    End Sub
+
+    <Fact>
+    Public Sub LiquidationToggleFollowsTheRulesAndNotAClick()
+        Dim mdi = Forms.frmMDI
+        mGeneral.EquityRules("h17") = New LiquidationRule With {.Enabled = True, .Parameter = General.LiquidationRuleParam_Enum.Equity, .Operation = General.LiquidationRuleOperation_Enum.LessThan}
+        mdi.SetCockpitImage()
+        Assert.True(mdi.btnElementLiquidationCockpit.IsChecked)
+        ' A click opens the cockpit; the toggle keeps showing that a rule is on.
+        mdi.btnElementLiquidationCockpit.PerformClick()
+        Assert.True(mdi.btnElementLiquidationCockpit.IsChecked)
+        mGeneral.EquityRules.Remove("h17")
+        mdi.SetCockpitImage()
+        Assert.False(mdi.btnElementLiquidationCockpit.IsChecked)
+        mdi.btnElementLiquidationCockpit.PerformClick()
+        Assert.False(mdi.btnElementLiquidationCockpit.IsChecked)
+        Forms.frmLiquidationCockpit.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MarketWatchCsvExportWritesTheCellsNotAnImageType()
+        Dim grid = Forms.FrmMarketWatch.dgrdSymbols
+        Assert.True(grid.Rows.Count > 0)
+        ' The arrow that the market watch's formatting puts on a symbol whose bid rose.
+        Dim symbol = CType(grid.Rows(0).DataBoundItem, Currency)
+        symbol.StatusImage = New Drawing.Bitmap(8, 8)
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "h17-" & Guid.NewGuid().ToString("N") & ".csv")
+        ' What the Export CSV menu item runs on its own thread.
+        mGeneral.CallExportGridView(grid, Telerik.WinControls.Export.SpreadExportFormat.Csv, file)
+        Dim lines = IO.File.ReadAllLines(file)
+        IO.File.Delete(file)
+        Assert.DoesNotContain(lines, Function(l) l.Contains("System.Drawing"))
+        Assert.Contains(lines, Function(l) l.StartsWith("," & symbol.CurrencyName & ","))
+    End Sub
+
+End Class
