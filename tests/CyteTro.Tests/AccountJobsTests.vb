@@ -27,24 +27,19 @@ Public Class AccountJobsTests
     End Sub
 
     ''' <summary>
-    ''' Lets the forms' threads run until the condition holds or ten seconds pass. Application.DoEvents
-    ''' (ServerFixture.WaitFor) returns only once the queue is empty, and with live prices the market
-    ''' watch never empties it: each Bid cell's formatting sets Currency.StatusImage to a new image from
-    ''' My.Resources, which notifies, which repaints the grid, which formats the cell again. A modal
-    ''' loop takes one message at a time and ends when its timer closes it.
+    ''' ServerFixture.WaitFor with the market watch grid out of sight. Application.DoEvents returns only
+    ''' once the queue is empty, and with live prices the market watch never empties it: each Bid cell's
+    ''' formatting sets Currency.StatusImage to a new image from My.Resources, which notifies, which
+    ''' repaints the grid, which formats the cell again. A grid out of sight is not painted.
     ''' </summary>
     Friend Shared Function Until(condition As Func(Of Boolean)) As Boolean
-        Dim deadline = Date.Now.AddSeconds(10)
-        Using pump As New Form With {.ShowInTaskbar = False, .StartPosition = FormStartPosition.Manual, .Location = New Drawing.Point(-100, -100), .Size = New Drawing.Size(1, 1)}
-            Using timer As New Timer With {.Interval = 20}
-                AddHandler timer.Tick, Sub()
-                                           If condition() OrElse Date.Now > deadline Then timer.Stop() : pump.Close()
-                                       End Sub
-                AddHandler pump.Shown, Sub() timer.Start()
-                pump.ShowDialog()
-            End Using
-        End Using
-        Return condition()
+        Dim grid = Forms.FrmMarketWatch.dgrdSymbols
+        grid.Visible = False
+        Try
+            Return ServerFixture.WaitFor(condition)
+        Finally
+            grid.Visible = True
+        End Try
     End Function
 
     ''' <summary>Answers the next message box with the given button, as a user would, once it shows.</summary>

@@ -1,0 +1,110 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' The reports as a dealer asks for them: the report's menu item opens its form, a click on an
+''' account in the navigator adds it, Request Report fills the reports grid; and the grid's export.
+''' </summary>
+<Collection("server")>
+Public Class ReportJobsTests
+
+    Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
+
+    Public Sub New()
+        AccountJobsTests.LogInAsRoot()
+    End Sub
+
+    ''' <summary>A click on the account's node in the navigator, as the tree raises it.</summary>
+    Private Shared Sub ClickAccount(id As String)
+        Dim tree = Forms.frmNavigator.TreeViewAccounts
+        Dim node = tree.GetNodeByName(id)
+        Assert.NotNull(node)
+        tree.GetType().GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 1, 0, 0)})
+    End Sub
+
+    ''' <summary>Opens the report from its menu item, adds the account, requests; the screen it builds.</summary>
+    Private Shared Sub Report(menuItem As Telerik.WinControls.UI.RadMenuItem, form As Form, account As String, expected As General.ReportType_Enum)
+        mGeneral.LastRequestedReport = General.ReportType_Enum.Settlement
+        menuItem.PerformClick()
+        Assert.True(form.Visible)
+        ' The form starts with the accounts of the last report; a click on one already there takes it off.
+        ' The seeded clients hang under their dealers, and the reports that take clients alone take a
+        ' click only under the clients' root: they get the account from the users details report before.
+        Dim users As List(Of Long) = Part(form, "ReportDropDownObj").usersList
+        If Not users.Contains(CLng(account)) Then ClickAccount(account)
+        Assert.True(DirectCast(Part(form, "ReportDropDownObj").usersList, List(Of Long)).Contains(CLng(account)))
+        DirectCast(Part(form, "btnRequestReport"), Telerik.WinControls.UI.RadButton).PerformClick()
+        ' With rows the request form closes; with none it says so.
+        Dim note As Telerik.WinControls.UI.RadLabel = Part(form, "lblNote")
+        Assert.True(AccountJobsTests.Until(Function() mGeneral.LastRequestedReport = expected AndAlso (Not form.Visible OrElse note.Text <> Global.CyteTro.My.Resources.GeneralStrings.GeneratingReport)), expected.ToString())
+        Assert.True(Not form.Visible OrElse note.Text = Global.CyteTro.My.Resources.GeneralStrings.NoDataToDisplay, note.Text)
+        form.Close()
+    End Sub
+
+    ''' <summary>A control or field of the form that the designer declares Friend.</summary>
+    Private Shared Function Part(form As Form, name As String) As Object
+        Const Any = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
+        Dim p = form.GetType().GetProperty(name, Any)
+        Return If(p IsNot Nothing, p.GetValue(form), form.GetType().GetField(name, Any).GetValue(form))
+    End Function
+
+    Private Shared Sub UsersDetails()
+        Report(Forms.frmMDI.RadMenuItemUsersDetailsReport, Forms.frmUsersDetailsReport, "3", General.ReportType_Enum.UsersDetailsReport)
+    End Sub
+
+    <Fact>
+    Public Sub UsersDetailsReportListsTheAccount()
+        UsersDetails()
+        Assert.False(Forms.frmUsersDetailsReport.Visible)
+        Assert.True(Forms.FrmReports.dgrdReport.Rows.Count > 0)
+    End Sub
+
+    <Fact>
+    Public Sub MoneyTransactionsReportListsTheSeededDeposit()
+        UsersDetails()
+        Report(Forms.frmMDI.RadMenuItemMoneyTransactionsReport, Forms.frmMoneyTransactionsReport, "3", General.ReportType_Enum.MoneyTransactionReport)
+        Assert.True(Forms.FrmReports.dgrdReport.Rows.Count > 0)
+    End Sub
+
+    <Fact>
+    Public Sub FinancialStandingReportsAreBuilt()
+        UsersDetails()
+        Report(Forms.frmMDI.RadMenuItemDetailedFinancialStanding, Forms.frmFinancialStandingsReport, "3", General.ReportType_Enum.FinancialStandingsReport)
+        Assert.True(Forms.FrmReports.dgrdReport.Rows.Count > 0)
+        Report(Forms.frmMDI.RadMenuItemFinancialStandingHistory, Forms.frmFinancialStandingsHistoryReport, "3", General.ReportType_Enum.FinancialStandingsHistoryReport)
+    End Sub
+
+    <Fact>
+    Public Sub LoginJournalCashCreditAndMarketOrderReportsAreBuilt()
+        UsersDetails()
+        Report(Forms.frmMDI.RadMenuItemLoginHistoryReport, Forms.frmLoginHistoryReport, "3", General.ReportType_Enum.LoginHistoryReport)
+        Report(Forms.frmMDI.RadMenuItemJournalReport, Forms.frmJournalReport, "3", General.ReportType_Enum.JournalReport)
+        Report(Forms.frmMDI.RadMenuItemCashRequestsReport, Forms.frmCashRequestsReport, "3", General.ReportType_Enum.CashRequestsReport)
+        Report(Forms.frmMDI.RadMenuItemCreditLoansReport, Forms.frmCreditLoansReport, "3", General.ReportType_Enum.CreditLoansReport)
+        Report(Forms.frmMDI.RadMenuItemOpenMarketHistory, Forms.frmMarketOrderHistoryReport, "3", General.ReportType_Enum.OpenMarketHistoryReport)
+    End Sub
+
+    <Fact>
+    Public Sub ReportWithoutAccountAsksForOne()
+        Forms.frmMDI.RadMenuItemUsersDetailsReport.PerformClick()
+        Dim form = Forms.frmUsersDetailsReport
+        form.ReportDropDownObj.usersList.Clear()
+        form.btnRequestReport.PerformClick()
+        Assert.Equal(Global.CyteTro.My.Resources.GeneralStrings.SelectUserFromNavigator, form.lblNote.Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ReportGridIsExportedToEachFormat()
+        UsersDetails()
+        Dim folder = IO.Path.Combine(mGeneral.commonAppDataFolder, "exports")
+        Dim items = {Forms.FrmReports.RadMenuItemExportXLSX, Forms.FrmReports.RadMenuItemExportPDF, Forms.FrmReports.RadMenuItemExportCSV, Forms.FrmReports.RadMenuItemExportTXT}
+        For Each kind In {"Xlsx", "Pdf", "Csv", "Txt"}
+            Dim since = Date.Now.AddSeconds(-1)
+            items(Array.IndexOf({"Xlsx", "Pdf", "Csv", "Txt"}, kind)).PerformClick()
+            Assert.True(AccountJobsTests.Until(Function() IO.Directory.Exists(folder) AndAlso IO.Directory.GetFiles(folder, "dgrdReport*." & kind).Any(Function(f) IO.File.GetLastWriteTime(f) >= since)), kind)
+        Next
+        Dim csv = IO.Directory.GetFiles(folder, "dgrdReport*.Csv").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).Last()
+        Assert.True(New IO.FileInfo(csv).Length > 0)
+    End Sub
+
+End Class
