@@ -83,4 +83,110 @@ Public Class AccountJobsTests
         units.Close()
     End Sub
 
+    ''' <summary>Selects the account's node in the navigator and clicks the menu item, as its context menu does.</summary>
+    Private Shared Sub OnAccount(id As String, item As Telerik.WinControls.UI.RadMenuItem)
+        Dim tree = Forms.frmNavigator.TreeViewAccounts
+        Assert.True(Until(Function() tree.GetNodeByName(id) IsNot Nothing))
+        tree.SelectedNode = tree.GetNodeByName(id)
+        item.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub MoneyTransactionsOfEachTypeAreSent()
+        For Each kind In {"Deposit", "Withdraw", "CreditIn", "CreditOut"}
+            OnAccount("4", Forms.frmNavigator.MenuItemMoneyTransactions)
+            ' A form that closed is made anew.
+            Dim money = Forms.frmMoneyTransactions
+            Assert.True(money.Visible, kind)
+            Dim opt As Telerik.WinControls.UI.RadRadioButton = money.GetType().GetProperty("opt" & kind, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(money)
+            opt.IsChecked = True
+            ' An empty amount can't be sent.
+            money.txtAmount.Text = ""
+            Assert.False(money.btnAdd.Enabled)
+            money.txtAmount.Text = "7"
+            money.btnAdd.PerformClick()
+            ' The form closes once the server has booked it.
+            Assert.True(Until(Function() Not money.Visible), kind & ": " & money.lblNote.Text)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub MoneyIsTransferredUntilThereIsNotEnough()
+        OnAccount("3", Forms.frmNavigator.MenuItemTransferMoneyFrom)
+        Dim transfer = Forms.frmTransferMoney
+        Assert.True(transfer.Visible)
+        transfer.optBalance.IsChecked = True
+        transfer.txtReceiverAccId.Text = "100004"
+        transfer.txtSecondPassword.Text = "1003"
+        transfer.txtAmount.Text = "3"
+        transfer.btnAdd.PerformClick()
+        Assert.True(Until(Function() transfer.lblNote.Text = "Money Transferred Successfully."), transfer.lblNote.Text)
+        transfer.txtAmount.Text = "999999999"
+        transfer.btnAdd.PerformClick()
+        Assert.True(Until(Function() transfer.lblNote.Text = "Not enough money."), transfer.lblNote.Text)
+        transfer.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FinancialStandingsAreReset()
+        Answer("Yes")
+        OnAccount("5", Forms.frmNavigator.RadMenuItemResetFinancialStandings)
+        Assert.True(Until(Function() Forms.frmMDI.lblNote.Text = Global.CyteTro.My.Resources.GeneralStrings.ResettingFinancialStandingValues), Forms.frmMDI.lblNote.Text)
+    End Sub
+
+    <Fact>
+    Public Sub HistoryIsHiddenAndShownAgain()
+        Dim history = Forms.frmShowHideHistory
+        For Each show In {False, True}
+            OnAccount("4", Forms.frmNavigator.RadMenuItemHideHistory)
+            Assert.True(history.Visible)
+            history.chkFromBeginning.Checked = True
+            history.chkTilNow.Checked = True
+            If show Then history.optShow.IsChecked = True Else history.optHide.IsChecked = True
+            history.lblNote.Text = ""
+            history.btnSubmit.PerformClick()
+            Assert.True(Until(Function() history.lblNote.Text = "History Records Visibility Updated Successfully."), history.lblNote.Text)
+        Next
+        history.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnnounceNoteAndMailAreSentAndAskForTheirFields()
+        OnAccount("4", Forms.frmNavigator.MenuItemClientOfficeAnnounceNote)
+        Dim note = Forms.frmAnnounceNote
+        note.txtSubject.Text = "Notice"
+        note.txtBody.Text = ""
+        Assert.False(note.btnAnnounce.Enabled)
+        note.txtBody.Text = "Markets close early today."
+        note.btnAnnounce.PerformClick()
+        Assert.True(Until(Function() note.lblNote.Text = "Announce Note Sent Successfully."), note.lblNote.Text)
+        note.Close()
+
+        Forms.frmMDI.btnElementSendMail.PerformClick()
+        Dim mail = Forms.frmMailEditor
+        mail.txtUsernames.Text = ""
+        mail.btnSend.PerformClick()
+        Assert.Equal(Global.CyteTro.My.Resources.GeneralStrings.PleaseEnterUsernames, mail.lblNote.Text)
+        mail.txtUsernames.Text = "client2"
+        mail.txtSubject.Text = "Statement"
+        mail.btnSend.PerformClick()
+        Assert.True(Until(Function() mail.lblNote.Text = "Mail Sent Successfully"), mail.lblNote.Text)
+        mail.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PolicyIsOverriddenOnTheSubtree()
+        Forms.frmMDI.lblNote.Text = ""
+        Answer("Yes")
+        OnAccount("2", Forms.frmNavigator.RadMenuItemOverrideDealerGenericPolicy)
+        Assert.True(Until(Function() Forms.frmMDI.lblNote.Text = "Override Policy Done Successfully."), Forms.frmMDI.lblNote.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AccountNumberIsCopied()
+        OnAccount("3", Forms.frmNavigator.RadMenuItemCopyAccount)
+        Assert.Equal($"{Global.CyteTro.My.Resources.GeneralStrings.Account} 100003 {Global.CyteTro.My.Resources.GeneralStrings.CopiedToTheClipboard}", Forms.frmMDI.lblNote.Text)
+        Assert.Equal("100003", Clipboard.GetText())
+    End Sub
+
 End Class
