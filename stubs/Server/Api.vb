@@ -37,8 +37,8 @@ PUT L/resend/verify/email/* ok - r pub
 GET A/currencyType list currencyTypes m
 POST A/client/generic/policy add cgp r t=23
 PUT A/client/generic/policy set cgp r t=24
-DELETE A/client/generic/policy/{id}/1 del cgp r t=25
-DELETE A/client/generic/policy/{id}/3 del dgp r t=25
+DELETE A/client/generic/policy/{id}/1 del cgp r t=25 s=userTypeId:1
+DELETE A/client/generic/policy/{id}/3 del dgp r t=25 s=userTypeId:3
 PUT A/client/generic/policy/override/{id} override users r by=genericPolicyId w=userType:1|2 t=3:4
 POST A/dealer/generic/policy add dgp r t=28
 PUT A/dealer/generic/policy set dgp r t=29
@@ -65,8 +65,8 @@ POST A/client/currency/policy add ccp r t=20 as=ClientCurrecnyPolicyId
 PUT A/client/currency/policy set ccp r t=21 by=policyIds
 PUT A/client/currency/policy/transfer move ccp r t=74 by=policyId to=toParentID
 PUT A/client/currency/policy/override/{id} override users r by=currencyPolicyId w=userType:1|2 t=3:4
-DELETE A/client/currency/policy/{id}/1 del ccp r t=22
-DELETE A/client/currency/policy/{id}/3 del dcp r t=22
+DELETE A/client/currency/policy/{id}/1 del ccp r t=22 s=userTypeId:1
+DELETE A/client/currency/policy/{id}/3 del dcp r t=22 s=userTypeId:3
 GET A/roboDealerPolicy list robo m
 GET A/roboDealerPolicy/{id} sub robo m
 POST A/roboDealerPolicy add robo r t=54 as=RoboDealerPolicyId
@@ -174,7 +174,7 @@ POST T/client/trading/close/market close positions m t=42
 POST T/client/trading/close/market/hedge hedge positions m t=43
 DELETE T/trading/deleteCloseMarket delclosed closed m t=40 by=ticketIDs
 DELETE T/trading del positions m t=37 by=ticketIDs
-PUT T/trading/update/new/market set positions r t=36 by=ticketId
+PUT T/trading/update/new/market posset positions r t=36
 PUT T/trading/update/close/market set closed r t=39 by=closeTicketId
 PUT T/trading/transfer/position transpos positions m t=36
 POST T/entryOrder add orders m t=47
@@ -251,7 +251,11 @@ GET F/report/finance/margin/call margin - m"
     Private Function Run(q As Q) As JToken
         Select Case q.Act
             Case "list" : Return New JArray(Filter(q, Store.Coll(q.Coll)).Select(Function(x) x.DeepClone()))
-            Case "get" : Return Item(q.Coll, q.Ids.FirstOrDefault()).DeepClone()
+            Case "get"
+                Dim x = Item(q.Coll, q.Ids.FirstOrDefault()).DeepClone()
+                If q.Coll = "users" Then x("currenciesPolicyId") = x("currencyPolicyId")
+                If q.Coll = "users" AndAlso Store.N(x, "userType") >= 3 Then x("dealerCurrencyPolicy") = x("currencyPolicyId") : x("dealerGenericPolicy") = x("genericPolicyId")
+                Return x
             Case "sub" : Return If(Item(q.Coll, q.Ids.FirstOrDefault()).Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray)?.Value.DeepClone(), New JArray)
             Case "add" : Return Add(q, Rows(q.Body))
             Case "set" : Return [Set](q)
@@ -267,7 +271,7 @@ GET F/report/finance/margin/call margin - m"
         If TypeOf body Is JArray Then Return body.OfType(Of JObject).ToList()
         Dim o = TryCast(body, JObject)
         If o Is Nothing Then Return New List(Of JObject)
-        Dim list = o.Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray AndAlso p.Value.FirstOrDefault()?.Type = JTokenType.Object)
+        Dim list = o.Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray AndAlso TypeOf p.Value.FirstOrDefault() Is JObject)
         Return If(list IsNot Nothing, list.Value.OfType(Of JObject).ToList(), New List(Of JObject) From {o})
     End Function
 
@@ -285,7 +289,7 @@ GET F/report/finance/margin/call margin - m"
             r.AddRange(Nums(q.Query(k)))
         Next
         If r.Count > 0 OrElse body Is Nothing Then Return r
-        If TypeOf body Is JArray AndAlso body.FirstOrDefault()?.Type <> JTokenType.Object Then Return Nums(body)
+        If TypeOf body Is JArray AndAlso TypeOf body.FirstOrDefault() IsNot JObject Then Return Nums(body)
         For Each name In {q.O("by"), Store.Key(q.Coll)}
             If Store.G(body, name) IsNot Nothing Then Return Nums(Store.G(body, name))
         Next
@@ -317,7 +321,16 @@ GET F/report/finance/margin/call margin - m"
             Dim f = q.O("w").Split(":"c), neg = f(1).StartsWith("!"), vals = f(1).TrimStart("!"c).Split("|"c)
             r = r.Where(Function(x) vals.Contains(Store.S(x, f(0))) <> neg)
         End If
-        Return r.ToList()
+        Return r.Where(Function(x) InRange(q, x)).ToList()
+    End Function
+
+    ''' <summary>A report's rows between its fromDate and toDate, by the row's own date.</summary>
+    Public Function InRange(q As Q, x As JObject) As Boolean
+        Dim field = {"trxDate", "requestDate", "closeDate", "posDate", "orderDate", "loginDate", "dateTime", "createdDate"}.FirstOrDefault(Function(f) Store.G(x, f) IsNot Nothing)
+        Dim d, bound As Date
+        If q.Query Is Nothing OrElse field Is Nothing OrElse Not Date.TryParse(Store.S(x, field), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return True
+        If Date.TryParse(q.Query("fromDate"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, bound) AndAlso d < bound Then Return False
+        Return Not (Date.TryParse(q.Query("toDate"), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, bound) AndAlso d > bound)
     End Function
 
     ''' <summary>A change, as the program's reflection handlers read it, on both the dealers' and the clients' channels.</summary>
@@ -326,6 +339,8 @@ GET F/report/finance/margin/call margin - m"
         If token = "" Then Return
         Dim t = token.Split(":"c)
         Dim affected = If(q.Coll <> "users" AndAlso Store.G(item, "userId") IsNot Nothing, Store.G(item, "userId"), If(Store.G(item, Store.Key(q.Coll)), Store.G(item, "userId")))
+        ' A new account is announced to the account it was created under (the creating dealer for a root account), which the program already knows.
+        If q.Coll = "users" AndAlso q.Act = "add" Then affected = If(Store.N(item, "parentId") = Store.N(item, "id"), If(q.User?("id"), affected), item("parentId"))
         Dim message As New JObject From {{"FUNCTION_TOKEN", CInt(If(t.Length > 1 AndAlso Store.N(item, "userType") >= 3, t(1), t(0)))}, {"AFFECTED_ID", affected}, {"success", True}, {"timestamp", Now.ToString("s")}, {"data", Clean(item.DeepClone())}}
         Program.Publish("dealers_reflection", message)
         Program.Publish("clients_reflection", message)
@@ -359,6 +374,7 @@ GET F/report/finance/margin/call margin - m"
         For Each row In rows
             Dim x As New JObject From {{Store.Key(q.Coll), Store.NewId()}, {"createdBy", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}}
             Store.Merge(x, row, q.Coll, Store.Key(q.Coll))
+            If q.Coll = "cash" OrElse q.Coll = "loans" Then x("requestDate") = x("createdDate")
             Trading.Hook(q, x, row)
             Stamp(q, x)
             Store.Coll(q.Coll).Add(x)
@@ -406,6 +422,7 @@ GET F/report/finance/margin/call margin - m"
             x.Remove()
             Trading.Hook(q, x, Nothing)
             Journal(q, 3, x)
+            Stamp(q, x)
             Reflect(q, x)
         Next
         Return If(q.Shape = "r", Nothing, failed)
@@ -431,7 +448,7 @@ GET F/report/finance/margin/call margin - m"
             Return Reply(q, x)
         End If
         Journal(q, 2, x)
-        Reflect(q, x)
+        Reflect(q, If(q.Act = "move", New JObject(x) From {{"newParentId", x("parentId")}}, x))
         Return Reply(q, x)
     End Function
 End Module

@@ -32,6 +32,8 @@ Public Module Trading
             Case "twofa"
                 q.User("secretCode") = New Random().Next(100000, 999999).ToString()
                 q.User("pending2FA") = q.Query("twoFactorAuthenticationEnabled")
+                ' Turning it off needs no code: only turning it on waits for the enabled2FA check.
+                If S(q.User, "pending2FA").ToLower() = "false" Then q.User("twoFactorAuthenticationEnabled") = False
                 Return New JObject From {{"secretCode", q.User("secretCode")}, {"qrCodeImage", ""}}
             Case "twofaok"
                 If q.Query("code") <> S(q.User, "secretCode") Then Throw New Fail("Invalid code.")
@@ -83,7 +85,7 @@ Public Module Trading
             Case "closesum"
                 Return New JArray(Mine(q, "closed").Select(Function(c) New JObject From {{"posTypeId", c("posType")}, {"closeAmount", c("closeAmount")}, {"posPrice", c("openPrice")},
                     {"closePrice", c("closePrice")}, {"closeCommission", c("closeCommission")}, {"posCurrencyId", c("currencyId")}, {"closeForId", c("userId")}, {"closeProfit", c("closeProfit")}, {"closeRefCurrencyPrice", 1}}))
-            Case "openpos" : Return New JArray(Open(q.Users).Select(Function(p) p.DeepClone()))
+            Case "openpos" : Return New JArray(Open(q.Users).Where(Function(p) Api.InRange(q, p)).Select(Function(p) p.DeepClone()))
             Case "open" : Return OpenPositions(q)
             Case "close", "hedge", "settle"
                 Dim res As New JArray
@@ -114,13 +116,24 @@ Public Module Trading
                     Api.Reflect(q, c)
                 Next
                 Return New JArray
+            Case "posset"
+                Dim p = Item("positions", CLng(N(q.Body, "ticketId"))), was = p.DeepClone()
+                Store.Merge(p, q.Body, "positions", "ticketId")
+                Log(q, p, 2, 1, Left(p), N(p, "posPrice"))
+                Dim r As New JObject From {{"ticketId", p("ticketID")}, {"posCurrencyId", p("posCurrencyId")}, {"userId", p("userId")}}
+                For Each f In {"PosDate=posDate", "PosAmount=posAmount", "PosPrice=posPrice", "PosType=posType", "PosComment=posComment", "PosOpenCommission=openCommission"}.Select(Function(x) x.Split("="c))
+                    r("old" & f(0)) = was(f(1)) : r("new" & f(0)) = p(f(1))
+                Next
+                Api.Reflect(q, r)
+                Return p
             Case "transpos"
                 For Each r In Api.Rows(q.Body)
                     Dim p = Item("positions", CLng(N(r, "ticketId"))), [to] = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "accountId") = N(r, "receiverAccountId"))
                     If [to] Is Nothing Then Throw New Fail("Receiver account not found.", 404)
-                    p("userId") = [to]("id")
-                    Log(q, p, 2, 1, Left(p), N(p, "posPrice"))
-                    Api.Reflect(q, p)
+                    Dim amount = If(N(r, "trxAmount") > 0, N(r, "trxAmount"), Left(p))
+                    Close(New Q With {.User = q.User, .Coll = q.Coll, .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, amount, N(p, "posPrice"), S(r, "trxComment"))
+                    OpenPositions(New Q With {.User = q.User, .Coll = q.Coll, .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {{"userId", [to]("id")},
+                        {"posCurrencyId", p("posCurrencyId")}, {"posType", p("posType")}, {"posAmount", amount}, {"posPrice", p("posPrice")}, {"posComment", S(r, "trxComment")}})})
                 Next
                 Return New JArray
             Case "fin" : Return Fin(Item("users", q.Users(0)))
@@ -163,11 +176,16 @@ Public Module Trading
         Select Case q.Coll & "." & q.Act
             Case "users.add"
                 x("userId") = x("id")
-                If G(x, "accountId") Is Nothing OrElse N(x, "accountId") = 0 Then x("accountId") = 100000 + CLng(N(x, "id"))
+                If N(x, "accountId") <= 0 Then x("accountId") = 100000 + CLng(N(x, "id"))
                 If G(x, "userType") Is Nothing Then x("userType") = 1
                 If G(x, "genericPolicyId") Is Nothing Then x("genericPolicyId") = Coll(If(N(x, "userType") > 2, "dgp", "cgp")).First()("id")
                 If G(x, "currencyPolicyId") Is Nothing Then x("currencyPolicyId") = Coll(If(N(x, "userType") > 2, "dcp", "ccp")).First()("id")
                 If N(x, "parentId") = 0 Then x("parentId") = If(q.User?("id"), Seed("broker")("DemoParentUserID"))
+                Dim dealer = Store.Find("users", CLng(N(x, "parentId")))
+                If N(x, "userType") <= 2 AndAlso N(dealer, "userType") >= 3 Then
+                    x("parentId") = x("id")
+                    dealer("clientTreeUserIdNode") = New JArray(If(G(dealer, "clientTreeUserIdNode"), New JArray).Concat({x("id")}))
+                End If
             Case "dcp.add", "ccp.add", "robo.add", "copier.add", "agent.add"
                 Dim model = If(Store.Find(q.Coll, CLng(N(row, "defaultPolicyId"))), Coll(q.Coll).OfType(Of JObject).FirstOrDefault())
                 Dim details = model?.Properties().FirstOrDefault(Function(p) TypeOf p.Value Is JArray)
@@ -176,11 +194,19 @@ Public Module Trading
                 Dim p = Store.Find("positions", CLng(N(x, "posTicketID")))
                 If p IsNot Nothing Then x("userId") = p("userId") : x("orderCurrencyId") = p("posCurrencyId") : x("buySell") = p("posType")
                 x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId")
+            Case "orders.del" : x("orderHitDate") = Now.ToString("s")
+            Case "alerts.add", "falerts.add" : If G(x, "enable") Is Nothing Then x("enable") = True
+            Case "cash.add", "loans.add" : x("requestDate") = Now.ToString("s")
             Case "closed.set"
                 Dim p = Item("positions", CLng(N(x, "openTicketId")))
                 x("closeProfit") = Profit(p, N(x, "closePrice"), N(x, "closeAmount"))
             Case "positions.del" : Log(q, x, 3, 1, Left(x), N(x, "posPrice"))
-            Case "money.set", "money.del" : History(x, 3, x("userId"), N(x, "trxAmount"), 0, S(x, "trxComment"))
+            Case "money.set", "money.del"
+                Dim h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(r) N(r, "historyType") = 3 AndAlso N(r, "id") = N(x, "trxId"))
+                If h Is Nothing Then Return
+                x("trxPrevousAmount") = h("amount")
+                If q.Act = "del" Then h.Remove() : Return
+                h("amount") = x("trxAmount") : h("comment") = x("trxComment") : h("type") = TrxName(x)
         End Select
     End Sub
 
@@ -191,7 +217,7 @@ Public Module Trading
             If amount = 0 OrElse type < 1 OrElse type > 5 Then Throw New Fail("Invalid amount or type.")
             Dim f = Fin(u)
             If (type = 2 AndAlso amount > N(f, "balance")) OrElse (type = 4 AndAlso amount > N(f, "credit")) Then Throw New Fail("Not enough money.")
-            Dim t As New JObject From {{"trxId", NewId()}, {"userId", userId}, {"trxType", type}, {"trxAmount", amount}, {"trxComment", comment}, {"trxDate", Now.ToString("s")}, {"userCurrencyBidPrice", 1}, {"trxPrevousAmount", N(f, "balance")}}
+            Dim t As New JObject From {{"trxId", NewId()}, {"userId", userId}, {"trxType", type}, {"trxAmount", amount}, {"trxComment", comment}, {"trxDate", Now.ToString("s")}, {"userCurrencyBidPrice", 1}, {"trxPrevousAmount", 0}}
             t("id") = t("trxId") : t("amount") = amount : t("transactionTypeId") = type : t("comment") = comment : t("transactionTime") = t("trxDate")
             Coll("money").Add(t)
             History(t, 3, userId, amount, 0, comment)
@@ -215,7 +241,7 @@ Public Module Trading
                 Dim price = If(manual AndAlso N(r, "posPrice") > 0, N(r, "posPrice"), If(type = 1, N(c, "ask"), N(c, "bid")))
                 Dim p As New JObject From {{"ticketID", NewId()}, {"userId", u("id")}, {"posCurrencyId", c("id")}, {"posType", type}, {"posAmount", amount}, {"openAmount", amount},
                     {"posClosedAmount", 0}, {"closeAmount", 0}, {"posPrice", price}, {"posDate", If(manual AndAlso S(r, "posDate") <> "", S(r, "posDate"), Now.ToString("s"))},
-                    {"posComment", S(r, "posComment")}, {"openCommission", N(r, "posOpenCommission")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1},
+                    {"posComment", S(r, "posComment")}, {"openCommission", Math.Max(0, N(r, "posOpenCommission"))}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1},
                     {"currencyName", c("name")}, {"contractSize", c("contractSize")}, {"directCalculation", c("directCalculation")}, {"methodType", If(manual, "Manual", "Market")}}
                 Coll("positions").Add(p)
                 History(p, 1, u("id"), amount, price, S(r, "posComment"))
@@ -303,11 +329,17 @@ Public Module Trading
     End Function
 
     Private Sub History(x As JObject, type As Integer, userId As JToken, amount As Decimal, price As Decimal, comment As String)
-        Coll("history").Add(New JObject From {{"id", NewId()}, {"userId", userId}, {"historyType", type}, {"type", CStr(Choose(type, "Open", "Close", "Money"))}, {"dateTime", Now.ToString("s")},
+        ' A row carries its record's own id (ticket, close ticket or transaction) and type, as the program updates and deletes it by them.
+        Coll("history").Add(New JObject From {{"id", If(x("trxId"), If(x("closeTicketId"), x("ticketID")))}, {"userId", userId}, {"historyType", type},
+            {"type", If(type = 3, TrxName(x), If(N(x, "posType") = 2, "Sell", "Buy"))}, {"dateTime", If(x("trxDate"), Now.ToString("s"))},
             {"amount", amount}, {"openAmount", x("posAmount")}, {"closeAmount", x("closeAmount")}, {"openPositionId", If(x("openTicketId"), x("ticketID"))}, {"openPositionCreatedDate", If(x("posDate"), x("openDate"))},
             {"closeTicketId", x("closeTicketId")}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")}, {"openPrice", If(x("openPrice"), x("posPrice"))},
             {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"comment", comment}, {"commission", 0}, {"method", x("methodType")}})
     End Sub
+
+    Private Function TrxName(t As JObject) As String
+        Return CStr(Choose(CInt(N(t, "trxType")), "Deposit", "Withdrawal", "CreditIn", "CreditOut", "Adjustment"))
+    End Function
 
     ''' <summary>The transactions log (published on its channel): action 1 new, 2 update, 3 delete; kind 1 new position, 2 close, 5 money.</summary>
     Private Sub Log(q As Q, x As JObject, action As Integer, kind As Integer, amount As Decimal, price As Decimal)

@@ -87,6 +87,27 @@ Namespace Telerik.WinControls.UI
         Public Property ThemeName As String = ""
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
+        ''' <summary>On a modal form the Click handlers run first and may set the form's DialogResult;
+        ''' the button's own DialogResult closes the form only when they set none (Mono would close
+        ''' it with the button's result before the handlers run).</summary>
+        Protected Overrides Sub OnClick(e As EventArgs)
+            Dim form = FindForm()
+            If DialogResult = DialogResult.None OrElse form Is Nothing OrElse Not form.Modal Then
+                MyBase.OnClick(e)
+                Return
+            End If
+            Dim result = DialogResult, handled = False
+            Dim closing As FormClosingEventHandler = Sub() handled = True
+            AddHandler form.FormClosing, closing
+            DialogResult = DialogResult.None
+            Try
+                MyBase.OnClick(e)
+            Finally
+                DialogResult = result
+                RemoveHandler form.FormClosing, closing
+            End Try
+            If Not handled Then form.DialogResult = result
+        End Sub
     End Class
 
     Partial Public Class RadTextBox
@@ -195,7 +216,7 @@ Namespace Telerik.WinControls.UI
         Public Property ThemeName As String = ""
         Public Event ValueChanging As ValueChangingEventHandler
         Private lastValue As Decimal
-        Private reading As Boolean
+        Private reading, settingText As Boolean
         Private Function Allowed(newValue As Decimal, oldValue As Decimal) As Boolean
             Dim e As New ValueChangingEventArgs(newValue, oldValue)
             RaiseEvent ValueChanging(Me, e)
@@ -222,6 +243,19 @@ Namespace Telerik.WinControls.UI
             reading = False
             MyBase.OnValueChanged(e)
         End Sub
+        ''' <summary>Text set by the program is taken as the value, before the control is shown too.</summary>
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(value As String)
+                Dim v As Decimal
+                If settingText OrElse Not Decimal.TryParse(value, v) OrElse v = Me.Value Then MyBase.Text = value : Return
+                settingText = True
+                Me.Value = Math.Max(Minimum, Math.Min(Maximum, v))
+                settingText = False
+            End Set
+        End Property
     End Class
 
     Partial Public Class ToggleSwitchElement

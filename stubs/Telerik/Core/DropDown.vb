@@ -260,6 +260,7 @@ Namespace Telerik.WinControls.UI
         Private Shared Function SameValue(a As Object, b As Object) As Boolean
             If a Is Nothing OrElse b Is Nothing Then Return a Is b
             If a.Equals(b) Then Return True
+            If TypeOf a Is [Enum] AndAlso TypeOf b Is String AndAlso IsNumeric(b) Then Return Convert.ToDecimal(a) = CDec(b)
             If TypeOf a Is IConvertible AndAlso TypeOf b Is IConvertible AndAlso IsNumeric(a) AndAlso IsNumeric(b) AndAlso Not TypeOf a Is String AndAlso Not TypeOf b Is String Then
                 Return Convert.ToDecimal(a) = Convert.ToDecimal(b)
             End If
@@ -353,9 +354,16 @@ Namespace Telerik.WinControls.UI
             If index >= 0 AndAlso index < MyBase.Items.Count Then RefreshItem(index)
         End Sub
 
+        ''' <summary>A pick by the user or the code raises SelectedIndexChanged, then TextChanged when the shown text moves (Mono's ComboBox raises no TextChanged for a pick).</summary>
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             RaiseEvent SelectedIndexChanged(Me, New PositionChangedEventArgs(SelectedIndex))
+            If Text <> _raisedText Then OnTextChanged(EventArgs.Empty)
+        End Sub
+        Private _raisedText As String = ""
+        Protected Overrides Sub OnTextChanged(e As EventArgs)
+            _raisedText = Text
+            MyBase.OnTextChanged(e)
         End Sub
         Protected Overrides Sub OnMouseEnter(e As EventArgs)
             MyBase.OnMouseEnter(e)
