@@ -260,7 +260,7 @@ Namespace Telerik.WinControls.UI
         Private Shared Function SameValue(a As Object, b As Object) As Boolean
             If a Is Nothing OrElse b Is Nothing Then Return a Is b
             If a.Equals(b) Then Return True
-            If TypeOf a Is IConvertible AndAlso TypeOf b Is IConvertible AndAlso IsNumeric(a) AndAlso IsNumeric(b) AndAlso Not TypeOf a Is String AndAlso Not TypeOf b Is String Then
+            If TypeOf a Is IConvertible AndAlso TypeOf b Is IConvertible AndAlso IsNumeric(a) AndAlso IsNumeric(b) AndAlso Not (TypeOf a Is String AndAlso TypeOf b Is String) Then
                 Return Convert.ToDecimal(a) = Convert.ToDecimal(b)
             End If
             Return False
