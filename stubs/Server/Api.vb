@@ -321,11 +321,11 @@ GET F/report/finance/margin/call margin - m"
     End Function
 
     ''' <summary>A change, as the program's reflection handlers read it, on both the dealers' and the clients' channels.</summary>
-    Public Sub Reflect(q As Q, item As JObject, Optional token As String = Nothing)
+    Public Sub Reflect(q As Q, item As JObject, Optional token As String = Nothing, Optional affected As JToken = Nothing)
         token = If(token, q.O("t"))
         If token = "" Then Return
         Dim t = token.Split(":"c)
-        Dim affected = If(q.Coll <> "users" AndAlso Store.G(item, "userId") IsNot Nothing, Store.G(item, "userId"), If(Store.G(item, Store.Key(q.Coll)), Store.G(item, "userId")))
+        affected = If(affected, If(q.Coll <> "users" AndAlso Store.G(item, "userId") IsNot Nothing, Store.G(item, "userId"), If(Store.G(item, Store.Key(q.Coll)), Store.G(item, "userId"))))
         Dim message As New JObject From {{"FUNCTION_TOKEN", CInt(If(t.Length > 1 AndAlso Store.N(item, "userType") >= 3, t(1), t(0)))}, {"AFFECTED_ID", affected}, {"success", True}, {"timestamp", Now.ToString("s")}, {"data", Clean(item.DeepClone())}}
         Program.Publish("dealers_reflection", message)
         Program.Publish("clients_reflection", message)
@@ -421,7 +421,11 @@ GET F/report/finance/margin/call margin - m"
         ElseIf q.Act = "copy" Then
             x = Item(q.Coll, q.Ids(0)).DeepClone()
             x(Store.Key(q.Coll)) = Store.NewId()
+            x("copiedCurrencyId") = q.Ids(0)
             Store.Coll(q.Coll).Add(x)
+            Journal(q, 1, x)
+            Reflect(q, x, affected:=q.Ids(0))
+            Return Reply(q, x)
         Else
             x = Item("users", q.Ids(0))
             Dim under = Store.Under(q.Ids(0))
