@@ -270,7 +270,7 @@ Namespace Telerik.WinControls.UI
                 For Each o In list
                     Dim item As ListViewDataItem = Nothing
                     If Not old.TryGetValue(o, item) Then item = New ListViewDataItem() With {.DataBoundItem = o}
-                    item.Text = CStr(If(Member(o, DisplayMember), ""))
+                    item.Text = Convert.ToString(Member(o, DisplayMember))
                     item.Value = Member(o, ValueMember)
                     Items.Add(item)
                 Next
