@@ -58,7 +58,7 @@ Namespace Telerik.WinControls.UI
         Private ReadOnly cellCache As New Dictionary(Of Long, GridCellElement)
         Private ReadOnly rowCache As New Dictionary(Of Integer, GridRowElement)
         Private _currentRow As GridViewRowInfo, _currentColumn As GridViewColumn
-        Private updateLevel As Integer, syncPending, syncing, cellChanged As Boolean
+        Private updateLevel As Integer, syncPending, syncing, cellChanged, formatting As Boolean
         Private _chooser As GridViewColumnChooser, _autoSizeRows As Boolean
         Private editor As BaseInputEditor, editorControl As Control, editCell, editRedirect As GridViewCellInfo, beginning As Boolean
         Private dragRow As GridViewRowInfo, dragStart As Point, dragging As Boolean
@@ -378,7 +378,9 @@ Namespace Telerik.WinControls.UI
         End Sub
 
         Friend Sub RequestSync()
-            If updateLevel > 0 OrElse syncPending OrElse Not IsHandleCreated Then Return
+            ' A bound value that a CellFormatting handler sets shows at the next sync, rather than
+            ' repainting the grid from its own painting without end.
+            If updateLevel > 0 OrElse syncPending OrElse formatting OrElse Not IsHandleCreated Then Return
             syncPending = True
             Try
                 BeginInvoke(New MethodInvoker(AddressOf SyncNow))
@@ -579,7 +581,12 @@ Namespace Telerik.WinControls.UI
             ElseIf IsDataRow(r) Then
                 If e.ColumnIndex = 0 Then RaiseEvent RowFormatting(Me, New RowFormattingEventArgs(el.RowElement))
                 ApplyLooks(el.RowElement, e.CellStyle)
-                RaiseEvent CellFormatting(el, args)
+                formatting = True
+                Try
+                    RaiseEvent CellFormatting(el, args)
+                Finally
+                    formatting = False
+                End Try
             Else
                 e.CellStyle.Font = New Font(Font, FontStyle.Bold)
                 e.CellStyle.BackColor = If(TypeOf r Is GridViewGroupRowInfo, Color.Gainsboro, Color.WhiteSmoke)
