@@ -6,18 +6,11 @@ Imports Telerik.WinControls.UI
 ''' </summary>
 <Collection("server")>
 Public Class ReportCriteriaTests
-    Implements IDisposable
 
     Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
 
-    ''' <summary>The market watch is hidden meanwhile: its live repaints keep Application.DoEvents (in WaitFor) from returning.</summary>
     Public Sub New()
         Dim session As New SessionTests()
-        Forms.FrmMarketWatch.Hide()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Forms.FrmMarketWatch.Show()
     End Sub
 
     ''' <summary>A manual position for the user, sent as frmManualNewPosition sends it; returns its comment.</summary>
