@@ -229,7 +229,7 @@ Namespace Telerik.WinControls.UI
             End Get
             Set(value As String)
                 Dim v As Decimal
-                If settingText OrElse Not Decimal.TryParse(value, v) OrElse v = Me.Value Then MyBase.Text = value : Return
+                If settingText OrElse Not Decimal.TryParse(value, v) OrElse v = lastValue Then MyBase.Text = value : Return
                 settingText = True
                 Me.Value = Math.Max(Minimum, Math.Min(Maximum, v))
                 settingText = False
