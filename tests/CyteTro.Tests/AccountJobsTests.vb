@@ -189,4 +189,46 @@ Public Class AccountJobsTests
         Assert.Equal("100003", Clipboard.GetText())
     End Sub
 
+    ''' <summary>A new client under the dealer, made from the navigator's New Account item as a dealer makes one.</summary>
+    Private Shared Function NewClient() As User
+        Dim first = "Del" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        OnAccount("2", Forms.frmNavigator.MenuItemNewAccount)
+        Dim form = Forms.frmNewEditClient
+        Assert.True(Until(Function() form.Visible AndAlso form.DropDownCurrencyPolicy.Text <> "" AndAlso form.DropDownRoboPolicy.Text <> "" AndAlso form.DropDownAccountCopierPolicy.Text <> ""))
+        form.txtFirstName.Text = first
+        form.txtUsername.Text = first.ToLower()
+        form.txtPassword.Text = "client1234"
+        form.DropDownCountry.Text = "Jordan"
+        Assert.True(form.btnSubmit.Enabled)
+        form.btnSubmit.PerformClick()
+        Assert.True(Until(Function() mGeneral.usersDictionary.Values.Any(Function(u) u.FirstName = first) AndAlso Forms.frmNavigator.TreeViewAccounts.GetNodeByName(CStr(mGeneral.usersDictionary.Values.First(Function(u) u.FirstName = first).Id)) IsNot Nothing), form.lblNote.Text)
+        Return mGeneral.usersDictionary.Values.First(Function(u) u.FirstName = first)
+    End Function
+
+    <Fact>
+    Public Sub AccountsAreDisconnectedDeletedAndHardDeleted()
+        Dim client = NewClient()
+        Forms.frmMDI.lblNote.Text = ""
+        OnAccount(CStr(client.Id), Forms.frmNavigator.MenuItemClientsDisconnectSession)
+        Assert.False(Until(Function() Forms.frmMDI.lblNote.Text <> ""), Forms.frmMDI.lblNote.Text)
+
+        Answer("Yes")
+        OnAccount(CStr(client.Id), Forms.frmNavigator.MenuItemDeleteAccount)
+        Assert.True(Until(Function() Forms.frmNavigator.TreeViewAccounts.GetNodeByName(CStr(client.Id)) Is Nothing))
+
+        Dim other = NewClient()
+        OnAccount(CStr(other.Id), Forms.frmNavigator.MenuItemHardDeleteAccount)
+        Dim hard = Forms.frmHardDelete
+        Assert.True(hard.Visible)
+        ' The designer declares the button Private.
+        Dim button As Telerik.WinControls.UI.RadButton = GetType(frmHardDelete).GetProperty("btnHardDelete", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(hard)
+        hard.txtPassword.Text = "wrong"
+        Assert.False(button.Enabled)
+        hard.txtPassword.Text = "root1234"
+        Answer("Yes")
+        button.PerformClick()
+        Assert.True(Until(Function() Forms.frmNavigator.TreeViewAccounts.GetNodeByName(CStr(other.Id)) Is Nothing))
+        hard.Close()
+    End Sub
+
 End Class

@@ -27,8 +27,8 @@ Public Class ReportJobsTests
         menuItem.PerformClick()
         Assert.True(form.Visible)
         ' The form starts with the accounts of the last report; a click on one already there takes it off.
-        ' The seeded clients hang under their dealers, and the reports that take clients alone take a
-        ' click only under the clients' root: they get the account from the users details report before.
+        ' The reports that take clients alone take a click only on a node under the clients' root; the
+        ' users details report, asked for before, hands its account on to them wherever its node sits.
         Dim users As List(Of Long) = Part(form, "ReportDropDownObj").usersList
         If Not users.Contains(CLng(account)) Then ClickAccount(account)
         Assert.True(DirectCast(Part(form, "ReportDropDownObj").usersList, List(Of Long)).Contains(CLng(account)))
