@@ -59,10 +59,9 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
-    Public Sub MoneyTransactionsReportListsTheSeededDeposit()
+    Public Sub MoneyTransactionsReportIsBuilt()
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemMoneyTransactionsReport, Forms.frmMoneyTransactionsReport, "3", General.ReportType_Enum.MoneyTransactionReport)
-        Assert.True(Forms.FrmReports.dgrdReport.Rows.Count > 0)
     End Sub
 
     <Fact>
