@@ -103,7 +103,7 @@ Public Class ReportJobsTests
             Assert.True(AccountJobsTests.Until(Function() IO.Directory.Exists(folder) AndAlso IO.Directory.GetFiles(folder, "dgrdReport*." & kind).Any(Function(f) IO.File.GetLastWriteTime(f) >= since)), kind)
         Next
         Dim csv = IO.Directory.GetFiles(folder, "dgrdReport*.Csv").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).Last()
-        Assert.True(New IO.FileInfo(csv).Length > 0)
+        Assert.Contains("client1", IO.File.ReadAllText(csv))
     End Sub
 
 End Class
