@@ -111,6 +111,30 @@ Public Class AccountJobsTests
     End Sub
 
     <Fact>
+    Public Sub MoneyTransactionIsUpdatedFromTheHistory()
+        ' A deposit of its own, then the account selected with a double click as the navigator takes it.
+        OnAccount("4", Forms.frmNavigator.MenuItemMoneyTransactions)
+        Dim money = Forms.frmMoneyTransactions
+        money.optDeposit.IsChecked = True
+        money.txtAmount.Text = "11"
+        money.txtComment.Text = "to update"
+        money.btnAdd.PerformClick()
+        Assert.True(Until(Function() Not money.Visible), money.lblNote.Text)
+        Dim tree = Forms.frmNavigator.TreeViewAccounts
+        tree.GetType().GetMethod("OnNodeMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New TreeNodeMouseClickEventArgs(tree.GetNodeByName("4"), MouseButtons.Left, 2, 0, 0)})
+        Dim history = Forms.frmHistory.dgrdHistory
+        Assert.True(Until(Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso Not mGeneral.isSelectingUser AndAlso history.Rows.Any(Function(r) CStr(r.Cells(frmHistoryColumns.Comment).Value) = "to update")))
+        history.Rows.First(Function(r) CStr(r.Cells(frmHistoryColumns.Comment).Value) = "to update").IsCurrent = True
+        Forms.frmHistory.RadMenuItemUpdateTransaction.PerformClick()
+        money = Forms.frmMoneyTransactions
+        Assert.True(money.Visible)
+        money.txtAmount.Text = "12"
+        money.btnAdd.PerformClick()
+        Assert.True(Until(Function() money.lblNote.Text = "Money Transaction Updated Successfully."), money.lblNote.Text)
+        money.Close()
+    End Sub
+
+    <Fact>
     Public Sub MoneyIsTransferredUntilThereIsNotEnough()
         OnAccount("3", Forms.frmNavigator.MenuItemTransferMoneyFrom)
         Dim transfer = Forms.frmTransferMoney
