@@ -91,10 +91,19 @@ Public Class AccountJobsTests
         item.PerformClick()
     End Sub
 
+    Private Shared ownClient As User
+
+    ''' <summary>An account of these tests' own for the money jobs, so the seeded accounts keep their money.</summary>
+    Private Shared Function OwnAccount() As String
+        If ownClient Is Nothing OrElse Not mGeneral.usersDictionary.ContainsKey(ownClient.Id) Then ownClient = NewClient()
+        Return CStr(ownClient.Id)
+    End Function
+
     <Fact>
     Public Sub MoneyTransactionsOfEachTypeAreSent()
+        Dim account = OwnAccount()
         For Each kind In {"Deposit", "Withdraw", "CreditIn", "CreditOut"}
-            OnAccount("4", Forms.frmNavigator.MenuItemMoneyTransactions)
+            OnAccount(account, Forms.frmNavigator.MenuItemMoneyTransactions)
             ' A form that closed is made anew.
             Dim money = Forms.frmMoneyTransactions
             Assert.True(money.Visible, kind)
@@ -113,7 +122,8 @@ Public Class AccountJobsTests
     <Fact>
     Public Sub MoneyTransactionIsUpdatedFromTheHistory()
         ' A deposit of its own, then the account selected with a double click as the navigator takes it.
-        OnAccount("4", Forms.frmNavigator.MenuItemMoneyTransactions)
+        Dim account = OwnAccount()
+        OnAccount(account, Forms.frmNavigator.MenuItemMoneyTransactions)
         Dim money = Forms.frmMoneyTransactions
         money.optDeposit.IsChecked = True
         money.txtAmount.Text = "11"
@@ -121,9 +131,9 @@ Public Class AccountJobsTests
         money.btnAdd.PerformClick()
         Assert.True(Until(Function() Not money.Visible), money.lblNote.Text)
         Dim tree = Forms.frmNavigator.TreeViewAccounts
-        tree.GetType().GetMethod("OnNodeMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New TreeNodeMouseClickEventArgs(tree.GetNodeByName("4"), MouseButtons.Left, 2, 0, 0)})
+        tree.GetType().GetMethod("OnNodeMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New TreeNodeMouseClickEventArgs(tree.GetNodeByName(account), MouseButtons.Left, 2, 0, 0)})
         Dim history = Forms.frmHistory.dgrdHistory
-        Assert.True(Until(Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso Not mGeneral.isSelectingUser AndAlso history.Rows.Any(Function(r) CStr(r.Cells(frmHistoryColumns.Comment).Value) = "to update")))
+        Assert.True(Until(Function() mGeneral.vSelectedUser?.UserId = CLng(account) AndAlso Not mGeneral.isSelectingUser AndAlso history.Rows.Any(Function(r) CStr(r.Cells(frmHistoryColumns.Comment).Value) = "to update")))
         history.Rows.First(Function(r) CStr(r.Cells(frmHistoryColumns.Comment).Value) = "to update").IsCurrent = True
         Forms.frmHistory.RadMenuItemUpdateTransaction.PerformClick()
         money = Forms.frmMoneyTransactions
@@ -136,11 +146,12 @@ Public Class AccountJobsTests
 
     <Fact>
     Public Sub MoneyIsTransferredUntilThereIsNotEnough()
+        OwnAccount()
         OnAccount("3", Forms.frmNavigator.MenuItemTransferMoneyFrom)
         Dim transfer = Forms.frmTransferMoney
         Assert.True(transfer.Visible)
         transfer.optBalance.IsChecked = True
-        transfer.txtReceiverAccId.Text = "100004"
+        transfer.txtReceiverAccId.Text = CStr(ownClient.AccountId)
         transfer.txtSecondPassword.Text = "1003"
         transfer.txtAmount.Text = "3"
         transfer.btnAdd.PerformClick()
@@ -153,16 +164,18 @@ Public Class AccountJobsTests
 
     <Fact>
     Public Sub FinancialStandingsAreReset()
+        Dim account = OwnAccount()
         Answer("Yes")
-        OnAccount("5", Forms.frmNavigator.RadMenuItemResetFinancialStandings)
+        OnAccount(account, Forms.frmNavigator.RadMenuItemResetFinancialStandings)
         Assert.True(Until(Function() Forms.frmMDI.lblNote.Text = Global.CyteTro.My.Resources.GeneralStrings.ResettingFinancialStandingValues), Forms.frmMDI.lblNote.Text)
     End Sub
 
     <Fact>
     Public Sub HistoryIsHiddenAndShownAgain()
         Dim history = Forms.frmShowHideHistory
+        Dim account = OwnAccount()
         For Each show In {False, True}
-            OnAccount("4", Forms.frmNavigator.RadMenuItemHideHistory)
+            OnAccount(account, Forms.frmNavigator.RadMenuItemHideHistory)
             Assert.True(history.Visible)
             history.chkFromBeginning.Checked = True
             history.chkTilNow.Checked = True
