@@ -91,10 +91,19 @@ Public Class AccountJobsTests
         item.PerformClick()
     End Sub
 
+    Private Shared ownClient As User
+
+    ''' <summary>An account of these tests' own for the money jobs, so the seeded accounts keep their money.</summary>
+    Private Shared Function OwnAccount() As String
+        If ownClient Is Nothing OrElse Not mGeneral.usersDictionary.ContainsKey(ownClient.Id) Then ownClient = NewClient()
+        Return CStr(ownClient.Id)
+    End Function
+
     <Fact>
     Public Sub MoneyTransactionsOfEachTypeAreSent()
+        Dim account = OwnAccount()
         For Each kind In {"Deposit", "Withdraw", "CreditIn", "CreditOut"}
-            OnAccount("4", Forms.frmNavigator.MenuItemMoneyTransactions)
+            OnAccount(account, Forms.frmNavigator.MenuItemMoneyTransactions)
             ' A form that closed is made anew.
             Dim money = Forms.frmMoneyTransactions
             Assert.True(money.Visible, kind)
@@ -111,12 +120,38 @@ Public Class AccountJobsTests
     End Sub
 
     <Fact>
+    Public Sub MoneyTransactionIsUpdatedFromTheHistory()
+        ' A deposit of its own, then the account selected with a double click as the navigator takes it.
+        Dim account = OwnAccount()
+        OnAccount(account, Forms.frmNavigator.MenuItemMoneyTransactions)
+        Dim money = Forms.frmMoneyTransactions
+        money.optDeposit.IsChecked = True
+        money.txtAmount.Text = "11"
+        money.txtComment.Text = "to update"
+        money.btnAdd.PerformClick()
+        Assert.True(Until(Function() Not money.Visible), money.lblNote.Text)
+        Dim tree = Forms.frmNavigator.TreeViewAccounts
+        tree.GetType().GetMethod("OnNodeMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New TreeNodeMouseClickEventArgs(tree.GetNodeByName(account), MouseButtons.Left, 2, 0, 0)})
+        Dim history = Forms.frmHistory.dgrdHistory
+        Assert.True(Until(Function() mGeneral.vSelectedUser?.UserId = CLng(account) AndAlso Not mGeneral.isSelectingUser AndAlso history.Rows.Any(Function(r) CStr(r.Cells(frmHistoryColumns.Comment).Value) = "to update")))
+        history.Rows.First(Function(r) CStr(r.Cells(frmHistoryColumns.Comment).Value) = "to update").IsCurrent = True
+        Forms.frmHistory.RadMenuItemUpdateTransaction.PerformClick()
+        money = Forms.frmMoneyTransactions
+        Assert.True(money.Visible)
+        money.txtAmount.Text = "12"
+        money.btnAdd.PerformClick()
+        Assert.True(Until(Function() money.lblNote.Text = "Money Transaction Updated Successfully."), money.lblNote.Text)
+        money.Close()
+    End Sub
+
+    <Fact>
     Public Sub MoneyIsTransferredUntilThereIsNotEnough()
+        OwnAccount()
         OnAccount("3", Forms.frmNavigator.MenuItemTransferMoneyFrom)
         Dim transfer = Forms.frmTransferMoney
         Assert.True(transfer.Visible)
         transfer.optBalance.IsChecked = True
-        transfer.txtReceiverAccId.Text = "100004"
+        transfer.txtReceiverAccId.Text = CStr(ownClient.AccountId)
         transfer.txtSecondPassword.Text = "1003"
         transfer.txtAmount.Text = "3"
         transfer.btnAdd.PerformClick()
@@ -129,16 +164,18 @@ Public Class AccountJobsTests
 
     <Fact>
     Public Sub FinancialStandingsAreReset()
+        Dim account = OwnAccount()
         Answer("Yes")
-        OnAccount("5", Forms.frmNavigator.RadMenuItemResetFinancialStandings)
+        OnAccount(account, Forms.frmNavigator.RadMenuItemResetFinancialStandings)
         Assert.True(Until(Function() Forms.frmMDI.lblNote.Text = Global.CyteTro.My.Resources.GeneralStrings.ResettingFinancialStandingValues), Forms.frmMDI.lblNote.Text)
     End Sub
 
     <Fact>
     Public Sub HistoryIsHiddenAndShownAgain()
         Dim history = Forms.frmShowHideHistory
+        Dim account = OwnAccount()
         For Each show In {False, True}
-            OnAccount("4", Forms.frmNavigator.RadMenuItemHideHistory)
+            OnAccount(account, Forms.frmNavigator.RadMenuItemHideHistory)
             Assert.True(history.Visible)
             history.chkFromBeginning.Checked = True
             history.chkTilNow.Checked = True
@@ -187,6 +224,48 @@ Public Class AccountJobsTests
         OnAccount("3", Forms.frmNavigator.RadMenuItemCopyAccount)
         Assert.Equal($"{Global.CyteTro.My.Resources.GeneralStrings.Account} 100003 {Global.CyteTro.My.Resources.GeneralStrings.CopiedToTheClipboard}", Forms.frmMDI.lblNote.Text)
         Assert.Equal("100003", Clipboard.GetText())
+    End Sub
+
+    ''' <summary>A new client under the dealer, made from the navigator's New Account item as a dealer makes one.</summary>
+    Private Shared Function NewClient() As User
+        Dim first = "Del" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        OnAccount("2", Forms.frmNavigator.MenuItemNewAccount)
+        Dim form = Forms.frmNewEditClient
+        Assert.True(Until(Function() form.Visible AndAlso form.DropDownCurrencyPolicy.Text <> "" AndAlso form.DropDownRoboPolicy.Text <> "" AndAlso form.DropDownAccountCopierPolicy.Text <> ""))
+        form.txtFirstName.Text = first
+        form.txtUsername.Text = first.ToLower()
+        form.txtPassword.Text = "client1234"
+        form.DropDownCountry.Text = "Jordan"
+        Assert.True(form.btnSubmit.Enabled)
+        form.btnSubmit.PerformClick()
+        Assert.True(Until(Function() mGeneral.usersDictionary.Values.Any(Function(u) u.FirstName = first) AndAlso Forms.frmNavigator.TreeViewAccounts.GetNodeByName(CStr(mGeneral.usersDictionary.Values.First(Function(u) u.FirstName = first).Id)) IsNot Nothing), form.lblNote.Text)
+        Return mGeneral.usersDictionary.Values.First(Function(u) u.FirstName = first)
+    End Function
+
+    <Fact>
+    Public Sub AccountsAreDisconnectedDeletedAndHardDeleted()
+        Dim client = NewClient()
+        Forms.frmMDI.lblNote.Text = ""
+        OnAccount(CStr(client.Id), Forms.frmNavigator.MenuItemClientsDisconnectSession)
+        Assert.False(Until(Function() Forms.frmMDI.lblNote.Text <> ""), Forms.frmMDI.lblNote.Text)
+
+        Answer("Yes")
+        OnAccount(CStr(client.Id), Forms.frmNavigator.MenuItemDeleteAccount)
+        Assert.True(Until(Function() Forms.frmNavigator.TreeViewAccounts.GetNodeByName(CStr(client.Id)) Is Nothing))
+
+        Dim other = NewClient()
+        OnAccount(CStr(other.Id), Forms.frmNavigator.MenuItemHardDeleteAccount)
+        Dim hard = Forms.frmHardDelete
+        Assert.True(hard.Visible)
+        ' The designer declares the button Private.
+        Dim button As Telerik.WinControls.UI.RadButton = GetType(frmHardDelete).GetProperty("btnHardDelete", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(hard)
+        hard.txtPassword.Text = "wrong"
+        Assert.False(button.Enabled)
+        hard.txtPassword.Text = "root1234"
+        Answer("Yes")
+        button.PerformClick()
+        Assert.True(Until(Function() Forms.frmNavigator.TreeViewAccounts.GetNodeByName(CStr(other.Id)) Is Nothing))
+        hard.Close()
     End Sub
 
 End Class

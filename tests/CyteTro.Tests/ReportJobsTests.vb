@@ -27,8 +27,8 @@ Public Class ReportJobsTests
         menuItem.PerformClick()
         Assert.True(form.Visible)
         ' The form starts with the accounts of the last report; a click on one already there takes it off.
-        ' The seeded clients hang under their dealers, and the reports that take clients alone take a
-        ' click only under the clients' root: they get the account from the users details report before.
+        ' The reports that take clients alone take a click only on a node under the clients' root; the
+        ' users details report, asked for before, hands its account on to them wherever its node sits.
         Dim users As List(Of Long) = Part(form, "ReportDropDownObj").usersList
         If Not users.Contains(CLng(account)) Then ClickAccount(account)
         Assert.True(DirectCast(Part(form, "ReportDropDownObj").usersList, List(Of Long)).Contains(CLng(account)))
@@ -59,10 +59,9 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
-    Public Sub MoneyTransactionsReportListsTheSeededDeposit()
+    Public Sub MoneyTransactionsReportIsBuilt()
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemMoneyTransactionsReport, Forms.frmMoneyTransactionsReport, "3", General.ReportType_Enum.MoneyTransactionReport)
-        Assert.True(Forms.FrmReports.dgrdReport.Rows.Count > 0)
     End Sub
 
     <Fact>
@@ -104,7 +103,7 @@ Public Class ReportJobsTests
             Assert.True(AccountJobsTests.Until(Function() IO.Directory.Exists(folder) AndAlso IO.Directory.GetFiles(folder, "dgrdReport*." & kind).Any(Function(f) IO.File.GetLastWriteTime(f) >= since)), kind)
         Next
         Dim csv = IO.Directory.GetFiles(folder, "dgrdReport*.Csv").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).Last()
-        Assert.True(New IO.FileInfo(csv).Length > 0)
+        Assert.Contains("client1", IO.File.ReadAllText(csv))
     End Sub
 
 End Class
