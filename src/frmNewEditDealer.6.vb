@@ -67,6 +67,7 @@ Partial Public Class frmNewEditDealer
         Me.ClientsTree.Clear()
         Me.ClearControls()
         FillGenericPolicies(dealerGenericPolicy)
+        FillCurrencyPolicies(dealerCurrencyPolicy)
         FillDLRGenericPoliciesCanControl()
         FillCLTGenericPoliciesCanControl()
         FillCurrencies(userCurrencyId)
@@ -287,11 +288,10 @@ Partial Public Class frmNewEditDealer
             Task.Run(AddressOf FillDLRGenericPoliciesCanControl),
             Task.Run(AddressOf FillRoboDealerPoliciesCanControl),
             Task.Run(AddressOf FillAccountCopierPoliciesCanControl),
-            Task.Run(AddressOf FillAgentCommissionPoliciesCanControl),
-            Task.Run(Sub() FillCurrencyPolicies(0))
+            Task.Run(AddressOf FillAgentCommissionPoliciesCanControl)
         }
 
-        ' Everything after this point relies on all seven loaders having completed, including the
+        ' Everything after this point relies on all six loaders having completed, including the
         ' checking of existing grants against the list and tree items.
         Await Task.WhenAll(tasks)
 
