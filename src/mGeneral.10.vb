@@ -276,9 +276,9 @@ Partial Module mGeneral
             openedSummaryBindingSource.DataSource = Nothing
         Else
             openedSummaryBindingSource.AllowNew = True
-            ' OrderBy is deferred and runs when the grid reads the source. Every CurrencyId must
-            ' be a key in symbolsDic, or the lookup throws KeyNotFoundException at that point.
-            openedSummaryBindingSource.DataSource = openedSummaryDic.Values.OrderBy(Function(l) symbolsDic(l.CurrencyId).IndexInMarketWatch)
+            ' The ordered rows are taken into a list here, as the binding source can't restart an
+            ' OrderBy. Every CurrencyId must be a key in symbolsDic, or the lookup throws KeyNotFoundException.
+            openedSummaryBindingSource.DataSource = openedSummaryDic.Values.OrderBy(Function(l) symbolsDic(l.CurrencyId).IndexInMarketWatch).ToList()
         End If
 
         frmOpenedSummary.dgrdOpenedSummary.BeginUpdate()
@@ -381,7 +381,7 @@ Partial Module mGeneral
         Else
             closedSummaryBindingSource.AllowNew = True
             ' Rows follow Market Watch order. Every CurrencyId must exist in symbolsDic.
-            closedSummaryBindingSource.DataSource = closedSummaryDic.Values.OrderBy(Function(l) symbolsDic(l.CurrencyId).IndexInMarketWatch)
+            closedSummaryBindingSource.DataSource = closedSummaryDic.Values.OrderBy(Function(l) symbolsDic(l.CurrencyId).IndexInMarketWatch).ToList()
         End If
 
         frmClosedSummary.dgrdClosedSummary.BeginUpdate()
