@@ -26,9 +26,9 @@ Partial Public Class frmMDI
 
                     mGeneral.ManageCurrentFSOCHL(OhlcContext)
 
-                    ' Once a minute the record built so far is stored (when it changed) and the
-                    ' next one begins.
-                    If Date.UtcNow.Ticks \ TimeSpan.TicksPerMinute <> recordedMinute Then
+                    ' Once a minute, from the first record begun, the record built so far is
+                    ' stored (when it changed) and the next one begins.
+                    If mGeneral.ComingFSRecord IsNot Nothing AndAlso Date.UtcNow.Ticks \ TimeSpan.TicksPerMinute <> recordedMinute Then
                         recordedMinute = Date.UtcNow.Ticks \ TimeSpan.TicksPerMinute
                         mGeneral.InsertFSChartRecord(OhlcContext)
                     End If

@@ -10,9 +10,27 @@ Public Module ProgramStart
 
     Public Sub Ensure()
         If started Then Return
+        PlaceLoadedFiles()
         mGeneral.LoadSystemSettings("")
         Logger.InitializeObject(mGeneral.registryAppName)
         mServer.CallLoadBrokers()
         started = True
+    End Sub
+
+    ''' <summary>
+    ''' What start.sh puts where the program loads it on a new machine: the chart and signal libraries (the stand-ins of
+    ''' this configuration) and the news providers, whose feed is the tests' server.
+    ''' </summary>
+    Private Sub PlaceLoadedFiles()
+        Dim output = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar))
+        Dim root = output.Parent.Parent.Parent.Parent.Parent.FullName
+        Dim built = Function(name As String) IO.Path.Combine(root, "stubs", name, "bin", output.Parent.Name, output.Name, name & ".dll")
+        Dim onDisk = Function(path As String) path.Replace("\"c, IO.Path.DirectorySeparatorChar)
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(onDisk(mGeneral.ChartDllPath)))
+        IO.File.Copy(built("Chart"), onDisk(mGeneral.ChartDllPath), True)
+        IO.File.Copy(built("LiveDataAPI"), onDisk(mGeneral.SignalDllPath), True)
+        IO.Directory.CreateDirectory(onDisk(mGeneral.ConfigPath))
+        IO.File.WriteAllText(onDisk(mGeneral.ConfigPath & "\NewsProviders.dll"),
+                             IO.File.ReadAllText(IO.Path.Combine(root, "stubs", "Server", "NewsProviders.dll")).Replace("127.0.0.1:5080", "127.0.0.1:" & ServerFixture.Port))
     End Sub
 End Module
