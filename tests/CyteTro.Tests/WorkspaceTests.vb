@@ -2,7 +2,8 @@ Imports Telerik.WinControls.UI.Docking
 
 ''' <summary>
 ''' The main form's own jobs, each started from its ribbon button or menu item as the user starts it:
-''' resetting and saving the layout, theme and sound, the local options and the about box.
+''' a panel shown and hidden, resetting and saving the layout, theme and sound, the local options, landing
+''' and the about box.
 ''' </summary>
 <Collection("server")>
 Public Class WorkspaceTests
@@ -20,6 +21,16 @@ Public Class WorkspaceTests
             LogInRoot()
         End If
         mdi = Forms.frmMDI
+    End Sub
+
+    <Fact>
+    Public Sub NewsPanelHidesAndShowsFromItsButton()
+        Dim shown = mdi.newsHost.DockState <> DockState.Hidden
+        mdi.btnElementNewsShowHide.IsChecked = shown
+        mdi.btnElementNewsShowHide.PerformClick()
+        Assert.Equal(Not shown, mdi.newsHost.DockState <> DockState.Hidden)
+        mdi.btnElementNewsShowHide.PerformClick()
+        Assert.Equal(shown, mdi.newsHost.DockState <> DockState.Hidden)
     End Sub
 
     <Fact>
@@ -72,6 +83,15 @@ Public Class WorkspaceTests
         Assert.Equal(Not showTime, Forms.frmOptions.chkShowTime.Checked)
         Forms.frmOptions.chkShowTime.Checked = showTime
         Forms.frmOptions.btnSubmit.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub LandShowsTheLoginAndEndsTheSession()
+        mdi.btnElementLand.PerformClick()
+        Assert.True(Forms.frmLogin.Visible)
+        Assert.False(mdi.Visible)
+        Assert.Equal("", mGeneral.tokenID)
+        Assert.True(LogIn("root", "root1234", 1))
     End Sub
 
     <Fact>
