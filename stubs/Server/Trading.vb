@@ -144,8 +144,8 @@ Public Module Trading
                 For Each id In Api.Nums(q.Query("userIds"))
                     Dim f = Fin(Item("users", id))
                     If N(f, "balance") <> 0 Then Book(q, id, 5, -N(f, "balance"), "Financial standings reset")
-                    Api.Reflect(q, New JObject From {{"userId", id}})
                 Next
+                Api.Reflect(q, New JObject From {{"token", q.Token}, {"tag", q.Query("tag")}}, , q.User("id"))
                 Return Nothing
             Case "chart" : Return Chart(q)
         End Select
