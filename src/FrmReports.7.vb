@@ -23,8 +23,8 @@ Partial Public Class FrmReports
 
 #Region "Close All Functions"
     ''' <summary>
-    ''' Hedges each user's open positions one currency at a time, with that currency's positions on
-    ''' one side and all the user's other positions on the other.
+    ''' Hedges each user's open positions one currency at a time, with that currency's buy positions on
+    ''' one side and its sell positions on the other.
     ''' </summary>
     Public Async Sub CloseAllByHedgeForAllUsers(ByVal CallerForm As Form)
         Dim returnMessage As String = ""
@@ -60,10 +60,10 @@ Partial Public Class FrmReports
                                Select position.Value.PosCurrencyId).Distinct.ToList
             For Each ccy_id In myFilterDic
                 Dim filter1 = (From position In userId.Value
-                               Where position.Value.PosCurrencyId = ccy_id
+                               Where position.Value.PosCurrencyId = ccy_id AndAlso position.Value.PosType = General.NewPosition_Enum.Buy
                                Select position).ToDictionary(Function(p) p.Key, Function(p) p.Value)
                 Dim filter2 = (From position In userId.Value
-                               Where position.Value.PosCurrencyId <> ccy_id
+                               Where position.Value.PosCurrencyId = ccy_id AndAlso position.Value.PosType = General.NewPosition_Enum.Sell
                                Select position).ToDictionary(Function(p) p.Key, Function(p) p.Value)
                 returnMessage = Await mGeneral.CloseAllByHedge(filter1, filter2, "", Nothing, Me)
                 If returnMessage = "" Then
