@@ -1,0 +1,100 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' The settlement and bulk actions of the reports grid's context menu, each started from its menu item on a
+''' report the dealer asked for, against the server stand-in.
+''' </summary>
+<Collection("server")>
+Public Class SettlementTests
+
+    Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
+
+    Public Sub New()
+        AccountJobsTests.LogInAsRoot()
+    End Sub
+
+    ''' <summary>A manual position for user 4, sent as frmManualNewPosition sends it; returns its comment.</summary>
+    Private Shared Function OpenPosition(type As General.NewPosition_Enum) As String
+        Dim comment = "h20b " & Guid.NewGuid().ToString("N")
+        Dim model As New ManualNewMarketModel With {.ManualMultiNewMarketForm = New DisposableList(Of MultiManualNewPosition)}
+        model.ManualMultiNewMarketForm.Add(New MultiManualNewPosition With {.UserId = 4, .PosCurrencyId = 10, .PosAmount = 1, .PosPrice = 1.5D,
+            .PosType = type, .PosOpenCommission = 0, .PosComment = comment,
+            .PosDate = mGeneral.FormatSystemDateTime(mGeneral.AppNow, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, True, False, True)})
+        mServer.RequestCreateManualNewPosition(model, False, Forms.frmManualNewPosition, Nothing)
+        Assert.True(AccountJobsTests.Until(Function() Forms.frmManualNewPosition.lblNote.Text <> ""))
+        Forms.frmManualNewPosition.lblNote.Text = ""
+        Return comment
+    End Function
+
+    ''' <summary>Requests a report of user 4 from its menu item; True once the reports grid holds the text.</summary>
+    Private Shared Function Request(menuItem As Telerik.WinControls.UI.RadMenuItem, criteria As Form, text As String) As Boolean
+        menuItem.PerformClick()
+        Part(criteria, "ReportDropDownObj").AddUserItemToReportDropDown(4)
+        DirectCast(Part(criteria, "btnRequestReport"), Telerik.WinControls.UI.RadButton).PerformClick()
+        AccountJobsTests.Until(Function() Not criteria.Visible OrElse Part(criteria, "lblNote").Text.StartsWith("No data"))
+        If criteria.Visible Then criteria.Close()
+        Dim grid = Forms.FrmReports.dgrdReport
+        Return grid.Rows.Any(Function(r) grid.Columns.Any(Function(c) Convert.ToString(r.Cells(c.Name).Value).EndsWith(text)))
+    End Function
+
+    ''' <summary>A control of the form that the designer declares Friend.</summary>
+    Private Shared Function Part(form As Form, name As String) As Object
+        Const Any = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
+        Dim p = form.GetType().GetProperty(name, Any)
+        Return If(p IsNot Nothing, p.GetValue(form), form.GetType().GetField(name, Any).GetValue(form))
+    End Function
+
+    Private Shared Function OpenPositionsHold(text As String) As Boolean
+        Return Request(Forms.frmMDI.RadMenuItemDetailedOpenPositions, Forms.frmOpenPositionsReport, text)
+    End Function
+
+    <Fact>
+    Public Sub CloseAllByHedgeClosesEachBuyAgainstASellOfItsCurrency()
+        Dim buy = OpenPosition(General.NewPosition_Enum.Buy)
+        Dim sell = OpenPosition(General.NewPosition_Enum.Sell)
+        Assert.True(OpenPositionsHold(buy) AndAlso OpenPositionsHold(sell))
+        AccountJobsTests.Answer("Yes")
+        Forms.FrmReports.RadMenuItemCloseAllByHedge.PerformClick()
+        Assert.True(AccountJobsTests.Until(Function() Not OpenPositionsHold(buy) AndAlso Not OpenPositionsHold(sell)))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteSelectedDeletesTheCheckedTransactions()
+        Dim first = OpenPosition(General.NewPosition_Enum.Buy)
+        Dim second = OpenPosition(General.NewPosition_Enum.Buy)
+        Assert.True(Request(Forms.frmMDI.RadMenuItemTransactionsReport, Forms.frmTransactionsReport, second))
+        For Each row In Forms.FrmReports.dgrdReport.Rows
+            If {first, second}.Contains(Convert.ToString(row.Cells("comment").Value)) Then row.Cells("checkBoxColumn").Value = True
+        Next
+        AccountJobsTests.Answer("Yes")
+        Forms.FrmReports.RadMenuItemDeleteSelected.PerformClick()
+        Assert.True(AccountJobsTests.Until(Function() Not OpenPositionsHold(first) AndAlso Not OpenPositionsHold(second)))
+    End Sub
+
+    <Fact>
+    Public Sub LocalSettlementClosesReopensAndSettlesTheMoney()
+        Dim comment = OpenPosition(General.NewPosition_Enum.Buy)
+        Dim flag = mGeneral.isEnableLocalSettlement
+        mGeneral.isEnableLocalSettlement = True
+        Try
+            Assert.True(OpenPositionsHold(comment))
+            AccountJobsTests.Answer("Yes")
+            Forms.FrmReports.RadMenuItemCloseAllAsSettlement.PerformClick()
+            Assert.True(AccountJobsTests.Until(Function() Not OpenPositionsHold(comment)))
+            ' Open settled positions opens each one again at its settlement's close price.
+            AccountJobsTests.Answer("Yes")
+            Forms.FrmReports.RadMenuItemOpenSettledPositions.PerformClick()
+            Assert.True(AccountJobsTests.Until(Function() OpenPositionsHold(" - " & comment)))
+            ' Money settlement: the form's choice, the confirmation, and once the server has reset the
+            ' standings, the standings report and the question whether to go on.
+            Forms.FrmReports.RadMenuItemMoneySettlement.PerformClick()
+            Assert.True(Forms.frmMoneySettlement.Visible)
+            AccountJobsTests.Answer("Yes")
+            Forms.frmMoneySettlement.btnSubmit.PerformClick()
+            AccountJobsTests.Answer("No")
+            Assert.True(AccountJobsTests.Until(Function() mGeneral.LastRequestedReport = General.ReportType_Enum.FinancialStandingsReport))
+        Finally
+            mGeneral.isEnableLocalSettlement = flag
+        End Try
+    End Sub
+End Class
