@@ -404,7 +404,8 @@ GET F/report/finance/margin/call margin - m"
     End Function
 
     Private Sub Stamp(q As Q, x As JObject)
-        If q.O("s") <> "" Then x(q.O("s").Split(":"c)(0)) = CInt(q.O("s").Split(":"c)(1))
+        ' The field set goes first: a row's later fields may be read against it (an order's ticket against its type).
+        If q.O("s") <> "" Then x.Remove(q.O("s").Split(":"c)(0)) : x.AddFirst(New JProperty(q.O("s").Split(":"c)(0), CInt(q.O("s").Split(":"c)(1))))
         If q.O("m") <> "" Then Trading.Book(q, CLng(Store.N(x, "userId")), CInt(q.O("m")), Store.N(x, "amount"), $"{q.Coll} {x(Store.Key(q.Coll))}")
     End Sub
 
