@@ -97,4 +97,25 @@ Public Class SettlementTests
             mGeneral.isEnableLocalSettlement = flag
         End Try
     End Sub
+
+    <Fact>
+    Public Sub CancelAllOrdersCancelsTheReportedOrders()
+        Dim comment = OpenPosition(General.NewPosition_Enum.Buy)
+        Assert.True(OpenPositionsHold(comment))
+        Dim grid = Forms.FrmReports.dgrdReport
+        Dim ticket = CLng(grid.Rows.First(Function(r) Convert.ToString(r.Cells("posComment").Value) = comment).Cells("ticketID").Value)
+        ' Two SL/TP orders on the position, as frmExitOrder sends them.
+        For Each sl In {1D, 0.9D}
+            Dim model As New NewExitOrderModel With {.MultiSltpOrderForm = New DisposableList(Of MultiSLTP)}
+            model.MultiSltpOrderForm.Add(New MultiSLTP With {.OpenPositionTicketId = ticket, .OrderAmount = 1, .OrderComment = comment, .OrderSlPrice = sl, .OrderTpPrice = 2D})
+            Forms.frmExitOrder.CreateControl()
+            mServer.RequestCreateNewExitOrder(model, Forms.frmExitOrder, Nothing)
+            Assert.True(AccountJobsTests.Until(Function() Forms.frmExitOrder.lblNote.Text <> ""))
+            Forms.frmExitOrder.lblNote.Text = ""
+        Next
+        Assert.True(Request(Forms.frmMDI.RadMenuItemOrdersReport, Forms.frmOrdersReport, comment))
+        AccountJobsTests.Answer("Yes")
+        Forms.FrmReports.RadMenuItemCancelAllOrders.PerformClick()
+        Assert.True(AccountJobsTests.Until(Function() Not Request(Forms.frmMDI.RadMenuItemOrdersReport, Forms.frmOrdersReport, comment)))
+    End Sub
 End Class
