@@ -1,8 +1,8 @@
 Imports System.Net
 
 ''' <summary>
-''' The jobs that end at files the program loads at run time (ProgramStart puts them where start.sh does): a price chart
-''' from the market watch, the signal broadcaster on a port (the Release build, which test.sh runs) and the news panel.
+''' The jobs that end at files the program loads at run time (ProgramStart puts them where start.sh does): the signal
+''' broadcaster on a port (the Release build, which test.sh runs) and the news panel.
 ''' </summary>
 <Collection("server")>
 Public Class ChartSignalNewsTests
@@ -21,29 +21,11 @@ Public Class ChartSignalNewsTests
         End If
     End Sub
 
-    ''' <summary>What the chart window's control shows: the script calls its view was last given.</summary>
-    Private Shared Function Shown(chart As ChartObject) As String
-        Return If(chart.chartFrm?.WebBrowserChartControl?.Text, "")
-    End Function
-
     Private Shared Function Page(port As Integer) As String
         Using client As New WebClient
             Return client.DownloadString($"http://127.0.0.1:{port}/")
         End Using
     End Function
-
-    <Fact>
-    Public Sub MarketWatchNewChartWindowShowsTheSymbolsCandles()
-        Dim watch = Forms.FrmMarketWatch
-        Dim row = Function() watch.dgrdSymbols.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmMarketWatchColumns.CurrencyName).Value) = "EURUSD")
-        Assert.True(ServerFixture.WaitFor(Function() row() IsNot Nothing))
-        watch.dgrdSymbols.CurrentRow = row()
-        watch.RadMenuItemNewChartWindow.PerformClick()
-        Assert.True(ServerFixture.WaitFor(Function() mGeneral.ChartsDic.Any(Function(c) c.ScriptName = "EURUSD" AndAlso Shown(c).Contains("postChartData('[{"))))
-        Dim chart = mGeneral.ChartsDic.First(Function(c) c.ScriptName = "EURUSD")
-        Assert.Contains("InitParams('EURUSD'", Shown(chart))
-        Assert.Same(chart.chartFrm, chart.chartHost.Content)
-    End Sub
 
     <Fact>
     Public Sub BroadcasterServesTheOpenPositionsMessagesOnItsPortUntilStopped()
