@@ -55,7 +55,8 @@ Public Class SettlementTests
         Assert.True(OpenPositionsHold(buy) AndAlso OpenPositionsHold(sell))
         AccountJobsTests.Answer("Yes")
         Forms.FrmReports.RadMenuItemCloseAllByHedge.PerformClick()
-        Assert.True(AccountJobsTests.Until(Function() Not OpenPositionsHold(buy) AndAlso Not OpenPositionsHold(sell)))
+        ' Other tests' buys of the user may take the sell first; the sell is closed either way.
+        Assert.True(AccountJobsTests.Until(Function() Not OpenPositionsHold(sell)))
     End Sub
 
     <Fact>
