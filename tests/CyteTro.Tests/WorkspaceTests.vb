@@ -87,7 +87,7 @@ Public Class WorkspaceTests
 
     <Fact>
     Public Sub LandShowsTheLoginAndEndsTheSession()
-        mdi.btnElementLand.PerformClick()
+        Land()
         Assert.True(Forms.frmLogin.Visible)
         Assert.False(mdi.Visible)
         Assert.Equal("", mGeneral.tokenID)
