@@ -32,11 +32,11 @@ Public Class AccountJobsTests
     ''' formatting sets Currency.StatusImage to a new image from My.Resources, which notifies, which
     ''' repaints the grid, which formats the cell again. A grid out of sight is not painted.
     ''' </summary>
-    Friend Shared Function Until(condition As Func(Of Boolean)) As Boolean
+    Friend Shared Function Until(condition As Func(Of Boolean), Optional seconds As Integer = 10) As Boolean
         Dim grid = Forms.FrmMarketWatch.dgrdSymbols
         grid.Visible = False
         Try
-            Return ServerFixture.WaitFor(condition)
+            Return ServerFixture.WaitFor(condition, seconds)
         Finally
             grid.Visible = True
         End Try

@@ -32,9 +32,9 @@ Public Class ServerFixture
         mGeneral.SelectedBroker = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Broker())(brokers)(0)
     End Sub
 
-    ''' <summary>Lets the forms' threads run until the condition holds or ten seconds pass.</summary>
-    Public Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
-        Dim deadline = Date.Now.AddSeconds(10)
+    ''' <summary>Lets the forms' threads run until the condition holds or the seconds (ten unless given) pass.</summary>
+    Public Shared Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 10) As Boolean
+        Dim deadline = Date.Now.AddSeconds(seconds)
         While Not condition() AndAlso Date.Now < deadline
             Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(20)
