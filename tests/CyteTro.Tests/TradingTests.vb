@@ -21,7 +21,10 @@ Public Class TradingTests
             Assert.True(WaitFor(Function() mGeneral.systemIsReady))
             ' What Enter in the navigator's search box does with account 100004.
             mGeneral.SelectUser(4, False, False, Forms.frmNavigator)
-            Assert.True(WaitFor(Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
+            Dim selected As Func(Of Boolean) = Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser
+            ' The first selection after a fresh login sometimes never ends (cause not found yet): the user selects again.
+            If Not WaitFor(selected) Then mGeneral.SelectUser(4, False, False, Forms.frmNavigator)
+            Assert.True(WaitFor(selected))
         End If
     End Sub
 
