@@ -8,37 +8,14 @@ Public Class CockpitTests
     Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
 
     Public Sub New()
-        ' Logged in as root, as SessionTests' constructor does.
-        ProgramStart.Ensure()
-        If mGeneral.loggedUserID <> 1 Then
-            If Forms.frmMDI.IsDisposed Then Forms.frmMDI = Nothing
-            Forms.frmMDI.Show()
-            Assert.True(WaitFor(Function() Forms.frmLogin.Visible AndAlso Forms.frmLogin.lblNote.Text <> ""))
-            mServer.RequestConnectSystem(Forms.frmLogin, "root", "root1234")
-            WaitFor(Function() mGeneral.loggedUserID = 1)
-        End If
+        ProgramStart.EnsureRootLoggedIn()
         If mGeneral.vSelectedUser?.UserId <> 5 Then
-            Assert.True(WaitFor(Function() mGeneral.systemIsReady))
+            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady))
             ' What Enter in the navigator's search box does with account 100005.
             mGeneral.SelectUser(5, False, False, Forms.frmNavigator)
-            Assert.True(WaitFor(Function() mGeneral.vSelectedUser?.UserId = 5 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
+            Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser?.UserId = 5 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
         End If
     End Sub
-
-    ''' <summary>Lets the forms' threads run until the condition holds or a minute passes.</summary>
-    Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
-        Dim deadline = Date.Now.AddSeconds(60)
-        While Not condition() AndAlso Date.Now < deadline
-            Using pump As New Windows.Forms.Form With {.ShowInTaskbar = False, .Opacity = 0, .Size = New Drawing.Size(1, 1)}
-                Using timer As New Windows.Forms.Timer With {.Interval = 50}
-                    AddHandler timer.Tick, Sub() pump.Close()
-                    timer.Start()
-                    pump.ShowDialog()
-                End Using
-            End Using
-        End While
-        Return condition()
-    End Function
 
     <Fact(Skip:="Passes alone; fails after other classes in the full run (shared server state), cause not found yet")>
     Public Sub ClosePositionsRuleClosesTheClientsDealsWhenItsPnlFallsBelowThePoint()
@@ -46,7 +23,7 @@ Public Class CockpitTests
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
         Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
         ticket.btnBuy.PerformClick()
-        Assert.True(WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > 0))
+        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > 0))
         ticket.Close()
         ' What the ribbon's Liquidation Cockpit opens: a rule Total Pnl < 1000 that closes the positions.
         Forms.frmLiquidationCockpit.ShowForm()
@@ -59,7 +36,7 @@ Public Class CockpitTests
         cockpit.btnAdd.PerformClick()
         Dim rule = cockpit.rulesDic.Values.Single(Function(r) r.Parameter = General.LiquidationRuleParam_Enum.Total_Pnl AndAlso r.Point = 1000)
         ' The next price fires it: the rule is spent, its hit is logged and the server closes the deals.
-        Assert.True(WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count = 0))
+        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count = 0))
         Assert.False(rule.Enabled)
         Assert.Contains(cockpit.dgrdLogs.Rows, Function(r) CStr(r.Cells("LogText").Value).StartsWith("Account: 100005 HIT: "))
         cockpit.DeleteRuleFromDictionary(cockpit.rulesDic.First(Function(p) p.Value Is rule).Key)

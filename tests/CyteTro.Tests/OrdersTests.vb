@@ -8,15 +8,7 @@ Public Class OrdersTests
     Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
 
     Public Sub New()
-        ' Logged in as root, as SessionTests' constructor does.
-        ProgramStart.Ensure()
-        If mGeneral.loggedUserID <> 1 Then
-            If Forms.frmMDI.IsDisposed Then Forms.frmMDI = Nothing
-            Forms.frmMDI.Show()
-            Assert.True(ServerFixture.WaitFor(Function() Forms.frmLogin.Visible AndAlso Forms.frmLogin.lblNote.Text <> ""))
-            mServer.RequestConnectSystem(Forms.frmLogin, "root", "root1234")
-            ServerFixture.WaitFor(Function() mGeneral.loggedUserID = 1)
-        End If
+        ProgramStart.EnsureRootLoggedIn()
     End Sub
 
     <Fact>

@@ -17,6 +17,19 @@ Public Module ProgramStart
         started = True
     End Sub
 
+    ''' <summary>The start, then the seeded root dealer logged in from the main form, as a user does.</summary>
+    Public Sub EnsureRootLoggedIn()
+        Ensure()
+        If mGeneral.loggedUserID = 1 Then Return
+        Dim forms = Global.CyteTro.My.MyProject.Forms
+        If forms.frmMDI.IsDisposed Then forms.frmMDI = Nothing
+        forms.frmMDI.Show()
+        Dim login = forms.frmLogin
+        Assert.True(ServerFixture.WaitFor(Function() login.Visible AndAlso login.lblNote.Text <> ""))
+        mServer.RequestConnectSystem(login, "root", "root1234")
+        ServerFixture.WaitFor(Function() mGeneral.loggedUserID = 1)
+    End Sub
+
     ''' <summary>
     ''' What start.sh puts where the program loads it on a new machine: the chart and signal libraries (the stand-ins of
     ''' this configuration) and the news providers, whose feed is the tests' server.

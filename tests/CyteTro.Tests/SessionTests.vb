@@ -8,15 +8,7 @@ Public Class SessionTests
     Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
 
     Public Sub New()
-        ProgramStart.Ensure()
-        If mGeneral.loggedUserID <> 1 Then
-            If Forms.frmMDI.IsDisposed Then Forms.frmMDI = Nothing
-            Forms.frmMDI.Show()
-            Dim login = Forms.frmLogin
-            Assert.True(ServerFixture.WaitFor(Function() login.Visible AndAlso login.lblNote.Text <> ""))
-            mServer.RequestConnectSystem(login, "root", "root1234")
-            ServerFixture.WaitFor(Function() mGeneral.loggedUserID = 1)
-        End If
+        ProgramStart.EnsureRootLoggedIn()
     End Sub
 
     <Fact>

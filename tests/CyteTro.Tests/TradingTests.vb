@@ -8,15 +8,7 @@ Public Class TradingTests
     Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
 
     Public Sub New()
-        ' Logged in as root, as SessionTests' constructor does.
-        ProgramStart.Ensure()
-        If mGeneral.loggedUserID <> 1 Then
-            If Forms.frmMDI.IsDisposed Then Forms.frmMDI = Nothing
-            Forms.frmMDI.Show()
-            Assert.True(WaitFor(Function() Forms.frmLogin.Visible AndAlso Forms.frmLogin.lblNote.Text <> ""))
-            mServer.RequestConnectSystem(Forms.frmLogin, "root", "root1234")
-            WaitFor(Function() mGeneral.loggedUserID = 1)
-        End If
+        ProgramStart.EnsureRootLoggedIn()
         If mGeneral.vSelectedUser?.UserId <> 4 Then
             Assert.True(WaitFor(Function() mGeneral.systemIsReady))
             ' What Enter in the navigator's search box does with account 100004.
@@ -33,7 +25,7 @@ Public Class TradingTests
     ''' form that closes itself takes one message at a time, where Application.DoEvents keeps going while
     ''' the grids ask to be painted again and again.
     ''' </summary>
-    Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
+    Friend Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
         Dim deadline = Date.Now.AddSeconds(60)
         While Not condition() AndAlso Date.Now < deadline
             Using pump As New Windows.Forms.Form With {.ShowInTaskbar = False, .Opacity = 0, .Size = New Drawing.Size(1, 1)}
