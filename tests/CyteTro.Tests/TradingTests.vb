@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Trading for a selected client with money (client2, account 100004): the market ticket, the edit, the
-''' transfer and the manual close of an open position, each started as the program starts it.
+''' transfer and the manual close of an open position, entry and exit orders, each started as the program starts it.
 ''' </summary>
 <Collection("server")>
 Public Class TradingTests
@@ -144,6 +144,70 @@ Public Class TradingTests
         Assert.Equal(13L, mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First()).PosCurrencyId)
         answer.Dispose()
         ticket.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EntryOrderFromItsTicketShowsInTheOrdersPanelAndIsCancelledFromIt()
+        Dim before = mGeneral.vSelectedUser.OrdersDic.Keys.ToList()
+        Forms.frmMDI.btnElementNewEntryOrder.PerformClick()
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        Assert.True(ticket.optPendingOrder.IsChecked)
+        ' Market on the same ticket brings Buy back; Pending hides it again behind Place Order.
+        ticket.optMarket.IsChecked = True
+        Assert.True(ticket.btnBuy.Visible)
+        ticket.optPendingOrder.IsChecked = True
+        Assert.False(ticket.btnBuy.Visible)
+        Assert.True(ticket.btnSellPlace.Visible)
+        ticket.optSellStop.IsChecked = True
+        ticket.txtEntryPrice.Text = "1.02"
+        ticket.btnSellPlace.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OrdersDic.Keys.Except(before).Any()))
+        ticket.Close()
+        Dim orderId = mGeneral.vSelectedUser.OrdersDic.Keys.Except(before).First()
+        Assert.Equal(General.OrderType_Enum.SellStop, mGeneral.vSelectedUser.OrdersDic(orderId).OrderType)
+        ' The Orders panel's Cancel Checked on the order's row, answered Yes.
+        Dim orders = Forms.frmOrders.dgrdOrders
+        Dim row = Function() orders.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmOrdersColumns.OrderId).Value) = orderId)
+        Assert.True(WaitFor(Function() row() IsNot Nothing))
+        row().Cells(frmOrdersColumns.IsSelected).Value = True
+        orders.CurrentRow = row()
+        orders.CurrentColumn = orders.Columns(frmOrdersColumns.OrderId)
+        AccountJobsTests.Answer("Yes")
+        Forms.frmOrders.RadMenuItemCancelChecked.PerformClick()
+        Assert.True(WaitFor(Function() row() Is Nothing))
+        Assert.False(mGeneral.vSelectedUser.OrdersDic.ContainsKey(orderId))
+    End Sub
+
+    <Fact>
+    Public Sub ExitOrderIsPlacedUpdatedAndDeleted()
+        Dim position = BuyFromTicket(10)
+        ' Place Exit Order in the Trade panel's menu, on the position's row.
+        Dim trade = Forms.FrmTrade.dgrdOpenPositions
+        Dim tradeRow = Function() trade.Rows.First(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+        trade.CurrentRow = tradeRow()
+        Forms.FrmTrade.RadMenuItemPlaceExitOrder.PerformClick()
+        Forms.frmExitOrder.txtSLPrice.Text = "1.0"
+        Forms.frmExitOrder.txtTPPrice.Text = "1.2"
+        Forms.frmExitOrder.btnAdd.PerformClick()
+        Dim orders = Forms.frmOrders.dgrdOrders
+        Dim row = Function() orders.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmOrdersColumns.OpenTicketId).Value) = position.PosId)
+        Assert.True(WaitFor(Function() row() IsNot Nothing AndAlso CDec(tradeRow().Cells(frmTradeColumns.PosTp).Value) = 1.2D))
+        Forms.frmExitOrder.Close()
+        ' Update Order in the Orders panel's menu: a new TP.
+        orders.CurrentRow = row()
+        Forms.frmOrders.RadMenuItemUpdateOrder.PerformClick()
+        Assert.Equal(1.2D, CDec(Forms.frmExitOrder.txtTPPrice.Text))
+        Forms.frmExitOrder.txtTPPrice.Text = "1.3"
+        Forms.frmExitOrder.btnAdd.PerformClick()
+        Assert.True(WaitFor(Function() CDec(tradeRow().Cells(frmTradeColumns.PosTp).Value) = 1.3D))
+        Forms.frmExitOrder.Close()
+        ' Cancel Checked on its row, answered Yes.
+        row().Cells(frmOrdersColumns.IsSelected).Value = True
+        orders.CurrentRow = row()
+        orders.CurrentColumn = orders.Columns(frmOrdersColumns.OrderId)
+        AccountJobsTests.Answer("Yes")
+        Forms.frmOrders.RadMenuItemCancelChecked.PerformClick()
+        Assert.True(WaitFor(Function() row() Is Nothing))
     End Sub
 
 End Class
