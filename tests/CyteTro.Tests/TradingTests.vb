@@ -10,13 +10,12 @@ Public Class TradingTests
     Public Sub New()
         ProgramStart.EnsureRootLoggedIn()
         If mGeneral.vSelectedUser?.UserId <> 4 Then
-            Assert.True(WaitFor(Function() mGeneral.systemIsReady))
+            ' After a fresh login the program selects the last selected account again (SelectSavedUser), and a
+            ' selection asked for while one is running is dropped: the user waits for it to end.
+            Assert.True(WaitFor(Function() mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
             ' What Enter in the navigator's search box does with account 100004.
             mGeneral.SelectUser(4, False, False, Forms.frmNavigator)
-            Dim selected As Func(Of Boolean) = Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser
-            ' The first selection after a fresh login sometimes never ends (cause not found yet): the user selects again.
-            If Not WaitFor(selected) Then mGeneral.SelectUser(4, False, False, Forms.frmNavigator)
-            Assert.True(WaitFor(selected))
+            Assert.True(WaitFor(Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
         End If
     End Sub
 
