@@ -175,6 +175,14 @@ Namespace Telerik.WinControls.UI.Docking
             Detach()
             If position = DockPosition.Fill AndAlso target IsNot Me AndAlso target.DockTabStrip IsNot Nothing Then
                 target.DockTabStrip.Controls.Add(Me)
+            ElseIf target.DockTabStrip?.Dock = DockStyle.Fill Then
+                ' Beside a strip that fills its container (as the designer lays them out): a new strip takes half of it
+                ' on that side, docked just before it.
+                Dim strip = target.DockTabStrip
+                Dim s As New ToolTabStrip() With {.Dock = RadDock.SideOf(position), .Size = New Size(strip.Width \ 2, strip.Height \ 2)}
+                strip.Parent.Controls.Add(s)
+                strip.Parent.Controls.SetChildIndex(s, strip.Parent.Controls.GetChildIndex(strip) + 1)
+                s.Controls.Add(Me)
             ElseIf dock IsNot Nothing Then
                 dock.NewStrip(RadDock.SideOf(position)).Controls.Add(Me)
             End If
