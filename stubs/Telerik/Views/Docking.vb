@@ -166,8 +166,9 @@ Namespace Telerik.WinControls.UI.Docking
                 PreviousDockState = _state
                 _state = DockState.Hidden
             End If
-            If action = DockWindowCloseAction.CloseAndDispose Then Dispose()
+            ' Raised while the window still holds its content: the handlers find what was closed by it.
             If dock IsNot Nothing Then dock.RaiseDockWindowClosed(Me)
+            If action = DockWindowCloseAction.CloseAndDispose Then Dispose()
         End Sub
 
         Public Sub DockTo(target As DockWindow, position As DockPosition)
