@@ -38,7 +38,8 @@ Public Class ChartSignalNewsTests
     Public Sub MarketWatchNewChartWindowShowsTheSymbolsCandlesAndLiveTicks()
         Dim watch = Forms.FrmMarketWatch
         Dim row = Function() watch.dgrdSymbols.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmMarketWatchColumns.CurrencyName).Value) = "EURUSD")
-        Assert.True(ServerFixture.WaitFor(Function() row() IsNot Nothing))
+        ' After a login the market watch is filled again: the symbols are read once the system is ready.
+        Assert.True(ServerFixture.WaitFor(Function() mGeneral.systemIsReady AndAlso row() IsNot Nothing, 30))
         watch.dgrdSymbols.CurrentRow = row()
         watch.RadMenuItemNewChartWindow.PerformClick()
         Dim chart = Function() mGeneral.ChartsDic.FirstOrDefault(Function(c) c.ScriptName = "EURUSD")
@@ -53,6 +54,7 @@ Public Class ChartSignalNewsTests
         Forms.frmMDI.btnElementOptions.PerformClick()
         Forms.frmOptions.chkEnableFSCharting.Checked = True
         Forms.frmOptions.btnSubmit.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() mGeneral.systemIsReady, 30))
         mGeneral.SelectUser(3, False, False, Forms.frmNavigator)
         Dim record = Function() mGeneral.FSChartRecordsList.LastOrDefault(Function(r) r.UserId = 3)
         Assert.True(ServerFixture.WaitFor(Function() mGeneral.vSelectedUser?.UserId = 3 AndAlso record() IsNot Nothing, 30))
