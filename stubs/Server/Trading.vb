@@ -138,7 +138,7 @@ Public Module Trading
                 Return New JArray
             Case "fin" : Return Fin(Item("users", q.Users(0)))
             Case "fsreport" : Return New JArray(Clients(Api.Nums(q.Query("userIds"))).Select(Function(u) Fin(u)))
-            Case "fshist" : Return New JArray(Clients(q.Users).Select(Function(u) New JObject(Fin(u)) From {{"id", u("id")}, {"createdDate", Now.ToString("s")}, {"totalPnL", Fin(u)("currentPL")}}))
+            Case "fshist" : Return New JArray(Clients(q.Users).Select(Function(u) New JObject(Fin(u)) From {{"id", u("id")}, {"createdDate", Now.ToString("s")}, {"totalPnL", Fin(u)("currentPL")}}).Where(Function(x) Api.InRange(q, x)))
             Case "margin" : Return New JArray(Clients(Api.Nums(q.Query("userIds"))).Select(Function(u) Fin(u)).Where(Function(f) N(f, "usedMargin") > 0 AndAlso N(f, "marginLevel") < N(f, "marginCallValue")))
             Case "reset"
                 For Each id In Api.Nums(q.Query("userIds"))
