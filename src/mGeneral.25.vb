@@ -339,14 +339,14 @@ Partial Module mGeneral
         If usersDictionary.ContainsKey(userId) Then
             parentId = usersDictionary(userId).ParentId
 
-            If userId = parentId Or lastReportedIds.Contains(userId) Or Not usersDictionary.ContainsKey(parentId) Then
+            If userId = parentId Or lastReportedIds.Contains(userId) Then
                 Return
             End If
 
             Dim parentNetFsItem As NetFinancialStandingsReportItem
 
-            ' A parent gets an entry on first contribution; a parent outside usersDictionary (no
-            ' privilege) gets none, as the navigator puts its child at the top.
+            ' A parent gets an entry on first contribution even if it is not itself in
+            ' usersDictionary. The next recursive call then stops at it.
             If Not netFinancialStandingsReportDic.ContainsKey(parentId) Then
                 parentNetFsItem = New NetFinancialStandingsReportItem()
                 parentNetFsItem.UserId = parentId
