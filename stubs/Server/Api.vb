@@ -156,7 +156,7 @@ GET A/SoukItem list items m
 POST A/SoukItem add items r t=86
 PUT A/SoukItem set items m t=88
 DELETE A/SoukItem del items m t=87
-POST A/checkout add checkouts m
+POST A/checkout checkout checkouts m t=11
 GET T/report/finance fsreport - m
 GET T/user/{u}/history list history m w=hidden:!True
 PUT T/user/{u}/history histvis history r

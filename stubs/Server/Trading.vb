@@ -148,6 +148,7 @@ Public Module Trading
                 Api.Reflect(q, New JObject From {{"token", q.Token}, {"tag", q.Query("tag")}}, , q.User("id"))
                 Return Nothing
             Case "chart" : Return Chart(q)
+            Case "checkout" : Return Checkout(q)
         End Select
         Throw New Fail("Not served: " & q.Act, 501)
     End Function
@@ -276,6 +277,35 @@ Public Module Trading
         Log(q, c, 1, 2, amount, price)
         Api.Reflect(q, c)
     End Sub
+
+    ''' <summary>An eSouq order of the logged client, stored line by line: the charges (premium, making and delivery, with VAT on them) and, paid from the free margin (1),
+    ''' the goods (the item's currency at the ask, times its weight) are taken from the balance; paid from open positions (2), the goods come out of the client's open
+    ''' buy deals of that currency, closed at their own price. A line that can't be paid comes back with its message.</summary>
+    Private Function Checkout(q As Q) As JToken
+        Dim res As New JArray
+        For Each r In Api.Rows(q.Body)
+            Try
+                Dim it = Item("items", CLng(N(r, "itemId"))), c = Item("currencies", CLng(N(it, "currencyId"))), count = Math.Max(1, N(r, "count")), weight = N(it, "itemWeight") * count
+                If Not Api.Nums(G(it, "availableBranchesId")).Contains(CLng(N(r, "branchId"))) Then Throw New Fail("is not available in this branch")
+                Dim charges = (N(it, "itemPremium") + N(it, "itemMakingCharges") + N(it, "itemDeliveryCharges")) * (1 + N(it, "itemVAT") / 100) * count
+                Dim goods = If(N(r, "paymentType") = 2, 0, N(c, "ask") * weight)
+                Dim deals = Open(New List(Of Long) From {CLng(N(q.User, "id"))}).Where(Function(p) N(p, "posCurrencyId") = N(c, "id") AndAlso N(p, "posType") = 1).ToList()
+                If N(r, "paymentType") = 2 AndAlso deals.Sum(Function(p) Left(p)) < weight Then Throw New Fail("Insufficient opened deals")
+                If goods + charges > N(Fin(q.User), "freeMargin") Then Throw New Fail("Not enough money")
+                For Each p In If(N(r, "paymentType") = 2, deals, New List(Of JObject))
+                    Dim part = Math.Min(Left(p), weight)
+                    If part > 0 Then Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, part, N(p, "posPrice"), "eSouq delivery")
+                    weight -= part
+                Next
+                Dim failed = If(goods + charges > 0, Book(q, CLng(N(q.User, "id")), 2, goods + charges, $"eSouq {S(it, "itemName")} x{count}"), Nothing)
+                If failed IsNot Nothing Then Throw New Fail(S(failed, "message"))
+                Coll("checkouts").Add(New JObject(r) From {{"id", NewId()}, {"userId", q.User("id")}, {"amount", goods + charges}, {"createdDate", Now.ToString("s")}})
+            Catch f As Fail
+                res.Add(New JObject From {{"itemId", r("itemId")}, {"branchId", r("branchId")}, {"count", r("count")}, {"message", f.Message}})
+            End Try
+        Next
+        Return res
+    End Function
 
     Private Function Left(p As JObject) As Decimal
         Return N(p, "posAmount") - N(p, "closeAmount")
