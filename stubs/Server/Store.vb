@@ -18,7 +18,7 @@ robo id roboDealerPolicyDetailFormList=updateRoboDealerPolicyDetailReflectionDTO
 copier id accountMirroringPolicyDetailFormList=updateAccountMirroringPolicyDetailReflectionDTO
 agent id updateAgentCommissionPolicyDetailFormList=updateAgentCommissionPolicyDetailReflectionDTO
 units unitId
-mails mailId isRead=mailRead
+mails mailId isRead=mailRead+isMailRead
 money trxId trxAmount=trxAmount+amount;trxType=trxType+transactionTypeId;trxComment=trxComment+comment;trxDate=trxDate+transactionTime
 cash requestId
 loans requestId
