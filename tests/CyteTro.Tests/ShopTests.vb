@@ -24,7 +24,7 @@ Public Class ShopTests
         row.IsCurrent = True
         grid.CurrentColumn = grid.Columns(1)
         Dim handler = DirectCast(GetType(RadGridView).GetField(eventName & "Event", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(grid), [Delegate])
-        handler.DynamicInvoke(grid, New GridViewCellEventArgs(row, grid.Columns(1), Nothing))
+        handler?.DynamicInvoke(grid, New GridViewCellEventArgs(row, grid.Columns(1), Nothing))
     End Sub
 
     ''' <summary>A double-click of the mouse on the list's line that shows the object.</summary>
