@@ -292,13 +292,13 @@ Public Module Trading
                 Dim deals = Open(New List(Of Long) From {CLng(N(q.User, "id"))}).Where(Function(p) N(p, "posCurrencyId") = N(c, "id") AndAlso N(p, "posType") = 1).ToList()
                 If N(r, "paymentType") = 2 AndAlso deals.Sum(Function(p) Left(p)) < weight Then Throw New Fail("Insufficient opened deals")
                 If goods + charges > N(Fin(q.User), "freeMargin") Then Throw New Fail("Not enough money")
+                Dim failed = If(goods + charges > 0, Book(q, CLng(N(q.User, "id")), 2, goods + charges, $"eSouq {S(it, "itemName")} x{count}"), Nothing)
+                If failed IsNot Nothing Then Throw New Fail(S(failed, "message"))
                 For Each p In If(N(r, "paymentType") = 2, deals, New List(Of JObject))
                     Dim part = Math.Min(Left(p), weight)
                     If part > 0 Then Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, part, N(p, "posPrice"), "eSouq delivery")
                     weight -= part
                 Next
-                Dim failed = If(goods + charges > 0, Book(q, CLng(N(q.User, "id")), 2, goods + charges, $"eSouq {S(it, "itemName")} x{count}"), Nothing)
-                If failed IsNot Nothing Then Throw New Fail(S(failed, "message"))
                 Coll("checkouts").Add(New JObject(r) From {{"id", NewId()}, {"userId", q.User("id")}, {"amount", goods + charges}, {"createdDate", Now.ToString("s")}})
             Catch f As Fail
                 res.Add(New JObject From {{"itemId", r("itemId")}, {"branchId", r("branchId")}, {"count", r("count")}, {"message", f.Message}})
