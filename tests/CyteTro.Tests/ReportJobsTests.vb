@@ -11,6 +11,8 @@ Public Class ReportJobsTests
 
     Public Sub New()
         AccountJobsTests.LogInAsRoot()
+        ' A login of the test before may still be loading: the report rows read the users and the dealer's policy.
+        Assert.True(AccountJobsTests.Until(Function() mGeneral.systemIsReady AndAlso mGeneral.loggedDealerGenericPolicy IsNot Nothing))
     End Sub
 
     ''' <summary>A click on the account's node in the navigator, as the tree raises it.</summary>
@@ -51,20 +53,20 @@ Public Class ReportJobsTests
         Report(Forms.frmMDI.RadMenuItemUsersDetailsReport, Forms.frmUsersDetailsReport, "3", General.ReportType_Enum.UsersDetailsReport)
     End Sub
 
-    <Fact(Skip:="The first users details report of a run does not reach the reports window (cause not found yet); passes when another report came first")>
+    <Fact>
     Public Sub UsersDetailsReportListsTheAccount()
         UsersDetails()
         Assert.False(Forms.frmUsersDetailsReport.Visible)
         Assert.True(Forms.FrmReports.dgrdReport.Rows.Count > 0)
     End Sub
 
-    <Fact(Skip:="The first users details report of a run does not reach the reports window (cause not found yet); passes when another report came first")>
+    <Fact>
     Public Sub MoneyTransactionsReportIsBuilt()
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemMoneyTransactionsReport, Forms.frmMoneyTransactionsReport, "3", General.ReportType_Enum.MoneyTransactionReport)
     End Sub
 
-    <Fact(Skip:="Passes alone; fails after other classes in the full run (shared server state), cause not found yet")>
+    <Fact>
     Public Sub FinancialStandingReportsAreBuilt()
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemDetailedFinancialStanding, Forms.frmFinancialStandingsReport, "3", General.ReportType_Enum.FinancialStandingsReport)
@@ -72,7 +74,7 @@ Public Class ReportJobsTests
         Report(Forms.frmMDI.RadMenuItemFinancialStandingHistory, Forms.frmFinancialStandingsHistoryReport, "3", General.ReportType_Enum.FinancialStandingsHistoryReport)
     End Sub
 
-    <Fact(Skip:="The first users details report of a run does not reach the reports window (cause not found yet); passes when another report came first")>
+    <Fact>
     Public Sub LoginJournalCashCreditAndMarketOrderReportsAreBuilt()
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemLoginHistoryReport, Forms.frmLoginHistoryReport, "3", General.ReportType_Enum.LoginHistoryReport)
@@ -92,7 +94,7 @@ Public Class ReportJobsTests
         form.Close()
     End Sub
 
-    <Fact(Skip:="The first users details report of a run does not reach the reports window (cause not found yet); passes when another report came first")>
+    <Fact>
     Public Sub ReportGridIsExportedToEachFormat()
         UsersDetails()
         Dim folder = IO.Path.Combine(mGeneral.commonAppDataFolder, "exports")
