@@ -105,7 +105,7 @@ Public Module Trading
                         res.Add(New JObject From {{"openTicketID", r("openTicketID")}, {"ticketID", If(r("openTicketID1"), r("openTicketID"))}, {"closeAmount", r("closeAmount")}, {"message", f.Message}})
                     End Try
                 Next
-                If q.Act = "settle" Then Api.Reflect(q, New JObject From {{"id", q.User("id")}}) : Return Nothing
+                If q.Act = "settle" Then Api.Reflect(q, New JObject From {{"token", "Bearer " & q.Token}, {"userIds", G(q.Body, "userIds")}}, affected:=q.User("id")) : Return Nothing
                 Return res
             Case "delclosed"
                 For Each id In Api.IdsOf(q, q.Body)

@@ -46,10 +46,9 @@ Public Class ReportCriteriaTests
         criteria.ReportDropDownObj.AddUserItemToReportDropDown(3)
         criteria.btnRequestReport.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() ReportHolds(comment)))
-        Forms.FrmReports.Close()
     End Sub
 
-    <Fact(Skip:="Passes alone; fails after other classes in the full run (shared server state), cause not found yet")>
+    <Fact>
     Public Sub PositionsSettlementFromItsMenuItemClosesTheUsersPositions()
         Dim comment = OpenPosition(5, 13)
         Forms.frmMDI.RadMenuItemPositionsSettlement.PerformClick()
@@ -58,14 +57,13 @@ Public Class ReportCriteriaTests
         settlement.DropDownCurrencies.SelectedValue = 13L
         settlement.ReportDropDownObj.AddUserItemToReportDropDown(5)
         settlement.btnRequestReport.PerformClick()
-        ServerFixture.WaitFor(Function() Not settlement.Visible)
+        Assert.True(ServerFixture.WaitFor(Function() Not settlement.Visible))
         ' The open positions report of the user no longer lists the settled position.
         Forms.frmMDI.RadMenuItemDetailedOpenPositions.PerformClick()
         Dim open = Forms.frmOpenPositionsReport
         open.ReportDropDownObj.AddUserItemToReportDropDown(5)
         open.btnRequestReport.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() If(open.Visible, open.lblNote.Text.StartsWith("No data"), Forms.FrmReports.Visible AndAlso Not ReportHolds(comment))))
-        If Forms.FrmReports.Visible Then Forms.FrmReports.Close()
         If open.Visible Then open.Close()
         If settlement.Visible Then settlement.Close()
     End Sub
