@@ -11,6 +11,8 @@ Public Class ReportCriteriaTests
 
     Public Sub New()
         Dim session As New SessionTests()
+        ' The login's loads must be done: the open positions rows read the users and the dealer's policy.
+        Assert.True(ServerFixture.WaitFor(Function() mGeneral.systemIsReady AndAlso mGeneral.loggedDealerGenericPolicy IsNot Nothing))
     End Sub
 
     ''' <summary>A manual position for the user, sent as frmManualNewPosition sends it; returns its comment.</summary>
