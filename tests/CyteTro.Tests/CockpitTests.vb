@@ -10,14 +10,16 @@ Public Class CockpitTests
     Public Sub New()
         ProgramStart.EnsureRootLoggedIn()
         If mGeneral.vSelectedUser?.UserId <> 5 Then
-            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady))
+            ' After a fresh login the program selects the last selected account once its loads are done; a selection
+            ' made while that one runs is dropped.
+            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
             ' What Enter in the navigator's search box does with account 100005.
             mGeneral.SelectUser(5, False, False, Forms.frmNavigator)
             Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser?.UserId = 5 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
         End If
     End Sub
 
-    <Fact(Skip:="Passes alone; fails after other classes in the full run (shared server state), cause not found yet")>
+    <Fact>
     Public Sub ClosePositionsRuleClosesTheClientsDealsWhenItsPnlFallsBelowThePoint()
         ' The client's first deal, bought from the market ticket (New Position).
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
