@@ -21,11 +21,12 @@ Public Class CockpitTests
 
     <Fact>
     Public Sub ClosePositionsRuleClosesTheClientsDealsWhenItsPnlFallsBelowThePoint()
-        ' The client's first deal, bought from the market ticket (New Position).
+        ' A deal bought from the market ticket (New Position); other tests may have left the client deals of its own.
+        Dim deals = Forms.FrmTrade.dgrdOpenPositions.Rows.Count
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
         Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
         ticket.btnBuy.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > 0))
+        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > deals))
         ticket.Close()
         ' What the ribbon's Liquidation Cockpit opens: a rule Total Pnl < 1000 that closes the positions.
         Forms.frmLiquidationCockpit.ShowForm()
