@@ -35,9 +35,9 @@ Public Class ReportJobsTests
         If Not users.Contains(CLng(account)) Then ClickAccount(account)
         Assert.True(DirectCast(Part(form, "ReportDropDownObj").usersList, List(Of Long)).Contains(CLng(account)))
         DirectCast(Part(form, "btnRequestReport"), Telerik.WinControls.UI.RadButton).PerformClick()
-        ' With rows the request form closes; with none it says so. The first report builds the reports window, slow under Mono.
+        ' With rows the request form closes; with none it says so.
         Dim note As Telerik.WinControls.UI.RadLabel = Part(form, "lblNote")
-        Assert.True(AccountJobsTests.Until(Function() mGeneral.LastRequestedReport = expected AndAlso (Not form.Visible OrElse note.Text <> Global.CyteTro.My.Resources.GeneralStrings.GeneratingReport), 30), expected.ToString())
+        Assert.True(AccountJobsTests.Until(Function() mGeneral.LastRequestedReport = expected AndAlso (Not form.Visible OrElse note.Text <> Global.CyteTro.My.Resources.GeneralStrings.GeneratingReport)), expected.ToString())
         Assert.True(Not form.Visible OrElse note.Text = Global.CyteTro.My.Resources.GeneralStrings.NoDataToDisplay, note.Text)
         form.Close()
     End Sub
