@@ -10,20 +10,23 @@ Public Class CockpitTests
     Public Sub New()
         ProgramStart.EnsureRootLoggedIn()
         If mGeneral.vSelectedUser?.UserId <> 5 Then
-            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady))
+            ' After a fresh login the program selects the last selected account once its loads are done; a selection
+            ' made while that one runs is dropped.
+            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
             ' What Enter in the navigator's search box does with account 100005.
             mGeneral.SelectUser(5, False, False, Forms.frmNavigator)
             Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser?.UserId = 5 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
         End If
     End Sub
 
-    <Fact(Skip:="Passes alone; fails after other classes in the full run (shared server state), cause not found yet")>
+    <Fact>
     Public Sub ClosePositionsRuleClosesTheClientsDealsWhenItsPnlFallsBelowThePoint()
-        ' The client's first deal, bought from the market ticket (New Position).
+        ' A deal bought from the market ticket (New Position); other tests may have left the client deals of its own.
+        Dim deals = Forms.FrmTrade.dgrdOpenPositions.Rows.Count
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
         Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
         ticket.btnBuy.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > 0))
+        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > deals))
         ticket.Close()
         ' What the ribbon's Liquidation Cockpit opens: a rule Total Pnl < 1000 that closes the positions.
         Forms.frmLiquidationCockpit.ShowForm()
