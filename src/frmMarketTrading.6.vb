@@ -196,7 +196,7 @@ Partial Public Class frmMarketTrading
 
             ' The ladder is rebound on every call with the highest price first, so the top row is
             ' the highest level.
-            OneClickBindingSource.DataSource = OneClickDic.Values.OrderByDescending(Function(x) x.Price)
+            OneClickBindingSource.DataSource = OneClickDic.Values.OrderByDescending(Function(x) x.Price).ToList()
             dgrdOneClick.DataSource = OneClickBindingSource
             FillOneClickCurrentOrdersRecords()
 
@@ -311,7 +311,7 @@ Partial Public Class frmMarketTrading
                 SLTPOneClickBindingSource.DataSource = Nothing
             End If
 
-            SLTPOneClickBindingSource.DataSource = SLTPOneClickDic.Values.OrderByDescending(Function(x) x.Price)
+            SLTPOneClickBindingSource.DataSource = SLTPOneClickDic.Values.OrderByDescending(Function(x) x.Price).ToList()
             dgrdSLTPOneClick.DataSource = SLTPOneClickBindingSource
             FillSLTPOneClickCurrentOrdersRecords()
 

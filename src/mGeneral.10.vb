@@ -329,9 +329,8 @@ Partial Module mGeneral
                 LiveTransactionsBindingSource.DataSource = Nothing
             Else
                 LiveTransactionsBindingSource.AllowNew = True
-                ' Newest transactions are listed first. The ordering is evaluated when the grid
-                ' reads the source.
-                LiveTransactionsBindingSource.DataSource = tDic.Values.OrderByDescending(Function(l) l.createdDate)
+                ' Newest transactions are listed first, taken into a list (the binding source can't restart an OrderBy).
+                LiveTransactionsBindingSource.DataSource = tDic.Values.OrderByDescending(Function(l) l.createdDate).ToList()
             End If
         End If
 
@@ -358,7 +357,7 @@ Partial Module mGeneral
             Else
                 MarginCallBindingSource.AllowNew = True
                 ' Newest margin calls are listed first.
-                MarginCallBindingSource.DataSource = tDic.Values.OrderByDescending(Function(l) l.marginCallTime)
+                MarginCallBindingSource.DataSource = tDic.Values.OrderByDescending(Function(l) l.marginCallTime).ToList()
             End If
         End If
 
