@@ -63,7 +63,7 @@ Friend Module JobSteps
     ''' its terms accepted unless told otherwise; its id.
     ''' </summary>
     Public Function NewClient(user As String, Optional acceptTerms As Boolean = True) As Long
-        ServerCall("POST", "login/api/v1/signup", "{""userName"":""" & user & """,""password"":""pass1234"",""firstName"":""Test"",""lastName"":""" & user & """,""email"":""" & user & "@localhost.test"",""parentId"":7}")
+        ServerCall("POST", "login/api/v1/signup", "{""userName"":""" & user & """,""password"":""pass1234"",""firstName"":""Test"",""lastName"":""" & user & """,""email"":""" & user & "@localhost.test"",""country"":""Jordan"",""parentId"":7}")
         Dim session = LogInElsewhere(user, "pass1234")
         If acceptTerms Then ServerCall("PUT", "admin/api/v1/user/acceptTerms", "", session("token").ToString())
         ServerCall("DELETE", "login/api/v1/logout", "", session("token").ToString())

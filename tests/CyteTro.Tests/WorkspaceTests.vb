@@ -1,9 +1,10 @@
+Imports Telerik.WinControls
 Imports Telerik.WinControls.UI.Docking
 
 ''' <summary>
 ''' The main form's own jobs, each started from its ribbon button or menu item as the user starts it:
-''' a panel shown and hidden, resetting and saving the layout, theme and sound, the local options, landing
-''' and the about box.
+''' a panel shown and hidden, resetting and saving the layout, the three views, theme and sound, the local options,
+''' the demo sign-up and its e-mail check, the profile and its password, landing and the about box.
 ''' </summary>
 <Collection("server")>
 Public Class WorkspaceTests
@@ -12,14 +13,8 @@ Public Class WorkspaceTests
 
     Public Sub New()
         ProgramStart.Ensure()
-        If mGeneral.loggedUserID <> 1 Then
-            If Forms.frmMDI.IsDisposed Then Forms.frmMDI = Nothing
-            Forms.frmMDI.Show()
-            ' As SessionTests: the main form's start has read the brokers and asks for the login.
-            Dim loginForm = Forms.frmLogin
-            Assert.True(ServerFixture.WaitFor(Function() loginForm.Visible AndAlso loginForm.lblNote.Text <> ""))
-            LogInRoot()
-        End If
+        If mGeneral.loggedUserID = 0 OrElse Forms.frmMDI.IsDisposed Then ProgramStart.EnsureRootLoggedIn()
+        LogInRoot()
         mdi = Forms.frmMDI
     End Sub
 
@@ -48,6 +43,24 @@ Public Class WorkspaceTests
         layout.Refresh()
         Assert.True(layout.LastWriteTime > before)
         Assert.Contains("marketWatch", IO.File.ReadAllText(layout.FullName), StringComparison.OrdinalIgnoreCase)
+    End Sub
+
+    <Fact>
+    Public Sub TheThreeViewsFromTheirButtons()
+        If mGeneral.systemSettings.PriroVelType <> General.PriroVelEnum.None Then mdi.btnElementArkProView.PerformClick()
+        mdi.btnElementPriroVel.PerformClick()
+        Assert.Equal(DockState.Hidden, mdi.navigatorHost.DockState)
+        Assert.Equal(ElementVisibility.Visible, mdi.btnElementPriroVelBuyOrder.Visibility)
+        mdi.btnElementPriroVel.PerformClick()
+        Assert.Equal("Selected view is already applied.", mdi.lblNote.Text)
+        mdi.btnElementArkSilverView.PerformClick()
+        Assert.Equal(General.PriroVelEnum.ArkSilverView, mGeneral.systemSettings.PriroVelType)
+        Assert.Equal(DockState.Docked, mdi.navigatorHost.DockState)
+        Assert.True(mdi.btnElementNavigatorShowHide.IsChecked)
+        mdi.btnElementArkProView.PerformClick()
+        Assert.Equal(General.PriroVelEnum.None, mGeneral.systemSettings.PriroVelType)
+        Assert.NotEqual(DockState.Hidden, mdi.navigatorHost.DockState)
+        Assert.NotEqual(DockState.Hidden, mdi.marketWatchHost.DockState)
     End Sub
 
     <Fact>
@@ -83,6 +96,74 @@ Public Class WorkspaceTests
         Assert.Equal(Not showTime, Forms.frmOptions.chkShowTime.Checked)
         Forms.frmOptions.chkShowTime.Checked = showTime
         Forms.frmOptions.btnSubmit.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub DemoSignUpFromRegisterThenTheEmailTokenVerifies()
+        Dim user = NewName("i7demo")
+        Land()
+        Forms.frmLogin.CmdRegister.PerformClick()
+        Dim demo = Forms.frmDemoAccount
+        Assert.True(demo.Visible)
+        Assert.False(Forms.frmLogin.Visible)
+        demo.txtFirstName.Text = "Dee"
+        demo.txtLastName.Text = user
+        demo.txtEmail.Text = user & "@localhost"
+        demo.txtUN.Text = user
+        demo.txtPassword.Text = "dee12345"
+        demo.txtPhone.Text = "100"
+        demo.txtCountry.Text = "Nowhere"
+        demo.txtDeposit.Text = "1000"
+        ' Submit waits for a well-formed e-mail address.
+        Assert.False(demo.CmdSubmit.Enabled)
+        demo.txtEmail.Text = user & "@localhost.test"
+        Assert.True(demo.CmdSubmit.Enabled)
+        demo.CmdSubmit.PerformClick()
+        Dim verify = Forms.frmVerify
+        Assert.True(ServerFixture.WaitFor(Function() verify.Visible))
+        Assert.Equal("Demo Account Has Been Created Successfully, Please Check Your Email To Verify Your Account.", verify.lblNote.Text)
+        Assert.Equal(user & "@localhost.test", verify.txtEmail.Text)
+        verify.txtToken.Text = "654321"
+        verify.btnVerify.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() Forms.frmLogin.lblNote.Text = "Demo account has been verified successfully, you can login now using your email and password you have entered."))
+        Assert.True(Forms.frmLogin.Visible)
+        Assert.False(demo.Visible)
+        If verify.Visible Then verify.Close()
+        LogInRoot()
+    End Sub
+
+    <Fact>
+    Public Sub ProfileChangesThePasswordAfterTheMismatchAndWrongPasswordNotes()
+        Dim user = NewName("i7pwd")
+        Dim id = NewClient(user)
+        Assert.True(LogIn(user, "pass1234", id))
+        mdi.btnElementChangePassword.PerformClick()
+        Dim profile = Forms.frmProfile
+        Assert.True(ServerFixture.WaitFor(Function() profile.Visible))
+        Assert.Equal(user, profile.txtUsername.Text)
+        ' A new password needs the current one; its confirmation must match; the current one must be right.
+        profile.txtNewPassword.Text = "changed77"
+        Assert.False(profile.btnSubmit.Enabled)
+        profile.txtPassword.Text = "pass1234"
+        profile.txtConfirmPassword.Text = "changed78"
+        profile.btnSubmit.PerformClick()
+        Assert.Equal("The new password and its confirmation do not match.", profile.lblNote.Text)
+        profile.txtConfirmPassword.Text = "changed77"
+        profile.txtPassword.Text = "wrong999"
+        profile.btnSubmit.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() profile.lblNote.Text = "Old password is incorrect." AndAlso profile.btnSubmit.Enabled))
+        profile.txtPassword.Text = "pass1234"
+        profile.txtFirstName.Text = "Renamed"
+        profile.btnSubmit.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() Not profile.Visible))
+        ' The server stored both: the new password lets the user in and the profile reads the name back.
+        Assert.False(LogIn(user, "pass1234", id))
+        Assert.True(LogIn(user, "changed77", id))
+        mdi.btnElementChangePassword.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() Forms.frmProfile.Visible))
+        Assert.Equal("Renamed", Forms.frmProfile.txtFirstName.Text)
+        Forms.frmProfile.Close()
+        LogInRoot()
     End Sub
 
     <Fact>
