@@ -12,7 +12,12 @@ Friend Module JobSteps
     Public Function LogIn(user As String, password As String, id As Long) As Boolean
         Land()
         mServer.RequestConnectSystem(Forms.frmLogin, user, password)
-        Return ServerFixture.WaitFor(Function() mGeneral.loggedUserID = id AndAlso Forms.frmMDI.Visible)
+        ' The session's lists (users, policies, amount units...) load after the login: the next steps use them.
+        Return ServerFixture.WaitFor(Function() mGeneral.loggedUserID = id AndAlso Forms.frmMDI.Visible AndAlso mGeneral.systemIsReady) AndAlso Settle()
+    End Function
+
+    Private Function Settle() As Boolean
+        Return Not ServerFixture.WaitFor(Function() False, 1)
     End Function
 
     ''' <summary>Ends the live session from the ribbon's Land, as a user does before logging in as someone else.</summary>
