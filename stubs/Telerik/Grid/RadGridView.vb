@@ -461,7 +461,9 @@ Namespace Telerik.WinControls.UI
                 View.AlternatingRowsDefaultCellStyle.BackColor = If(t.EnableAlternatingRowColor, Color.FromArgb(244, 246, 250), Color.Empty)
                 View.AutoSizeRowsMode = If(_autoSizeRows, DataGridViewAutoSizeRowsMode.DisplayedCells, DataGridViewAutoSizeRowsMode.None)
                 If editor Is Nothing AndAlso View.IsCurrentCellInEditMode Then View.EndEdit()
-                If View.RowCount <> shown.Count Then View.RowCount = shown.Count
+                ' A view without columns takes no rows: for rows it would add a column of its own, which no template column backs.
+                Dim rowCount = If(View.Columns.Count = 0, 0, shown.Count)
+                If View.RowCount <> rowCount Then View.RowCount = rowCount
                 Dim ri = shown.IndexOf(_currentRow)
                 Dim y = View.CurrentCellAddress.Y
                 Dim userAtNewRow = View.IsCurrentCellInEditMode OrElse (y >= 0 AndAlso y < shown.Count AndAlso TypeOf shown(y) Is GridViewNewRowInfo)
@@ -471,7 +473,7 @@ Namespace Telerik.WinControls.UI
                     View.CurrentCell = Nothing
                 End If
                 Dim selected = View.SelectedRows.Cast(Of DataGridViewRow)().Select(Function(x) x.Index).ToList()
-                For i = 0 To shown.Count - 1
+                For i = 0 To View.RowCount - 1
                     If selected.Contains(i) <> shown(i)._selected Then View.Rows(i).Selected = shown(i)._selected
                 Next
                 View.Invalidate()
