@@ -161,7 +161,8 @@ Public Class SessionJobsTests
         reset.btnSend.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() Not reset.Visible))
         Assert.Equal("Password reset successfully, you can login now using your new password.", Forms.frmLogin.lblNote.Text)
-        Assert.False(LogIn(user, "pass1234", id))
+        mServer.RequestConnectSystem(Forms.frmLogin, user, "pass1234")
+        Assert.True(ServerFixture.WaitFor(Function() Forms.frmLogin.lblNote.Text = "Invalid username or password"))
         Assert.True(LogIn(user, "renewed99", id))
         LogInRoot()
     End Sub
@@ -170,9 +171,14 @@ Public Class SessionJobsTests
     Public Sub NewClientWhoRefusesTheTermsIsLoggedOutAndWhoAcceptsStaysIn()
         Dim user = NewName("i7trm")
         Dim id = NewClient(user, acceptTerms:=False)
-        AnswerWhenShown(Of frmAcceptTerms)(Sub(terms) terms.btnCancel.PerformClick())
-        Assert.False(LogIn(user, "pass1234", id))
-        Assert.True(ServerFixture.WaitFor(Function() Forms.frmLogin.Visible AndAlso Not Forms.frmMDI.Visible AndAlso mGeneral.tokenID = ""))
+        Dim asked = False
+        AnswerWhenShown(Of frmAcceptTerms)(Sub(terms)
+                                               asked = True
+                                               terms.btnCancel.PerformClick()
+                                           End Sub)
+        Land()
+        mServer.RequestConnectSystem(Forms.frmLogin, user, "pass1234")
+        Assert.True(ServerFixture.WaitFor(Function() asked AndAlso Forms.frmLogin.Visible AndAlso Not Forms.frmMDI.Visible AndAlso mGeneral.tokenID = ""))
 
         AnswerWhenShown(Of frmAcceptTerms)(Sub(terms)
                                                terms.chkAcceptTerms.Checked = True
@@ -233,7 +239,8 @@ Public Class SessionJobsTests
 
     <Fact>
     Public Sub ExitSavesTheLayout()
-        Dim state = New IO.FileInfo(Forms.frmMDI.StatePath.Replace("\"c, IO.Path.DirectorySeparatorChar))
+        ' Root's layout, a dealer's.
+        Dim state = New IO.FileInfo(cLayoutsURLS.DealersStatePath)
         Dim before = If(state.Exists, state.LastWriteTime, Date.MinValue)
         Threading.Thread.Sleep(1100)
         Forms.frmMDI.btnElementExitSystem.PerformClick()
