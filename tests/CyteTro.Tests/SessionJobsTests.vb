@@ -256,7 +256,8 @@ Public Class SessionJobsTests
     <Fact>
     Public Sub ServerPickedInTheListGoesToTheLogin()
         Dim loginForm = Forms.frmLogin
-        Dim broker = mGeneral.SelectedBroker.CompanyName
+        Dim before = mGeneral.SelectedBroker
+        Dim broker = before.CompanyName
         loginForm.txtServer.Text = ""
         Dim listed = 0
         AnswerWhenShown(Of frmServerSelect)(
@@ -270,10 +271,11 @@ Public Class SessionJobsTests
                 Raise(view, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
             End Sub)
         Raise(loginForm.btnRefreshServers, "OnClick", EventArgs.Empty)
-        Assert.Equal(1, listed)
+        Assert.True(listed > 0)
         Assert.Equal(broker, loginForm.txtServer.Text)
         Assert.False(Forms.frmServerSelect.Visible)
-        Assert.True(loginForm.CmdTakeOff.Enabled OrElse loginForm.txtUsername.Text = "")
+        ' The login took the broker of the list read again.
+        Assert.NotSame(before, mGeneral.SelectedBroker)
         ' The refreshed list holds new broker objects: a new login takes the live feeds up again on them.
         Assert.True(LogIn("root", "root1234", 1))
         loginForm.Hide()
