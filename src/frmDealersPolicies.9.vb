@@ -100,17 +100,20 @@ Partial Public Class frmDealersPolicies
 
         ' Only Dealer or Department users may open the form.
         If Not CheckUserTypeValidity(General.UsersTypes_Enum.Dealer) And Not CheckUserTypeValidity(General.UsersTypes_Enum.Department) Then
+            ShowFormDealerCurrenciesFormInProccess = False
             Exit Sub
         End If
 
         ' Or does not short-circuit, so both Configure calls run even when systemIsReady is False.
         If Not systemIsReady Or Not ConfigureDealerGenericPolicyForm() Or Not ConfigureDealerCurrenciesPolicyForm() Then
             ShowGeneralMessage(My.Resources.GeneralStrings.PleaseWait)
+            ShowFormDealerCurrenciesFormInProccess = False
             Exit Sub
         End If
 
         'Nothing to show if both tabs are hidden
         If TabDealerGenericPolicies.Item.Visibility <> ElementVisibility.Visible And TabDealerCurrenciesPolicies.Item.Visibility <> ElementVisibility.Visible Then
+            ShowFormDealerCurrenciesFormInProccess = False
             Exit Sub
         End If
 
