@@ -14,7 +14,12 @@ Public Class PolicyTests
 
     Public Sub New()
         ProgramStart.EnsureRootLoggedIn()
-        Assert.True(Wait(Function() mGeneral.systemIsReady))
+        ' The Admin screens wait for the logged dealer's own policy ("Please wait..." before it is read).
+        Assert.True(Wait(Function() mGeneral.systemIsReady AndAlso mGeneral.loggedDealerGenericPolicy IsNot Nothing))
+        ' The tests run on changing threads, where the program has one UI thread: a closed form that a
+        ' live update touched on another thread is made again on this one, or its window would wait on that thread.
+        If Not Forms.frmDealersPolicies.Visible Then Forms.frmDealersPolicies = Nothing
+        If Not Forms.frmClientsPolicies.Visible Then Forms.frmClientsPolicies = Nothing
     End Sub
 
     Private Shared Function Wait(condition As Func(Of Boolean)) As Boolean
@@ -58,7 +63,7 @@ Public Class PolicyTests
         Dim grid = form.dgrdDealerGenericPolicies, name = NewName("DGP")
         form.txtGenericPolicyName.Text = name
         form.btnGenericAdd.PerformClick()
-        Assert.True(Wait(Function() RowOf(grid, name) IsNot Nothing AndAlso form.btnGenericUpdate.Enabled))
+        Assert.True(Wait(Function() RowOf(grid, name) IsNot Nothing AndAlso form.btnGenericUpdate.Enabled), form.lblGenericNote.Text)
         Dim id = CLng(RowOf(grid, name).Cells("PolicyId").Value)
 
         ' The user ticks the new row, renames it and updates.
@@ -76,37 +81,162 @@ Public Class PolicyTests
         form.Close()
     End Sub
 
+    ''' <summary>
+    ''' One policy tree's job: a policy and a group added, the policy opened (double-click), renamed and
+    ''' updated, dropped on the group (transfer: it moves under the group, the server stores the new
+    ''' parent), then deleted (its node leaves).
+    ''' </summary>
+    Private Shared Sub TreePolicyJob(form As Form, tree As RadTreeView, nameBox As RadTextBox, isGroup As RadCheckBox, add As RadButton, update As RadButton, delete As RadButton, dropHandler As String, policies As Object)
+        Dim name = NewName("P"), group = NewName("G")
+        nameBox.Text = name
+        add.PerformClick()
+        Assert.True(Wait(Function() NodeOf(tree, name) IsNot Nothing AndAlso add.Enabled))
+        nameBox.Text = group
+        isGroup.Checked = True
+        add.PerformClick()
+        Assert.True(Wait(Function() NodeOf(tree, group) IsNot Nothing AndAlso add.Enabled))
+        isGroup.Checked = False
+        Dim id = CLng(NodeOf(tree, name).Name), groupId = CLng(NodeOf(tree, group).Name)
+
+        DoubleClick(tree, NodeOf(tree, name))
+        Assert.Equal(name, nameBox.Text)
+        nameBox.Text = name & "B"
+        AccountJobsTests.Answer("Yes")
+        update.PerformClick()
+        Assert.True(Wait(Function() NodeOf(tree, name & "B") IsNot Nothing AndAlso delete.Enabled))
+        Assert.Equal(name & "B", policies(id).PolicyName)
+
+        ' Dropped on the group, the policy moves under it.
+        Drop(form, dropHandler, tree, NodeOf(tree, name & "B"), NodeOf(tree, group))
+        Assert.True(Wait(Function() policies(id).ParentId = groupId AndAlso NodeOf(tree, name & "B")?.Parent?.Name = CStr(groupId)))
+
+        DoubleClick(tree, NodeOf(tree, name & "B"))
+        AccountJobsTests.Answer("Yes")
+        delete.PerformClick()
+        Assert.True(Wait(Function() NodeOf(tree, name & "B") Is Nothing AndAlso Not policies.ContainsKey(id)))
+    End Sub
+
+    Private Shared Function OpenClientsPolicies(tab As String) As frmClientsPolicies
+        Forms.frmMDI.btnElementClientsPolicies.PerformClick()
+        Dim form = Forms.frmClientsPolicies
+        Assert.True(Wait(Function() form.Visible))
+        form.RadTabbedFormControls.SelectedTab = form.Controls.Find(tab, True).OfType(Of RadTabbedFormControlTab).First()
+        Return form
+    End Function
+
     <Fact>
     Public Sub DealerCurrencyPolicyIsCreatedUpdatedTransferredAndDeleted()
         Forms.frmMDI.btnElementDealersPolicies.PerformClick()
         Dim form = Forms.frmDealersPolicies
-        Assert.True(Wait(Function() form.Visible))
-        Dim tree = form.TreeViewDealerCurrencies, name = NewName("DCP"), group = NewName("DCG")
-        form.txtCurrenciesPolicyName.Text = name
-        form.btnCurrenciesAdd.PerformClick()
-        Assert.True(Wait(Function() NodeOf(tree, name) IsNot Nothing AndAlso form.btnCurrenciesAdd.Enabled), $"{form.lblCurrenciesNote.Text} {form.btnCurrenciesAdd.Enabled} {String.Join("|", tree.Nodes.SelectMany(Function(n) n.Nodes).Select(Function(n) n.Text))}")
-        form.txtCurrenciesPolicyName.Text = group
-        form.chkIsGroup.Checked = True
-        form.btnCurrenciesAdd.PerformClick()
-        Assert.True(Wait(Function() NodeOf(tree, group) IsNot Nothing AndAlso form.btnCurrenciesAdd.Enabled))
-        Dim id = CLng(NodeOf(tree, name).Name), groupId = CLng(NodeOf(tree, group).Name)
-
-        DoubleClick(tree, NodeOf(tree, name))
-        Assert.Equal(name, form.txtCurrenciesPolicyName.Text)
-        form.txtCurrenciesPolicyName.Text = name & "B"
-        AccountJobsTests.Answer("Yes")
-        form.btnCurrenciesUpdate.PerformClick()
-        Assert.True(Wait(Function() NodeOf(tree, name & "B") IsNot Nothing AndAlso form.btnCurrenciesDelete.Enabled))
-
-        ' Dropped on the group, the policy moves under it.
-        Drop(form, "TreeViewDealerCurrencies_DragEnding", tree, NodeOf(tree, name & "B"), NodeOf(tree, group))
-        Assert.True(Wait(Function() mGeneral.dealerCurrenciesPoliciesDicc(id).ParentId = groupId AndAlso NodeOf(tree, name & "B")?.Parent?.Name = CStr(groupId)))
-
-        DoubleClick(tree, NodeOf(tree, name & "B"))
-        AccountJobsTests.Answer("Yes")
-        form.btnCurrenciesDelete.PerformClick()
-        Assert.True(Wait(Function() NodeOf(tree, name & "B") Is Nothing AndAlso Not mGeneral.dealerCurrenciesPoliciesDicc.ContainsKey(id)))
+        Assert.True(Wait(Function() form.Visible), Forms.frmMDI.lblNote.Text)
+        TreePolicyJob(form, form.TreeViewDealerCurrencies, form.txtCurrenciesPolicyName, form.chkIsGroup, form.btnCurrenciesAdd, form.btnCurrenciesUpdate, form.btnCurrenciesDelete, "TreeViewDealerCurrencies_DragEnding", mGeneral.dealerCurrenciesPoliciesDicc)
         form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClientCurrenciesPolicyIsCreatedUpdatedTransferredAndDeleted()
+        Dim form = OpenClientsPolicies("TabClientCurrenciesPolicies")
+        TreePolicyJob(form, form.TreeViewClientCurrencies, form.txtCurrenciesPolicyName, form.chkIsGroup, form.btnCurrenciesAdd, form.btnCurrenciesUpdate, form.btnCurrenciesDelete, "TreeViewClientCurrencies_DragEnding", mGeneral.clientCurrenciesPoliciesDicc)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RoboDealerPolicyIsCreatedUpdatedTransferredAndDeleted()
+        Dim form = OpenClientsPolicies("TabRoboPolicies")
+        TreePolicyJob(form, form.TreeViewRobo, form.txtRoboPolicyName, form.chkRoboIsGroup, form.btnRoboAdd, form.btnRoboUpdate, form.btnRoboDelete, "TreeViewRobo_DragEnding", mGeneral.roboDealerPoliciesDicc)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AccountCopierPolicyIsCreatedUpdatedTransferredAndDeleted()
+        Dim form = OpenClientsPolicies("TabAccountCopierPolicies")
+        TreePolicyJob(form, form.TreeViewCopier, form.txtAccountCopierPolicyName, form.chkCopierIsGroup, form.btnAccountCopierAdd, form.btnAccountCopierUpdate, form.btnAccountCopierDelete, "TreeViewCopier_DragEnding", mGeneral.AccountCopierPoliciesDicc)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AgentCommissionPolicyIsCreatedUpdatedTransferredAndDeleted()
+        Dim form = OpenClientsPolicies("TabAgentCommissionPolicies")
+        TreePolicyJob(form, form.TreeViewAgent, form.txtAgentCommissionPolicyName, form.chkAgentIsGroup, form.btnAgentCommissionAdd, form.btnAgentCommissionUpdate, form.btnAgentCommissionDelete, "TreeViewAgent_DragEnding", mGeneral.AgentCommissionPoliciesDicc)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ClientGenericPolicyIsCreatedUpdatedAndDeleted()
+        Dim form = OpenClientsPolicies("TabClientGenericPolicies")
+        Dim grid = form.dgrdGenericPolicies, name = NewName("CGP")
+        form.txtGenericPolicyName.Text = name
+        form.btnGenericAdd.PerformClick()
+        Assert.True(Wait(Function() RowOf(grid, name) IsNot Nothing AndAlso form.btnGenericAdd.Enabled))
+        Dim id = CLng(RowOf(grid, name).Cells("PolicyId").Value)
+
+        RowOf(grid, name).Cells("Selected").Value = True
+        form.txtGenericPolicyName.Text = name & "B"
+        AccountJobsTests.Answer("Yes")
+        form.btnGenericUpdate.PerformClick()
+        Assert.True(Wait(Function() RowOf(grid, name & "B") IsNot Nothing AndAlso form.btnGenericDelete.Enabled))
+        Assert.Equal(name & "B", mGeneral.clientGenericPoliciesDicc(id).PolicyName)
+
+        AccountJobsTests.Answer("Yes")
+        form.btnGenericDelete.PerformClick()
+        Assert.True(Wait(Function() RowOf(grid, name & "B") Is Nothing AndAlso Not mGeneral.clientGenericPoliciesDicc.ContainsKey(id)))
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NavigatorEditPolicyItemsOpenTheAccountsPolicy()
+        Dim tree = Forms.frmNavigator.TreeViewAccounts
+        Assert.True(Wait(Function() tree.GetNodeByName("3") IsNot Nothing AndAlso tree.GetNodeByName("2") IsNot Nothing))
+        ' Client 100003: its currencies policy, then its generic policy, each on its own tab.
+        tree.SelectedNode = tree.GetNodeByName("3")
+        Forms.frmNavigator.RadMenuItemEditClientCurrenciesPolicy.PerformClick()
+        Dim clients = Forms.frmClientsPolicies
+        Assert.True(Wait(Function() clients.Visible AndAlso clients.GroupCurrenciesSelectedPolicies.Text.StartsWith("[Default clients currencies")), clients.GroupCurrenciesSelectedPolicies.Text)
+        Assert.Same(clients.TabClientCurrenciesPolicies, clients.RadTabbedFormControls.SelectedTab)
+        clients.Close()
+        Forms.frmNavigator.RadMenuItemEditClientGenericPolicy.PerformClick()
+        clients = Forms.frmClientsPolicies
+        Assert.True(Wait(Function() clients.Visible AndAlso clients.GroupGenericSelectedPolicies.Text.StartsWith("[Default clients policy")), clients.GroupGenericSelectedPolicies.Text)
+        Assert.Same(clients.TabClientGenericPolicies, clients.RadTabbedFormControls.SelectedTab)
+        clients.Close()
+        ' Dealer First Dealer: its generic policy.
+        tree.SelectedNode = tree.GetNodeByName("2")
+        Forms.frmNavigator.RadMenuItemEditDealerGenericPolicy.PerformClick()
+        Dim dealers = Forms.frmDealersPolicies
+        Assert.True(Wait(Function() dealers.Visible AndAlso dealers.GroupSelectedGenericPolicies.Text.StartsWith("[Root dealers policy")), dealers.GroupSelectedGenericPolicies.Text)
+        Assert.Same(dealers.TabDealerGenericPolicies, dealers.RadTabbedFormControls.SelectedTab)
+        dealers.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EmptyNamesAndMissingSelectionsAreRefused()
+        Forms.frmMDI.btnElementDealersPolicies.PerformClick()
+        Dim dealers = Forms.frmDealersPolicies
+        Assert.True(Wait(Function() dealers.Visible))
+        ' No name: neither Add nor Update; no policy opened or ticked: Delete asks for one.
+        dealers.txtCurrenciesPolicyName.Text = ""
+        Assert.False(dealers.btnCurrenciesAdd.Enabled Or dealers.btnCurrenciesUpdate.Enabled)
+        dealers.btnCurrenciesDelete.PerformClick()
+        Assert.Equal(Global.CyteTro.My.Resources.GeneralStrings.SelectPolicy, dealers.lblCurrenciesNote.Text)
+        dealers.RadTabbedFormControls.SelectedTab = dealers.TabDealerGenericPolicies
+        dealers.txtGenericPolicyName.Text = ""
+        Assert.False(dealers.btnGenericAdd.Enabled Or dealers.btnGenericUpdate.Enabled)
+        dealers.Close()
+
+        Dim clients = OpenClientsPolicies("TabRoboPolicies")
+        For Each box In {clients.txtCurrenciesPolicyName, clients.txtGenericPolicyName, clients.txtRoboPolicyName, clients.txtAccountCopierPolicyName, clients.txtAgentCommissionPolicyName}
+            box.Text = "x"
+            box.Text = ""
+        Next
+        Assert.False(clients.btnCurrenciesAdd.Enabled Or clients.btnGenericAdd.Enabled Or clients.btnRoboAdd.Enabled Or clients.btnAccountCopierAdd.Enabled Or clients.btnAgentCommissionAdd.Enabled)
+        clients.Close()
+
+        ' No symbol opened: Copy asks for one.
+        If Not Forms.frmSymbolsManager.Visible Then Forms.frmSymbolsManager = Nothing
+        Forms.frmMDI.btnElementSymbolsManager.PerformClick()
+        Forms.frmSymbolsManager.btnCopy.PerformClick()
+        Assert.Equal(Global.CyteTro.My.Resources.GeneralStrings.SelectCurrency, Forms.frmSymbolsManager.lblNote.Text)
+        Forms.frmSymbolsManager.Close()
     End Sub
 
 End Class
