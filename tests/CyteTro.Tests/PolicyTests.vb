@@ -16,8 +16,8 @@ Public Class PolicyTests
         ProgramStart.EnsureRootLoggedIn()
         ' The Admin screens wait for the logged dealer's own policy ("Please wait..." before it is read).
         Assert.True(Wait(Function() mGeneral.systemIsReady AndAlso mGeneral.loggedDealerGenericPolicy IsNot Nothing))
-        ' The tests run on changing threads, where the program has one UI thread: a closed form that a
-        ' live update touched on another thread is made again on this one, or its window would wait on that thread.
+        ' The tests run on changing threads where the program has one UI thread: a closed form whose window
+        ' was made on another thread is made again on this one (the form's Invoke would wait on that thread).
         If Not Forms.frmDealersPolicies.Visible Then Forms.frmDealersPolicies = Nothing
         If Not Forms.frmClientsPolicies.Visible Then Forms.frmClientsPolicies = Nothing
     End Sub

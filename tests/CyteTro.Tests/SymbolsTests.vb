@@ -15,7 +15,7 @@ Public Class SymbolsTests
     Public Sub New()
         ProgramStart.EnsureRootLoggedIn()
         Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady))
-        ' As in PolicyTests: closed forms that a live update touched on another thread are made again on this one.
+        ' As in PolicyTests: closed forms whose windows were made on another thread are made again on this one.
         If Not Forms.frmSymbolsManager.Visible Then Forms.frmSymbolsManager = Nothing
         If Not Forms.frmShowHideSymbols.Visible Then Forms.frmShowHideSymbols = Nothing
     End Sub
