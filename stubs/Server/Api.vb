@@ -125,7 +125,7 @@ PUT A/creditLoan/accept set loans m t=101 s=status:2 m=3
 PUT A/creditLoan/accept/partially set loans m t=103 s=status:4 m=3
 PUT A/creditLoan/reject set loans m t=102 s=status:3
 GET A/pendingPositions/getAllPendingOrders pending - r
-PUT A/pendingPositions/handlePendingOrders del pendOpen m t=105
+PUT A/pendingPositions/handlePendingOrders handle - m
 POST A/email mail mails r t=60
 GET A/email list mails m me=toUserId
 GET A/email/{id} get mails r

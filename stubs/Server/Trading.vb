@@ -70,9 +70,31 @@ Public Module Trading
                 Book(q, [to]("id"), If(credit, 3, 1), amount, S(q.Body, "trxComment"))
                 Return Nothing
             Case "pending"
-                Dim f = If(q.Users.Count > 0, Store.Under(q.Users(0)), Nothing)
-                Return New JObject From {{"pendingOpenPositions", New JArray(Coll("pendOpen").Where(Function(x) f Is Nothing OrElse f.Contains(CLng(N(x, "userId")))))},
-                                         {"pendingClosePositions", New JArray(Coll("pendClose").Where(Function(x) f Is Nothing OrElse f.Contains(CLng(N(x, "userId")))))}}
+                ' A handling mode asked for (5: the Chatting panel's) gives its orders; none (the Pending Robo Orders panel's) the others, as the program's reflections part them.
+                Dim f = If(q.Users.Count > 0, Store.Under(q.Users(0)), Nothing), mode = If(q.Query("handlingModeType"), "")
+                Dim keep As Func(Of JToken, Boolean) = Function(x) (f Is Nothing OrElse f.Contains(CLng(N(x, "userId")))) AndAlso If(mode = "", S(x, "handlingModeType") <> "5", S(x, "handlingModeType") = mode)
+                Return New JObject From {{"pendingOpenPositions", New JArray(Coll("pendOpen").Where(keep))}, {"pendingClosePositions", New JArray(Coll("pendClose").Where(keep))}}
+            Case "handle"
+                Dim res As New JArray
+                For Each a In Api.Rows(q.Body)
+                    Dim open = N(a, "type") = 1, coll = If(open, "pendOpen", "pendClose"), o = Store.Find(coll, CLng(N(a, "pendingPositionId")))
+                    Try
+                        If o Is Nothing Then Throw New Fail("No such pending order.", 404)
+                        Dim price = If(N(a, "reQuote") > 0, N(a, "reQuote"), N(o, If(open, "requestedPrice", "requestedClosePrice")))
+                        If S(a, "accept").ToLower() = "true" AndAlso open Then
+                            Dim r = OpenPositions(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {
+                                {"userId", o("userId")}, {"posCurrencyId", o("currencyId")}, {"posType", o("marketOrderTypeId")}, {"posAmount", N(o, "amount") - N(o, "closedAmount")}, {"posPrice", price}, {"posComment", o("comment")}})})
+                            If r.Any() Then Throw New Fail(S(r(0), "message"))
+                        ElseIf S(a, "accept").ToLower() = "true" Then
+                            Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, Item("positions", CLng(N(o, "openPositionId"))), N(o, "closeAmount"), price, S(o, "closeComment"))
+                        End If
+                        o.Remove()
+                        Pend(coll, o, "105")
+                    Catch fl As Fail
+                        res.Add(New JObject From {{"pendingPositionId", a("pendingPositionId")}, {"type", a("type")}, {"accept", a("accept")}, {"message", fl.Message}})
+                    End Try
+                Next
+                Return res
             Case "histvis"
                 Dim from = Day(q.Query("fromDate"), Date.MinValue), [to] = Day(q.Query("toDate"), Date.MaxValue)
                 For Each h As JObject In Coll("history").Where(Function(x) N(x, "userId") = q.Users(0) AndAlso Day(S(x, "dateTime"), Now) >= from AndAlso Day(S(x, "dateTime"), Now) <= [to])
@@ -98,6 +120,14 @@ Public Module Trading
                             Close(q, a, N(r, "closeAmount"), N(b, "posPrice"), S(r, "closeComment"))
                             Close(q, b, N(r, "closeAmount"), N(b, "posPrice"), S(r, "closeComment"))
                             res.Add(New JObject From {{"ticketID", a("ticketID")}, {"message", "Closed position by hedge"}})
+                        ElseIf q.O("t") = "42" AndAlso Robo(Item("positions", CLng(N(r, "openTicketID")))) IsNot Nothing Then
+                            Dim p = Item("positions", CLng(N(r, "openTicketID"))), c = Item("currencies", CLng(N(p, "posCurrencyId"))), amount = If(N(r, "closeAmount") > 0, N(r, "closeAmount"), Left(p))
+                            If amount > Left(p) Then Throw New Fail($"Close amount is more than the open amount of position {p("ticketID")}.")
+                            Dim price = If(N(r, "clientPrice") > 0, N(r, "clientPrice"), If(N(p, "posType") = 1, N(c, "bid"), N(c, "ask")))
+                            Pend("pendClose", New JObject From {{"userId", p("userId")}, {"currencyId", c("id")}, {"currencyName", c("name")}, {"closeAmount", amount}, {"closeComment", S(r, "closeComment")},
+                                {"openPositionId", p("ticketID")}, {"marketOrderTypeId", p("posType")}, {"requestedClosePrice", price}, {"openPositionPrice", p("posPrice")}, {"closeProfit", Profit(p, price, amount)},
+                                {"closeCommission", 0}, {"closeRefCurrencyPrice", 1}}, "104", Robo(p))
+                            res.Add(New JObject From {{"openTicketID", r("openTicketID")}, {"closeAmount", amount}, {"message", "Your deal has been placed"}})
                         Else
                             Close(q, Item("positions", CLng(N(r, "openTicketID"))), N(r, "closeAmount"), N(r, "closePrice"), S(r, "closeComment"))
                         End If
@@ -238,6 +268,13 @@ Public Module Trading
                 Dim amount = N(r, "posAmount"), type = CInt(N(r, "posType"))
                 If amount <= 0 OrElse (type <> 1 AndAlso type <> 2) Then Throw New Fail("Invalid amount or position type.")
                 If N(u, "userType") > 2 Then Throw New Fail("Positions are taken for clients only.")
+                Dim handling = If(manual, Nothing, Robo(New JObject From {{"userId", u("id")}, {"posCurrencyId", c("id")}}))
+                If handling IsNot Nothing Then
+                    Pend("pendOpen", New JObject From {{"userId", u("id")}, {"currencyId", c("id")}, {"currencyName", c("name")}, {"amount", amount}, {"closedAmount", 0}, {"marketOrderTypeId", type},
+                        {"requestedPrice", If(N(r, "clientPrice") > 0, N(r, "clientPrice"), If(type = 1, N(c, "ask"), N(c, "bid")))}, {"comment", S(r, "posComment")}, {"openCommission", 0}}, "104", handling)
+                    res.Add(New JObject From {{"userId", r("userId")}, {"posCurrencyId", r("posCurrencyId")}, {"posAmount", r("posAmount")}, {"posType", r("posType")}, {"message", msg}})
+                    Continue For
+                End If
                 Dim price = If(manual AndAlso N(r, "posPrice") > 0, N(r, "posPrice"), If(type = 1, N(c, "ask"), N(c, "bid")))
                 Dim p As New JObject From {{"ticketID", NewId()}, {"userId", u("id")}, {"posCurrencyId", c("id")}, {"posType", type}, {"posAmount", amount}, {"openAmount", amount},
                     {"posClosedAmount", 0}, {"closeAmount", 0}, {"posPrice", price}, {"posDate", If(manual AndAlso S(r, "posDate") <> "", S(r, "posDate"), Now.ToString("s"))},
@@ -259,6 +296,32 @@ Public Module Trading
         Next
         Return res
     End Function
+
+    ''' <summary>
+    ''' The market handling that the robo dealer policy of a position's (or an order's) client gives its currency when it sends the
+    ''' client's market orders to the dealer (marketHandlingModeType 5, Manual), else Nothing.
+    ''' </summary>
+    Private Function Robo(p As JObject) As JObject
+        Dim policy = Store.Find("robo", CLng(N(Item("users", CLng(N(p, "userId"))), "roboDealerPolicyId")))
+        Return policy?("updateRoboDealerPolicyDetailReflectionDTO")?.OfType(Of JObject).FirstOrDefault(Function(d) N(d, "currencyId") = N(p, "posCurrencyId") AndAlso N(d, "marketHandlingModeType") = 5)
+    End Function
+
+    ''' <summary>
+    ''' A pending order (pendOpen or pendClose), published as the program's handlers read it: a new one (token 104) is stored
+    ''' with its policy's handling; a handled one (105) is published again, so that the program drops it from its panel.
+    ''' </summary>
+    Private Sub Pend(name As String, o As JObject, token As String, Optional robo As JObject = Nothing)
+        If robo IsNot Nothing Then
+            o("id") = NewId() : o("requestedCreatedDate") = Now.ToString("s") : o("ipAddress") = "127.0.0.1" : o("methodType") = "Market" : o("roboDealerParameterType") = 1
+            o("handlingModeType") = robo("marketHandlingModeType") : o("handlingValue") = robo("marketHandlingValue") : o("handlingMarkup") = robo("marketHandlingMarkup")
+            ' The commission that the client's currency policy takes on the open (or the close) of this currency.
+            Dim d = Store.Find("ccp", CLng(N(Item("users", CLng(N(o, "userId"))), "currencyPolicyId")))?("getCurrencyPolicyDetailDTOList")?.FirstOrDefault(Function(x) N(x, "currencyId") = N(o, "currencyId"))
+            o("policyCommissionType") = CLng(N(d, If(name = "pendOpen", "openCommissionTypeId", "closedCommissionTypeId"))) : o("policyCommissionValue") = N(d, If(name = "pendOpen", "openCommissionValue", "closedCommissionValue"))
+            Coll(name).Add(o)
+        End If
+        Api.Reflect(New Q With {.Coll = name, .Opt = New Dictionary(Of String, String) From {{"t", token}}},
+                    New JObject From {{"userId", o("userId")}, {If(name = "pendOpen", "pendingOpenPositions", "pendingClosePositions"), New JArray(o.DeepClone())}})
+    End Sub
 
     Private Sub Close(q As Q, p As JObject, amount As Decimal, price As Decimal, comment As String)
         If amount <= 0 Then amount = Left(p)
