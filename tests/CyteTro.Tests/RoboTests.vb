@@ -1,0 +1,77 @@
+Imports Telerik.WinControls.UI
+
+''' <summary>
+''' Robo pending orders: a market order of a client under a robo dealer policy that sends market orders to the dealer
+''' (the seeded client16, account 100016, under policy 16: handling mode Manual) waits in the Chatting panel, where the
+''' dealer accepts it, at the price he quotes, or rejects it.
+''' </summary>
+<Collection("server")>
+Public Class RoboTests
+
+    Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
+
+    Public Sub New()
+        ProgramStart.EnsureRootLoggedIn()
+        If mGeneral.vSelectedUser?.UserId <> 16 Then
+            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady))
+            ' What Enter in the navigator's search box does with account 100016.
+            mGeneral.SelectUser(16, False, False, Forms.frmNavigator)
+            Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser?.UserId = 16 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
+        End If
+    End Sub
+
+    ''' <summary>Buys one lot of EURUSD from the market ticket; returns the Chatting panel's row of the order, made current as a click on it does.</summary>
+    Private Shared Function BuyAndFindPending() As GridViewRowInfo
+        ' The Chatting panel, shown from its button on the ribbon.
+        Forms.frmMDI.btnElementChattingScreenShowHide.IsChecked = False
+        Forms.frmMDI.btnElementChattingScreenShowHide.PerformClick()
+        Dim grid = Forms.frmChattingScreen.dgrdItems
+        Dim before = grid.Rows.Select(Function(r) CLng(r.Cells(frmPendingPositionsColumns.Id).Value)).ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ticket.btnBuy.PerformClick()
+        Dim pending As Func(Of GridViewRowInfo) = Function() grid.Rows.FirstOrDefault(Function(r) CLng(r.Cells(frmPendingPositionsColumns.UserId).Value) = 16 AndAlso
+                                                                                     Not before.Contains(CLng(r.Cells(frmPendingPositionsColumns.Id).Value)))
+        Assert.True(TradingTests.WaitFor(Function() pending() IsNot Nothing))
+        ticket.Close()
+        Dim row = pending()
+        Assert.Equal(General.NewOrClose_Enum._New, row.Cells(frmPendingPositionsColumns.NewOrClose).Value)
+        Assert.Equal("Manual (0/0)", row.Cells(frmPendingPositionsColumns.HandlingInfo).Value)
+        grid.CurrentRow = row
+        grid.CurrentColumn = grid.Columns(frmPendingPositionsColumns.RequestedPriceString)
+        Return row
+    End Function
+
+    ''' <summary>Waits until the order has left the Chatting panel; it never stood in the Pending Robo Orders panel.</summary>
+    Private Shared Sub AssertHandled(id As Long)
+        Assert.True(TradingTests.WaitFor(Function() Not Forms.frmChattingScreen.dgrdItems.Rows.Any(Function(r) CLng(r.Cells(frmPendingPositionsColumns.Id).Value) = id)))
+        Assert.DoesNotContain(Forms.frmPendingRoboOrders.dgrdItems.Rows, Function(r) CLng(r.Cells(frmPendingPositionsColumns.Id).Value) = id)
+        Assert.True(Forms.frmChattingScreen.btnAccept.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub AClientOrderWaitsForTheDealerAndAcceptOpensTheDealAtTheQuotedPrice()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        Dim row = BuyAndFindPending()
+        Assert.Empty(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before))
+        ' The dealer types his price in the Requested Price cell, then clicks Accept.
+        row.Cells(frmPendingPositionsColumns.RequestedPriceString).Value = 1.07777D
+        Forms.frmChattingScreen.btnAccept.PerformClick()
+        AssertHandled(CLng(row.Cells(frmPendingPositionsColumns.Id).Value))
+        Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        Dim position = mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Single())
+        Assert.Equal(10L, position.PosCurrencyId)
+        Assert.Equal(1.07777D, position.PosPrice)
+        Assert.Contains(Forms.FrmTrade.dgrdOpenPositions.Rows, Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+    End Sub
+
+    <Fact>
+    Public Sub RejectDropsTheOrderAndOpensNoDeal()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        Dim row = BuyAndFindPending()
+        Forms.frmChattingScreen.btnReject.PerformClick()
+        AssertHandled(CLng(row.Cells(frmPendingPositionsColumns.Id).Value))
+        Assert.False(ServerFixture.WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any(), 3))
+    End Sub
+
+End Class
