@@ -70,9 +70,10 @@ Public Module Trading
                 Book(q, [to]("id"), If(credit, 3, 1), amount, S(q.Body, "trxComment"))
                 Return Nothing
             Case "pending"
-                ' A handling mode asked for (5: the Chatting panel's) gives its orders; none (the Pending Robo Orders panel's) the others, as the program's reflections part them.
+                ' An account's orders are all of its orders. The dealer's: a handling mode asked for (5: the Chatting panel's) gives its
+                ' orders, none (the Pending Robo Orders panel's) the others, as the program's reflections part them.
                 Dim f = If(q.Users.Count > 0, Store.Under(q.Users(0)), Nothing), mode = If(q.Query("handlingModeType"), "")
-                Dim keep As Func(Of JToken, Boolean) = Function(x) (f Is Nothing OrElse f.Contains(CLng(N(x, "userId")))) AndAlso If(mode = "", S(x, "handlingModeType") <> "5", S(x, "handlingModeType") = mode)
+                Dim keep As Func(Of JToken, Boolean) = Function(x) If(f IsNot Nothing, f.Contains(CLng(N(x, "userId"))), If(mode = "", S(x, "handlingModeType") <> "5", S(x, "handlingModeType") = mode))
                 Return New JObject From {{"pendingOpenPositions", New JArray(Coll("pendOpen").Where(keep))}, {"pendingClosePositions", New JArray(Coll("pendClose").Where(keep))}}
             Case "handle"
                 Dim res As New JArray

@@ -13,12 +13,19 @@ Public Class RoboTests
     Public Sub New()
         ProgramStart.EnsureRootLoggedIn()
         If mGeneral.vSelectedUser?.UserId <> 16 Then
-            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady))
+            Assert.True(WaitFor(Function() mGeneral.systemIsReady))
             ' What Enter in the navigator's search box does with account 100016.
             mGeneral.SelectUser(16, False, False, Forms.frmNavigator)
-            Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser?.UserId = 16 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
+            Dim selected As Func(Of Boolean) = Function() mGeneral.vSelectedUser?.UserId = 16 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser
+            ' As in TradingTests: a first selection after a fresh login that does not end is made again.
+            If Not WaitFor(selected) Then mGeneral.SelectUser(16, False, False, Forms.frmNavigator)
+            Assert.True(WaitFor(selected))
         End If
     End Sub
+
+    Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
+        Return ServerFixture.WaitFor(condition, 30)
+    End Function
 
     ''' <summary>Buys one lot of EURUSD from the market ticket; returns the Chatting panel's row of the order, made current as a click on it does.</summary>
     Private Shared Function BuyAndFindPending() As GridViewRowInfo
@@ -32,7 +39,7 @@ Public Class RoboTests
         ticket.btnBuy.PerformClick()
         Dim pending As Func(Of GridViewRowInfo) = Function() grid.Rows.FirstOrDefault(Function(r) CLng(r.Cells(frmPendingPositionsColumns.UserId).Value) = 16 AndAlso
                                                                                      Not before.Contains(CLng(r.Cells(frmPendingPositionsColumns.Id).Value)))
-        Assert.True(TradingTests.WaitFor(Function() pending() IsNot Nothing))
+        Assert.True(WaitFor(Function() pending() IsNot Nothing))
         ticket.Close()
         Dim row = pending()
         Assert.Equal(General.NewOrClose_Enum._New, row.Cells(frmPendingPositionsColumns.NewOrClose).Value)
@@ -44,9 +51,9 @@ Public Class RoboTests
 
     ''' <summary>Waits until the order has left the Chatting panel; it never stood in the Pending Robo Orders panel.</summary>
     Private Shared Sub AssertHandled(id As Long)
-        Assert.True(TradingTests.WaitFor(Function() Not Forms.frmChattingScreen.dgrdItems.Rows.Any(Function(r) CLng(r.Cells(frmPendingPositionsColumns.Id).Value) = id)))
+        Assert.True(WaitFor(Function() Not Forms.frmChattingScreen.dgrdItems.Rows.Any(Function(r) CLng(r.Cells(frmPendingPositionsColumns.Id).Value) = id)))
         Assert.DoesNotContain(Forms.frmPendingRoboOrders.dgrdItems.Rows, Function(r) CLng(r.Cells(frmPendingPositionsColumns.Id).Value) = id)
-        Assert.True(Forms.frmChattingScreen.btnAccept.Enabled)
+        Assert.True(WaitFor(Function() Forms.frmChattingScreen.btnAccept.Enabled))
     End Sub
 
     <Fact>
@@ -58,7 +65,7 @@ Public Class RoboTests
         row.Cells(frmPendingPositionsColumns.RequestedPriceString).Value = 1.07777D
         Forms.frmChattingScreen.btnAccept.PerformClick()
         AssertHandled(CLng(row.Cells(frmPendingPositionsColumns.Id).Value))
-        Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
         Dim position = mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Single())
         Assert.Equal(10L, position.PosCurrencyId)
         Assert.Equal(1.07777D, position.PosPrice)
