@@ -7,6 +7,7 @@ Imports Telerik.WinControls.UI
 ''' </summary>
 <Collection("server")>
 Public Class RoboTests
+    Implements IDisposable
 
     Private Shared ReadOnly Forms As Global.CyteTro.My.MyProject.MyForms = Global.CyteTro.My.MyProject.Forms
 
@@ -21,6 +22,12 @@ Public Class RoboTests
             If Not WaitFor(selected) Then mGeneral.SelectUser(16, False, False, Forms.frmNavigator)
             Assert.True(WaitFor(selected))
         End If
+    End Sub
+
+    ''' <summary>The Chatting panel hidden again from its button, so that the other tests find the layout as they left it.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Forms.frmMDI.btnElementChattingScreenShowHide.IsChecked = True
+        Forms.frmMDI.btnElementChattingScreenShowHide.PerformClick()
     End Sub
 
     Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
