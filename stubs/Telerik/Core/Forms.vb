@@ -115,6 +115,8 @@ Namespace Telerik.WinControls.UI
             Dim selected = MyBase.SelectedTab
             SuspendLayout()
             Dim visibleTabs = allTabs.Where(Function(t) t.Item.Visibility = ElementVisibility.Visible).ToList()
+            ' Mono paints the strip from the index of a removed selected tab: a shown tab is selected first.
+            If selected IsNot Nothing AndAlso Not visibleTabs.Contains(selected) Then MyBase.SelectedTab = visibleTabs.FirstOrDefault(Function(t) TabPages.Contains(t))
             For Each t In allTabs
                 If Not visibleTabs.Contains(t) AndAlso TabPages.Contains(t) Then TabPages.Remove(t)
             Next
