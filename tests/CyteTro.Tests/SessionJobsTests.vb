@@ -120,7 +120,7 @@ Public Class SessionJobsTests
         Assert.True(ServerFixture.WaitFor(Function() otp.lblNote.Text = "Invalid code." AndAlso otp.txtOTPCode.Enabled))
         Assert.Equal("", mGeneral.tokenID)
         otp.txtOTPCode.Text = secret
-        Assert.True(ServerFixture.WaitFor(Function() mGeneral.loggedUserID = id AndAlso Forms.frmMDI.Visible))
+        Assert.True(ServerFixture.WaitFor(Function() mGeneral.loggedUserID = id AndAlso Forms.frmMDI.Visible AndAlso mGeneral.systemIsReady))
         Assert.False(otp.Visible)
 
         ' Off from the profile (the Change Password button opens it), the question answered Yes.
@@ -180,11 +180,14 @@ Public Class SessionJobsTests
         mServer.RequestConnectSystem(Forms.frmLogin, user, "pass1234")
         Assert.True(ServerFixture.WaitFor(Function() asked AndAlso Forms.frmLogin.Visible AndAlso Not Forms.frmMDI.Visible AndAlso mGeneral.tokenID = ""))
 
+        Dim acceptBeforeTicking = True
         AnswerWhenShown(Of frmAcceptTerms)(Sub(terms)
+                                               acceptBeforeTicking = terms.btnAcceptTerms.Enabled
                                                terms.chkAcceptTerms.Checked = True
                                                terms.btnAcceptTerms.PerformClick()
                                            End Sub)
         Assert.True(LogIn(user, "pass1234", id))
+        Assert.False(acceptBeforeTicking)
         Assert.False(Forms.frmAcceptTerms.Visible)
         Assert.True(mGeneral.loggedUserTermsAccepted)
         ' The server stored it: the next login asks nothing.

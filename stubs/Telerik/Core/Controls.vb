@@ -147,6 +147,17 @@ Namespace Telerik.WinControls.UI
         End Property
         Protected Overrides Sub OnCheckStateChanged(e As EventArgs)
             MyBase.OnCheckStateChanged(e)
+            RaiseToggleStateChanged()
+        End Sub
+        Protected Overrides Sub OnCheckedChanged(e As EventArgs)
+            MyBase.OnCheckedChanged(e)
+            RaiseToggleStateChanged()
+        End Sub
+        ''' <summary>Mono raises CheckedChanged alone when Checked is set, both when CheckState is: the event goes out once a change.</summary>
+        Private raisedState As ToggleState
+        Private Sub RaiseToggleStateChanged()
+            If ToggleState = raisedState Then Return
+            raisedState = ToggleState
             RaiseEvent ToggleStateChanged(Me, New StateChangedEventArgs(ToggleState))
         End Sub
     End Class
