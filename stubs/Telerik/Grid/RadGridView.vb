@@ -665,6 +665,8 @@ Namespace Telerik.WinControls.UI
         End Sub
 
         Private Sub View_CellContentClick(sender As Object, e As DataGridViewCellEventArgs)
+            ' Mono marks a tick on the check box cell alone and raises no dirty-state change.
+            View_DirtyStateChanged(sender, e)
             Dim cmd = TryCast(CellAt(e.RowIndex, e.ColumnIndex), GridCommandCellElement)
             If cmd IsNot Nothing AndAlso cmd.CommandButton.Enabled Then RaiseEvent CommandCellClick(cmd, New GridViewCellEventArgs(cmd.RowInfo, cmd.ColumnInfo, Nothing))
         End Sub
@@ -887,6 +889,8 @@ Namespace Telerik.WinControls.UI
             editorControl = ctl
             ctl.Bounds = View.GetCellDisplayRectangle(ci, ri, False)
             View.Controls.Add(ctl)
+            ' Enter and Escape reach the editor's KeyDown instead of the grid's dialog keys.
+            AddHandler ctl.PreviewKeyDown, Sub(s, k) k.IsInputKey = k.IsInputKey OrElse k.KeyCode = Keys.Enter OrElse k.KeyCode = Keys.Escape
             AddHandler ctl.KeyDown, Sub(s, k)
                                         If k.KeyCode = Keys.Enter OrElse k.KeyCode = Keys.Escape Then CloseEditor(k.KeyCode = Keys.Enter)
                                     End Sub
@@ -935,7 +939,7 @@ Namespace Telerik.WinControls.UI
         End Sub
 
         Private Sub View_DirtyStateChanged(sender As Object, e As EventArgs)
-            If View.IsCurrentCellDirty AndAlso TypeOf View.CurrentCell Is DataGridViewCheckBoxCell Then
+            If TypeOf View.CurrentCell Is DataGridViewCheckBoxCell AndAlso (View.IsCurrentCellDirty OrElse DirectCast(View.CurrentCell, IDataGridViewEditingCell).EditingCellValueChanged) Then
                 View.CommitEdit(DataGridViewDataErrorContexts.Commit)
                 If editor IsNot Nothing Then RaiseEvent ValueChanged(editor, EventArgs.Empty)
             End If
