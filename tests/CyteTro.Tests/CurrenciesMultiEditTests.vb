@@ -50,9 +50,13 @@ Public Class CurrenciesMultiEditTests
         TradingTests.WaitFor(Function() Date.Now > until)
     End Sub
 
+    ''' <summary>The policy's node (under the root, or under a group that the selected parent names).</summary>
+    Private Shared Function NodeOf(tree As RadTreeView, name As String) As RadTreeNode
+        Return tree.Nodes.SelectMany(Function(n) n.Nodes.Concat(n.Nodes.SelectMany(Function(c) c.Nodes))).FirstOrDefault(Function(n) n.Text.StartsWith(name & " ~"))
+    End Function
+
     Private Shared Sub OpenPolicy(tree As RadTreeView, name As String)
-        Dim node = tree.Nodes.SelectMany(Function(n) {n}.Concat(n.Nodes)).First(Function(n) n.Text.StartsWith(name & " ~"))
-        tree.GetType().GetMethod("OnNodeMouseDoubleClick", Hidden).Invoke(tree, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0)})
+        tree.GetType().GetMethod("OnNodeMouseDoubleClick", Hidden).Invoke(tree, {New TreeNodeMouseClickEventArgs(NodeOf(tree, name), MouseButtons.Left, 2, 0, 0)})
     End Sub
 
     <Fact>
@@ -60,10 +64,11 @@ Public Class CurrenciesMultiEditTests
         Forms.frmMDI.btnElementClientsPolicies.PerformClick()
         Dim form = Forms.frmClientsPolicies, tree = form.TreeViewClientCurrencies, grid = form.dgrdCurrenciesSelectedPolicy
         Assert.True(TradingTests.WaitFor(Function() form.Visible))
+        form.RadTabbedFormControls.SelectedTab = form.TabClientCurrenciesPolicies
         Dim name = $"ME {Date.Now.Ticks Mod 1000000}"
         form.txtCurrenciesPolicyName.Text = name
         form.btnCurrenciesAdd.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() tree.Nodes.SelectMany(Function(n) n.Nodes).Any(Function(n) n.Text.StartsWith(name & " ~")) AndAlso form.btnCurrenciesAdd.Enabled))
+        Assert.True(TradingTests.WaitFor(Function() NodeOf(tree, name) IsNot Nothing AndAlso form.btnCurrenciesAdd.Enabled), form.lblCurrenciesNote.Text)
         OpenPolicy(tree, name)
         Dim id = CLng(form.GroupCurrenciesSelectedPolicies.Tag), view = ViewOf(grid)
         ' The details are read from the server, then bound.
