@@ -7,8 +7,9 @@ Public Module Trading
         Select Case q.Act
             Case "login" : Return Login(q)
             Case "logout"
+                ' The session's own record (its redisKey) goes out: only the program of that session takes it as its end.
+                Api.Reflect(New Q With {.Coll = "users"}, New JObject(Sessions(q.Token)) From {{"userType", q.User("userType")}}, "9:10")
                 Sessions.Remove(q.Token)
-                Api.Reflect(New Q With {.Coll = "users"}, q.User, "9:10")
                 Return Nothing
             Case "live" : Return New JArray(Sessions.Values.Select(Function(x) x.DeepClone()))
             Case "kick"

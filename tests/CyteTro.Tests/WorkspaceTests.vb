@@ -46,6 +46,24 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
+    Public Sub TheThreeViewsFromTheirButtons()
+        If mGeneral.systemSettings.PriroVelType <> General.PriroVelEnum.None Then mdi.btnElementArkProView.PerformClick()
+        mdi.btnElementPriroVel.PerformClick()
+        Assert.Equal(DockState.Hidden, mdi.navigatorHost.DockState)
+        Assert.Equal(ElementVisibility.Visible, mdi.btnElementPriroVelBuyOrder.Visibility)
+        mdi.btnElementPriroVel.PerformClick()
+        Assert.Equal("Selected view is already applied.", mdi.lblNote.Text)
+        mdi.btnElementArkSilverView.PerformClick()
+        Assert.Equal(General.PriroVelEnum.ArkSilverView, mGeneral.systemSettings.PriroVelType)
+        Assert.Equal(DockState.Docked, mdi.navigatorHost.DockState)
+        Assert.True(mdi.btnElementNavigatorShowHide.IsChecked)
+        mdi.btnElementArkProView.PerformClick()
+        Assert.Equal(General.PriroVelEnum.None, mGeneral.systemSettings.PriroVelType)
+        Assert.NotEqual(DockState.Hidden, mdi.navigatorHost.DockState)
+        Assert.NotEqual(DockState.Hidden, mdi.marketWatchHost.DockState)
+    End Sub
+
+    <Fact>
     Public Sub ThemeMenuAndSoundButtonChangeTheSettings()
         mdi.MenuItemBlackMode.PerformClick()
         Assert.Equal("5", mGeneral.systemSettings.vCurrentTheme)
@@ -111,6 +129,40 @@ Public Class WorkspaceTests
         Assert.True(Forms.frmLogin.Visible)
         Assert.False(demo.Visible)
         If verify.Visible Then verify.Close()
+        LogInRoot()
+    End Sub
+
+    <Fact>
+    Public Sub ProfileChangesThePasswordAfterTheMismatchAndWrongPasswordNotes()
+        Dim user = NewName("i7pwd")
+        Dim id = NewClient(user)
+        Assert.True(LogIn(user, "pass1234", id))
+        mdi.btnElementChangePassword.PerformClick()
+        Dim profile = Forms.frmProfile
+        Assert.True(ServerFixture.WaitFor(Function() profile.Visible))
+        Assert.Equal(user, profile.txtUsername.Text)
+        ' A new password needs the current one; its confirmation must match; the current one must be right.
+        profile.txtNewPassword.Text = "changed77"
+        Assert.False(profile.btnSubmit.Enabled)
+        profile.txtPassword.Text = "pass1234"
+        profile.txtConfirmPassword.Text = "changed78"
+        profile.btnSubmit.PerformClick()
+        Assert.Equal("The new password and its confirmation do not match.", profile.lblNote.Text)
+        profile.txtConfirmPassword.Text = "changed77"
+        profile.txtPassword.Text = "wrong999"
+        profile.btnSubmit.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() profile.lblNote.Text = "Old password is incorrect." AndAlso profile.btnSubmit.Enabled))
+        profile.txtPassword.Text = "pass1234"
+        profile.txtFirstName.Text = "Renamed"
+        profile.btnSubmit.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() Not profile.Visible))
+        ' The server stored both: the new password lets the user in and the profile reads the name back.
+        Assert.False(LogIn(user, "pass1234", id))
+        Assert.True(LogIn(user, "changed77", id))
+        mdi.btnElementChangePassword.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() Forms.frmProfile.Visible))
+        Assert.Equal("Renamed", Forms.frmProfile.txtFirstName.Text)
+        Forms.frmProfile.Close()
         LogInRoot()
     End Sub
 
