@@ -89,7 +89,7 @@ End Module
 
 ''' <summary>
 ''' The session jobs of the login screen and the main form: the two-factor code and 2FA turned off, password reset,
-''' the terms of a new client, a session taken over or disconnected, the live users, Ctrl+L and Alt+L, exit, and the server picker.
+''' the terms of a new client, a session taken over or disconnected, Ctrl+L and Alt+L, exit, and the server picker.
 ''' </summary>
 <Collection("server")>
 Public Class SessionJobsTests
@@ -206,17 +206,6 @@ Public Class SessionJobsTests
         Assert.True(ServerFixture.WaitFor(Function() Forms.frmLogin.Visible AndAlso Not Forms.frmMDI.Visible))
         Assert.Equal("Your session has expired.", Forms.frmLogin.lblNote.Text)
         LogInRoot()
-    End Sub
-
-    <Fact>
-    Public Sub LiveUsersListASessionUntilItsLogout()
-        ' A seeded client that allows several sessions: the panel shows one row a session.
-        Dim sessions = Function() Forms.FrmLiveUsers.dgrdLiveUsers.Rows.Where(Function(r) CLng(r.Cells("UserId").Value) = 4).Count()
-        Dim before = sessions()
-        Dim token = LogInElsewhere("client2", "client1234")("token").ToString()
-        Assert.True(ServerFixture.WaitFor(Function() sessions() = before + 1))
-        ServerCall("DELETE", "login/api/v1/logout", "", token)
-        Assert.True(ServerFixture.WaitFor(Function() sessions() = before))
     End Sub
 
     <Fact>

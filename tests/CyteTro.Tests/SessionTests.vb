@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The program as a user starts it: the main form loads the brokers list from the server stand-in
-''' and asks for a login, and the seeded root dealer logs in.
+''' and asks for a login, and the seeded root dealer logs in; the live users the dealers' channel announces.
 ''' </summary>
 <Collection("server")>
 Public Class SessionTests
@@ -29,6 +29,17 @@ Public Class SessionTests
         mGeneral.DealersReflectionAction(message, navigator)
         Assert.True(ServerFixture.WaitFor(Function() navigator.TreeViewAccounts.GetNodeByName("77") IsNot Nothing))
         Assert.True(mGeneral.usersDictionary.ContainsKey(77))
+    End Sub
+
+    <Fact>
+    Public Sub LiveUsersListASessionUntilItsLogout()
+        ' A seeded client that allows several sessions: the Live Users panel shows one row a session.
+        Dim sessions = Function() Forms.FrmLiveUsers.dgrdLiveUsers.Rows.Where(Function(r) CLng(r.Cells("UserId").Value) = 4).Count()
+        Dim before = sessions()
+        Dim token = LogInElsewhere("client2", "client1234")("token").ToString()
+        Assert.True(ServerFixture.WaitFor(Function() sessions() = before + 1))
+        ServerCall("DELETE", "login/api/v1/logout", "", token)
+        Assert.True(ServerFixture.WaitFor(Function() sessions() = before))
     End Sub
 
 End Class
