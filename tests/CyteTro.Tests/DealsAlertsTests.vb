@@ -13,12 +13,11 @@ Public Class DealsAlertsTests
     Public Sub New()
         ProgramStart.EnsureRootLoggedIn()
         If mGeneral.vSelectedUser?.UserId <> 4 Then
-            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady))
+            ' A selection still running (the previous test's) drops a new one, as it does for the user.
+            Assert.True(TradingTests.WaitFor(Function() mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
             ' What Enter in the navigator's search box does with account 100004.
             mGeneral.SelectUser(4, False, False, Forms.frmNavigator)
-            Dim selected As Func(Of Boolean) = Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser
-            If Not TradingTests.WaitFor(selected) Then mGeneral.SelectUser(4, False, False, Forms.frmNavigator)
-            Assert.True(TradingTests.WaitFor(selected))
+            Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser?.UserId = 4 AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser))
         End If
     End Sub
 
