@@ -103,12 +103,23 @@ Namespace Telerik.WinControls.UI
                 Return _items
             End Get
         End Property
-        ''' <summary>Puts the strip items of the RadItems on the menu.</summary>
+        ''' <summary>
+        ''' Puts the strip items of the RadItems on the menu. Those already on it in the same order stay (an item added to
+        ''' the RadItems adds its own strip item only): under Mono each strip item put on a menu is measured with a new
+        ''' Font, which the finalizer thread deletes while the UI thread draws.
+        ''' </summary>
         Public Sub SyncItems()
             SuspendLayout()
-            MyBase.Items.Clear()
-            For Each it In _items
-                MyBase.Items.Add(it.GetToolStripItem())
+            Dim hosts = _items.Select(Function(it) it.GetToolStripItem()).ToList()
+            Dim kept = 0
+            While kept < hosts.Count AndAlso kept < MyBase.Items.Count AndAlso MyBase.Items(kept) Is hosts(kept)
+                kept += 1
+            End While
+            While MyBase.Items.Count > kept
+                MyBase.Items.RemoveAt(MyBase.Items.Count - 1)
+            End While
+            For Each h In hosts.Skip(kept)
+                MyBase.Items.Add(h)
             Next
             ResumeLayout()
         End Sub
