@@ -28,16 +28,19 @@ Public Class CockpitTests
         ticket.btnBuy.PerformClick()
         Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > deals))
         ticket.Close()
-        ' What the ribbon's Liquidation Cockpit opens: a rule Total Pnl < 1000 that closes the positions.
+        ' What the ribbon's Liquidation Cockpit opens: a rule Total Pnl < point that closes the positions, the point set
+        ' 1000 above the Total P/L shown, as the client's earlier deals (a USDJPY lot that TradingTests transfers to it)
+        ' move it by thousands with the prices.
+        Dim point = Math.Ceiling(mGeneral.vSelectedUser.FinancialStandings.TotalPnL) + 1000
         Forms.frmLiquidationCockpit.ShowForm()
         Dim cockpit = Forms.frmLiquidationCockpit
         cockpit.DropDownParams.SelectedIndex = 2
         cockpit.DropDownOperations.SelectedIndex = 1
-        cockpit.txtPoint.Text = "1000"
+        cockpit.txtPoint.Text = CStr(point)
         cockpit.chkEnabled.Checked = True
         Assert.True(cockpit.rdClosePositions.IsChecked)
         cockpit.btnAdd.PerformClick()
-        Dim rule = cockpit.rulesDic.Values.Single(Function(r) r.Parameter = General.LiquidationRuleParam_Enum.Total_Pnl AndAlso r.Point = 1000)
+        Dim rule = cockpit.rulesDic.Values.Single(Function(r) r.Parameter = General.LiquidationRuleParam_Enum.Total_Pnl AndAlso r.Point = point)
         ' The next price fires it: the rule is spent, its hit is logged and the server closes the deals.
         Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count = 0))
         Assert.False(rule.Enabled)
