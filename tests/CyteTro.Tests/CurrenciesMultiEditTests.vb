@@ -18,10 +18,6 @@ Public Class CurrenciesMultiEditTests
         If Not Forms.frmClientsPolicies.Visible Then Forms.frmClientsPolicies = Nothing
     End Sub
 
-    Private Shared Sub Raise(target As Object, method As String, e As EventArgs)
-        target.GetType().GetMethod(method, Hidden).Invoke(target, {e})
-    End Sub
-
     Private Shared Function ViewOf(grid As RadGridView) As DataGridView
         Return DirectCast(GetType(RadGridView).GetField("View", Hidden).GetValue(grid), DataGridView)
     End Function
@@ -50,14 +46,6 @@ Public Class CurrenciesMultiEditTests
         TradingTests.WaitFor(Function() Date.Now > until)
     End Sub
 
-    ''' <summary>The policy's node (under the root, or under a group that the selected parent names).</summary>
-    Private Shared Function NodeOf(tree As RadTreeView, name As String) As RadTreeNode
-        Return tree.Nodes.SelectMany(Function(n) n.Nodes.Concat(n.Nodes.SelectMany(Function(c) c.Nodes))).FirstOrDefault(Function(n) n.Text.StartsWith(name & " ~"))
-    End Function
-
-    Private Shared Sub OpenPolicy(tree As RadTreeView, name As String)
-        tree.GetType().GetMethod("OnNodeMouseDoubleClick", Hidden).Invoke(tree, {New TreeNodeMouseClickEventArgs(NodeOf(tree, name), MouseButtons.Left, 2, 0, 0)})
-    End Sub
 
     <Fact>
     Public Sub TickedSymbolsTakeTheMultiEditValueAndTheServerStoresIt()
@@ -68,8 +56,8 @@ Public Class CurrenciesMultiEditTests
         Dim name = $"ME {Date.Now.Ticks Mod 1000000}"
         form.txtCurrenciesPolicyName.Text = name
         form.btnCurrenciesAdd.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() NodeOf(tree, name) IsNot Nothing AndAlso form.btnCurrenciesAdd.Enabled), form.lblCurrenciesNote.Text)
-        OpenPolicy(tree, name)
+        Assert.True(TradingTests.WaitFor(Function() PolicyTests.NodeOf(tree, name) IsNot Nothing AndAlso form.btnCurrenciesAdd.Enabled), form.lblCurrenciesNote.Text)
+        PolicyTests.DoubleClick(tree, PolicyTests.NodeOf(tree, name))
         Dim id = CLng(form.GroupCurrenciesSelectedPolicies.Tag), view = ViewOf(grid)
         ' The details are read from the server, then bound.
         Assert.True(TradingTests.WaitFor(Function() mGeneral.clientCurrenciesPoliciesDicc(id).CurrenciesDetails IsNot Nothing AndAlso view.RowCount > 0 AndAlso grid.Rows.All(Function(r) form.CurrentDic.ContainsValue(r.DataBoundItem))))
@@ -99,7 +87,7 @@ Public Class CurrenciesMultiEditTests
         Assert.Equal({7D, 7D, 0D}, {10L, 11L, 12L}.Select(Function(c) stored.First(Function(d) d.CurrencyId = c).OpenCommissionValue))
 
         ' Opened again, the policy shows them again and no multi-edit group.
-        OpenPolicy(tree, name)
+        PolicyTests.DoubleClick(tree, PolicyTests.NodeOf(tree, name))
         Assert.False(form.GrpMultieditDgrd.Visible)
         Assert.Equal({7D, 7D, 0D}, {shown("EURUSD"), shown("GBPUSD"), shown("USDJPY")}.Select(Function(v) CDec(v)))
         AccountJobsTests.Answer("Yes")

@@ -36,12 +36,12 @@ Public Class PolicyTests
     End Function
 
     ''' <summary>The tree node whose text starts with the name.</summary>
-    Private Shared Function NodeOf(tree As RadTreeView, name As String) As RadTreeNode
+    Friend Shared Function NodeOf(tree As RadTreeView, name As String) As RadTreeNode
         Return tree.Nodes.SelectMany(Function(n) {n}.Concat(n.Nodes).Concat(n.Nodes.SelectMany(Function(c) c.Nodes))).FirstOrDefault(Function(n) n.Text.StartsWith(name & " ~"))
     End Function
 
     ''' <summary>A double-click on the node, as the user opens a policy in the editor.</summary>
-    Private Shared Sub DoubleClick(tree As RadTreeView, node As RadTreeNode)
+    Friend Shared Sub DoubleClick(tree As RadTreeView, node As RadTreeNode)
         tree.GetType().GetMethod("OnNodeMouseDoubleClick", Hidden).Invoke(tree, {New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0)})
     End Sub
 

@@ -168,12 +168,7 @@ Public Class TradingTests
         Dim orders = Forms.frmOrders.dgrdOrders
         Dim row = Function() orders.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmOrdersColumns.OrderId).Value) = orderId)
         Assert.True(WaitFor(Function() row() IsNot Nothing))
-        row().Cells(frmOrdersColumns.IsSelected).Value = True
-        orders.CurrentRow = row()
-        orders.CurrentColumn = orders.Columns(frmOrdersColumns.OrderId)
-        AccountJobsTests.Answer("Yes")
-        Forms.frmOrders.RadMenuItemCancelChecked.PerformClick()
-        Assert.True(WaitFor(Function() row() Is Nothing))
+        CancelChecked(row)
         Assert.False(mGeneral.vSelectedUser.OrdersDic.ContainsKey(orderId))
     End Sub
 
@@ -201,6 +196,12 @@ Public Class TradingTests
         Assert.True(WaitFor(Function() CDec(tradeRow().Cells(frmTradeColumns.PosTp).Value) = 1.3D))
         Forms.frmExitOrder.Close()
         ' Cancel Checked on its row, answered Yes.
+        CancelChecked(row)
+    End Sub
+
+    ''' <summary>The Orders panel's Cancel Checked on the order's row, ticked, answered Yes: the row goes.</summary>
+    Private Shared Sub CancelChecked(row As Func(Of Telerik.WinControls.UI.GridViewRowInfo))
+        Dim orders = Forms.frmOrders.dgrdOrders
         row().Cells(frmOrdersColumns.IsSelected).Value = True
         orders.CurrentRow = row()
         orders.CurrentColumn = orders.Columns(frmOrdersColumns.OrderId)
