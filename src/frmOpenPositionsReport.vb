@@ -55,6 +55,27 @@ Public Class frmOpenPositionsReport
                         mGeneral.SetNote(lblNote, My.Resources.GeneralStrings.NoDataToDisplay, False)
                     End If
 
+                    ' The net table is rebuilt from the rows, netted per user, currency and type as the open history report nets its
+                    ' rows: each row adds what is still open of it and that part's commission, as the row itself shows them.
+                    If IsNetOpenPositions Then
+                        netOpenPositionsReportDic = New Dictionary(Of String, NetOpenPositionsReportItem)
+                        For Each item As OpenPositionsReportItem In openPositionsReportDic
+                            Dim key As String = "U" & item.UserId & "C" & item.PosCurrencyID & "T" & item.PosType
+                            Dim amount As Decimal = item.OpenAmount - item.CloseAmount
+                            Dim commission As Decimal = If(item.OpenAmount = 0, 0, amount / item.OpenAmount * item.OpenCommission)
+                            If netOpenPositionsReportDic.ContainsKey(key) Then
+                                Dim tempItem As NetOpenPositionsReportItem = netOpenPositionsReportDic.Item(key)
+                                If tempItem.OpenAmount + amount <> 0 Then
+                                    tempItem.PosPrice = ((tempItem.OpenAmount * tempItem.PosPrice) + (amount * item.PosPrice)) / (tempItem.OpenAmount + amount)
+                                End If
+                                tempItem.OpenAmount += amount
+                                tempItem.OpenCommission += commission
+                            Else
+                                netOpenPositionsReportDic.Add(key, New NetOpenPositionsReportItem With {.UserId = item.UserId, .PosCurrencyID = item.PosCurrencyID, .CurrencyName = item.CurrencyName, .PosType = item.PosType, .PosPrice = item.PosPrice, .OpenAmount = amount, .OpenCommission = commission})
+                            End If
+                        Next
+                    End If
+
                     BindOpenPositionsReport()
                 Else
                     mGeneral.SetNote(lblNote, result.Message, False)

@@ -51,6 +51,20 @@ Public Class ReportCriteriaTests
     End Sub
 
     <Fact>
+    Public Sub NetOpenPositionsReportFromItsMenuItemShowsOneRowForTheUsersBuysOfASymbol()
+        ' Two buys of 2 of the symbol; the net report shows the user's buys of it as one row.
+        OpenPosition(4, 11)
+        OpenPosition(4, 11)
+        Forms.frmMDI.RadMenuItemNetOpenPositions.PerformClick()
+        Dim criteria = Forms.frmOpenPositionsReport
+        criteria.ReportDropDownObj.AddUserItemToReportDropDown(4)
+        criteria.btnRequestReport.PerformClick()
+        Dim rows = Function() Forms.FrmReports.dgrdReport.Rows.Select(Function(r) TryCast(r.DataBoundItem, NetOpenPositionsReportItem)).Where(Function(n) n IsNot Nothing AndAlso n.UserId = 4 AndAlso n.PosCurrencyID = 11 AndAlso n.PosType = General.NewPosition_Enum.Buy).ToList()
+        Assert.True(ServerFixture.WaitFor(Function() Forms.FrmReports.Visible AndAlso rows().Count > 0))
+        Assert.True(rows().Single().OpenAmount >= 4)
+    End Sub
+
+    <Fact>
     Public Sub PositionsSettlementFromItsMenuItemClosesTheUsersPositions()
         Dim comment = OpenPosition(5, 13)
         Forms.frmMDI.RadMenuItemPositionsSettlement.PerformClick()
