@@ -733,7 +733,7 @@ Partial Public Class frmMDI
                             Dim newMarketForm As New NewMarketModel With {.MultiNewMarketForm = New DisposableList(Of MultiNewOpenPosition)}
                             Dim thrd = New Thread(
                             Sub()
-                                mImportExportData.PrepareLiquidationCockpitNewMarketForms(netTradeDic, newMarketForm)
+                                mImportExportData.PrepareLiquidationCockpitNewMarketForms(netTradeDic, newMarketForm, rule)
                             End Sub) With {.IsBackground = True}
                             thrd.Start()
                         End If
@@ -770,7 +770,7 @@ Partial Public Class frmMDI
                             Dim newMarketForm As New NewMarketModel With {.MultiNewMarketForm = New DisposableList(Of MultiNewOpenPosition)}
                             Dim thrd = New Thread(
                             Sub()
-                                mImportExportData.PrepareLiquidationCockpitNewMarketForms(netTradeDic, newMarketForm)
+                                mImportExportData.PrepareLiquidationCockpitNewMarketForms(netTradeDic, newMarketForm, rule)
                             End Sub) With {.IsBackground = True}
                             thrd.Start()
                         End If

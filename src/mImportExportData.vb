@@ -20,14 +20,14 @@ Public Module mImportExportData
         End If
     End Sub
 
-    'Covers every net trade of the account with a position of the same amount on the other side
-    Public Sub PrepareLiquidationCockpitNewMarketForms(netTradeDic As Dictionary(Of String, NetTradeRecord), newMarketForm As NewMarketModel)
+    'Covers every net trade of the account on the rule's account, with the rule's percentage of its amount on the same or the other side
+    Public Sub PrepareLiquidationCockpitNewMarketForms(netTradeDic As Dictionary(Of String, NetTradeRecord), newMarketForm As NewMarketModel, rule As LiquidationRule)
         For Each net As NetTradeRecord In netTradeDic.Values.ToList()
-            Dim posType As General.NewPosition_Enum = IIf(net.NetType = General.NewPosition_Enum.Buy, General.NewPosition_Enum.Sell, General.NewPosition_Enum.Buy)
+            Dim posType As General.NewPosition_Enum = IIf(rule.Direction = General.CoveringDirection_Enum.Same, net.NetType, IIf(net.NetType = General.NewPosition_Enum.Buy, General.NewPosition_Enum.Sell, General.NewPosition_Enum.Buy))
             newMarketForm.MultiNewMarketForm.Add(New MultiNewOpenPosition With {
-                .UserId = vSelectedUser.UserId,
+                .UserId = rule.UserId,
                 .PosCurrencyId = net.NetCurrencyId,
-                .PosAmount = net.NetAmount,
+                .PosAmount = FormatAmount(net.NetAmount * rule.Percentage / 100),
                 .PosComment = "",
                 .PosType = posType,
                 .ClientPrice = GetClientExecutionPrice(posType, net.NetCurrencyId, False),

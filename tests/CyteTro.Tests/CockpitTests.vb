@@ -49,4 +49,45 @@ Public Class CockpitTests
         cockpit.Close()
     End Sub
 
+    <Fact>
+    Public Sub CoverRuleOpensItsPercentageOfTheNetTradesOnItsAccountOnTheSameSide()
+        ' A deal bought from the market ticket gives the client a Buy net trade of the symbol.
+        Dim deals = Forms.FrmTrade.dgrdOpenPositions.Rows.Count
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ticket.btnBuy.PerformClick()
+        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > deals))
+        ticket.Close()
+        Dim net = Function() mGeneral.vSelectedUser.netTradeDic.Values.FirstOrDefault(Function(n) n.NetCurrencyId = 10 AndAlso n.NetType = General.NewPosition_Enum.Buy)
+        Assert.True(TradingTests.WaitFor(Function() net() IsNot Nothing))
+        deals = Forms.FrmTrade.dgrdOpenPositions.Rows.Count
+        ' Ann's positions of the symbol bought with half the client's net amount.
+        Dim covers = Function()
+                         Dim positions = _LannoVia.TradingService.GetOpenPositionsAsync(3)
+                         Assert.True(ServerFixture.WaitFor(Function() positions.IsCompleted))
+                         Return positions.Result.Data.Where(Function(p) p.PosCurrencyId = 10 AndAlso p.PosType = General.NewPosition_Enum.Buy AndAlso p.PosAmount = net().NetAmount / 2).Count()
+                     End Function
+        Dim before = covers()
+        ' A rule Total Pnl < point that covers the client's net trades with half their amount, on the same side, on Ann's
+        ' account 100003.
+        Dim point = Math.Ceiling(mGeneral.vSelectedUser.FinancialStandings.TotalPnL) + 1000
+        Forms.frmLiquidationCockpit.ShowForm()
+        Dim cockpit = Forms.frmLiquidationCockpit
+        cockpit.DropDownParams.SelectedIndex = 2
+        cockpit.DropDownOperations.SelectedIndex = 1
+        cockpit.txtPoint.Text = CStr(point)
+        cockpit.chkEnabled.Checked = True
+        cockpit.rdCoverPositions.IsChecked = True
+        cockpit.txtAccountId.Text = "100003"
+        cockpit.txtPercentage.Text = "50"
+        cockpit.DropDownDirection.SelectedValue = CStr(General.CoveringDirection_Enum.Same)
+        cockpit.btnAdd.PerformClick()
+        Dim rule = cockpit.rulesDic.Values.Single(Function(r) r.Parameter = General.LiquidationRuleParam_Enum.Total_Pnl AndAlso r.Point = point)
+        Assert.True(TradingTests.WaitFor(Function() covers() > before))
+        ' Nothing is opened on the selected client itself.
+        Assert.Equal(deals, Forms.FrmTrade.dgrdOpenPositions.Rows.Count)
+        cockpit.DeleteRuleFromDictionary(cockpit.rulesDic.First(Function(p) p.Value Is rule).Key)
+        cockpit.Close()
+    End Sub
+
 End Class
