@@ -39,7 +39,7 @@ Public Class CockpitTests
         cockpit.txtPoint.Text = CStr(point)
         cockpit.chkEnabled.Checked = True
         Assert.True(cockpit.rdClosePositions.IsChecked)
-        cockpit.btnAdd.PerformClick()
+        ClickAt(cockpit, cockpit.btnAdd)
         Dim rule = cockpit.rulesDic.Values.Single(Function(r) r.Parameter = General.LiquidationRuleParam_Enum.Total_Pnl AndAlso r.Point = point)
         ' The next price fires it: the rule is spent, its hit is logged and the server closes the deals.
         Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count = 0))
@@ -77,17 +77,37 @@ Public Class CockpitTests
         cockpit.DropDownOperations.SelectedIndex = 1
         cockpit.txtPoint.Text = CStr(point)
         cockpit.chkEnabled.Checked = True
-        cockpit.rdCoverPositions.IsChecked = True
+        ClickAt(cockpit, cockpit.rdCoverPositions)
         cockpit.txtAccountId.Text = "100003"
         cockpit.txtPercentage.Text = "50"
         cockpit.DropDownDirection.SelectedValue = CStr(General.CoveringDirection_Enum.Same)
-        cockpit.btnAdd.PerformClick()
+        ClickAt(cockpit, cockpit.btnAdd)
         Dim rule = cockpit.rulesDic.Values.Single(Function(r) r.Parameter = General.LiquidationRuleParam_Enum.Total_Pnl AndAlso r.Point = point)
         Assert.True(TradingTests.WaitFor(Function() covers() > before))
         ' Nothing is opened on the selected client itself.
         Assert.Equal(deals, Forms.FrmTrade.dgrdOpenPositions.Rows.Count)
         cockpit.DeleteRuleFromDictionary(cockpit.rulesDic.First(Function(p) p.Value Is rule).Key)
         cockpit.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A user's click at the middle of control: the point lies inside the cockpit, and what lies under it there takes the
+    ''' click.
+    ''' </summary>
+    Private Shared Sub ClickAt(cockpit As frmLiquidationCockpit, control As Windows.Forms.Control)
+        Dim at As New Drawing.Point(control.Width \ 2, control.Height \ 2)
+        Dim c = control
+        While c IsNot cockpit
+            at.Offset(c.Location)
+            c = c.Parent
+        End While
+        Assert.True(cockpit.ClientRectangle.Contains(at), control.Name & " lies outside the form")
+        Dim under As Windows.Forms.Control = cockpit
+        Do While under.GetChildAtPoint(at) IsNot Nothing
+            under = under.GetChildAtPoint(at)
+            at.Offset(-under.Left, -under.Top)
+        Loop
+        JobSteps.Raise(under, "OnClick", EventArgs.Empty)
     End Sub
 
 End Class
