@@ -28,6 +28,23 @@ Public Class NavigatorTests
     End Sub
 
     <Fact>
+    Public Sub RightClickOnADealerOpensTheDealersMenuForThatDealer()
+        Dim tree = Forms.frmNavigator.TreeViewAccounts
+        tree.SelectedNode = Node("3")
+        ' The right button's press and the control's MouseClick, in the order Mono raises them.
+        Node("2").EnsureVisible()
+        Dim bounds = Node("2").Bounds
+        Dim e As New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Right, 1, bounds.X + bounds.Width \ 2, bounds.Y + bounds.Height \ 2, 0)
+        Raise(tree, "OnMouseDown", e)
+        Raise(tree, "OnMouseClick", e)
+        Assert.True(Forms.frmNavigator.RadContextMenuDealers.DropDown.Visible)
+        Forms.frmNavigator.RadContextMenuDealers.DropDown.Close()
+        Forms.frmNavigator.MenuItemEditDealer.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() Forms.frmNewEditDealer.Visible AndAlso Forms.frmNewEditDealer.Text.Contains("First Dealer")))
+        Forms.frmNewEditDealer.Close()
+    End Sub
+
+    <Fact>
     Public Sub NewCreditLoanShowsItsRequestDate()
         Dim model As New NewCreditLoanModel With {.NewCreditLoanForms = New DisposableList(Of CreditLoanForm) From {New CreditLoanForm With {.Amount = 123, .Comment = "navigator test", .UserId = 5}}}
         mServer.RequestCreateCreditLoan(model, Forms.frmCreateUpdateCreditLoan)

@@ -401,8 +401,13 @@ Namespace Telerik.WinControls.UI
             RaiseEvent NodeRemoved(Me, New RadTreeViewEventArgs(node))
         End Sub
 
+        ''' <summary>The right button's press selects the node under the mouse, before the control's MouseClick.</summary>
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            If e.Button = MouseButtons.Right AndAlso GetNodeAt(e.Location) IsNot Nothing Then MyBase.SelectedNode = GetNodeAt(e.Location)
+            MyBase.OnMouseDown(e)
+        End Sub
+
         Protected Overrides Sub OnNodeMouseClick(e As TreeNodeMouseClickEventArgs)
-            If e.Button = MouseButtons.Right Then MyBase.SelectedNode = e.Node
             MyBase.OnNodeMouseClick(e)
             RaiseEvent NodeMouseClick(Me, New RadTreeViewEventArgs(TryCast(e.Node, RadTreeNode)))
             If e.Button = MouseButtons.Right Then RaiseEvent ContextMenuOpening(Me, New TreeViewContextMenuOpeningEventArgs(TryCast(e.Node, RadTreeNode)))
