@@ -39,7 +39,7 @@ Public Class TradingTests
     End Function
 
     ''' <summary>Buys one lot of the currency from the ticket that New Position (ribbon, F9) opens; returns the new position.</summary>
-    Private Shared Function BuyFromTicket(currencyId As Long) As OpenPosition
+    Friend Shared Function BuyFromTicket(currencyId As Long) As OpenPosition
         Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, currencyId)
         Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
@@ -58,6 +58,28 @@ Public Class TradingTests
         ' Bought at the ask, valued at the bid: the spread of one lot (100,000) is a loss shown at once.
         Assert.True(WaitFor(Function() position.PosPnL < 0))
         Assert.Contains(Forms.FrmTrade.dgrdOpenPositions.Rows, Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+    End Sub
+
+    <Fact>
+    Public Sub AmountCorrectedFromZeroBackToOneEnablesBuyAgain()
+        Forms.frmMDI.btnElementNewPosition.PerformClick()
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        Dim amount = ticket.DropDownAmount
+        Assert.Equal("1", amount.Text)
+        ' Set by the code, then typed: each key as the box takes it (WM_CHAR) over the selected text.
+        Dim type As Action(Of String) = Sub(text As String)
+                                            amount.SelectAll()
+                                            For Each c In text
+                                                GetType(Windows.Forms.Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(amount, {Windows.Forms.Message.Create(amount.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+                                            Next
+                                        End Sub
+        For Each enter In New Action(Of String)() {Sub(t) amount.Text = t, type}
+            enter("0")
+            Assert.False(ticket.btnBuy.Enabled)
+            enter("1")
+            Assert.True(ticket.btnBuy.Enabled)
+        Next
+        ticket.Close()
     End Sub
 
     <Fact>

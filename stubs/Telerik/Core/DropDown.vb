@@ -364,6 +364,20 @@ Namespace Telerik.WinControls.UI
             _raisedText = Text
             MyBase.OnTextChanged(e)
         End Sub
+        ''' <summary>Text typed (the key messages Mono passes on to the edit) or set by the code raises TextChanged when it moves: Mono's ComboBox raises none for a text that comes back to an item's text.</summary>
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            MyBase.WndProc(m)
+            If m.Msg >= &H100 AndAlso m.Msg <= &H102 AndAlso Text <> _raisedText Then OnTextChanged(EventArgs.Empty)
+        End Sub
+        Public Overrides Property Text As String
+            Get
+                Return MyBase.Text
+            End Get
+            Set(value As String)
+                MyBase.Text = value
+                If Text <> _raisedText Then OnTextChanged(EventArgs.Empty)
+            End Set
+        End Property
         Protected Overrides Sub OnMouseEnter(e As EventArgs)
             MyBase.OnMouseEnter(e)
             tips.SetToolTip(Me, _element.ToolTipText)
