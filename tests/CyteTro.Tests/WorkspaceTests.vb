@@ -29,6 +29,21 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
+    Public Sub OpenedSummaryShowsTheDealsWithTheirTotals()
+        ' A deal of client2's from the ticket, as TradingTests makes it.
+        Dim trading As New TradingTests()
+        TradingTests.BuyFromTicket(11)
+        Dim button = mdi.btnElementOpenedSummaryShowHide
+        button.IsChecked = mdi.openedSummaryHost.DockState <> DockState.Hidden
+        If button.IsChecked Then button.PerformClick()
+        button.PerformClick()
+        Dim grid = Forms.frmOpenedSummary.dgrdOpenedSummary
+        Assert.True(grid.IsHandleCreated AndAlso grid.Visible)
+        Assert.Contains(grid.Rows, Function(r) CStr(r.Cells(frmOpenedSummaryColumns.currencyId).Value) = "11")
+        Assert.Equal("-1", CStr(grid.Rows.Last().Cells(frmOpenedSummaryColumns.currencyId).Value))
+    End Sub
+
+    <Fact>
     Public Sub ResetBringsAHiddenPanelBackAndSaveWritesTheDefaultLayout()
         mdi.btnElementMarketWatchShowHide.IsChecked = True
         mdi.btnElementMarketWatchShowHide.PerformClick()

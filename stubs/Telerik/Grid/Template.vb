@@ -327,7 +327,7 @@ Namespace Telerik.WinControls.UI
             Dim top = SummaryRowInfos(SummaryRowsTop)
             result.AddRange(top)
             walk(_view)
-            Dim pinned = result.Where(Function(r) r.PinPosition = PinnedRowPosition.Bottom AndAlso Not top.Contains(r)).ToList()
+            Dim pinned = result.Where(Function(r) r.PinPosition = PinnedRowPosition.Bottom AndAlso Not top.Contains(TryCast(r, GridViewSummaryRowInfo))).ToList()
             result.RemoveAll(Function(r) pinned.Contains(r))
             result.AddRange(pinned)
             If AllowAddNewRow AndAlso AllowEditRow AndAlso Not [ReadOnly] Then result.Insert(If(AddNewRowPosition = SystemRowPosition.Top, top.Count, result.Count), NewRow)
