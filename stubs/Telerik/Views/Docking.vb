@@ -237,6 +237,8 @@ Namespace Telerik.WinControls.UI.Docking
 
         Public Sub New()
             closeMenu.Items.Add("Close", Nothing, Sub() TryCast(SelectedTab, DockWindow)?.Close())
+            ' The menu is the tabs': a right-click on a window's content (the navigator's tree) bubbles up to here and gets none.
+            AddHandler closeMenu.Opening, Sub(s, e) e.Cancel = DisplayRectangle.Contains(PointToClient(MousePosition))
             ContextMenuStrip = closeMenu
         End Sub
 
