@@ -837,7 +837,7 @@ Partial Public Class frmMDI
                         srediReq.Unsubscribe("slOpenPositions:*")
                         srediReq.Subscribe("slOpenPositions:*")
                     End If
-                Else
+                ElseIf btnElementSignalBroadcaster.IsChecked Then
                     canChangeSignalToogle = True
                     btnElementSignalBroadcaster.IsChecked = False
                 End If

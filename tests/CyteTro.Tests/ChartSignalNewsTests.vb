@@ -78,6 +78,8 @@ Public Class ChartSignalNewsTests
     <Fact>
     Public Sub BroadcasterServesTheOpenPositionsMessagesOnItsPortUntilStopped()
         Forms.frmMDI.btnElementSignalBroadcaster.PerformClick()
+        ' The click opens the broadcaster; the toggle shows the server's state only.
+        Assert.False(Forms.frmMDI.btnElementSignalBroadcaster.IsChecked)
         Dim broadcaster = Forms.frmSignalBroadcaster
         Assert.True(ServerFixture.WaitFor(Function() broadcaster.Visible AndAlso mGeneral.signalObj IsNot Nothing))
         broadcaster.txtPort.Text = "5391"
@@ -101,6 +103,7 @@ Public Class ChartSignalNewsTests
         busy.Start()
         Try
             Forms.frmMDI.btnElementSignalBroadcaster.PerformClick()
+            Assert.False(Forms.frmMDI.btnElementSignalBroadcaster.IsChecked)
             Dim broadcaster = Forms.frmSignalBroadcaster
             broadcaster.txtPort.Text = "5392"
             broadcaster.btnStart.PerformClick()
