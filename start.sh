@@ -8,11 +8,12 @@ cfg=Release
 dotnet build CyteTro.sln -c $cfg -v q -nologo
 exe=src/bin/$cfg/net48/CyteTro.exe
 # ApplicationData is ~/.config under Mono. The chart and signal libraries go to SyveLor for every install; the news
-# providers go to this install's Config folder (SyveLor\<last name of the program's folder>\Config).
+# providers and the terms page a new client accepts go to this install's Config folder (SyveLor\<last name of the
+# program's folder>\Config).
 appdata=${XDG_CONFIG_HOME:-$HOME/.config}/SyveLor
 mkdir -p "$appdata/$(basename "$(dirname "$exe")")/Config"
 cp stubs/Chart/bin/$cfg/net48/Chart.dll stubs/LiveDataAPI/bin/$cfg/net48/LiveDataAPI.dll "$appdata/"
-cp stubs/Server/NewsProviders.dll "$appdata/$(basename "$(dirname "$exe")")/Config/"
+cp stubs/Server/NewsProviders.dll src/ARKEULATermsandConditions.html "$appdata/$(basename "$(dirname "$exe")")/Config/"
 redis-cli -h 127.0.0.1 ping >/dev/null 2>&1 || redis-server --bind 127.0.0.1 --daemonize yes --save "" >/dev/null
 mono stubs/Server/bin/$cfg/net48/Server.exe 5080 stubs/Server/seed.json "$exe" &
 server=$!

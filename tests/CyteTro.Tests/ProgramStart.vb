@@ -32,7 +32,7 @@ Public Module ProgramStart
 
     ''' <summary>
     ''' What start.sh puts where the program loads it on a new machine: the chart and signal libraries (the stand-ins of
-    ''' this configuration) and the news providers, whose feed is the tests' server.
+    ''' this configuration), the news providers, whose feed is the tests' server, and the terms page.
     ''' </summary>
     Private Sub PlaceLoadedFiles()
         Dim output = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar))
@@ -45,5 +45,6 @@ Public Module ProgramStart
         IO.Directory.CreateDirectory(onDisk(mGeneral.ConfigPath))
         IO.File.WriteAllText(onDisk(mGeneral.ConfigPath & "\NewsProviders.dll"),
                              IO.File.ReadAllText(IO.Path.Combine(root, "stubs", "Server", "NewsProviders.dll")).Replace("127.0.0.1:5080", "127.0.0.1:" & ServerFixture.Port))
+        IO.File.Copy(IO.Path.Combine(root, "src", "ARKEULATermsandConditions.html"), onDisk(mGeneral.ConfigPath & "\ARKEULATermsandConditions.html"), True)
     End Sub
 End Module

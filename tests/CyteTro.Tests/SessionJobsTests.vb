@@ -179,6 +179,8 @@ Public Class SessionJobsTests
         Land()
         mServer.RequestConnectSystem(Forms.frmLogin, user, "pass1234")
         Assert.True(ServerFixture.WaitFor(Function() asked AndAlso Forms.frmLogin.Visible AndAlso Not Forms.frmMDI.Visible AndAlso mGeneral.tokenID = ""))
+        ' The page the dialog shows is where it loads it from.
+        Assert.Contains("<h2>Terms and Conditions</h2>", IO.File.ReadAllText((mGeneral.ConfigPath & "\ARKEULATermsandConditions.html").Replace("\"c, IO.Path.DirectorySeparatorChar)))
 
         Dim acceptBeforeTicking = True
         AnswerWhenShown(Of frmAcceptTerms)(Sub(terms)
