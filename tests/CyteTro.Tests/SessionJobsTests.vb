@@ -275,7 +275,9 @@ Public Class SessionJobsTests
                 ServerFixture.WaitFor(Function() view.RowCount > 0)
                 Raise(view, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
             End Sub)
-        Raise(loginForm.btnRefreshServers, "OnClick", EventArgs.Empty)
+        ' A click on the server box: what lies under it takes the click.
+        Dim box = loginForm.txtServer
+        Raise(loginForm.GetChildAtPoint(New Drawing.Point(box.Left + box.Width \ 2, box.Top + box.Height \ 2)), "OnClick", EventArgs.Empty)
         Assert.True(listed > 0)
         Assert.Equal(broker, loginForm.txtServer.Text)
         Assert.False(Forms.frmServerSelect.Visible)
