@@ -189,7 +189,8 @@ Public Class AccountJobsTests
 
     <Fact>
     Public Sub AnnounceNoteAndMailAreSentAndAskForTheirFields()
-        OnAccount("4", Forms.frmNavigator.MenuItemClientOfficeAnnounceNote)
+        ' The item as the menu names it.
+        OnAccount("4", Forms.frmNavigator.RadContextMenuClients.Items.OfType(Of Telerik.WinControls.UI.RadMenuItem).First(Function(i) i.Text = "Client Office Announce Note"))
         Dim note = Forms.frmAnnounceNote
         note.txtSubject.Text = "Notice"
         note.txtBody.Text = ""
