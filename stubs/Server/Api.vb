@@ -175,7 +175,7 @@ POST T/client/trading/close/market/hedge hedge positions m t=43
 DELETE T/trading/deleteCloseMarket delclosed closed m t=40 by=ticketIDs
 DELETE T/trading del positions m t=37 by=ticketIDs
 PUT T/trading/update/new/market posset positions r t=36
-PUT T/trading/update/close/market set closed r t=39 by=closeTicketId
+PUT T/trading/update/close/market closeset closed r t=39
 PUT T/trading/transfer/position transpos positions m t=36
 POST T/entryOrder add orders m t=47
 PUT T/entryOrder/{id} set orders r t=48

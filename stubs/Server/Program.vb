@@ -84,6 +84,7 @@ Module Program
                 Store.Ticks(c.Value(Of Long)("id"), Now, bid)
                 quotes.Add(New JObject(From n In {"id", "bid", "ask", "high", "low", "open", "close", "time", "lastPrice"} Select New JProperty(n, c(n))))
             Next
+            Trading.Watch()
             Feeds.PublishOpenPositions()
         End SyncLock
         Publish("messageQueue", quotes)

@@ -54,11 +54,7 @@ Public Module Trading
                         New JObject(DirectCast(q.Body, JObject)) From {{"toUserId", u("id")}, {"userId", u("id")}, {"senderUsername", q.User("userName")}, {"mailDate", Now.ToString("s")}, {"mailRead", False}}})
                 Next
                 Return last
-            Case "announce"
-                For Each id In Api.IdsOf(q, q.Body)
-                    Api.Add(New Q With {.Coll = q.Coll, .Shape = "m", .User = q.User, .Opt = q.Opt}, New List(Of JObject) From {New JObject(DirectCast(q.Body, JObject)) From {{"userId", id}}})
-                Next
-                Return New JArray
+            Case "announce" : Return Api.Add(q, Api.Rows(q.Body))
             Case "money" : Return New JArray(Api.Rows(q.Body).Select(Function(r) Book(q, CLng(N(r, "userId")), CInt(N(r, "trxType")), N(r, "trxAmount"), S(r, "trxComment"))).Where(Function(x) x IsNot Nothing))
             Case "transfer"
                 Dim from = Item("users", CLng(N(q.Body, "senderUserId")))
@@ -119,9 +115,18 @@ Public Module Trading
                         If q.Act = "hedge" Then
                             Dim a = Item("positions", CLng(N(r, "openTicketID1"))), b = Item("positions", CLng(N(r, "openTicketID2")))
                             If N(a, "posType") = N(b, "posType") OrElse N(a, "posCurrencyId") <> N(b, "posCurrencyId") Then Throw New Fail("Positions are not a hedge.")
-                            Close(q, a, N(r, "closeAmount"), N(b, "posPrice"), S(r, "closeComment"))
-                            Close(q, b, N(r, "closeAmount"), N(b, "posPrice"), S(r, "closeComment"))
-                            res.Add(New JObject From {{"ticketID", a("ticketID")}, {"message", "Closed position by hedge"}})
+                            ' Both closes go out as one row, each field once a ticket (closeAmountTicketId1, ...), as the program reads a close by hedge.
+                            Dim row As New JObject From {{"userId", a("userId")}, {"currencyId", a("posCurrencyId")}, {"userCurrencyBidPrice", 1}}
+                            Dim closes = {Close(q, a, N(r, "closeAmount"), N(b, "posPrice"), S(r, "closeComment"), False), Close(q, b, N(r, "closeAmount"), N(b, "posPrice"), S(r, "closeComment"), False)}
+                            For i = 1 To 2
+                                Dim x = closes(i - 1), k = CStr(i)
+                                row("openTicketId" & k) = x("openTicketId") : row("posType" & k) = x("posType") : row("openPrice" & k) = x("openPrice")
+                                row("openPositionCreatedDate" & k) = x("openDate") : row("closeTicketId" & k) = x("closeTicketId")
+                                For Each f In {"closeDate", "closeAmount", "closePrice", "refCurrencyClosePrice", "closeComment", "closeCommission", "closeProfit"}
+                                    row(f & "TicketId" & k) = x(f)
+                                Next
+                            Next
+                            Api.Reflect(q, row)
                         ElseIf q.O("t") = "42" AndAlso Robo(Item("positions", CLng(N(r, "openTicketID")))) IsNot Nothing Then
                             Dim p = Item("positions", CLng(N(r, "openTicketID"))), c = Item("currencies", CLng(N(p, "posCurrencyId"))), amount = If(N(r, "closeAmount") > 0, N(r, "closeAmount"), Left(p))
                             If amount > Left(p) Then Throw New Fail($"Close amount is more than the open amount of position {p("ticketID")}.")
@@ -158,6 +163,21 @@ Public Module Trading
                 Next
                 Api.Reflect(q, r)
                 Return p
+            Case "closeset"
+                ' The fields left unchanged come as null and keep their value; the deal, the close line of the history and the profit (and so the balance) follow.
+                Dim c = Item("closed", CLng(N(q.Body, "closeTicketId"))), was = c.DeepClone(), p = Item("positions", CLng(N(c, "openTicketId")))
+                Store.Merge(c, q.Body, "closed", "closeTicketId")
+                p("closeAmount") = N(p, "closeAmount") + N(c, "closeAmount") - N(was, "closeAmount") : p("posClosedAmount") = p("closeAmount")
+                c("closeProfit") = Profit(p, N(c, "closePrice"), N(c, "closeAmount")) : c("posAmount") = Left(p)
+                Dim h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "historyType") = 2 AndAlso N(x, "id") = N(c, "closeTicketId"))
+                If h IsNot Nothing Then h("amount") = c("closeAmount") : h("closeAmount") = c("closeAmount") : h("closePrice") = c("closePrice") : h("closeProfit") = c("closeProfit") : h("comment") = c("closeComment") : h("dateTime") = c("closeDate")
+                Log(q, c, 2, 2, N(c, "closeAmount"), N(c, "closePrice"))
+                Dim r As New JObject From {{"openTicketId", c("openTicketId")}, {"closeTicketId", c("closeTicketId")}, {"userId", c("userId")}, {"currencyId", c("currencyId")}, {"posType", c("posType")}, {"openPrice", c("openPrice")}}
+                For Each f In {"CloseDate=closeDate", "CloseAmount=closeAmount", "ClosePrice=closePrice", "RefCurrencyClosePrice=refCurrencyClosePrice", "CloseComment=closeComment", "CloseCommission=closeCommission", "CloseProfit=closeProfit"}.Select(Function(x) x.Split("="c))
+                    r("old" & f(0)) = was(f(1)) : r("new" & f(0)) = c(f(1))
+                Next
+                Api.Reflect(q, r)
+                Return c
             Case "transpos"
                 For Each r In Api.Rows(q.Body)
                     Dim p = Item("positions", CLng(N(r, "ticketId"))), [to] = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "accountId") = N(r, "receiverAccountId"))
@@ -171,7 +191,7 @@ Public Module Trading
             Case "fin" : Return Fin(Item("users", q.Users(0)))
             Case "fsreport" : Return New JArray(Clients(Api.Nums(q.Query("userIds"))).Select(Function(u) Fin(u)))
             Case "fshist" : Return New JArray(Clients(q.Users).Select(Function(u) New JObject(Fin(u)) From {{"id", u("id")}, {"createdDate", Now.ToString("s")}, {"totalPnL", Fin(u)("currentPL")}}).Where(Function(x) Api.InRange(q, x)))
-            Case "margin" : Return New JArray(Clients(Api.Nums(q.Query("userIds"))).Select(Function(u) Fin(u)).Where(Function(f) N(f, "usedMargin") > 0 AndAlso N(f, "marginLevel") < N(f, "marginCallValue")))
+            Case "margin" : Return New JArray(Clients(Api.Nums(q.Query("userIds"))).Select(Function(u) Fin(u)).Where(AddressOf InMarginCall))
             Case "reset"
                 For Each id In Api.Nums(q.Query("userIds"))
                     Dim f = Fin(Item("users", id))
@@ -230,9 +250,6 @@ Public Module Trading
             Case "orders.del" : x("orderHitDate") = Now.ToString("s")
             Case "alerts.add", "falerts.add" : If G(x, "enable") Is Nothing Then x("enable") = True
             Case "cash.add", "loans.add" : x("requestDate") = Now.ToString("s")
-            Case "closed.set"
-                Dim p = Item("positions", CLng(N(x, "openTicketId")))
-                x("closeProfit") = Profit(p, N(x, "closePrice"), N(x, "closeAmount"))
             Case "positions.del" : Log(q, x, 3, 1, Left(x), N(x, "posPrice"))
             Case "money.set", "money.del"
                 Dim h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(r) N(r, "historyType") = 3 AndAlso N(r, "id") = N(x, "trxId"))
@@ -326,7 +343,8 @@ Public Module Trading
                     New JObject From {{"userId", o("userId")}, {If(name = "pendOpen", "pendingOpenPositions", "pendingClosePositions"), New JArray(o.DeepClone())}})
     End Sub
 
-    Private Sub Close(q As Q, p As JObject, amount As Decimal, price As Decimal, comment As String)
+    ''' <summary>Closes the amount of a deal at the price (the market's when 0): its close line and log; the close is published unless publish is False. Returns the close.</summary>
+    Private Function Close(q As Q, p As JObject, amount As Decimal, price As Decimal, comment As String, Optional publish As Boolean = True) As JObject
         If amount <= 0 Then amount = Left(p)
         If amount > Left(p) Then Throw New Fail($"Close amount is more than the open amount of position {p("ticketID")}.")
         Dim cur = Item("currencies", CLng(N(p, "posCurrencyId")))
@@ -340,8 +358,9 @@ Public Module Trading
         Coll("closed").Add(c)
         History(c, 2, p("userId"), amount, price, comment)
         Log(q, c, 1, 2, amount, price)
-        Api.Reflect(q, c)
-    End Sub
+        If publish Then Api.Reflect(q, c)
+        Return c
+    End Function
 
     ''' <summary>An eSouq order of the logged client, stored line by line: the charges (premium, making and delivery, with VAT on them) and, paid from the free margin (1),
     ''' the goods (the item's currency at the ask, times its weight) are taken from the balance; paid from open positions (2), the goods come out of the client's open
@@ -418,10 +437,59 @@ Public Module Trading
         Next
         Dim policy = Store.Find("cgp", CLng(N(u, "genericPolicyId"))), equity = balance + closed + credit + pl
         Return New JObject From {{"userId", id}, {"accountId", u("accountId")}, {"clientTelePass", u("telephonePass")}, {"liquidationType", If(policy?("liquidationTypeId"), 1)},
-            {"liquidationPoint", If(policy?("liquidationPoint"), 0)}, {"marginCallValue", If(policy?("marginCallValue"), 0)}, {"ignoreLiquidation", If(u("ignoreLiquidation"), False)}, {"autoLiquidation", If(policy?("autoLiquidation"), False)},
+            {"liquidationPoint", If(policy?("liquidationPoint"), 0)}, {"marginCallType", If(policy?("marginCallTypeId"), 2)}, {"marginCallValue", If(policy?("marginCallValue"), 0)}, {"marginCallTime", If(marginCalls.ContainsKey(id), marginCalls(id), JValue.CreateNull())}, {"ignoreLiquidation", If(u("ignoreLiquidation"), False)}, {"autoLiquidation", If(policy?("autoLiquidation"), False)},
             {"liquidated", False}, {"balance", balance + closed}, {"currentPL", pl}, {"credit", credit}, {"equity", equity}, {"usedMargin", margin}, {"freeMargin", equity - margin}, {"marginLevel", If(margin = 0, 0, Math.Round(equity / margin * 100, 2))},
             {"clientCurrencyPolicyId", u("currencyPolicyId")}, {"clientGenericPolicyId", u("genericPolicyId")}, {"totalOpenCommission", 0}, {"totalCloseCommission", 0}, {"totalCloseProfit", closed}}
     End Function
+
+    ''' <summary>An account with margin in use whose equity (margin call type 1) or margin level (2) is below its margin call value.</summary>
+    Private Function InMarginCall(f As JObject) As Boolean
+        Return N(f, "usedMargin") > 0 AndAlso N(f, If(N(f, "marginCallType") = 1, "equity", "marginLevel")) < N(f, "marginCallValue")
+    End Function
+
+    ''' <summary>The time each account in a margin call entered it.</summary>
+    Private ReadOnly marginCalls As New Dictionary(Of Long, JToken)
+
+    ''' <summary>
+    ''' What the prices just published set off: price alerts reached (disabled once hit) and frequent alerts due (every their minutes), entry orders
+    ''' whose price is reached (filled as a market deal with their SL/TP), deals at their SL or TP (closed at the market), margin calls entered and left.
+    ''' </summary>
+    Public Sub Watch()
+        Dim reflect = Sub(coll As String, token As String, x As JObject) Api.Reflect(New Q With {.Coll = coll, .Opt = New Dictionary(Of String, String) From {{"t", token}}}, x)
+        For Each a In Coll("alerts").OfType(Of JObject).Concat(Coll("falerts").OfType(Of JObject)).Where(Function(x) S(x, "enable").ToLower() <> "false").ToList()
+            Dim c = Store.Find("currencies", CLng(N(a, "currencyId"))), price = N(c, If(N(a, "symbolType") = 2, "ask", "bid"))
+            If If(G(a, "frequency") IsNot Nothing, Now < Day(If(G(a, "hitDate"), a("createdDate")).ToString(), Now).AddMinutes(N(a, "frequency")), c Is Nothing OrElse If(N(a, "alertConditionType") = 2, price > N(a, "price"), price < N(a, "price"))) Then Continue For
+            If G(a, "frequency") Is Nothing Then a("enable") = False
+            a("hitDate") = Now.ToString("s")
+            reflect("alerts", "82", a)
+        Next
+        For Each o In Coll("orders").OfType(Of JObject).ToList()
+            Dim p = Store.Find("positions", CLng(N(o, "posTicketID"))), type = CInt(N(o, "orderType"))
+            Dim c = Store.Find("currencies", CLng(If(p Is Nothing, N(o, "orderCurrencyId"), N(p, "posCurrencyId"))))
+            If c Is Nothing OrElse type < 1 OrElse type > 5 OrElse (type = 5 AndAlso (p Is Nothing OrElse Left(p) <= 0)) Then Continue For
+            ' An entry order buys at the ask (1 buy limit, 2 buy stop) or sells at the bid (3 sell limit, 4 sell stop); SL/TP (5) closes a buy at the bid, a sell at the ask.
+            Dim buy = If(type = 5, N(p, "posType") = 2, type <= 2), price = N(c, If(buy, "ask", "bid")), sl = N(o, "orderSLPrice"), tp = N(o, "orderTPPrice")
+            Dim hit = If(type = 5, (sl > 0 AndAlso If(buy, price >= sl, price <= sl)) OrElse (tp > 0 AndAlso If(buy, price <= tp, price >= tp)),
+                         If(type = 1 OrElse type = 4, price <= N(o, "orderPrice"), price >= N(o, "orderPrice")))
+            If Not hit Then Continue For
+            o.Remove()
+            o("orderIsHit") = True : o("orderHitDate") = Now.ToString("s") : o("orderHitPrice") = price : o("orderPosTicketId") = o("posTicketID")
+            reflect("orders", If(type = 5, "52", "49"), o)
+            If type = 5 Then
+                Close(New Q With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, p, Math.Min(N(o, "orderAmount"), Left(p)), price, S(o, "orderComment"))
+            Else
+                OpenPositions(New Q With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "41"}}, .Body = New JArray(New JObject From {{"userId", o("userId")}, {"posCurrencyId", c("id")},
+                    {"posType", If(buy, 1, 2)}, {"posAmount", o("orderAmount")}, {"posComment", S(o, "orderComment")}, {"orderSLPrice", o("orderSLPrice")}, {"orderTPPrice", o("orderTPPrice")}})})
+            End If
+            reflect("orders", If(type = 5, "58", "57"), o)
+        Next
+        For Each u In Clients(New List(Of Long))
+            Dim id = CLng(N(u, "id")), inCall = InMarginCall(Fin(u))
+            If inCall = marginCalls.ContainsKey(id) Then Continue For
+            If inCall Then marginCalls(id) = Now.ToString("s") Else marginCalls.Remove(id)
+            Api.Reflect(New Q With {.Coll = "users", .Opt = New Dictionary(Of String, String) From {{"t", If(inCall, "92", "93")}}}, Fin(u), affected:=id)
+        Next
+    End Sub
 
     Private Sub History(x As JObject, type As Integer, userId As JToken, amount As Decimal, price As Decimal, comment As String)
         ' A row carries its record's own id (ticket, close ticket or transaction) and type, as the program updates and deletes it by them.

@@ -212,6 +212,20 @@ Public Class AccountJobsTests
     End Sub
 
     <Fact>
+    Public Sub AnnounceNoteReachesItsAccount()
+        ' Sent to the logged dealer's own node, the one account whose screen these tests see.
+        OnAccount("1", Forms.frmNavigator.MenuItemDealerDepartmentAnnounceNote)
+        Dim note = Forms.frmAnnounceNote
+        note.txtSubject.Text = "Desk notice"
+        note.txtBody.Text = "Markets close early today."
+        note.btnAnnounce.PerformClick()
+        Dim shown = Function() Application.OpenForms.OfType(Of frmMultiMessage).FirstOrDefault(Function(f) f.Text = "Desk notice")
+        Assert.True(Until(Function() shown() IsNot Nothing))
+        shown().Close()
+        note.Close()
+    End Sub
+
+    <Fact>
     Public Sub PolicyIsOverriddenOnTheSubtree()
         Forms.frmMDI.lblNote.Text = ""
         Answer("Yes")

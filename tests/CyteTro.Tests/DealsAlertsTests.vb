@@ -94,6 +94,14 @@ Public Class DealsAlertsTests
     End Sub
 
     <Fact>
+    Public Sub PriceAlertIsHitOnceThePriceReachesIt()
+        Dim row = NewAlert(Sub(form) form.txtPrice.Text = CStr(mGeneral.symbolsDic(form.DropDownCurrencies.SelectedValue).Bid - 0.01D))
+        Dim alert = mGeneral.vSelectedUser.PriceAlertsDic(CLng(row.Cells("ID").Value))
+        Assert.True(TradingTests.WaitFor(Function() alert.HitDate IsNot Nothing))
+        Assert.False(alert.Enable)
+    End Sub
+
+    <Fact>
     Public Sub FrequentAlertShowsInTheAlertsPanel()
         Dim row = NewAlert(Sub(form)
                                form.optFrequentAlert.IsChecked = True

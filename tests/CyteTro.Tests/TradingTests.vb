@@ -199,6 +199,112 @@ Public Class TradingTests
         CancelChecked(row)
     End Sub
 
+    <Fact>
+    Public Sub EntryOrderReachedOpensItsDeal()
+        Dim orders = mGeneral.vSelectedUser.OrdersDic.Keys.ToList(), deals = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ticket.optPendingOrder.IsChecked = True
+        ' A buy limit at the tick (EURUSD's prices go by 5 points) under the ask and a buy stop at the one over it: the prices soon reach one of them.
+        For Each opt In {ticket.optBuyLimit, ticket.optBuyStop}
+            opt.IsChecked = True
+            Dim ask = mGeneral.symbolsDic(10).Ask
+            ticket.txtEntryPrice.Text = CStr(If(opt Is ticket.optBuyStop, Math.Ceiling((ask + 0.00001D) / 0.00005D), Math.Floor((ask - 0.00001D) / 0.00005D)) * 0.00005D)
+            ticket.btnSellPlace.PerformClick()
+            Dim placed = mGeneral.vSelectedUser.OrdersDic.Keys.Except(orders).Count()
+            Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OrdersDic.Keys.Except(orders).Count() > placed OrElse mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(deals).Any()))
+        Next
+        ticket.Close()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(deals).Any()))
+        Dim deal = mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(deals).First())
+        Assert.Equal(10L, deal.PosCurrencyId)
+        Assert.Equal(General.NewPosition_Enum.Buy, deal.PosType)
+        ' The order filled leaves the Orders panel; the other one is cancelled from it.
+        Dim left = mGeneral.vSelectedUser.OrdersDic.Keys.Except(orders).ToList()
+        Assert.True(left.Count < 2)
+        For Each id In left
+            Dim row = Function() Forms.frmOrders.dgrdOrders.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmOrdersColumns.OrderId).Value) = id)
+            If WaitFor(Function() row() IsNot Nothing) Then CancelChecked(row)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ExitOrderReachedClosesTheDeal()
+        Dim position = BuyFromTicket(10)
+        Dim trade = Forms.FrmTrade.dgrdOpenPositions
+        trade.CurrentRow = trade.Rows.First(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+        Forms.FrmTrade.RadMenuItemPlaceExitOrder.PerformClick()
+        ' SL at the tick (EURUSD's prices go by 5 points) under the bid the form shows and TP at the one over it: the prices soon reach one of them.
+        Dim exitOrder = Forms.frmExitOrder
+        exitOrder.txtSLPrice.Text = CStr(Math.Floor((CDec(exitOrder.lblSLPrice.Text) - 0.00001D) / 0.00005D) * 0.00005D)
+        exitOrder.txtTPPrice.Text = CStr(Math.Ceiling((CDec(exitOrder.lblTPPrice.Text) + 0.00001D) / 0.00005D) * 0.00005D)
+        exitOrder.btnAdd.PerformClick()
+        Assert.True(WaitFor(Function() Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(position.PosId)))
+        Assert.True(WaitFor(Function() Not mGeneral.vSelectedUser.OrdersDic.Values.Any(Function(o) o.OpenTicketId = position.PosId)))
+        exitOrder.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CloseAllByHedgeFromTheTicketClosesBothDeals()
+        Dim bought = BuyFromTicket(11)
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 11)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ticket.btnSellPlace.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        Dim sold = mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First()
+        ticket.Close()
+        ' The ticket a double click on the deal's row in the Trade panel opens to close it; by hedge: Close All By Hedge.
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, bought.PosId, General.NewOrClose_Enum._Close, 0)
+        ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ticket.optCloseByHedge.IsChecked = True
+        ticket.btnCloseAllByHedge.PerformClick()
+        Assert.True(WaitFor(Function() Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(bought.PosId) AndAlso Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(sold)))
+        Assert.Equal("Positions closed by hedge successfully.", ticket.lblCloseNote.Text)
+        ticket.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EditingAClosedDealStoresItsNewPriceAndProfit()
+        Dim position = BuyFromTicket(13)
+        Forms.frmManualClosePosition.ShowForm(position.PosId, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, 13, "")
+        Forms.frmManualClosePosition.btnAdd.PerformClick()
+        Dim history = Forms.FrmHistory.dgrdHistory
+        Dim closeRow = Function() history.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmHistoryColumns.OpenPositionId).Value) = position.PosId AndAlso CInt(r.Cells(frmHistoryColumns.HistoryType).Value) = General.History_Enum.Close)
+        Assert.True(WaitFor(Function() closeRow() IsNot Nothing))
+        Forms.frmManualClosePosition.Close()
+        Dim balance = mGeneral.vSelectedUser.FinancialStandings.Balance, profit = CDec(closeRow().Cells(frmHistoryColumns.CloseProfit).Value)
+        ' History's Update Transaction on the close line: closed 10 over the open price, one lot of gold (100) gains 1,000.
+        history.CurrentRow = closeRow()
+        Forms.FrmHistory.RadMenuItemUpdateTransaction.PerformClick()
+        Dim form = Forms.frmManualClosePosition
+        form.txtPrice.Value = position.PosPrice + 10
+        form.btnAdd.PerformClick()
+        Assert.True(WaitFor(Function() CDec(closeRow().Cells(frmHistoryColumns.CloseProfit).Value) = 1000D))
+        Assert.Equal(position.PosPrice + 10, CDec(closeRow().Cells(frmHistoryColumns.ClosePrice).Value))
+        Assert.Equal(balance - profit + 1000D, mGeneral.vSelectedUser.FinancialStandings.Balance)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MarginCallIsEnteredAndLeftWithADeal()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 13)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ' 40 lots of gold take 40 x 2,031 x 100 x 1% of margin, more than twice the account's equity: below its margin level of 50.
+        ticket.DropDownAmount.Text = "40"
+        ticket.btnBuy.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.marginCallDic.ContainsKey(4)))
+        ticket.Close()
+        Assert.Equal("MarginLevel @50", mGeneral.marginCallDic(4).StringMarginCall)
+        Assert.NotEqual(Date.MinValue, mGeneral.marginCallDic(4).marginCallTime)
+        Dim deal = mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First()
+        Forms.frmManualClosePosition.ShowForm(deal, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, 13, "")
+        Forms.frmManualClosePosition.btnAdd.PerformClick()
+        Assert.True(WaitFor(Function() Not mGeneral.marginCallDic.ContainsKey(4)))
+        Forms.frmManualClosePosition.Close()
+    End Sub
+
     ''' <summary>The Orders panel's Cancel Checked on the order's row, ticked, answered Yes: the row goes.</summary>
     Private Shared Sub CancelChecked(row As Func(Of Telerik.WinControls.UI.GridViewRowInfo))
         Dim orders = Forms.frmOrders.dgrdOrders
