@@ -108,4 +108,16 @@ Public Class ReportJobsTests
         Assert.Contains("client1", IO.File.ReadAllText(csv))
     End Sub
 
+    <Fact>
+    Public Sub PdfExportKeepsTheRowsLegible()
+        UsersDetails()
+        Dim folder = IO.Path.Combine(mGeneral.commonAppDataFolder, "exports")
+        Dim since = Date.Now.AddSeconds(-1)
+        Forms.FrmReports.RadMenuItemExportPDF.PerformClick()
+        Assert.True(AccountJobsTests.Until(Function() IO.Directory.Exists(folder) AndAlso IO.Directory.GetFiles(folder, "dgrdReport*.Pdf").Any(Function(f) IO.File.GetLastWriteTime(f) >= since)))
+        Dim pdf = IO.File.ReadAllText(IO.Directory.GetFiles(folder, "dgrdReport*.Pdf").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).Last())
+        Assert.All(Text.RegularExpressions.Regex.Matches(pdf, "/F1 ([\d.]+) Tf").Cast(Of Text.RegularExpressions.Match)(), Sub(m) Assert.True(Val(m.Groups(1).Value) >= 6, m.Value))
+        Assert.Contains("client1@localhost", pdf)
+    End Sub
+
 End Class

@@ -185,15 +185,29 @@ Namespace Telerik.WinControls.Export
 
         Public Sub RunExport(stream As Stream, renderer As PdfExportRenderer)
             Dim rows = Table()
-            Dim widths = Enumerable.Range(0, rows(0).Length).Select(Function(i) Math.Min(30, rows.Max(Function(r) r(i).Length))).ToArray()
-            Dim lines = rows.Select(Function(r) String.Join("  ", r.Select(Function(v, i) If(v.Length > widths(i), v.Substring(0, widths(i)), v.PadRight(widths(i)))))).ToList()
-            If ShowHeaderAndFooter Then lines.Insert(0, RadGridViewToExport.Name)
-            Dim w = If(PageSize.Width > 0, PageSize.Width, 595.0F), h = If(PageSize.Height > 0, PageSize.Height, 842.0F)
-            Dim longest = Math.Max(1, lines.Max(Function(l) l.Length))
+            ' PageSize is in millimetres (A4 when unset); the text is no smaller than 6 pt, the columns that don't fit
+            ' across a page go on to pages of their own, and every page repeats the header row.
+            Dim w = If(PageSize.Width > 0, PageSize.Width * 72 / 25.4, 595.0), h = If(PageSize.Height > 0, PageSize.Height * 72 / 25.4, 842.0)
+            Dim widths = Enumerable.Range(0, rows(0).Length).Select(Function(i) rows.Max(Function(r) r(i).Length)).ToArray()
             Dim size = 9 * Math.Max(0.2, Scale)
-            If FitToPageWidth Then size = Math.Min(size, (w - 60) / (longest * 0.6))
-            Dim perPage = Math.Max(1, CInt(Math.Floor((h - 60) / (size * 1.2))))
-            Dim pages = Enumerable.Range(0, Math.Max(1, CInt(Math.Ceiling(lines.Count / perPage)))).Select(Function(p) lines.Skip(p * perPage).Take(perPage).ToList()).ToList()
+            If FitToPageWidth Then size = Math.Max(6, Math.Min(size, (w - 60) / ((widths.Sum() + 2 * widths.Length) * 0.6)))
+            Dim across = CInt(Math.Floor((w - 60) / (size * 0.6)))
+            Dim bands As New List(Of List(Of Integer))
+            For i = 0 To widths.Length - 1
+                widths(i) = Math.Min(widths(i), across)
+                If bands.Count = 0 OrElse bands.Last().Sum(Function(c) widths(c) + 2) + widths(i) > across Then bands.Add(New List(Of Integer))
+                bands.Last().Add(i)
+            Next
+            Dim perPage = Math.Max(1, CInt(Math.Floor((h - 60) / (size * 1.2))) - If(ShowHeaderAndFooter, 2, 1))
+            Dim pages As New List(Of List(Of String))
+            For Each band In bands
+                Dim lines = rows.Select(Function(r) String.Join("  ", band.Select(Function(i) If(r(i).Length > widths(i), r(i).Substring(0, widths(i)), r(i).PadRight(widths(i)))))).ToList()
+                For p = 0 To Math.Max(0, lines.Count - 2) \ perPage
+                    Dim page = lines.Take(1).Concat(lines.Skip(1 + p * perPage).Take(perPage)).ToList()
+                    If ShowHeaderAndFooter Then page.Insert(0, RadGridViewToExport.Name)
+                    pages.Add(page)
+                Next
+            Next
             Dim objects As New List(Of String) From {
                 "<< /Type /Catalog /Pages 2 0 R >>",
                 "<< /Type /Pages /Kids [" & String.Join(" ", pages.Select(Function(p, i) (4 + i * 2) & " 0 R")) & "] /Count " & pages.Count & " >>",
