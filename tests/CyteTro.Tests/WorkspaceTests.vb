@@ -64,6 +64,30 @@ Public Class WorkspaceTests
     End Sub
 
     <Fact>
+    Public Sub SilverAndProAfterItDrawTheirPanels()
+        If mGeneral.systemSettings.PriroVelType <> General.PriroVelEnum.None Then mdi.btnElementArkProView.PerformClick()
+        ' The second round loads Pro from the state that Silver saved.
+        For round = 1 To 2
+            For Each view In {mdi.btnElementArkSilverView, mdi.btnElementArkProView}
+                view.PerformClick()
+                Assert.All({mdi.navigatorHost, mdi.marketWatchHost, mdi.tradeHost}, Sub(w) Assert.True(Drawn(w.Parent), view.Text & ": " & w.Text))
+                Dim quotes = Forms.FrmMarketWatch.dgrdSymbols
+                Assert.True(mdi.marketWatchHost.ClientRectangle.Contains(mdi.marketWatchHost.PointToClient(quotes.PointToScreen(Nothing))), view.Text)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>A control has room of its own in the dock: up to the dock it is shown with a size, under no shown sibling.</summary>
+    Private Function Drawn(c As Windows.Forms.Control) As Boolean
+        While c IsNot mdi.DockManager
+            Dim p = c.Parent
+            If Not c.Visible OrElse c.Width = 0 OrElse c.Height = 0 OrElse Enumerable.Range(0, p.Controls.GetChildIndex(c)).Any(Function(i) p.Controls(i).Visible AndAlso p.Controls(i).Bounds.IntersectsWith(c.Bounds)) Then Return False
+            c = p
+        End While
+        Return True
+    End Function
+
+    <Fact>
     Public Sub ThemeMenuAndSoundButtonChangeTheSettings()
         mdi.MenuItemBlackMode.PerformClick()
         Assert.Equal("5", mGeneral.systemSettings.vCurrentTheme)

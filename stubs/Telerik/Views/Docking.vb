@@ -184,6 +184,16 @@ Namespace Telerik.WinControls.UI.Docking
                 strip.Parent.Controls.Add(s)
                 strip.Parent.Controls.SetChildIndex(s, strip.Parent.Controls.GetChildIndex(strip) + 1)
                 s.Controls.Add(Me)
+            ElseIf target.DockTabStrip?.Dock = DockStyle.None AndAlso TypeOf target.DockTabStrip.Parent Is RadSplitContainer Then
+                ' Beside a pane that its container sizes: the two share the pane's place in a container of their own.
+                Dim strip = target.DockTabStrip, outer = strip.Parent
+                Dim pair As New RadSplitContainer() With {.Orientation = If(position = DockPosition.Left OrElse position = DockPosition.Right, Orientation.Vertical, Orientation.Horizontal)}
+                outer.Controls.Add(pair)
+                outer.Controls.SetChildIndex(pair, outer.Controls.GetChildIndex(strip))
+                Dim s As New ToolTabStrip()
+                pair.Controls.AddRange({strip, s})
+                If position = DockPosition.Left OrElse position = DockPosition.Top Then pair.Controls.SetChildIndex(s, 0)
+                s.Controls.Add(Me)
             ElseIf dock IsNot Nothing Then
                 dock.NewStrip(RadDock.SideOf(position)).Controls.Add(Me)
             End If
@@ -243,6 +253,7 @@ Namespace Telerik.WinControls.UI.Docking
         Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
             MyBase.OnControlAdded(e)
             Visible = True
+            ShowContainers()
         End Sub
 
         Protected Overrides Sub OnControlRemoved(e As ControlEventArgs)
@@ -251,7 +262,21 @@ Namespace Telerik.WinControls.UI.Docking
                 Visible = False
                 If TypeOf Parent Is FloatingWindow Then CType(Parent, Form).Close()
             End If
+            ShowContainers()
         End Sub
+
+        ''' <summary>The split containers around this strip (up to the dock) are shown only while they hold a window.</summary>
+        Private Sub ShowContainers()
+            Dim c = TryCast(Parent, RadSplitContainer)
+            While c IsNot Nothing AndAlso Not TypeOf c Is RadDock
+                c.Visible = Holds(c)
+                c = TryCast(c.Parent, RadSplitContainer)
+            End While
+        End Sub
+
+        Private Shared Function Holds(c As Control) As Boolean
+            Return c.Controls.OfType(Of DockTabStrip)().Any(Function(s) s.TabPages.Count > 0) OrElse c.Controls.OfType(Of RadSplitContainer)().Any(AddressOf Holds)
+        End Function
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -413,9 +438,11 @@ Namespace Telerik.WinControls.UI.Docking
             Dim byName = AllWindows().Where(Function(w) Not String.IsNullOrEmpty(w.Name)).GroupBy(Function(w) w.Name).ToDictionary(Function(g) g.Key, Function(g) g.First())
             Dim strips As New Dictionary(Of String, DockTabStrip)
             CollectStrips(Me, strips)
+            Dim loaded As New List(Of DockWindow)
             For Each x In root.Elements("Window")
                 Dim w As DockWindow = Nothing
                 If Not byName.TryGetValue(CStr(x.Attribute("Name")), w) Then Continue For
+                loaded.Add(w)
                 Dim state = CType([Enum].Parse(GetType(DockState), CStr(x.Attribute("State"))), DockState)
                 Dim strip As DockTabStrip = Nothing
                 If state <> DockState.Floating AndAlso strips.TryGetValue(CStr(x.Attribute("Strip")), strip) AndAlso w.Parent IsNot strip Then
@@ -423,6 +450,12 @@ Namespace Telerik.WinControls.UI.Docking
                     strip.Controls.Add(w)
                 End If
                 If state = DockState.Hidden Then w.Hide() Else w.DockState = state
+            Next
+            ' The layout takes the place of the one shown: a window it doesn't hold, left in a strip it doesn't name, is closed.
+            Dim others As New List(Of DockWindow)
+            Collect(Me, others)
+            For Each w In others.Where(Function(o) Not loaded.Contains(o) AndAlso Not strips.ContainsValue(o.DockTabStrip))
+                w.Close()
             Next
         End Sub
 
