@@ -111,10 +111,10 @@ Public Module Trading
                     {"closePrice", c("closePrice")}, {"closeCommission", c("closeCommission")}, {"posCurrencyId", c("currencyId")}, {"closeForId", c("userId")}, {"closeProfit", c("closeProfit")}, {"closeRefCurrencyPrice", 1}}))
             Case "openpos" : Return New JArray(Open(q.Users).Where(Function(p) Api.InRange(q, p)).Select(Function(p) p.DeepClone()))
             Case "open" : Return OpenPositions(q)
-            Case "close", "hedge", "settle"
+            Case "settle" : Return Settle(q)
+            Case "close", "hedge"
                 Dim res As New JArray
-                For Each r In If(q.Act = "settle", Coll("positions").OfType(Of JObject).Where(Function(p) Left(p) > 0 AndAlso Api.Nums(G(q.Body, "userIds")).Contains(CLng(N(p, "userId"))) AndAlso
-                        (Api.Nums(G(q.Body, "currencyIds")).Count = 0 OrElse Api.Nums(G(q.Body, "currencyIds")).Contains(CLng(N(p, "posCurrencyId"))))).Select(Function(p) New JObject From {{"openTicketID", p("ticketID")}}).ToList(), Api.Rows(q.Body))
+                For Each r In Api.Rows(q.Body)
                     Try
                         If q.Act = "hedge" Then
                             Dim a = Item("positions", CLng(N(r, "openTicketID1"))), b = Item("positions", CLng(N(r, "openTicketID2")))
@@ -137,7 +137,6 @@ Public Module Trading
                         res.Add(New JObject From {{"openTicketID", r("openTicketID")}, {"ticketID", If(r("openTicketID1"), r("openTicketID"))}, {"closeAmount", r("closeAmount")}, {"message", f.Message}})
                     End Try
                 Next
-                If q.Act = "settle" Then Api.Reflect(q, New JObject From {{"token", "Bearer " & q.Token}, {"userIds", G(q.Body, "userIds")}}, affected:=q.User("id")) : Return Nothing
                 Return res
             Case "delclosed"
                 For Each id In Api.IdsOf(q, q.Body)
@@ -325,6 +324,47 @@ Public Module Trading
         Api.Reflect(New Q With {.Coll = name, .Opt = New Dictionary(Of String, String) From {{"t", token}}},
                     New JObject From {{"userId", o("userId")}, {If(name = "pendOpen", "pendingOpenPositions", "pendingClosePositions"), New JArray(o.DeepClone())}})
     End Sub
+
+    ''' <summary>
+    ''' A settlement (processType 1 full, 2 expiry, 3 money, 4 positions) of the clients under the users named, step by step as the Reports panel's
+    ''' local settlement goes: the deals that the currencies, type and dates pick closed at market as settlement (or as expiry), opened again at
+    ''' their close price, and each client's balance (or assets: the balance with the floating result) settled by a withdrawal or a deposit.
+    ''' Published as the program's handlers read it: the progress of each step (which holds back the summaries), each close, open and money
+    ''' transaction as the manual ones are, then the completion.
+    ''' </summary>
+    Private Function Settle(q As Q) As JToken
+        Dim kind = CInt(N(q.Body, "processType")), ids = G(q.Body, "userIds"), currencies = Api.Nums(G(q.Body, "currencyIds"))
+        Dim from = Day(S(q.Body, "fromDate"), Date.MinValue), [to] = Day(S(q.Body, "toDate"), Date.MaxValue)
+        Dim users = Api.Nums(ids).SelectMany(Function(i) Store.Under(i)).Distinct().Select(Function(i) Item("users", i)).
+            Where(Function(u) N(u, "userType") = 1 AndAlso (S(q.Body, "withDemo").ToLower() = "true" OrElse S(u, "demo").ToLower() <> "true")).ToList()
+        Dim deals = Coll("positions").OfType(Of JObject).Where(Function(p) Left(p) > 0 AndAlso users.Any(Function(u) N(u, "id") = N(p, "userId")) AndAlso
+            (currencies.Count = 0 OrElse currencies.Contains(CLng(N(p, "posCurrencyId")))) AndAlso (N(q.Body, "posType") = 0 OrElse N(q.Body, "posType") = N(p, "posType")) AndAlso
+            Day(S(p, "posDate"), Now) >= from AndAlso Day(S(p, "posDate"), Now) <= [to]).ToList()
+        Dim progress = Sub(phase As String, index As Integer, size As Integer) Api.Reflect(q, New JObject From {{"token", "Bearer " & q.Token}, {"userIds", ids}, {"phase", phase}, {"currentIndex", index}, {"totalSize", size}}, "108", q.User("id"))
+        Dim settled As New List(Of JObject)
+        For i = 0 To If(kind = 3, -1, deals.Count - 1)
+            Dim p = deals(i), c = Item("currencies", CLng(N(p, "posCurrencyId"))), comment = S(p, "posComment")
+            comment = If(comment.Contains("Settlement Open - "), comment.Replace("Settlement Open - ", ""), comment.Replace("Settlement Open", ""))
+            settled.Add(New JObject From {{"userId", p("userId")}, {"posCurrencyId", p("posCurrencyId")}, {"posType", p("posType")}, {"posAmount", Left(p)},
+                {"posPrice", If(N(p, "posType") = 1, N(c, "bid"), N(c, "ask"))}, {"posComment", "Settlement Open" & If(comment = "", "", " - " & comment)}})
+            progress("CLOSE_POSITION", i + 1, deals.Count)
+            Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, Left(p), N(settled(i), "posPrice"),
+                  If(kind = 2, "Expiry Manual Close", "Settlement Close") & If(comment = "", "", " - " & comment))
+        Next
+        For i = 0 To If(kind = 1 OrElse kind = 4, settled.Count - 1, -1)
+            progress("REOPEN_POSITION", i + 1, settled.Count)
+            OpenPositions(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(settled(i))})
+        Next
+        Dim base = If(N(q.Body, "settlementType") = 2, "Assets", "Balance")
+        For i = 0 To If(kind = 1 OrElse kind = 3, users.Count - 1, -1)
+            Dim f = Fin(users(i)), amount = N(f, "balance") + If(base = "Assets", N(f, "currentPL"), 0)
+            progress("MONEY_SETTLEMENT", i + 1, users.Count)
+            If amount <> 0 Then Book(New Q With {.User = q.User, .Coll = "money", .Opt = New Dictionary(Of String, String) From {{"t", "11"}}}, CLng(N(users(i), "id")),
+                If(amount > 0, 2, 1), Math.Abs(amount), $"{base} Base Money Settlement ({If(amount > 0, "Withdrawal", "Deposit")})")
+        Next
+        Api.Reflect(q, New JObject From {{"token", "Bearer " & q.Token}, {"userIds", ids}}, affected:=q.User("id"))
+        Return Nothing
+    End Function
 
     Private Sub Close(q As Q, p As JObject, amount As Decimal, price As Decimal, comment As String)
         If amount <= 0 Then amount = Left(p)
