@@ -52,13 +52,8 @@ Public Class ManualCloseMarketRef
     <JsonProperty("posType")>
     Public Property PosType As General.NewPosition_Enum
 
-
-    ''' <summary>
-    ''' This OpenPrice is a Long, while the delete records declare theirs as Decimal. Senders of
-    ''' this record must keep to that type.
-    ''' </summary>
     <JsonProperty("openPrice")>
-    Public Property OpenPrice As Long
+    Public Property OpenPrice As Decimal
 
 #Region " Dispose "
     Private _disposed As Boolean
