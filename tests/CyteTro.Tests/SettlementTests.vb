@@ -99,6 +99,56 @@ Public Class SettlementTests
         End Try
     End Sub
 
+    ''' <summary>Runs a kind of Admin › Settlement from its menu item on the account, picked as a click in the navigator picks it, from the beginning till now.</summary>
+    Private Shared Sub Settle(item As Telerik.WinControls.UI.RadMenuItem, userId As Long)
+        item.PerformClick()
+        Dim form = Forms.frmSettlement
+        form.ReportDropDownObj.AddUserItemToReportDropDown(userId)
+        form.chkFromBeginning.Checked = True
+        form.chkTilNow.Checked = True
+        form.btnRequestReport.PerformClick()
+        ' The server's completion closes the form.
+        Assert.True(AccountJobsTests.Until(Function() Not form.Visible, 30))
+    End Sub
+
+    <Fact>
+    Public Sub EachKindOfSettlementLeavesTheSelectedAccountsDealsHistoryAndBalanceAsItMeans()
+        Dim id = JobSteps.NewClient(JobSteps.NewName("k4set"))
+        Assert.True(AccountJobsTests.Until(Function() mGeneral.usersDictionary.ContainsKey(id) AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser, 30))
+        JobSteps.ServerCall("POST", "admin/api/v1/money/transaction", "[{""userId"":" & id & ",""trxType"":1,""trxAmount"":1000}]", mGeneral.tokenID.Replace("Bearer ", ""))
+        mGeneral.SelectUser(id, False, False, Forms.frmNavigator)
+        Dim user = Function() mGeneral.vSelectedUser
+        Assert.True(AccountJobsTests.Until(Function() user().UserId = id AndAlso Not mGeneral.isSelectingUser AndAlso user().FinancialStandings.Balance = 1000, 30))
+        ' Two deals from the Manual New Position of the market watch's menu.
+        Forms.FrmMarketWatch.RadMenuItemManualNewPosition.PerformClick()
+        For i = 1 To 2
+            Assert.True(AccountJobsTests.Until(Function() Forms.frmManualNewPosition.btnAdd.Enabled))
+            Forms.frmManualNewPosition.btnAdd.PerformClick()
+            Assert.True(AccountJobsTests.Until(Function() user().OpenPositionsDic.Count = i))
+        Next
+        Forms.frmManualNewPosition.Close()
+        Dim deals = Function() user().OpenPositionsDic.Keys.ToList()
+        Dim closes = Function(comment As String) user().HistoryDic.Values.Where(Function(h) h.HistoryType = General.History_Enum.Close AndAlso h.Comment.StartsWith(comment)).ToList()
+
+        ' Positions: each deal closed as settlement and opened again; its result stays in the balance.
+        Dim before = deals()
+        Settle(Forms.frmMDI.RadMenuItemPositionsSettlement, id)
+        Assert.True(AccountJobsTests.Until(Function() deals().Count = 2 AndAlso Not deals().Intersect(before).Any() AndAlso closes("Settlement Close").Count = 2))
+        Assert.Equal(1000 + closes("Settlement Close").Sum(Function(h) h.CloseProfit), user().FinancialStandings.Balance)
+        ' Money: the balance withdrawn (or made up) to nothing, the deals kept.
+        before = deals()
+        Settle(Forms.frmMDI.RadMenuItemMoneySettlement, id)
+        Assert.True(AccountJobsTests.Until(Function() user().FinancialStandings.Balance = 0))
+        Assert.Equal(before, deals())
+        ' Full (weekly): closed, opened again and the money settled.
+        Settle(Forms.frmMDI.RadMenuItemWeeklySettlement, id)
+        Assert.True(AccountJobsTests.Until(Function() closes("Settlement Close").Count = 4 AndAlso deals().Count = 2 AndAlso Not deals().Intersect(before).Any() AndAlso user().FinancialStandings.Balance = 0))
+        ' Expiry: closed as expiry, none opened again.
+        Settle(Forms.frmMDI.RadMenuItemExpirySettlement, id)
+        Assert.True(AccountJobsTests.Until(Function() closes("Expiry Manual Close").Count = 2))
+        Assert.Empty(deals())
+    End Sub
+
     <Fact>
     Public Sub CancelAllOrdersCancelsTheReportedOrders()
         Dim comment = OpenPosition(General.NewPosition_Enum.Buy)
