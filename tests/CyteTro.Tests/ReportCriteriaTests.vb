@@ -1,7 +1,7 @@
 Imports Telerik.WinControls.UI
 
 ''' <summary>
-''' The report criteria and settlement forms, the lock screen, the ribbon's status toggles and the grid
+''' The report criteria forms, the lock screen, the ribbon's status toggles and the grid
 ''' export, each started as the program starts it, against the server stand-in.
 ''' </summary>
 <Collection("server")>
@@ -48,26 +48,6 @@ Public Class ReportCriteriaTests
         criteria.ReportDropDownObj.AddUserItemToReportDropDown(3)
         criteria.btnRequestReport.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() ReportHolds(comment)))
-    End Sub
-
-    <Fact>
-    Public Sub PositionsSettlementFromItsMenuItemClosesTheUsersPositions()
-        Dim comment = OpenPosition(5, 13)
-        Forms.frmMDI.RadMenuItemPositionsSettlement.PerformClick()
-        Dim settlement = Forms.frmSettlement
-        Assert.True(ServerFixture.WaitFor(Function() settlement.btnRequestReport.Enabled))
-        settlement.DropDownCurrencies.SelectedValue = 13L
-        settlement.ReportDropDownObj.AddUserItemToReportDropDown(5)
-        settlement.btnRequestReport.PerformClick()
-        Assert.True(ServerFixture.WaitFor(Function() Not settlement.Visible))
-        ' The open positions report of the user no longer lists the settled position.
-        Forms.frmMDI.RadMenuItemDetailedOpenPositions.PerformClick()
-        Dim open = Forms.frmOpenPositionsReport
-        open.ReportDropDownObj.AddUserItemToReportDropDown(5)
-        open.btnRequestReport.PerformClick()
-        Assert.True(ServerFixture.WaitFor(Function() If(open.Visible, open.lblNote.Text.StartsWith("No data"), Forms.FrmReports.Visible AndAlso Not ReportHolds(comment))))
-        If open.Visible Then open.Close()
-        If settlement.Visible Then settlement.Close()
     End Sub
 
     <Fact>

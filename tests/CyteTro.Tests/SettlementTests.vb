@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' The settlement and bulk actions of the reports grid's context menu, each started from its menu item on a
-''' report the dealer asked for, against the server stand-in.
+''' report the dealer asked for, and the kinds of Admin › Settlement, against the server stand-in.
 ''' </summary>
 <Collection("server")>
 Public Class SettlementTests
@@ -104,6 +104,7 @@ Public Class SettlementTests
         item.PerformClick()
         Dim form = Forms.frmSettlement
         form.ReportDropDownObj.AddUserItemToReportDropDown(userId)
+        Assert.Equal({userId}, form.ReportDropDownObj.usersList)
         form.chkFromBeginning.Checked = True
         form.chkTilNow.Checked = True
         form.btnRequestReport.PerformClick()
