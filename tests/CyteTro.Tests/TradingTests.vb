@@ -275,13 +275,15 @@ Public Class TradingTests
         ticket.btnSellPlace.PerformClick()
         Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
         Dim sold = mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First()
+        ' The sell closes against one of the account's buys of the symbol (earlier tests may have left others).
+        Dim buys = before.Where(Function(k) mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(k) AndAlso mGeneral.vSelectedUser.OpenPositionsDic(k).PosCurrencyId = 11 AndAlso mGeneral.vSelectedUser.OpenPositionsDic(k).PosType = General.NewPosition_Enum.Buy).ToList()
         ticket.Close()
         ' The ticket a double click on the deal's row in the Trade panel opens to close it; by hedge: Close All By Hedge.
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, bought.PosId, General.NewOrClose_Enum._Close, 0)
         ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
         ticket.optCloseByHedge.IsChecked = True
         ticket.btnCloseAllByHedge.PerformClick()
-        Assert.True(WaitFor(Function() Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(bought.PosId) AndAlso Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(sold)))
+        Assert.True(WaitFor(Function() Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(sold) AndAlso buys.Where(Function(k) Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(k)).Count() = 1))
         Assert.Equal("Positions closed by hedge successfully.", ticket.lblCloseNote.Text)
         ticket.Close()
     End Sub
