@@ -85,6 +85,7 @@ Module Program
                 quotes.Add(New JObject(From n In {"id", "bid", "ask", "high", "low", "open", "close", "time", "lastPrice"} Select New JProperty(n, c(n))))
             Next
             Feeds.PublishOpenPositions()
+            Trading.HandleDue()
         End SyncLock
         Publish("messageQueue", quotes)
     End Sub

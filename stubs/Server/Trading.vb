@@ -74,24 +74,15 @@ Public Module Trading
                 ' An account's orders are all of its orders. The dealer's: a handling mode asked for (5: the Chatting panel's) gives its
                 ' orders, none (the Pending Robo Orders panel's) the others, as the program's reflections part them.
                 Dim f = If(q.Users.Count > 0, Store.Under(q.Users(0)), Nothing), mode = If(q.Query("handlingModeType"), "")
-                Dim keep As Func(Of JToken, Boolean) = Function(x) If(f IsNot Nothing, f.Contains(CLng(N(x, "userId"))), If(mode = "", S(x, "handlingModeType") <> "5", S(x, "handlingModeType") = mode))
+                Dim keep As Func(Of JToken, Boolean) = Function(x) G(x, "handledDate") Is Nothing AndAlso If(f IsNot Nothing, f.Contains(CLng(N(x, "userId"))), If(mode = "", S(x, "handlingModeType") <> "5", S(x, "handlingModeType") = mode))
                 Return New JObject From {{"pendingOpenPositions", New JArray(Coll("pendOpen").Where(keep))}, {"pendingClosePositions", New JArray(Coll("pendClose").Where(keep))}}
             Case "handle"
                 Dim res As New JArray
                 For Each a In Api.Rows(q.Body)
-                    Dim open = N(a, "type") = 1, coll = If(open, "pendOpen", "pendClose"), o = Store.Find(coll, CLng(N(a, "pendingPositionId")))
+                    Dim open = N(a, "type") = 1, o = Store.Find(If(open, "pendOpen", "pendClose"), CLng(N(a, "pendingPositionId")))
                     Try
-                        If o Is Nothing Then Throw New Fail("No such pending order.", 404)
-                        Dim price = If(N(a, "reQuote") > 0, N(a, "reQuote"), N(o, If(open, "requestedPrice", "requestedClosePrice")))
-                        If S(a, "accept").ToLower() = "true" AndAlso open Then
-                            Dim r = OpenPositions(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {
-                                {"userId", o("userId")}, {"posCurrencyId", o("currencyId")}, {"posType", o("marketOrderTypeId")}, {"posAmount", N(o, "amount") - N(o, "closedAmount")}, {"posPrice", price}, {"posComment", o("comment")}})})
-                            If r.Any() Then Throw New Fail(S(r(0), "message"))
-                        ElseIf S(a, "accept").ToLower() = "true" Then
-                            Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, Item("positions", CLng(N(o, "openPositionId"))), N(o, "closeAmount"), price, S(o, "closeComment"))
-                        End If
-                        o.Remove()
-                        Pend(coll, o, "105")
+                        If o Is Nothing OrElse G(o, "handledDate") IsNot Nothing Then Throw New Fail("No such pending order.", 404)
+                        Handled(q, If(open, "pendOpen", "pendClose"), o, S(a, "accept").ToLower() = "true", If(N(a, "reQuote") > 0, N(a, "reQuote"), N(o, If(open, "requestedPrice", "requestedClosePrice"))))
                     Catch fl As Fail
                         res.Add(New JObject From {{"pendingPositionId", a("pendingPositionId")}, {"type", a("type")}, {"accept", a("accept")}, {"message", fl.Message}})
                     End Try
@@ -301,13 +292,53 @@ Public Module Trading
     End Function
 
     ''' <summary>
-    ''' The market handling that the robo dealer policy of a position's (or an order's) client gives its currency when it sends the
-    ''' client's market orders to the dealer (marketHandlingModeType 5, Manual), else Nothing.
+    ''' The market handling that the robo dealer policy of a position's (or an order's) client gives its currency when it holds the
+    ''' client's market orders: Time Acceptance (marketHandlingModeType 2) and Tick Acceptance (3) for marketHandlingValue seconds or
+    ''' ticks, Manual (5) until the dealer handles them; else Nothing.
     ''' </summary>
     Private Function Robo(p As JObject) As JObject
         Dim policy = Store.Find("robo", CLng(N(Item("users", CLng(N(p, "userId"))), "roboDealerPolicyId")))
-        Return policy?("updateRoboDealerPolicyDetailReflectionDTO")?.OfType(Of JObject).FirstOrDefault(Function(d) N(d, "currencyId") = N(p, "posCurrencyId") AndAlso N(d, "marketHandlingModeType") = 5)
+        Return policy?("updateRoboDealerPolicyDetailReflectionDTO")?.OfType(Of JObject).FirstOrDefault(Function(d) N(d, "currencyId") = N(p, "posCurrencyId") AndAlso {2D, 3D, 5D}.Contains(N(d, "marketHandlingModeType")))
     End Function
+
+    ''' <summary>
+    ''' A pending order handled: accepted, its deal opens (or closes) at the price. Either way it stays with its outcome, which the
+    ''' market order history reports show, and is published as handled (105).
+    ''' </summary>
+    Private Sub Handled(q As Q, name As String, o As JObject, accept As Boolean, price As Decimal)
+        If accept AndAlso name = "pendOpen" Then
+            Dim r = OpenPositions(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {
+                {"userId", o("userId")}, {"posCurrencyId", o("currencyId")}, {"posType", o("marketOrderTypeId")}, {"posAmount", N(o, "amount") - N(o, "closedAmount")}, {"posPrice", price}, {"posComment", o("comment")}})})
+            If r.Any() Then Throw New Fail(S(r(0), "message"))
+            o("acceptedOpenPositionId") = Coll("positions").Last()("ticketID") : o("acceptedPrice") = price : o("managedAmount") = N(o, "amount") - N(o, "closedAmount")
+        ElseIf accept Then
+            Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, Item("positions", CLng(N(o, "openPositionId"))), N(o, "closeAmount"), price, S(o, "closeComment"))
+            o("acceptedClosedPositionId") = Coll("closed").Last()("closeTicketId") : o("acceptedClosePrice") = price
+        End If
+        o("handledDate") = Now.ToString("s")
+        If accept Then o("acceptedCreatedDate") = o("handledDate")
+        Pend(name, o, "105")
+    End Sub
+
+    ''' <summary>
+    ''' Each price tick: the orders that Time Acceptance or Tick Acceptance holds are filled at the market once they have waited
+    ''' their handling value (seconds since the request, or ticks); one that can't be filled is rejected.
+    ''' </summary>
+    Public Sub HandleDue()
+        For Each name In {"pendOpen", "pendClose"}
+            For Each o As JObject In Coll(name).Where(Function(x) G(x, "handledDate") Is Nothing AndAlso {2D, 3D}.Contains(N(x, "handlingModeType"))).ToList()
+                o("ticks") = N(o, "ticks") + 1
+                If If(N(o, "handlingModeType") = 2, (Now - Day(S(o, "requestedCreatedDate"), Now)).TotalSeconds, N(o, "ticks")) < N(o, "handlingValue") Then Continue For
+                ' An open buy (or the close of a sell) takes the ask, the others the bid.
+                Dim c = Item("currencies", CLng(N(o, "currencyId"))), atAsk = (N(o, "marketOrderTypeId") = 1) = (name = "pendOpen")
+                Try
+                    Handled(New Q, name, o, True, N(c, If(atAsk, "ask", "bid")))
+                Catch f As Fail
+                    Handled(New Q, name, o, False, 0)
+                End Try
+            Next
+        Next
+    End Sub
 
     ''' <summary>
     ''' A pending order (pendOpen or pendClose), published as the program's handlers read it: a new one (token 104) is stored

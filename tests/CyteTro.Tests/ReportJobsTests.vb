@@ -85,6 +85,18 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
+    Public Sub MarketOrderHistoryListsAFilledOrderWithItsDeal()
+        ' client16's market buy of GBPUSD, sent from elsewhere, waits under its Time Acceptance (two seconds), then fills.
+        Dim comment = "k8 " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("client16", "client1234")("token").ToString()
+        ServerCall("POST", "trading/api/v1/client/trading/new/market", "[{""userId"":16,""posCurrencyId"":11,""posType"":1,""posAmount"":1,""posComment"":""" & comment & """}]", token)
+        Threading.Thread.Sleep(4000)
+        UsersDetails()
+        Report(Forms.frmMDI.RadMenuItemOpenMarketHistory, Forms.frmMarketOrderHistoryReport, "16", General.ReportType_Enum.OpenMarketHistoryReport)
+        Dim row = Forms.FrmReports.dgrdReport.Rows.Single(Function(r) CStr(r.Cells("Comment").Value) = comment)
+        Assert.True(CLng(row.Cells("AcceptedOpenPositionId").Value) > 0)
+    End Sub
+
+    <Fact>
     Public Sub ReportWithoutAccountAsksForOne()
         Forms.frmMDI.RadMenuItemUsersDetailsReport.PerformClick()
         Dim form = Forms.frmUsersDetailsReport

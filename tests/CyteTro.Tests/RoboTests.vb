@@ -2,8 +2,9 @@ Imports Telerik.WinControls.UI
 
 ''' <summary>
 ''' Robo pending orders: a market order of a client under a robo dealer policy that sends market orders to the dealer
-''' (the seeded client16, account 100016, under policy 16: handling mode Manual) waits in the Chatting panel, where the
-''' dealer accepts it, at the price he quotes, or rejects it.
+''' (the seeded client16, account 100016, under policy 16: handling mode Manual on EURUSD) waits in the Chatting panel, where
+''' the dealer accepts it, at the price he quotes, or rejects it; one under Time Acceptance (GBPUSD) waits in the Pending Robo
+''' Orders panel until it is filled.
 ''' </summary>
 <Collection("server")>
 Public Class RoboTests
@@ -28,6 +29,8 @@ Public Class RoboTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Forms.frmMDI.btnElementChattingScreenShowHide.IsChecked = True
         Forms.frmMDI.btnElementChattingScreenShowHide.PerformClick()
+        Forms.frmMDI.btnElementPendingRoboOrdersShowHide.IsChecked = True
+        Forms.frmMDI.btnElementPendingRoboOrdersShowHide.PerformClick()
     End Sub
 
     Private Shared Function WaitFor(condition As Func(Of Boolean)) As Boolean
@@ -86,6 +89,24 @@ Public Class RoboTests
         Forms.frmChattingScreen.btnReject.PerformClick()
         AssertHandled(CLng(row.Cells(frmPendingPositionsColumns.Id).Value))
         Assert.False(ServerFixture.WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any(), 3))
+    End Sub
+
+    <Fact>
+    Public Sub ATimeAcceptanceOrderWaitsInThePendingRoboOrdersPanelThenIsFilled()
+        ' GBPUSD under client16's policy: Time Acceptance, two seconds. The panel, shown from its button on the ribbon.
+        Forms.frmMDI.btnElementPendingRoboOrdersShowHide.IsChecked = False
+        Forms.frmMDI.btnElementPendingRoboOrdersShowHide.PerformClick()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 11)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ticket.btnBuy.PerformClick()
+        Dim grid = Forms.frmPendingRoboOrders.dgrdItems
+        Dim row = Function() grid.Rows.FirstOrDefault(Function(r) CLng(r.Cells(frmPendingPositionsColumns.UserId).Value) = 16)
+        Assert.True(WaitFor(Function() row() IsNot Nothing))
+        ticket.Close()
+        Assert.Equal("Time Acceptance (2/0)", row().Cells(frmPendingPositionsColumns.HandlingInfo).Value)
+        Assert.Empty(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before))
+        Assert.True(WaitFor(Function() row() Is Nothing AndAlso mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
     End Sub
 
 End Class
