@@ -20,8 +20,8 @@ agent id updateAgentCommissionPolicyDetailFormList=updateAgentCommissionPolicyDe
 units unitId
 mails mailId isRead=mailRead+isMailRead
 money trxId trxAmount=trxAmount+amount;trxType=trxType+transactionTypeId;trxComment=trxComment+comment;trxDate=trxDate+transactionTime
-cash requestId
-loans requestId
+cash requestId amount=amount+requestAmount;comment=comment+requestComment
+loans requestId amount=amount+requestAmount;comment=comment+requestComment
 orders orderId price=orderPrice;currencyId=orderCurrencyId;comment=orderComment;entryOrderType=orderType;openPositionTicketId=posTicketID
 positions ticketID posOpenCommission=openCommission;posAmount=posAmount+openAmount
 closed closeTicketId"

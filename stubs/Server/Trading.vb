@@ -232,6 +232,9 @@ Public Module Trading
                 If q.Act = "del" Then h.Remove() : Return
                 h("amount") = x("trxAmount") : h("comment") = x("trxComment") : h("type") = TrxName(x)
         End Select
+        ' The transactions log of an entry order (kind 3), an SL/TP order (4), a cash request (6) and a credit loan (7).
+        If {"orders", "cash", "loans"}.Contains(q.Coll) Then Log(q, x, Array.IndexOf({"add", "set", "del"}, q.Act) + 1, If(q.Coll = "cash", 6, If(q.Coll = "loans", 7, If(G(x, "posTicketID") IsNot Nothing, 4, 3))),
+            N(x, If(q.Coll = "orders", "orderAmount", "amount")), N(x, "orderPrice"))
     End Sub
 
     ''' <summary>One money transaction: 1 deposit, 2 withdrawal, 3 credit in, 4 credit out, 5 adjustment. Returns Nothing when booked.</summary>
@@ -467,12 +470,13 @@ Public Module Trading
         Return CStr(Choose(CInt(N(t, "trxType")), "Deposit", "Withdrawal", "CreditIn", "CreditOut", "Adjustment"))
     End Function
 
-    ''' <summary>The transactions log (published on its channel): action 1 new, 2 update, 3 delete; kind 1 new position, 2 close, 5 money.</summary>
+    ''' <summary>The transactions log (published on its channel): action 1 new, 2 update, 3 delete; kind 1 new position, 2 close, 3 entry order, 4 SL/TP, 5 money, 6 cash request, 7 credit loan.</summary>
     Private Sub Log(q As Q, x As JObject, action As Integer, kind As Integer, amount As Decimal, price As Decimal)
-        Dim e As New JObject From {{"id", NewId()}, {"ticketOrderId", If(x("closeTicketId"), If(x("ticketID"), x("trxId")))}, {"userId", x("userId")}, {"amount", amount},
-            {"trxLogActionTypeId", action}, {"trxLogTransTypeId", kind}, {"trxSubTypeId", If(x("trxType"), x("posType"))}, {"ipAddress", "127.0.0.1"}, {"comment", If(x("posComment"), If(x("closeComment"), x("trxComment")))},
-            {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}, {"price", price}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")},
-            {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"openPositionId", x("openTicketId")}, {"method", If(x("methodType"), "")}}
+        Dim e As New JObject From {{"id", NewId()}, {"ticketOrderId", If(x("closeTicketId"), If(x("ticketID"), If(x("trxId"), x(Key(q.Coll)))))}, {"userId", x("userId")}, {"amount", amount},
+            {"trxLogActionTypeId", action}, {"trxLogTransTypeId", kind}, {"trxSubTypeId", If(x("trxType"), If(x("posType"), x("orderType")))}, {"ipAddress", "127.0.0.1"},
+            {"comment", If(x("posComment"), If(x("closeComment"), If(x("trxComment"), If(x("orderComment"), x("comment")))))}, {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")},
+            {"price", price}, {"currencyId", If(x("posCurrencyId"), If(x("currencyId"), x("orderCurrencyId")))}, {"currencyName", x("currencyName")}, {"slPrice", x("orderSLPrice")}, {"tpPrice", x("orderTPPrice")},
+            {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"openPositionId", If(x("openTicketId"), x("posTicketID"))}, {"method", If(x("methodType"), "")}}
         Coll("trx").Add(e)
         Program.Publish("transactions_log_reflection", New JObject From {{"FUNCTION_TOKEN", CInt(Val(q.O("t")))}, {"AFFECTED_ID", e("userId")}, {"success", True}, {"data", Api.Clean(e.DeepClone())}})
     End Sub

@@ -96,6 +96,44 @@ Public Class ReportJobsTests
         Assert.True(CLng(row.Cells("AcceptedOpenPositionId").Value) > 0)
     End Sub
 
+    ''' <summary>A credit loan of client1 (account 3) sent as frmCreateUpdateCreditLoan sends it; its comment.</summary>
+    Private Shared Function NewLoan() As String
+        Dim comment = "k8 " & Guid.NewGuid().ToString("N")
+        mServer.RequestCreateCreditLoan(New NewCreditLoanModel With {.NewCreditLoanForms = New DisposableList(Of CreditLoanForm) From {New CreditLoanForm With {.Amount = 123, .Comment = comment, .UserId = 3}}}, Forms.frmCreateUpdateCreditLoan)
+        Assert.True(AccountJobsTests.Until(Function() mGeneral.pendingCreditLoansDic.Values.Any(Function(l) l.Comment = comment)))
+        Return comment
+    End Function
+
+    <Fact>
+    Public Sub CreditLoansReportShowsTheLoansAmountAndComment()
+        Dim comment = NewLoan()
+        UsersDetails()
+        Report(Forms.frmMDI.RadMenuItemCreditLoansReport, Forms.frmCreditLoansReport, "3", General.ReportType_Enum.CreditLoansReport)
+        Assert.Equal(123D, CDec(Forms.FrmReports.dgrdReport.Rows.Single(Function(r) CStr(r.Cells("Comment").Value) = comment).Cells("Amount").Value))
+    End Sub
+
+    <Fact>
+    Public Sub TransactionsReportListsACreditLoan()
+        Dim comment = NewLoan()
+        UsersDetails()
+        Report(Forms.frmMDI.RadMenuItemTransactionsReport, Forms.frmTransactionsReport, "3", General.ReportType_Enum.LiveTransactionsReport)
+        Assert.Contains(Forms.FrmReports.dgrdReport.Rows, Function(r) CStr(r.Cells("comment").Value) = comment)
+    End Sub
+
+    <Fact>
+    Public Sub JournalNamesTheActionTypeOfAnAmountUnitCreated()
+        Forms.frmMDI.btnElementAmountUnits.PerformClick()
+        Dim name = "k8" & Date.Now.Ticks Mod 100000
+        Forms.frmAmountUnits.txtUnitName.Text = name
+        Forms.frmAmountUnits.txtUnitFactor.Text = "25"
+        Forms.frmAmountUnits.btnAdd.PerformClick()
+        Assert.True(AccountJobsTests.Until(Function() mGeneral.amountUnitsDic.Values.Any(Function(u) u.UnitName = name)))
+        Forms.frmAmountUnits.Close()
+        Dim id = mGeneral.amountUnitsDic.Values.First(Function(u) u.UnitName = name).UnitId
+        Report(Forms.frmMDI.RadMenuItemJournalReport, Forms.frmJournalReport, "1", General.ReportType_Enum.JournalReport)
+        Assert.Equal("Create Amount Unit", Forms.FrmReports.dgrdReport.Rows.Single(Function(r) CStr(r.Cells("AffectedName").Value) = "units " & id).Cells("ActionTypeName").Value)
+    End Sub
+
     <Fact>
     Public Sub ReportWithoutAccountAsksForOne()
         Forms.frmMDI.RadMenuItemUsersDetailsReport.PerformClick()
