@@ -91,7 +91,7 @@ PUT A/agentCommissionPolicy/override/{id} override users r by=userAgentCommissio
 GET A/user list users m
 GET A/user/get/live/users live - m
 GET A/user/profileInfo profile - r
-GET A/user/forgotPassword ok - r pub
+GET A/user/forgotPassword forgot - r pub
 GET A/user/{id} get users r
 GET A/user/{u}/transactionLogs list trx m
 POST A/user add users r t=1:2 as=userId

@@ -40,10 +40,17 @@ Public Module Trading
                 If q.Query("code") <> S(q.User, "secretCode") Then Throw New Fail("Invalid code.")
                 q.User("twoFactorAuthenticationEnabled") = S(q.User, "pending2FA").ToLower() = "true"
                 Return Nothing
+            Case "forgot"
+                ' The token that the reset asks for, issued to the user of the e-mail address (a server mails it there).
+                Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "email").ToLower() = If(q.Query("email"), "").ToLower())
+                If u Is Nothing Then Throw New Fail("User not found.", 404)
+                u("resetToken") = New Random().Next(100000, 999999).ToString()
+                Return Nothing
             Case "pwreset"
                 Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "userName").ToLower() = S(q.Body, "username").ToLower())
                 If u Is Nothing Then Throw New Fail("User not found.", 404)
-                u("password") = S(q.Body, "password")
+                If S(u, "resetToken") = "" OrElse S(u, "resetToken") <> S(q.Body, "token") Then Throw New Fail("Invalid token.")
+                u("password") = S(q.Body, "password") : u.Remove("resetToken")
                 Return Nothing
             Case "mail"
                 Dim last As JObject = Nothing

@@ -157,7 +157,13 @@ Public Class SessionJobsTests
         reset.txtConfirmPassword.Text = "renewed99"
         reset.btnSend.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() reset.lblNote.Text = "User not found." AndAlso reset.btnSend.Enabled))
+        ' The token the server issued to the user, read from the user's record that a login gives back; another one is refused.
+        Dim token = LogInElsewhere(user, "pass1234")("resetToken").ToString()
         reset.txtUsername.Text = user
+        reset.txtToken.Text = If(token = "123456", "654321", "123456")
+        reset.btnSend.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() reset.lblNote.Text = "Invalid token." AndAlso reset.btnSend.Enabled))
+        reset.txtToken.Text = token
         reset.btnSend.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() Not reset.Visible))
         Assert.Equal("Password reset successfully, you can login now using your new password.", Forms.frmLogin.lblNote.Text)
