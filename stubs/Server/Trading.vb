@@ -225,7 +225,9 @@ Public Module Trading
                 Dim p = Store.Find("positions", CLng(N(x, "posTicketID")))
                 If p IsNot Nothing Then x("userId") = p("userId") : x("orderCurrencyId") = p("posCurrencyId") : x("buySell") = p("posType")
                 x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId")
-            Case "orders.del" : x("orderHitDate") = Now.ToString("s")
+                OrderHistory(x)
+            Case "orders.set" : OrderHistory(x)
+            Case "orders.del" : x("orderHitDate") = Now.ToString("s") : OrderHistory(x, "Canceled")
             Case "alerts.add", "falerts.add" : If G(x, "enable") Is Nothing Then x("enable") = True
             Case "cash.add", "loans.add" : x("requestDate") = Now.ToString("s")
             Case "closed.set"
@@ -373,6 +375,9 @@ Public Module Trading
         Dim cur = Item("currencies", CLng(N(p, "posCurrencyId")))
         If price <= 0 Then price = If(N(p, "posType") = 1, N(cur, "bid"), N(cur, "ask"))
         p("closeAmount") = N(p, "closeAmount") + amount : p("posClosedAmount") = p("closeAmount")
+        ' The deal's open line in History keeps the amount closed so far, as the History panel's Positions mode reads it.
+        Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 1 AndAlso N(h, "id") = N(p, "ticketID"))
+        If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
         Dim c As New JObject From {{"closeTicketId", NewId()}, {"openTicketId", p("ticketID")}, {"userId", p("userId")}, {"currencyId", p("posCurrencyId")}, {"posCurrencyID", p("posCurrencyId")},
             {"currencyName", cur("name")}, {"posType", p("posType")}, {"openPrice", p("posPrice")}, {"closePrice", price}, {"closeAmount", amount}, {"openPosAmount", p("posAmount")}, {"posAmount", Left(p)},
             {"closeProfit", Profit(p, price, amount)}, {"closeCommission", 0}, {"openCommission", p("openCommission")}, {"closeDate", Now.ToString("s")}, {"openDate", p("posDate")},
@@ -468,9 +473,26 @@ Public Module Trading
         ' A row carries its record's own id (ticket, close ticket or transaction) and type, as the program updates and deletes it by them.
         Coll("history").Add(New JObject From {{"id", If(x("trxId"), If(x("closeTicketId"), x("ticketID")))}, {"userId", userId}, {"historyType", type},
             {"type", If(type = 3, TrxName(x), If(N(x, "posType") = 2, "Sell", "Buy"))}, {"dateTime", If(x("trxDate"), Now.ToString("s"))},
-            {"amount", amount}, {"openAmount", x("posAmount")}, {"closeAmount", x("closeAmount")}, {"openPositionId", If(x("openTicketId"), x("ticketID"))}, {"openPositionCreatedDate", If(x("posDate"), x("openDate"))},
+            {"amount", amount}, {"openAmount", x("posAmount")}, {"closeAmount", x("closeAmount")}, {"openPositionId", x("openTicketId")}, {"openPositionCreatedDate", If(x("posDate"), x("openDate"))},
             {"closeTicketId", x("closeTicketId")}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")}, {"openPrice", If(x("openPrice"), x("posPrice"))},
             {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"comment", comment}, {"commission", 0}, {"method", x("methodType")}})
+    End Sub
+
+    ''' <summary>
+    ''' The History line of an entry order (historyType 4) or an SL/TP order (5), one for each order under its id, written from the
+    ''' order as it is placed or changed. A state (Canceled, Filled) is added to the order's comment and the line's, as the History
+    ''' panel's Orders mode reads them.
+    ''' </summary>
+    Public Sub OrderHistory(o As JObject, Optional state As String = "")
+        Dim type = If(G(o, "posTicketID") IsNot Nothing, 5, 4), h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(r) N(r, "historyType") = type AndAlso N(r, "id") = N(o, "orderId"))
+        If h Is Nothing Then
+            h = New JObject From {{"id", o("orderId")}, {"historyType", type}, {"dateTime", If(o("orderDate"), Now.ToString("s"))}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"commission", 0}}
+            Coll("history").Add(h)
+        End If
+        If state <> "" Then o("orderComment") = Trim(S(o, "orderComment") & " " & state)
+        h("userId") = o("userId") : h("currencyId") = o("orderCurrencyId") : h("amount") = o("orderAmount") : h("openPrice") = o("orderPrice") : h("openPositionId") = o("posTicketID")
+        h("orderSLPrice") = o("orderSLPrice") : h("orderTPPrice") = o("orderTPPrice") : h("orderHitDate") = o("orderHitDate") : h("comment") = S(o, "orderComment")
+        h("type") = If(type = 5, "SL/TP", CStr(Choose(CInt(N(o, "orderType")), "Buy Limit", "Buy Stop", "Sell Limit", "Sell Stop")))
     End Sub
 
     Private Function TrxName(t As JObject) As String
