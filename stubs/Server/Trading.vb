@@ -252,7 +252,7 @@ Public Module Trading
             Dim u = Item("users", userId)
             If amount = 0 OrElse type < 1 OrElse type > 5 Then Throw New Fail("Invalid amount or type.")
             Dim f = Fin(u)
-            If (type = 2 AndAlso amount > N(f, "balance")) OrElse (type = 4 AndAlso amount > N(f, "credit")) Then Throw New Fail("Not enough money.")
+            If (type = 2 AndAlso amount > N(f, "balance")) OrElse (type = 4 AndAlso amount > N(f, "credit")) Then Throw New Fail("Not enough money")
             Dim t As New JObject From {{"trxId", NewId()}, {"userId", userId}, {"trxType", type}, {"trxAmount", amount}, {"trxComment", comment}, {"trxDate", Now.ToString("s")}, {"userCurrencyBidPrice", 1}, {"trxPrevousAmount", 0}}
             t("id") = t("trxId") : t("amount") = amount : t("transactionTypeId") = type : t("comment") = comment : t("transactionTime") = t("trxDate")
             Coll("money").Add(t)

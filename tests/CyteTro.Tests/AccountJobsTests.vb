@@ -163,6 +163,17 @@ Public Class AccountJobsTests
     End Sub
 
     <Fact>
+    Public Sub WithdrawalBeyondTheBalanceSaysNotEnoughMoney()
+        OnAccount(OwnAccount(), Forms.frmNavigator.MenuItemMoneyTransactions)
+        Dim money = Forms.frmMoneyTransactions
+        money.optWithdraw.IsChecked = True
+        money.txtAmount.Text = "999999999"
+        money.btnAdd.PerformClick()
+        Assert.True(Until(Function() money.lblNote.Text = "Not enough money."), money.lblNote.Text)
+        money.Close()
+    End Sub
+
+    <Fact>
     Public Sub FinancialStandingsAreReset()
         Dim account = OwnAccount()
         Answer("Yes")
