@@ -86,6 +86,7 @@ Module Program
             Next
             Trading.Watch()
             Feeds.PublishOpenPositions()
+            Trading.HandleDue()
         End SyncLock
         Publish("messageQueue", quotes)
     End Sub

@@ -40,10 +40,17 @@ Public Module Trading
                 If q.Query("code") <> S(q.User, "secretCode") Then Throw New Fail("Invalid code.")
                 q.User("twoFactorAuthenticationEnabled") = S(q.User, "pending2FA").ToLower() = "true"
                 Return Nothing
+            Case "forgot"
+                ' The token that the reset asks for, issued to the user of the e-mail address (a server mails it there).
+                Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "email").ToLower() = If(q.Query("email"), "").ToLower())
+                If u Is Nothing Then Throw New Fail("User not found.", 404)
+                u("resetToken") = New Random().Next(100000, 999999).ToString()
+                Return Nothing
             Case "pwreset"
                 Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "userName").ToLower() = S(q.Body, "username").ToLower())
                 If u Is Nothing Then Throw New Fail("User not found.", 404)
-                u("password") = S(q.Body, "password")
+                If S(u, "resetToken") = "" OrElse S(u, "resetToken") <> S(q.Body, "token") Then Throw New Fail("Invalid token.")
+                u("password") = S(q.Body, "password") : u.Remove("resetToken")
                 Return Nothing
             Case "mail"
                 Dim last As JObject = Nothing
@@ -70,24 +77,15 @@ Public Module Trading
                 ' An account's orders are all of its orders. The dealer's: a handling mode asked for (5: the Chatting panel's) gives its
                 ' orders, none (the Pending Robo Orders panel's) the others, as the program's reflections part them.
                 Dim f = If(q.Users.Count > 0, Store.Under(q.Users(0)), Nothing), mode = If(q.Query("handlingModeType"), "")
-                Dim keep As Func(Of JToken, Boolean) = Function(x) If(f IsNot Nothing, f.Contains(CLng(N(x, "userId"))), If(mode = "", S(x, "handlingModeType") <> "5", S(x, "handlingModeType") = mode))
+                Dim keep As Func(Of JToken, Boolean) = Function(x) G(x, "handledDate") Is Nothing AndAlso If(f IsNot Nothing, f.Contains(CLng(N(x, "userId"))), If(mode = "", S(x, "handlingModeType") <> "5", S(x, "handlingModeType") = mode))
                 Return New JObject From {{"pendingOpenPositions", New JArray(Coll("pendOpen").Where(keep))}, {"pendingClosePositions", New JArray(Coll("pendClose").Where(keep))}}
             Case "handle"
                 Dim res As New JArray
                 For Each a In Api.Rows(q.Body)
-                    Dim open = N(a, "type") = 1, coll = If(open, "pendOpen", "pendClose"), o = Store.Find(coll, CLng(N(a, "pendingPositionId")))
+                    Dim open = N(a, "type") = 1, o = Store.Find(If(open, "pendOpen", "pendClose"), CLng(N(a, "pendingPositionId")))
                     Try
-                        If o Is Nothing Then Throw New Fail("No such pending order.", 404)
-                        Dim price = If(N(a, "reQuote") > 0, N(a, "reQuote"), N(o, If(open, "requestedPrice", "requestedClosePrice")))
-                        If S(a, "accept").ToLower() = "true" AndAlso open Then
-                            Dim r = OpenPositions(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {
-                                {"userId", o("userId")}, {"posCurrencyId", o("currencyId")}, {"posType", o("marketOrderTypeId")}, {"posAmount", N(o, "amount") - N(o, "closedAmount")}, {"posPrice", price}, {"posComment", o("comment")}})})
-                            If r.Any() Then Throw New Fail(S(r(0), "message"))
-                        ElseIf S(a, "accept").ToLower() = "true" Then
-                            Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, Item("positions", CLng(N(o, "openPositionId"))), N(o, "closeAmount"), price, S(o, "closeComment"))
-                        End If
-                        o.Remove()
-                        Pend(coll, o, "105")
+                        If o Is Nothing OrElse G(o, "handledDate") IsNot Nothing Then Throw New Fail("No such pending order.", 404)
+                        Handled(q, If(open, "pendOpen", "pendClose"), o, S(a, "accept").ToLower() = "true", If(N(a, "reQuote") > 0, N(a, "reQuote"), N(o, If(open, "requestedPrice", "requestedClosePrice"))))
                     Catch fl As Fail
                         res.Add(New JObject From {{"pendingPositionId", a("pendingPositionId")}, {"type", a("type")}, {"accept", a("accept")}, {"message", fl.Message}})
                     End Try
@@ -246,7 +244,9 @@ Public Module Trading
                 Dim p = Store.Find("positions", CLng(N(x, "posTicketID")))
                 If p IsNot Nothing Then x("userId") = p("userId") : x("orderCurrencyId") = p("posCurrencyId") : x("buySell") = p("posType")
                 x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId")
-            Case "orders.del" : x("orderHitDate") = Now.ToString("s")
+                OrderHistory(x)
+            Case "orders.set" : OrderHistory(x)
+            Case "orders.del" : x("orderHitDate") = Now.ToString("s") : OrderHistory(x, "Canceled")
             Case "alerts.add", "falerts.add" : If G(x, "enable") Is Nothing Then x("enable") = True
             Case "cash.add", "loans.add" : x("requestDate") = Now.ToString("s")
             Case "positions.del" : Log(q, x, 3, 1, Left(x), N(x, "posPrice"))
@@ -257,6 +257,9 @@ Public Module Trading
                 If q.Act = "del" Then h.Remove() : Return
                 h("amount") = x("trxAmount") : h("comment") = x("trxComment") : h("type") = TrxName(x)
         End Select
+        ' The transactions log of an entry order (kind 3), an SL/TP order (4), a cash request (6) and a credit loan (7).
+        If {"orders", "cash", "loans"}.Contains(q.Coll) Then Log(q, x, Array.IndexOf({"add", "set", "del"}, q.Act) + 1, If(q.Coll = "cash", 6, If(q.Coll = "loans", 7, If(G(x, "posTicketID") IsNot Nothing, 4, 3))),
+            N(x, If(q.Coll = "orders", "orderAmount", "amount")), N(x, "orderPrice"))
     End Sub
 
     ''' <summary>One money transaction: 1 deposit, 2 withdrawal, 3 credit in, 4 credit out, 5 adjustment. Returns Nothing when booked.</summary>
@@ -265,7 +268,7 @@ Public Module Trading
             Dim u = Item("users", userId)
             If amount = 0 OrElse type < 1 OrElse type > 5 Then Throw New Fail("Invalid amount or type.")
             Dim f = Fin(u)
-            If (type = 2 AndAlso amount > N(f, "balance")) OrElse (type = 4 AndAlso amount > N(f, "credit")) Then Throw New Fail("Not enough money.")
+            If (type = 2 AndAlso amount > N(f, "balance")) OrElse (type = 4 AndAlso amount > N(f, "credit")) Then Throw New Fail("Not enough money")
             Dim t As New JObject From {{"trxId", NewId()}, {"userId", userId}, {"trxType", type}, {"trxAmount", amount}, {"trxComment", comment}, {"trxDate", Now.ToString("s")}, {"userCurrencyBidPrice", 1}, {"trxPrevousAmount", 0}}
             t("id") = t("trxId") : t("amount") = amount : t("transactionTypeId") = type : t("comment") = comment : t("transactionTime") = t("trxDate")
             Coll("money").Add(t)
@@ -317,13 +320,53 @@ Public Module Trading
     End Function
 
     ''' <summary>
-    ''' The market handling that the robo dealer policy of a position's (or an order's) client gives its currency when it sends the
-    ''' client's market orders to the dealer (marketHandlingModeType 5, Manual), else Nothing.
+    ''' The market handling that the robo dealer policy of a position's (or an order's) client gives its currency when it holds the
+    ''' client's market orders: Time Acceptance (marketHandlingModeType 2) and Tick Acceptance (3) for marketHandlingValue seconds or
+    ''' ticks, Manual (5) until the dealer handles them; else Nothing.
     ''' </summary>
     Private Function Robo(p As JObject) As JObject
         Dim policy = Store.Find("robo", CLng(N(Item("users", CLng(N(p, "userId"))), "roboDealerPolicyId")))
-        Return policy?("updateRoboDealerPolicyDetailReflectionDTO")?.OfType(Of JObject).FirstOrDefault(Function(d) N(d, "currencyId") = N(p, "posCurrencyId") AndAlso N(d, "marketHandlingModeType") = 5)
+        Return policy?("updateRoboDealerPolicyDetailReflectionDTO")?.OfType(Of JObject).FirstOrDefault(Function(d) N(d, "currencyId") = N(p, "posCurrencyId") AndAlso {2D, 3D, 5D}.Contains(N(d, "marketHandlingModeType")))
     End Function
+
+    ''' <summary>
+    ''' A pending order handled: accepted, its deal opens (or closes) at the price. Either way it stays with its outcome, which the
+    ''' market order history reports show, and is published as handled (105).
+    ''' </summary>
+    Private Sub Handled(q As Q, name As String, o As JObject, accept As Boolean, price As Decimal)
+        If accept AndAlso name = "pendOpen" Then
+            Dim r = OpenPositions(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {
+                {"userId", o("userId")}, {"posCurrencyId", o("currencyId")}, {"posType", o("marketOrderTypeId")}, {"posAmount", N(o, "amount") - N(o, "closedAmount")}, {"posPrice", price}, {"posComment", o("comment")}})})
+            If r.Any() Then Throw New Fail(S(r(0), "message"))
+            o("acceptedOpenPositionId") = Coll("positions").Last()("ticketID") : o("acceptedPrice") = price : o("managedAmount") = N(o, "amount") - N(o, "closedAmount")
+        ElseIf accept Then
+            Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, Item("positions", CLng(N(o, "openPositionId"))), N(o, "closeAmount"), price, S(o, "closeComment"))
+            o("acceptedClosedPositionId") = Coll("closed").Last()("closeTicketId") : o("acceptedClosePrice") = price
+        End If
+        o("handledDate") = Now.ToString("s")
+        If accept Then o("acceptedCreatedDate") = o("handledDate")
+        Pend(name, o, "105")
+    End Sub
+
+    ''' <summary>
+    ''' Each price tick: the orders that Time Acceptance or Tick Acceptance holds are filled at the market once they have waited
+    ''' their handling value (seconds since the request, or ticks); one that can't be filled is rejected.
+    ''' </summary>
+    Public Sub HandleDue()
+        For Each name In {"pendOpen", "pendClose"}
+            For Each o As JObject In Coll(name).Where(Function(x) G(x, "handledDate") Is Nothing AndAlso {2D, 3D}.Contains(N(x, "handlingModeType"))).ToList()
+                o("ticks") = N(o, "ticks") + 1
+                If If(N(o, "handlingModeType") = 2, (Now - Day(S(o, "requestedCreatedDate"), Now)).TotalSeconds, N(o, "ticks")) < N(o, "handlingValue") Then Continue For
+                ' An open buy (or the close of a sell) takes the ask, the others the bid.
+                Dim c = Item("currencies", CLng(N(o, "currencyId"))), atAsk = (N(o, "marketOrderTypeId") = 1) = (name = "pendOpen")
+                Try
+                    Handled(New Q, name, o, True, N(c, If(atAsk, "ask", "bid")))
+                Catch f As Fail
+                    Handled(New Q, name, o, False, 0)
+                End Try
+            Next
+        Next
+    End Sub
 
     ''' <summary>
     ''' A pending order (pendOpen or pendClose), published as the program's handlers read it: a new one (token 104) is stored
@@ -390,6 +433,9 @@ Public Module Trading
         Dim cur = Item("currencies", CLng(N(p, "posCurrencyId")))
         If price <= 0 Then price = If(N(p, "posType") = 1, N(cur, "bid"), N(cur, "ask"))
         p("closeAmount") = N(p, "closeAmount") + amount : p("posClosedAmount") = p("closeAmount")
+        ' The deal's open line in History keeps the amount closed so far, as the History panel's Positions mode reads it.
+        Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 1 AndAlso N(h, "id") = N(p, "ticketID"))
+        If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
         Dim c As New JObject From {{"closeTicketId", NewId()}, {"openTicketId", p("ticketID")}, {"userId", p("userId")}, {"currencyId", p("posCurrencyId")}, {"posCurrencyID", p("posCurrencyId")},
             {"currencyName", cur("name")}, {"posType", p("posType")}, {"openPrice", p("posPrice")}, {"closePrice", price}, {"closeAmount", amount}, {"openPosAmount", p("posAmount")}, {"posAmount", Left(p)},
             {"closeProfit", Profit(p, price, amount)}, {"closeCommission", 0}, {"openCommission", p("openCommission")}, {"closeDate", Now.ToString("s")}, {"openDate", p("posDate")},
@@ -535,21 +581,39 @@ Public Module Trading
         ' A row carries its record's own id (ticket, close ticket or transaction) and type, as the program updates and deletes it by them.
         Coll("history").Add(New JObject From {{"id", If(x("trxId"), If(x("closeTicketId"), x("ticketID")))}, {"userId", userId}, {"historyType", type},
             {"type", If(type = 3, TrxName(x), If(N(x, "posType") = 2, "Sell", "Buy"))}, {"dateTime", If(x("trxDate"), Now.ToString("s"))},
-            {"amount", amount}, {"openAmount", x("posAmount")}, {"closeAmount", x("closeAmount")}, {"openPositionId", If(x("openTicketId"), x("ticketID"))}, {"openPositionCreatedDate", If(x("posDate"), x("openDate"))},
+            {"amount", amount}, {"openAmount", x("posAmount")}, {"closeAmount", x("closeAmount")}, {"openPositionId", x("openTicketId")}, {"openPositionCreatedDate", If(x("posDate"), x("openDate"))},
             {"closeTicketId", x("closeTicketId")}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")}, {"openPrice", If(x("openPrice"), x("posPrice"))},
             {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"comment", comment}, {"commission", 0}, {"method", x("methodType")}})
+    End Sub
+
+    ''' <summary>
+    ''' The History line of an entry order (historyType 4) or an SL/TP order (5), one for each order under its id, written from the
+    ''' order as it is placed or changed. A state (Canceled, Filled) is added to the order's comment and the line's, as the History
+    ''' panel's Orders mode reads them.
+    ''' </summary>
+    Public Sub OrderHistory(o As JObject, Optional state As String = "")
+        Dim type = If(G(o, "posTicketID") IsNot Nothing, 5, 4), h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(r) N(r, "historyType") = type AndAlso N(r, "id") = N(o, "orderId"))
+        If h Is Nothing Then
+            h = New JObject From {{"id", o("orderId")}, {"historyType", type}, {"dateTime", If(o("orderDate"), Now.ToString("s"))}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"commission", 0}}
+            Coll("history").Add(h)
+        End If
+        If state <> "" Then o("orderComment") = Trim(S(o, "orderComment") & " " & state)
+        h("userId") = o("userId") : h("currencyId") = o("orderCurrencyId") : h("amount") = o("orderAmount") : h("openPrice") = o("orderPrice") : h("openPositionId") = o("posTicketID")
+        h("orderSLPrice") = o("orderSLPrice") : h("orderTPPrice") = o("orderTPPrice") : h("orderHitDate") = o("orderHitDate") : h("comment") = S(o, "orderComment")
+        h("type") = If(type = 5, "SL/TP", CStr(Choose(CInt(N(o, "orderType")), "Buy Limit", "Buy Stop", "Sell Limit", "Sell Stop")))
     End Sub
 
     Private Function TrxName(t As JObject) As String
         Return CStr(Choose(CInt(N(t, "trxType")), "Deposit", "Withdrawal", "CreditIn", "CreditOut", "Adjustment"))
     End Function
 
-    ''' <summary>The transactions log (published on its channel): action 1 new, 2 update, 3 delete; kind 1 new position, 2 close, 5 money.</summary>
+    ''' <summary>The transactions log (published on its channel): action 1 new, 2 update, 3 delete; kind 1 new position, 2 close, 3 entry order, 4 SL/TP, 5 money, 6 cash request, 7 credit loan.</summary>
     Private Sub Log(q As Q, x As JObject, action As Integer, kind As Integer, amount As Decimal, price As Decimal)
-        Dim e As New JObject From {{"id", NewId()}, {"ticketOrderId", If(x("closeTicketId"), If(x("ticketID"), x("trxId")))}, {"userId", x("userId")}, {"amount", amount},
-            {"trxLogActionTypeId", action}, {"trxLogTransTypeId", kind}, {"trxSubTypeId", If(x("trxType"), x("posType"))}, {"ipAddress", "127.0.0.1"}, {"comment", If(x("posComment"), If(x("closeComment"), x("trxComment")))},
-            {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}, {"price", price}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")},
-            {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"openPositionId", x("openTicketId")}, {"method", If(x("methodType"), "")}}
+        Dim e As New JObject From {{"id", NewId()}, {"ticketOrderId", If(x("closeTicketId"), If(x("ticketID"), If(x("trxId"), x(Key(q.Coll)))))}, {"userId", x("userId")}, {"amount", amount},
+            {"trxLogActionTypeId", action}, {"trxLogTransTypeId", kind}, {"trxSubTypeId", If(x("trxType"), If(x("posType"), x("orderType")))}, {"ipAddress", "127.0.0.1"},
+            {"comment", If(x("posComment"), If(x("closeComment"), If(x("trxComment"), If(x("orderComment"), x("comment")))))}, {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")},
+            {"price", price}, {"currencyId", If(x("posCurrencyId"), If(x("currencyId"), x("orderCurrencyId")))}, {"currencyName", x("currencyName")}, {"slPrice", x("orderSLPrice")}, {"tpPrice", x("orderTPPrice")},
+            {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"openPositionId", If(x("openTicketId"), x("posTicketID"))}, {"method", If(x("methodType"), "")}}
         Coll("trx").Add(e)
         Program.Publish("transactions_log_reflection", New JObject From {{"FUNCTION_TOKEN", CInt(Val(q.O("t")))}, {"AFFECTED_ID", e("userId")}, {"success", True}, {"data", Api.Clean(e.DeepClone())}})
     End Sub
