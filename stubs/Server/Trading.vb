@@ -560,6 +560,7 @@ Public Module Trading
             If Not hit Then Continue For
             o.Remove()
             o("orderIsHit") = True : o("orderHitDate") = Now.ToString("s") : o("orderHitPrice") = price : o("orderPosTicketId") = o("posTicketID")
+            OrderHistory(o, "Filled")
             reflect("orders", If(type = 5, "52", "49"), o)
             If type = 5 Then
                 Close(New Q With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, p, Math.Min(N(o, "orderAmount"), Left(p)), price, S(o, "orderComment"))
