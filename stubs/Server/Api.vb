@@ -321,6 +321,9 @@ GET F/report/finance/margin/call margin - m"
             Dim f = q.O("w").Split(":"c), neg = f(1).StartsWith("!"), vals = f(1).TrimStart("!"c).Split("|"c)
             r = r.Where(Function(x) vals.Contains(Store.S(x, f(0))) <> neg)
         End If
+        ' The reports' filters (the Transactions report's action, type and sub-type; the Journal's action and action type): none or 0 is all.
+        Dim picks = {"trxLogActionTypeId", "trxLogTransTypeId", "trxSubTypeId", "journalActionType:journalActionTypeId", "apiNameId"}.Select(Function(p) p.Split(":"c)).Where(Function(p) Val(q.Query?(p(0))) <> 0).ToList()
+        r = r.Where(Function(x) picks.All(Function(p) Store.N(x, p.Last()) = Val(q.Query(p(0)))))
         Return r.Where(Function(x) InRange(q, x)).ToList()
     End Function
 

@@ -113,11 +113,16 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
-    Public Sub TransactionsReportListsACreditLoan()
+    Public Sub TransactionsReportListsACreditLoanButNotUnderEntry()
         Dim comment = NewLoan()
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemTransactionsReport, Forms.frmTransactionsReport, "3", General.ReportType_Enum.LiveTransactionsReport)
         Assert.Contains(Forms.FrmReports.dgrdReport.Rows, Function(r) CStr(r.Cells("comment").Value) = comment)
+        ' The type Entry picked (after All) leaves the loan out.
+        Forms.frmMDI.RadMenuItemTransactionsReport.PerformClick()
+        Forms.frmTransactionsReport.DropDownTrxType.SelectedIndex = 1
+        Report(Forms.frmMDI.RadMenuItemTransactionsReport, Forms.frmTransactionsReport, "3", General.ReportType_Enum.LiveTransactionsReport)
+        Assert.DoesNotContain(Forms.FrmReports.dgrdReport.Rows, Function(r) CStr(r.Cells("comment").Value) = comment)
     End Sub
 
     <Fact>
