@@ -146,6 +146,8 @@ Public Module Trading
                     Dim c = Item("closed", id), p = Item("positions", CLng(N(c, "openTicketId")))
                     c.Remove()
                     p("closeAmount") = N(p, "closeAmount") - N(c, "closeAmount") : p("posClosedAmount") = p("closeAmount")
+                    Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 1 AndAlso N(h, "id") = N(p, "ticketID"))
+                    If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
                     Log(q, c, 3, 2, N(c, "closeAmount"), N(c, "closePrice"))
                     Api.Reflect(q, c)
                 Next
