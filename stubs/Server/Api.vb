@@ -31,7 +31,7 @@ Public Module Api
 POST L/login login - r pub
 POST L/verifyOTP login - r pub
 DELETE L/logout logout - r
-PUT L/verify/email ok - r pub
+PUT L/verify/email verify users r pub
 POST L/signup add users r t=1 pub
 PUT L/resend/verify/email/* ok - r pub
 GET A/currencyType list currencyTypes m

@@ -52,6 +52,13 @@ Public Module Trading
                 If S(u, "resetToken") = "" OrElse S(u, "resetToken") <> S(q.Body, "token") Then Throw New Fail("Invalid token.")
                 u("password") = S(q.Body, "password") : u.Remove("resetToken")
                 Return Nothing
+            Case "verify"
+                ' The token the sign-up issued to the user of the e-mail address (a server mails it there).
+                Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "email").ToLower() = S(q.Body, "email").ToLower())
+                If u Is Nothing Then Throw New Fail("User not found.", 404)
+                If S(u, "verifyToken") = "" OrElse S(u, "verifyToken") <> S(q.Body, "token") Then Throw New Fail("Invalid token.")
+                u.Remove("verifyToken")
+                Return Nothing
             Case "mail"
                 Dim last As JObject = Nothing
                 For Each name In If(G(q.Body, "usernames"), New JArray).Select(Function(x) x.ToString())
@@ -233,6 +240,7 @@ Public Module Trading
                 If G(x, "genericPolicyId") Is Nothing Then x("genericPolicyId") = Coll(If(N(x, "userType") > 2, "dgp", "cgp")).First()("id")
                 If G(x, "currencyPolicyId") Is Nothing Then x("currencyPolicyId") = Coll(If(N(x, "userType") > 2, "dcp", "ccp")).First()("id")
                 If N(x, "parentId") = 0 Then x("parentId") = If(q.User?("id"), Seed("broker")("DemoParentUserID"))
+                If q.O("pub") <> "" Then x("verifyToken") = New Random().Next(100000, 999999).ToString()
                 Dim dealer = Store.Find("users", CLng(N(x, "parentId")))
                 If N(x, "userType") <= 2 AndAlso N(dealer, "userType") >= 3 Then
                     x("parentId") = x("id")

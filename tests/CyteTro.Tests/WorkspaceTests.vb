@@ -162,7 +162,12 @@ Public Class WorkspaceTests
         Assert.True(ServerFixture.WaitFor(Function() verify.Visible))
         Assert.Equal("Demo Account Has Been Created Successfully, Please Check Your Email To Verify Your Account.", verify.lblNote.Text)
         Assert.Equal(user & "@localhost.test", verify.txtEmail.Text)
-        verify.txtToken.Text = "654321"
+        ' The token the sign-up issued to the user, read from the user's record that a login gives back; another one is refused.
+        Dim token = LogInElsewhere(user, "dee12345")("verifyToken").ToString()
+        verify.txtToken.Text = If(token = "123456", "654321", "123456")
+        verify.btnVerify.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() verify.lblNote.Text = "Invalid token." AndAlso verify.btnVerify.Enabled))
+        verify.txtToken.Text = token
         verify.btnVerify.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() Forms.frmLogin.lblNote.Text = "Demo account has been verified successfully, you can login now using your email and password you have entered."))
         Assert.True(Forms.frmLogin.Visible)
