@@ -102,7 +102,7 @@ Public Module Trading
                     {"openCommission", p("openCommission")}, {"posCurrencyId", p("posCurrencyId")}, {"openForId", p("userId")}}))
             Case "closesum"
                 Return New JArray(Mine(q, "closed").Select(Function(c) New JObject From {{"posTypeId", c("posType")}, {"closeAmount", c("closeAmount")}, {"posPrice", c("openPrice")},
-                    {"closePrice", c("closePrice")}, {"closeCommission", c("closeCommission")}, {"posCurrencyId", c("currencyId")}, {"closeForId", c("userId")}, {"closeProfit", c("closeProfit")}, {"closeRefCurrencyPrice", 1}}))
+                    {"closePrice", c("closePrice")}, {"closeCommission", c("closeCommission")}, {"posCurrencyId", c("currencyId")}, {"closeForId", c("userId")}, {"closeProfit", c("closeProfit")}, {"closeRefCurrencyPrice", c("closeRefCurrencyPrice")}}))
             Case "openpos" : Return New JArray(Open(q.Users).Where(Function(p) Api.InRange(q, p)).Select(Function(p) p.DeepClone()))
             Case "open" : Return OpenPositions(q)
             Case "settle" : Return Settle(q)
@@ -131,10 +131,10 @@ Public Module Trading
                             Dim price = If(N(r, "clientPrice") > 0, N(r, "clientPrice"), If(N(p, "posType") = 1, N(c, "bid"), N(c, "ask")))
                             Pend("pendClose", New JObject From {{"userId", p("userId")}, {"currencyId", c("id")}, {"currencyName", c("name")}, {"closeAmount", amount}, {"closeComment", S(r, "closeComment")},
                                 {"openPositionId", p("ticketID")}, {"marketOrderTypeId", p("posType")}, {"requestedClosePrice", price}, {"openPositionPrice", p("posPrice")}, {"closeProfit", Profit(p, price, amount)},
-                                {"closeCommission", 0}, {"closeRefCurrencyPrice", 1}}, "104", Robo(p))
+                                {"closeCommission", 0}, {"closeRefCurrencyPrice", RefPrice(c, N(p, "posType"))}}, "104", Robo(p))
                             res.Add(New JObject From {{"openTicketID", r("openTicketID")}, {"closeAmount", amount}, {"message", "Your deal has been placed"}})
                         Else
-                            Close(q, Item("positions", CLng(N(r, "openTicketID"))), N(r, "closeAmount"), N(r, "closePrice"), S(r, "closeComment"))
+                            Close(q, Item("positions", CLng(N(r, "openTicketID"))), N(r, "closeAmount"), N(r, "closePrice"), S(r, "closeComment"), , N(r, "closeCommission"), N(r, "refCurrencyClosePrice"))
                         End If
                     Catch f As Fail
                         res.Add(New JObject From {{"openTicketID", r("openTicketID")}, {"ticketID", If(r("openTicketID1"), r("openTicketID"))}, {"closeAmount", r("closeAmount")}, {"message", f.Message}})
@@ -165,7 +165,7 @@ Public Module Trading
                 Dim c = Item("closed", CLng(N(q.Body, "closeTicketId"))), was = c.DeepClone(), p = Item("positions", CLng(N(c, "openTicketId")))
                 Store.Merge(c, q.Body, "closed", "closeTicketId")
                 p("closeAmount") = N(p, "closeAmount") + N(c, "closeAmount") - N(was, "closeAmount") : p("posClosedAmount") = p("closeAmount")
-                c("closeProfit") = Profit(p, N(c, "closePrice"), N(c, "closeAmount")) : c("posAmount") = Left(p)
+                c("closeProfit") = Profit(p, N(c, "closePrice"), N(c, "closeAmount"), N(c, "refCurrencyClosePrice")) : c("posAmount") = Left(p)
                 Dim h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "historyType") = 2 AndAlso N(x, "id") = N(c, "closeTicketId"))
                 If h IsNot Nothing Then h("amount") = c("closeAmount") : h("closeAmount") = c("closeAmount") : h("closePrice") = c("closePrice") : h("closeProfit") = c("closeProfit") : h("comment") = c("closeComment") : h("dateTime") = c("closeDate")
                 Log(q, c, 2, 2, N(c, "closeAmount"), N(c, "closePrice"))
@@ -300,7 +300,7 @@ Public Module Trading
                 Dim price = If(manual AndAlso N(r, "posPrice") > 0, N(r, "posPrice"), If(type = 1, N(c, "ask"), N(c, "bid")))
                 Dim p As New JObject From {{"ticketID", NewId()}, {"userId", u("id")}, {"posCurrencyId", c("id")}, {"posType", type}, {"posAmount", amount}, {"openAmount", amount},
                     {"posClosedAmount", 0}, {"closeAmount", 0}, {"posPrice", price}, {"posDate", If(manual AndAlso S(r, "posDate") <> "", S(r, "posDate"), Now.ToString("s"))},
-                    {"posComment", S(r, "posComment")}, {"openCommission", Math.Max(0, N(r, "posOpenCommission"))}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1},
+                    {"posComment", S(r, "posComment")}, {"openCommission", Math.Max(0, N(r, "posOpenCommission"))}, {"refCurrencyPrice", RefPrice(c, type)}, {"userCurrencyBidPrice", 1},
                     {"currencyName", c("name")}, {"contractSize", c("contractSize")}, {"directCalculation", c("directCalculation")}, {"methodType", If(manual, "Manual", "Market")}}
                 Coll("positions").Add(p)
                 History(p, 1, u("id"), amount, price, S(r, "posComment"))
@@ -427,19 +427,20 @@ Public Module Trading
     End Function
 
     ''' <summary>Closes the amount of a deal at the price (the market's when 0): its close line and log; the close is published unless publish is False. Returns the close.</summary>
-    Private Function Close(q As Q, p As JObject, amount As Decimal, price As Decimal, comment As String, Optional publish As Boolean = True) As JObject
+    Private Function Close(q As Q, p As JObject, amount As Decimal, price As Decimal, comment As String, Optional publish As Boolean = True, Optional commission As Decimal = 0, Optional ref As Decimal = 0) As JObject
         If amount <= 0 Then amount = Left(p)
         If amount > Left(p) Then Throw New Fail($"Close amount is more than the open amount of position {p("ticketID")}.")
         Dim cur = Item("currencies", CLng(N(p, "posCurrencyId")))
         If price <= 0 Then price = If(N(p, "posType") = 1, N(cur, "bid"), N(cur, "ask"))
+        If ref <= 0 Then ref = RefPrice(cur, N(p, "posType"))
         p("closeAmount") = N(p, "closeAmount") + amount : p("posClosedAmount") = p("closeAmount")
         ' The deal's open line in History keeps the amount closed so far, as the History panel's Positions mode reads it.
         Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 1 AndAlso N(h, "id") = N(p, "ticketID"))
         If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
         Dim c As New JObject From {{"closeTicketId", NewId()}, {"openTicketId", p("ticketID")}, {"userId", p("userId")}, {"currencyId", p("posCurrencyId")}, {"posCurrencyID", p("posCurrencyId")},
             {"currencyName", cur("name")}, {"posType", p("posType")}, {"openPrice", p("posPrice")}, {"closePrice", price}, {"closeAmount", amount}, {"openPosAmount", p("posAmount")}, {"posAmount", Left(p)},
-            {"closeProfit", Profit(p, price, amount)}, {"closeCommission", 0}, {"openCommission", p("openCommission")}, {"closeDate", Now.ToString("s")}, {"openDate", p("posDate")},
-            {"openPositionCreatedDate", p("posDate")}, {"closeComment", comment}, {"refCurrencyClosePrice", 1}, {"closeRefCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}}
+            {"closeProfit", Profit(p, price, amount, ref)}, {"closeCommission", Math.Max(0, commission)}, {"openCommission", p("openCommission")}, {"closeDate", Now.ToString("s")}, {"openDate", p("posDate")},
+            {"openPositionCreatedDate", p("posDate")}, {"closeComment", comment}, {"refCurrencyClosePrice", ref}, {"closeRefCurrencyPrice", ref}, {"userCurrencyBidPrice", 1}}
         c("ticketID") = c("closeTicketId")
         Coll("closed").Add(c)
         History(c, 2, p("userId"), amount, price, comment)
@@ -481,8 +482,22 @@ Public Module Trading
         Return N(p, "posAmount") - N(p, "closeAmount")
     End Function
 
-    Private Function Profit(p As JObject, price As Decimal, amount As Decimal) As Decimal
-        Return Math.Round((price - N(p, "posPrice")) * amount * Math.Max(1, N(p, "contractSize")) * If(N(p, "posType") = 1, 1, -1), 2)
+    ''' <summary>The profit in the account's currency: in the quote currency, converted at the reference price (the current one when 0), as the program converts.</summary>
+    Private Function Profit(p As JObject, price As Decimal, amount As Decimal, Optional ref As Decimal = 0) As Decimal
+        Dim c = Item("currencies", CLng(N(p, "posCurrencyId")))
+        Return Math.Round((price - N(p, "posPrice")) * amount * Math.Max(1, N(p, "contractSize")) * If(N(p, "posType") = 1, 1, -1) * Rate(c, If(ref > 0, ref, RefPrice(c, N(p, "posType")))), 2)
+    End Function
+
+    ''' <summary>The price of the currency's reference currency for a buy (its bid) or a sell (its ask); 1 when that is the super root currency (1).</summary>
+    Private Function RefPrice(c As JObject, type As Decimal) As Decimal
+        If N(c, "referenceCurrencyId") <= 1 Then Return 1
+        Dim r = Item("currencies", CLng(N(c, "referenceCurrencyId")))
+        Return If(type = 1, N(r, "bid"), N(r, "ask"))
+    End Function
+
+    ''' <summary>What an amount in the currency's quote currency is multiplied by at the reference price: the price itself when its reference is direct, else its inverse.</summary>
+    Private Function Rate(c As JObject, ref As Decimal) As Decimal
+        Return If(ref = 0, 0, If(S(c, "refDirectCalculation").ToLower() = "false", 1 / ref, ref))
     End Function
 
     Private Function Open(users As List(Of Long)) As IEnumerable(Of JObject)
@@ -519,7 +534,7 @@ Public Module Trading
             Dim c = Item("currencies", CLng(N(p, "posCurrencyId")))
             pl += Profit(p, If(N(p, "posType") = 1, N(c, "bid"), N(c, "ask")), Left(p))
             Dim d = details?.FirstOrDefault(Function(x) N(x, "currencyId") = N(c, "id"))
-            margin += If(N(d, "requiredMarginTypeId") = 2, Left(p) * N(p, "posPrice") * Math.Max(1, N(p, "contractSize")) * N(d, "requiredMargin") / 100, Left(p) * N(d, "requiredMargin"))
+            margin += If(N(d, "requiredMarginTypeId") = 2, Left(p) * N(p, "posPrice") * Math.Max(1, N(p, "contractSize")) * N(d, "requiredMargin") / 100 * Rate(c, If(N(p, "refCurrencyPrice") = 0, 1, N(p, "refCurrencyPrice"))), Left(p) * N(d, "requiredMargin"))
         Next
         Dim policy = Store.Find("cgp", CLng(N(u, "genericPolicyId"))), equity = balance + closed + credit + pl
         Return New JObject From {{"userId", id}, {"accountId", u("accountId")}, {"clientTelePass", u("telephonePass")}, {"liquidationType", If(policy?("liquidationTypeId"), 1)},
@@ -583,7 +598,7 @@ Public Module Trading
             {"type", If(type = 3, TrxName(x), If(N(x, "posType") = 2, "Sell", "Buy"))}, {"dateTime", If(x("trxDate"), Now.ToString("s"))},
             {"amount", amount}, {"openAmount", x("posAmount")}, {"closeAmount", x("closeAmount")}, {"openPositionId", x("openTicketId")}, {"openPositionCreatedDate", If(x("posDate"), x("openDate"))},
             {"closeTicketId", x("closeTicketId")}, {"currencyId", If(x("posCurrencyId"), x("currencyId"))}, {"currencyName", x("currencyName")}, {"openPrice", If(x("openPrice"), x("posPrice"))},
-            {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"comment", comment}, {"commission", 0}, {"method", x("methodType")}})
+            {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"refCurrencyPrice", If(x("closeRefCurrencyPrice"), If(x("refCurrencyPrice"), 1))}, {"userCurrencyBidPrice", 1}, {"comment", comment}, {"commission", If(x("closeCommission"), 0)}, {"method", x("methodType")}})
     End Sub
 
     ''' <summary>

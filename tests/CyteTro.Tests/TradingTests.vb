@@ -289,6 +289,19 @@ Public Class TradingTests
     End Sub
 
     <Fact>
+    Public Sub ManualCloseOfAYenDealBooksItsProfitInTheAccountsDollars()
+        Dim position = BuyFromTicket(12)
+        Forms.frmManualClosePosition.ShowForm(position.PosId, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, 12, "")
+        Forms.frmManualClosePosition.btnAdd.PerformClick()
+        Dim closeRow = Function() Forms.FrmHistory.dgrdHistory.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmHistoryColumns.OpenPositionId).Value) = position.PosId AndAlso CInt(r.Cells(frmHistoryColumns.HistoryType).Value) = General.History_Enum.Close)
+        Assert.True(WaitFor(Function() closeRow() IsNot Nothing))
+        Forms.frmManualClosePosition.Close()
+        ' The profit in yen of one lot (100,000), converted to dollars at USDJPY's own bid, the close price of a buy.
+        Dim price = CDec(closeRow().Cells(frmHistoryColumns.ClosePrice).Value)
+        Assert.Equal(Math.Round((price - position.PosPrice) * 100000D / price, 2), CDec(closeRow().Cells(frmHistoryColumns.CloseProfit).Value))
+    End Sub
+
+    <Fact>
     Public Sub EditingAClosedDealStoresItsNewPriceAndProfit()
         Dim position = BuyFromTicket(13)
         Forms.frmManualClosePosition.ShowForm(position.PosId, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, 13, "")
