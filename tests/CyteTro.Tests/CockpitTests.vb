@@ -30,7 +30,7 @@ Public Class CockpitTests
         ticket.Close()
         ' What the ribbon's Liquidation Cockpit opens: a rule Total Pnl < point that closes the positions, the point set
         ' 1000 above the Total P/L shown, as the client's earlier deals (a USDJPY lot that TradingTests transfers to it)
-        ' move it by thousands with the prices.
+        ' move it with the prices.
         Dim point = Math.Ceiling(mGeneral.vSelectedUser.FinancialStandings.TotalPnL) + 1000
         Forms.frmLiquidationCockpit.ShowForm()
         Dim cockpit = Forms.frmLiquidationCockpit
