@@ -585,7 +585,6 @@ Public Module Trading
             If Not hit Then Continue For
             o.Remove()
             o("orderIsHit") = True : o("orderHitDate") = Now.ToString("s") : o("orderHitPrice") = price : o("orderPosTicketId") = o("posTicketID")
-            OrderHistory(o, "Filled")
             reflect("orders", If(type = 5, "52", "49"), o)
             If type = 5 Then
                 Close(New Q With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, p, Math.Min(N(o, "orderAmount"), Left(p)), price, S(o, "orderComment"))
@@ -593,6 +592,7 @@ Public Module Trading
                 OpenPositions(New Q With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "41"}}, .Body = New JArray(New JObject From {{"userId", o("userId")}, {"posCurrencyId", c("id")},
                     {"posType", If(buy, 1, 2)}, {"posAmount", o("orderAmount")}, {"posComment", S(o, "orderComment")}, {"orderSLPrice", o("orderSLPrice")}, {"orderTPPrice", o("orderTPPrice")}})})
             End If
+            OrderHistory(o, "Filled")
             reflect("orders", If(type = 5, "58", "57"), o)
         Next
         For Each u In Clients(New List(Of Long))
