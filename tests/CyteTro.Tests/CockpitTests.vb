@@ -19,25 +19,26 @@ Public Class CockpitTests
         End If
     End Sub
 
-    <Fact>
-    Public Sub ClosePositionsRuleClosesTheClientsDealsWhenItsPnlFallsBelowThePoint()
-        ' A deal bought from the market ticket (New Position); other tests may have left the client deals of its own.
-        Dim deals = Forms.FrmTrade.dgrdOpenPositions.Rows.Count
-        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
-        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
-        ticket.btnBuy.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > deals))
-        ticket.Close()
-        ' What the ribbon's Liquidation Cockpit opens: a rule Total Pnl < point that closes the positions, the point set
-        ' 1000 above the Total P/L shown, as the client's earlier deals (a USDJPY lot that TradingTests transfers to it)
-        ' move it with the prices.
-        Dim point = Math.Ceiling(mGeneral.vSelectedUser.FinancialStandings.TotalPnL) + 1000
+    ''' <summary>The ribbon's Liquidation Cockpit with an enabled rule Total Pnl &lt; point filled in, not yet added.</summary>
+    Private Shared Function NewRule(point As Decimal) As frmLiquidationCockpit
         Forms.frmLiquidationCockpit.ShowForm()
         Dim cockpit = Forms.frmLiquidationCockpit
         cockpit.DropDownParams.SelectedIndex = 2
         cockpit.DropDownOperations.SelectedIndex = 1
         cockpit.txtPoint.Text = CStr(point)
         cockpit.chkEnabled.Checked = True
+        Return cockpit
+    End Function
+
+    <Fact>
+    Public Sub ClosePositionsRuleClosesTheClientsDealsWhenItsPnlFallsBelowThePoint()
+        ' A deal bought from the market ticket (New Position); other tests may have left the client deals of its own.
+        TradingTests.BuyFromTicket(10)
+        ' What the ribbon's Liquidation Cockpit opens: a rule Total Pnl < point that closes the positions, the point set
+        ' 1000 above the Total P/L shown, as the client's earlier deals (a USDJPY lot that TradingTests transfers to it)
+        ' move it with the prices.
+        Dim point = Math.Ceiling(mGeneral.vSelectedUser.FinancialStandings.TotalPnL) + 1000
+        Dim cockpit = NewRule(point)
         Assert.True(cockpit.rdClosePositions.IsChecked)
         ClickAt(cockpit, cockpit.btnAdd)
         Dim rule = cockpit.rulesDic.Values.Single(Function(r) r.Parameter = General.LiquidationRuleParam_Enum.Total_Pnl AndAlso r.Point = point)
@@ -52,15 +53,10 @@ Public Class CockpitTests
     <Fact>
     Public Sub CoverRuleOpensItsPercentageOfTheNetTradesOnItsAccountOnTheSameSide()
         ' A deal bought from the market ticket gives the client a Buy net trade of the symbol.
-        Dim deals = Forms.FrmTrade.dgrdOpenPositions.Rows.Count
-        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
-        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
-        ticket.btnBuy.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() Forms.FrmTrade.dgrdOpenPositions.Rows.Count > deals))
-        ticket.Close()
+        TradingTests.BuyFromTicket(10)
         Dim net = Function() mGeneral.vSelectedUser.netTradeDic.Values.FirstOrDefault(Function(n) n.NetCurrencyId = 10 AndAlso n.NetType = General.NewPosition_Enum.Buy)
         Assert.True(TradingTests.WaitFor(Function() net() IsNot Nothing))
-        deals = Forms.FrmTrade.dgrdOpenPositions.Rows.Count
+        Dim deals = Forms.FrmTrade.dgrdOpenPositions.Rows.Count
         ' Ann's positions of the symbol bought with half the client's net amount.
         Dim covers = Function()
                          Dim positions = _LannoVia.TradingService.GetOpenPositionsAsync(3)
@@ -71,12 +67,7 @@ Public Class CockpitTests
         ' A rule Total Pnl < point that covers the client's net trades with half their amount, on the same side, on Ann's
         ' account 100003.
         Dim point = Math.Ceiling(mGeneral.vSelectedUser.FinancialStandings.TotalPnL) + 1000
-        Forms.frmLiquidationCockpit.ShowForm()
-        Dim cockpit = Forms.frmLiquidationCockpit
-        cockpit.DropDownParams.SelectedIndex = 2
-        cockpit.DropDownOperations.SelectedIndex = 1
-        cockpit.txtPoint.Text = CStr(point)
-        cockpit.chkEnabled.Checked = True
+        Dim cockpit = NewRule(point)
         ClickAt(cockpit, cockpit.rdCoverPositions)
         cockpit.txtAccountId.Text = "100003"
         cockpit.txtPercentage.Text = "50"

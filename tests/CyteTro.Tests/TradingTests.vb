@@ -288,14 +288,20 @@ Public Class TradingTests
         ticket.Close()
     End Sub
 
-    <Fact>
-    Public Sub ManualCloseOfAYenDealBooksItsProfitInTheAccountsDollars()
-        Dim position = BuyFromTicket(12)
-        Forms.frmManualClosePosition.ShowForm(position.PosId, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, 12, "")
+    ''' <summary>Closes the deal whole from Manual Close and gives what finds its close line in the History panel.</summary>
+    Private Shared Function ClosedManually(position As OpenPosition) As Func(Of Telerik.WinControls.UI.GridViewRowInfo)
+        Forms.frmManualClosePosition.ShowForm(position.PosId, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, position.PosCurrencyId, "")
         Forms.frmManualClosePosition.btnAdd.PerformClick()
         Dim closeRow = Function() Forms.FrmHistory.dgrdHistory.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmHistoryColumns.OpenPositionId).Value) = position.PosId AndAlso CInt(r.Cells(frmHistoryColumns.HistoryType).Value) = General.History_Enum.Close)
         Assert.True(WaitFor(Function() closeRow() IsNot Nothing))
         Forms.frmManualClosePosition.Close()
+        Return closeRow
+    End Function
+
+    <Fact>
+    Public Sub ManualCloseOfAYenDealBooksItsProfitInTheAccountsDollars()
+        Dim position = BuyFromTicket(12)
+        Dim closeRow = ClosedManually(position)
         ' The profit in yen of one lot (100,000), converted to dollars at USDJPY's own bid, the close price of a buy.
         Dim price = CDec(closeRow().Cells(frmHistoryColumns.ClosePrice).Value)
         Assert.Equal(Math.Round((price - position.PosPrice) * 100000D / price, 2), CDec(closeRow().Cells(frmHistoryColumns.CloseProfit).Value))
@@ -304,12 +310,8 @@ Public Class TradingTests
     <Fact>
     Public Sub EditingAClosedDealStoresItsNewPriceAndProfit()
         Dim position = BuyFromTicket(13)
-        Forms.frmManualClosePosition.ShowForm(position.PosId, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, 13, "")
-        Forms.frmManualClosePosition.btnAdd.PerformClick()
         Dim history = Forms.FrmHistory.dgrdHistory
-        Dim closeRow = Function() history.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmHistoryColumns.OpenPositionId).Value) = position.PosId AndAlso CInt(r.Cells(frmHistoryColumns.HistoryType).Value) = General.History_Enum.Close)
-        Assert.True(WaitFor(Function() closeRow() IsNot Nothing))
-        Forms.frmManualClosePosition.Close()
+        Dim closeRow = ClosedManually(position)
         Dim balance = mGeneral.vSelectedUser.FinancialStandings.Balance, profit = CDec(closeRow().Cells(frmHistoryColumns.CloseProfit).Value)
         ' History's Update Transaction on the close line: closed 10 over the open price, one lot of gold (100) gains 1,000.
         history.CurrentRow = closeRow()
