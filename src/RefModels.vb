@@ -358,7 +358,7 @@ Public Class CloseMarketRef
     Public Property PosType As General.NewPosition_Enum
 
     <JsonProperty("openPrice")>
-    Public Property OpenPrice As Long
+    Public Property OpenPrice As Decimal
 
     <JsonProperty("posAmount")>
     Public Property PosAmount As Decimal
