@@ -155,6 +155,7 @@ Public Module Trading
                     p("closeAmount") = N(p, "closeAmount") - N(c, "closeAmount") : p("posClosedAmount") = p("closeAmount")
                     Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 1 AndAlso N(h, "id") = N(p, "ticketID"))
                     If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
+                    Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 2 AndAlso N(h, "id") = N(c, "closeTicketId"))?.Remove()
                     Log(q, c, 3, 2, N(c, "closeAmount"), N(c, "closePrice"))
                     Api.Reflect(q, c)
                 Next
@@ -175,6 +176,8 @@ Public Module Trading
                 Store.Merge(c, q.Body, "closed", "closeTicketId")
                 p("closeAmount") = N(p, "closeAmount") + N(c, "closeAmount") - N(was, "closeAmount") : p("posClosedAmount") = p("closeAmount")
                 c("closeProfit") = Profit(p, N(c, "closePrice"), N(c, "closeAmount"), N(c, "refCurrencyClosePrice")) : c("posAmount") = Left(p)
+                Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "historyType") = 1 AndAlso N(x, "id") = N(p, "ticketID"))
+                If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
                 Dim h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "historyType") = 2 AndAlso N(x, "id") = N(c, "closeTicketId"))
                 If h IsNot Nothing Then h("amount") = c("closeAmount") : h("closeAmount") = c("closeAmount") : h("closePrice") = c("closePrice") : h("closeProfit") = c("closeProfit") : h("comment") = c("closeComment") : h("dateTime") = c("closeDate")
                 Log(q, c, 2, 2, N(c, "closeAmount"), N(c, "closePrice"))

@@ -46,6 +46,12 @@ Public Class OrdersTests
         Task.Run(Function() trading.ManualClosePositionAsync(New ManualCloseMarketModel With {.ManualMultiCloseMarketForm = New DisposableList(Of MultiManualClose) From {
             New MultiManualClose With {.OpenTicketId = ticket, .CloseAmount = 2}}})).Wait()
         Assert.Equal(2D, open().CloseAmount)
+        ' Then the close edited down to 1 and deleted, as History's Update Transaction and delete send them.
+        Dim closed = Task.Run(Function() trading.GetHistoryAsync(5, Date.MinValue, Date.MaxValue)).Result.Data.Single(Function(h) h.HistoryType = General.History_Enum.Close AndAlso h.OpenPositionId = ticket).id
+        Task.Run(Function() trading.UpdateClosePositionAsync(New MultiManualClose With {.CloseTicketId = closed, .CloseAmount = 1})).Wait()
+        Assert.Equal(1D, open().CloseAmount)
+        Task.Run(Function() trading.DeleteClosePositionAsync(New List(Of Long) From {closed})).Wait()
+        Assert.DoesNotContain(Task.Run(Function() trading.GetHistoryAsync(5, Date.MinValue, Date.MaxValue)).Result.Data, Function(h) h.id = closed AndAlso h.HistoryType = General.History_Enum.Close)
     End Sub
 
     <Fact>
