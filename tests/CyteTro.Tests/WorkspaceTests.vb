@@ -167,6 +167,8 @@ Public Class WorkspaceTests
         verify.txtToken.Text = If(token = "123456", "654321", "123456")
         verify.btnVerify.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() verify.lblNote.Text = "Invalid token." AndAlso verify.btnVerify.Enabled))
+        ' The note spans its docked row, so its text is not cut to a box.
+        Assert.Equal(verify.ClientSize.Width, verify.lblNote.Width)
         verify.txtToken.Text = token
         verify.btnVerify.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() Forms.frmLogin.lblNote.Text = "Demo account has been verified successfully, you can login now using your email and password you have entered."))

@@ -71,6 +71,20 @@ Namespace Telerik.WinControls.UI
         Public Sub New()
             AutoSize = True
         End Sub
+        ''' <summary>A docked label spans its row at its designed height, as in WinForms; Mono's label
+        ''' (and its dock layout) would shrink it to its text, also before the designer has placed it.</summary>
+        Public Overrides Property AutoSize As Boolean
+            Get
+                Return MyBase.AutoSize AndAlso Dock = DockStyle.None AndAlso Parent IsNot Nothing
+            End Get
+            Set(value As Boolean)
+                MyBase.AutoSize = value
+            End Set
+        End Property
+        Public Overrides Function GetPreferredSize(proposedSize As Size) As Size
+            If Dock <> DockStyle.None Then Return Size
+            Return MyBase.GetPreferredSize(proposedSize)
+        End Function
         Public Property BorderVisible As Boolean
             Get
                 Return BorderStyle <> BorderStyle.None
