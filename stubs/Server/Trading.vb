@@ -152,10 +152,8 @@ Public Module Trading
                 For Each id In Api.IdsOf(q, q.Body)
                     Dim c = Item("closed", id), p = Item("positions", CLng(N(c, "openTicketId")))
                     c.Remove()
-                    p("closeAmount") = N(p, "closeAmount") - N(c, "closeAmount") : p("posClosedAmount") = p("closeAmount")
-                    Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 1 AndAlso N(h, "id") = N(p, "ticketID"))
-                    If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
-                    Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 2 AndAlso N(h, "id") = N(c, "closeTicketId"))?.Remove()
+                    MoveClosed(p, -N(c, "closeAmount"))
+                    HistoryLine(2, N(c, "closeTicketId"))?.Remove()
                     Log(q, c, 3, 2, N(c, "closeAmount"), N(c, "closePrice"))
                     Api.Reflect(q, c)
                 Next
@@ -174,11 +172,9 @@ Public Module Trading
                 ' The fields left unchanged come as null and keep their value; the deal, the close line of the history and the profit (and so the balance) follow.
                 Dim c = Item("closed", CLng(N(q.Body, "closeTicketId"))), was = c.DeepClone(), p = Item("positions", CLng(N(c, "openTicketId")))
                 Store.Merge(c, q.Body, "closed", "closeTicketId")
-                p("closeAmount") = N(p, "closeAmount") + N(c, "closeAmount") - N(was, "closeAmount") : p("posClosedAmount") = p("closeAmount")
+                MoveClosed(p, N(c, "closeAmount") - N(was, "closeAmount"))
                 c("closeProfit") = Profit(p, N(c, "closePrice"), N(c, "closeAmount"), N(c, "refCurrencyClosePrice")) : c("posAmount") = Left(p)
-                Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "historyType") = 1 AndAlso N(x, "id") = N(p, "ticketID"))
-                If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
-                Dim h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "historyType") = 2 AndAlso N(x, "id") = N(c, "closeTicketId"))
+                Dim h = HistoryLine(2, N(c, "closeTicketId"))
                 If h IsNot Nothing Then h("amount") = c("closeAmount") : h("closeAmount") = c("closeAmount") : h("closePrice") = c("closePrice") : h("closeProfit") = c("closeProfit") : h("comment") = c("closeComment") : h("dateTime") = c("closeDate")
                 Log(q, c, 2, 2, N(c, "closeAmount"), N(c, "closePrice"))
                 Dim r As New JObject From {{"openTicketId", c("openTicketId")}, {"closeTicketId", c("closeTicketId")}, {"userId", c("userId")}, {"currencyId", c("currencyId")}, {"posType", c("posType")}, {"openPrice", c("openPrice")}}
@@ -264,7 +260,7 @@ Public Module Trading
             Case "cash.add", "loans.add" : x("requestDate") = Now.ToString("s")
             Case "positions.del" : Log(q, x, 3, 1, Left(x), N(x, "posPrice"))
             Case "money.set", "money.del"
-                Dim h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(r) N(r, "historyType") = 3 AndAlso N(r, "id") = N(x, "trxId"))
+                Dim h = HistoryLine(3, N(x, "trxId"))
                 If h Is Nothing Then Return
                 x("trxPrevousAmount") = h("amount")
                 If q.Act = "del" Then h.Remove() : Return
@@ -446,10 +442,7 @@ Public Module Trading
         Dim cur = Item("currencies", CLng(N(p, "posCurrencyId")))
         If price <= 0 Then price = If(N(p, "posType") = 1, N(cur, "bid"), N(cur, "ask"))
         If ref <= 0 Then ref = RefPrice(cur, N(p, "posType"))
-        p("closeAmount") = N(p, "closeAmount") + amount : p("posClosedAmount") = p("closeAmount")
-        ' The deal's open line in History keeps the amount closed so far, as the History panel's Positions mode reads it.
-        Dim line = Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = 1 AndAlso N(h, "id") = N(p, "ticketID"))
-        If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
+        MoveClosed(p, amount)
         Dim c As New JObject From {{"closeTicketId", NewId()}, {"openTicketId", p("ticketID")}, {"userId", p("userId")}, {"currencyId", p("posCurrencyId")}, {"posCurrencyID", p("posCurrencyId")},
             {"currencyName", cur("name")}, {"posType", p("posType")}, {"openPrice", p("posPrice")}, {"closePrice", price}, {"closeAmount", amount}, {"openPosAmount", p("posAmount")}, {"posAmount", Left(p)},
             {"closeProfit", Profit(p, price, amount, ref)}, {"closeCommission", Math.Max(0, commission)}, {"openCommission", p("openCommission")}, {"closeDate", Now.ToString("s")}, {"openDate", p("posDate")},
@@ -615,13 +608,25 @@ Public Module Trading
             {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"refCurrencyPrice", If(x("closeRefCurrencyPrice"), If(x("refCurrencyPrice"), 1))}, {"userCurrencyBidPrice", 1}, {"comment", comment}, {"commission", If(x("closeCommission"), 0)}, {"method", x("methodType")}})
     End Sub
 
+    ''' <summary>The History line of the type (1 open, 2 close, 3 money, 4 entry order, 5 SL/TP) under its record's id, or Nothing.</summary>
+    Private Function HistoryLine(type As Integer, id As Decimal) As JObject
+        Return Coll("history").OfType(Of JObject).FirstOrDefault(Function(h) N(h, "historyType") = type AndAlso N(h, "id") = id)
+    End Function
+
+    ''' <summary>Moves the amount closed of a deal, and its open line's in History, as the History panel's Positions mode reads it.</summary>
+    Private Sub MoveClosed(p As JObject, by As Decimal)
+        p("closeAmount") = N(p, "closeAmount") + by : p("posClosedAmount") = p("closeAmount")
+        Dim line = HistoryLine(1, N(p, "ticketID"))
+        If line IsNot Nothing Then line("closeAmount") = p("closeAmount")
+    End Sub
+
     ''' <summary>
     ''' The History line of an entry order (historyType 4) or an SL/TP order (5), one for each order under its id, written from the
     ''' order as it is placed or changed. A state (Canceled, Filled) is added to the order's comment and the line's, as the History
     ''' panel's Orders mode reads them.
     ''' </summary>
     Public Sub OrderHistory(o As JObject, Optional state As String = "")
-        Dim type = If(G(o, "posTicketID") IsNot Nothing, 5, 4), h = Coll("history").OfType(Of JObject).FirstOrDefault(Function(r) N(r, "historyType") = type AndAlso N(r, "id") = N(o, "orderId"))
+        Dim type = If(G(o, "posTicketID") IsNot Nothing, 5, 4), h = HistoryLine(type, N(o, "orderId"))
         If h Is Nothing Then
             h = New JObject From {{"id", o("orderId")}, {"historyType", type}, {"dateTime", If(o("orderDate"), Now.ToString("s"))}, {"refCurrencyPrice", 1}, {"userCurrencyBidPrice", 1}, {"commission", 0}}
             Coll("history").Add(h)
