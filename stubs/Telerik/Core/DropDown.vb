@@ -357,9 +357,12 @@ Namespace Telerik.WinControls.UI
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
             RaiseEvent SelectedIndexChanged(Me, New PositionChangedEventArgs(SelectedIndex))
-            If Text <> _raisedText Then OnTextChanged(EventArgs.Empty)
+            RaiseIfMoved()
         End Sub
         Private _raisedText As String = ""
+        Private Sub RaiseIfMoved()
+            If Text <> _raisedText Then OnTextChanged(EventArgs.Empty)
+        End Sub
         Protected Overrides Sub OnTextChanged(e As EventArgs)
             _raisedText = Text
             MyBase.OnTextChanged(e)
@@ -367,7 +370,7 @@ Namespace Telerik.WinControls.UI
         ''' <summary>Text typed (the key messages Mono passes on to the edit) or set by the code raises TextChanged when it moves: Mono's ComboBox raises none for a text that comes back to an item's text.</summary>
         Protected Overrides Sub WndProc(ByRef m As Message)
             MyBase.WndProc(m)
-            If m.Msg >= &H100 AndAlso m.Msg <= &H102 AndAlso Text <> _raisedText Then OnTextChanged(EventArgs.Empty)
+            If m.Msg >= &H100 AndAlso m.Msg <= &H102 Then RaiseIfMoved()
         End Sub
         Public Overrides Property Text As String
             Get
@@ -375,7 +378,7 @@ Namespace Telerik.WinControls.UI
             End Get
             Set(value As String)
                 MyBase.Text = value
-                If Text <> _raisedText Then OnTextChanged(EventArgs.Empty)
+                RaiseIfMoved()
             End Set
         End Property
         Protected Overrides Sub OnMouseEnter(e As EventArgs)
