@@ -11,10 +11,14 @@ Public Class OrdersTests
         ProgramStart.EnsureRootLoggedIn()
     End Sub
 
+    ''' <summary>What All History in the History panel's menu asks for client3 (account 100005).</summary>
+    Private Shared Function Client3History() As MultiRows(Of History)
+        Return Task.Run(Function() mGeneral._LannoVia.TradingService.GetHistoryAsync(5, Date.MinValue, Date.MaxValue)).Result
+    End Function
+
     <Fact>
     Public Sub HistoryRowsComeBackWithTheirTransactionsIdAndType()
-        ' What All History in the History panel's menu asks for client3 (account 100005).
-        Dim history = Task.Run(Function() mGeneral._LannoVia.TradingService.GetHistoryAsync(5, Date.MinValue, Date.MaxValue)).Result
+        Dim history = Client3History()
         Assert.True(history.Success)
         ' The seeded opening deposit, under its transaction id, so that an update or delete from the row finds it.
         Dim deposit = history.Data.Single(Function(h) h.HistoryType = General.History_Enum.Money AndAlso h.id = 52)
@@ -31,7 +35,7 @@ Public Class OrdersTests
             New MultiEntry With {.UserId = 5, .CurrencyId = 10, .EntryOrderType = General.OrderType_Enum.SellStop, .OrderAmount = 1, .Price = 1.02D, .Comment = comment}}})).Wait()
         Dim order = Task.Run(Function() trading.GetEntryOrdersAsync(5)).Result.Data.Single(Function(o) o.OrderComment = comment)
         Task.Run(Function() trading.DeleteEntryOrderAsync(New DeleteEntryOrderModel With {.EntryOrderIds = New List(Of Long) From {order.OrderId}})).Wait()
-        Dim history = Task.Run(Function() trading.GetHistoryAsync(5, Date.MinValue, Date.MaxValue)).Result
+        Dim history = Client3History()
         Assert.Equal(comment & " Canceled", history.Data.Single(Function(h) h.HistoryType = General.History_Enum.Entry AndAlso h.id = order.OrderId).Comment)
     End Sub
 
@@ -41,17 +45,17 @@ Public Class OrdersTests
         Dim comment = "k8 " & Guid.NewGuid().ToString("N"), trading = mGeneral._LannoVia.TradingService
         Task.Run(Function() trading.ManualNewPositionAsync(New ManualNewMarketModel With {.ManualMultiNewMarketForm = New DisposableList(Of MultiManualNewPosition) From {
             New MultiManualNewPosition With {.UserId = 5, .PosCurrencyId = 10, .PosAmount = 2, .PosPrice = 1.5D, .PosType = General.NewPosition_Enum.Buy, .PosComment = comment}}})).Wait()
-        Dim open As Func(Of History) = Function() Task.Run(Function() trading.GetHistoryAsync(5, Date.MinValue, Date.MaxValue)).Result.Data.Single(Function(h) h.HistoryType = General.History_Enum.Open AndAlso h.Comment = comment)
+        Dim open As Func(Of History) = Function() Client3History().Data.Single(Function(h) h.HistoryType = General.History_Enum.Open AndAlso h.Comment = comment)
         Dim ticket = open().id
         Task.Run(Function() trading.ManualClosePositionAsync(New ManualCloseMarketModel With {.ManualMultiCloseMarketForm = New DisposableList(Of MultiManualClose) From {
             New MultiManualClose With {.OpenTicketId = ticket, .CloseAmount = 2}}})).Wait()
         Assert.Equal(2D, open().CloseAmount)
         ' Then the close edited down to 1 and deleted, as History's Update Transaction and delete send them.
-        Dim closed = Task.Run(Function() trading.GetHistoryAsync(5, Date.MinValue, Date.MaxValue)).Result.Data.Single(Function(h) h.HistoryType = General.History_Enum.Close AndAlso h.OpenPositionId = ticket).id
+        Dim closed = Client3History().Data.Single(Function(h) h.HistoryType = General.History_Enum.Close AndAlso h.OpenPositionId = ticket).id
         Task.Run(Function() trading.UpdateClosePositionAsync(New MultiManualClose With {.CloseTicketId = closed, .CloseAmount = 1})).Wait()
         Assert.Equal(1D, open().CloseAmount)
         Task.Run(Function() trading.DeleteClosePositionAsync(New List(Of Long) From {closed})).Wait()
-        Assert.DoesNotContain(Task.Run(Function() trading.GetHistoryAsync(5, Date.MinValue, Date.MaxValue)).Result.Data, Function(h) h.id = closed AndAlso h.HistoryType = General.History_Enum.Close)
+        Assert.DoesNotContain(Client3History().Data, Function(h) h.id = closed AndAlso h.HistoryType = General.History_Enum.Close)
     End Sub
 
     <Fact>
