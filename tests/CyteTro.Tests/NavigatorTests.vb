@@ -70,7 +70,8 @@ Public Class NavigatorTests
         Assert.True(ServerFixture.WaitFor(Function() form.Visible AndAlso form.txtLastName.Text = last AndAlso form.txtDealersTree.Text.Contains("First Dealer") AndAlso Not mGeneral.ShowFormNewEditDealerFormInProccess))
         form.txtLastName.Text = last & "B"
         form.btnSubmit.PerformClick()
-        Assert.True(ServerFixture.WaitFor(Function() Node(dealer).Text.StartsWith($"Dan {last}B ")))
+        ' The form closes on the server's answer, which may come after the tree's reflection.
+        Assert.True(ServerFixture.WaitFor(Function() Node(dealer).Text.StartsWith($"Dan {last}B ") AndAlso Not form.Visible))
         ' Both ticked in the navigator and multi-edited.
         Node(dealer).Checked = True
         Node(department).Checked = True
