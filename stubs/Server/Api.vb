@@ -137,7 +137,7 @@ GET A/amountUnit list units m
 POST A/amountUnit add units r t=44
 PUT A/amountUnit/{id} set units r t=45
 DELETE A/amountUnit/{id} del units r t=46
-GET A/report/users/details/{u} list users m
+GET A/report/users/details/{u} details users m
 GET A/report/money/transaction/{u} list money m
 GET A/report/cashRequest/report/{u} list cash m
 GET A/report/journal/report/{u} list journal m f=createdById
@@ -251,6 +251,7 @@ GET F/report/finance/margin/call margin - m"
     Private Function Run(q As Q) As JToken
         Select Case q.Act
             Case "list" : Return New JArray(Filter(q, Store.Coll(q.Coll)).Select(Function(x) x.DeepClone()))
+            Case "details" : Return New JArray(Filter(q, Store.Coll(q.Coll)).Select(Function(x) New JObject(x) From {{"currenciesPoliciesID", Store.G(x, "currencyPolicyId")}, {"genericPoliciesID", Store.G(x, "genericPolicyId")}, {"openDate", x("createdDate")}}))
             Case "get"
                 Dim x = Item(q.Coll, q.Ids.FirstOrDefault()).DeepClone()
                 If q.Coll = "users" Then x("currenciesPolicyId") = x("currencyPolicyId")

@@ -252,7 +252,7 @@ Public Module Trading
             Case "orders.add"
                 Dim p = Store.Find("positions", CLng(N(x, "posTicketID")))
                 If p IsNot Nothing Then x("userId") = p("userId") : x("orderCurrencyId") = p("posCurrencyId") : x("buySell") = p("posType")
-                x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId")
+                x("orderDate") = Now.ToString("s") : x("orderIsHit") = False : x("orderID") = x("orderId") : x("orderMakerUserID") = x("createdBy")
                 OrderHistory(x)
             Case "orders.set" : OrderHistory(x)
             Case "orders.del" : x("orderHitDate") = Now.ToString("s") : OrderHistory(x, "Canceled")

@@ -57,7 +57,23 @@ Public Class ReportJobsTests
     Public Sub UsersDetailsReportListsTheAccount()
         UsersDetails()
         Assert.False(Forms.frmUsersDetailsReport.Visible)
-        Assert.True(Forms.FrmReports.dgrdReport.Rows.Count > 0)
+        ' The account's policies and creator by name, and the date it was opened.
+        Dim row = Forms.FrmReports.dgrdReport.Rows.Single()
+        For Each policy In {"StringCurrenciesPolicyName", "StringGenerecPolicyName"}
+            Assert.NotEqual(Global.CyteTro.My.Resources.GeneralStrings.NoPrivPolicy, CStr(row.Cells(policy).Value))
+        Next
+        Assert.Equal("DLR-root", row.Cells("StringCreatedByName").Value)
+        Assert.NotEmpty(CStr(row.Cells("OpenDate").Value))
+    End Sub
+
+    <Fact>
+    Public Sub OrdersReportNamesTheOrdersMaker()
+        ' An entry order of client1 placed by the dealer from elsewhere.
+        Dim comment = "k6 " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("dealer", "dealer1234")("token").ToString()
+        ServerCall("POST", "trading/api/v1/entryOrder", "{""entryOrderCreateForms"":[{""userId"":3,""currencyId"":10,""entryOrderType"":4,""orderAmount"":1,""price"":1.02,""comment"":""" & comment & """}]}", token)
+        UsersDetails()
+        Report(Forms.frmMDI.RadMenuItemOrdersReport, Forms.frmOrdersReport, "3", General.ReportType_Enum.OrdersReport)
+        Assert.Equal("dealer", Forms.FrmReports.dgrdReport.Rows.Single(Function(r) CStr(r.Cells("orderComment").Value) = comment).Cells("MakerUsername").Value)
     End Sub
 
     <Fact>
