@@ -161,6 +161,8 @@ Public Module Trading
             Case "posset"
                 Dim p = Item("positions", CLng(N(q.Body, "ticketId"))), was = p.DeepClone()
                 Store.Merge(p, q.Body, "positions", "ticketId")
+                Dim h = HistoryLine(1, N(p, "ticketID"))
+                If h IsNot Nothing Then h("amount") = p("posAmount") : h("openAmount") = p("posAmount") : h("openPrice") = p("posPrice") : h("comment") = p("posComment") : h("type") = If(N(p, "posType") = 2, "Sell", "Buy") : h("currencyId") = p("posCurrencyId") : h("openPositionCreatedDate") = p("posDate") : h("dateTime") = p("posDate")
                 Log(q, p, 2, 1, Left(p), N(p, "posPrice"))
                 Dim r As New JObject From {{"ticketId", p("ticketID")}, {"posCurrencyId", p("posCurrencyId")}, {"userId", p("userId")}}
                 For Each f In {"PosDate=posDate", "PosAmount=posAmount", "PosPrice=posPrice", "PosType=posType", "PosComment=posComment", "PosOpenCommission=openCommission"}.Select(Function(x) x.Split("="c))
@@ -258,7 +260,7 @@ Public Module Trading
             Case "orders.del" : x("orderHitDate") = Now.ToString("s") : OrderHistory(x, "Canceled")
             Case "alerts.add", "falerts.add" : If G(x, "enable") Is Nothing Then x("enable") = True
             Case "cash.add", "loans.add" : x("requestDate") = Now.ToString("s")
-            Case "positions.del" : Log(q, x, 3, 1, Left(x), N(x, "posPrice"))
+            Case "positions.del" : HistoryLine(1, N(x, "ticketID"))?.Remove() : Log(q, x, 3, 1, Left(x), N(x, "posPrice"))
             Case "money.set", "money.del"
                 Dim h = HistoryLine(3, N(x, "trxId"))
                 If h Is Nothing Then Return

@@ -52,6 +52,8 @@ Public Class DealsAlertsTests
         Forms.FrmTrade.RadMenuItemDeleteChecked.PerformClick()
         Assert.True(TradingTests.WaitFor(Function() RowOf(grid, frmTradeColumns.TicketID, tickets(1)) Is Nothing))
         Assert.False(mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(tickets(1)))
+        ' Its open line is gone from History as the account selected again reads it.
+        Assert.DoesNotContain(Task.Run(Function() mGeneral._LannoVia.TradingService.GetHistoryAsync(4, Date.MinValue, Date.MaxValue)).Result.Data, Function(h) h.HistoryType = General.History_Enum.Open AndAlso CStr(h.id) = tickets(1))
         Assert.NotNull(RowOf(grid, frmTradeColumns.TicketID, tickets(0)))
     End Sub
 

@@ -95,6 +95,10 @@ Public Class TradingTests
         form.btnAdd.PerformClick()
         Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(position.PosId) AndAlso mGeneral.vSelectedUser.OpenPositionsDic(position.PosId).PosPrice = 1.07D))
         Assert.Equal("edited", mGeneral.vSelectedUser.OpenPositionsDic(position.PosId).PosComment)
+        ' The deal's open line in History, as the account selected again reads it, follows the edit.
+        Dim line = Task.Run(Function() mGeneral._LannoVia.TradingService.GetHistoryAsync(4, Date.MinValue, Date.MaxValue)).Result.Data.Single(Function(h) h.HistoryType = General.History_Enum.Open AndAlso CStr(h.id) = position.PosId)
+        Assert.Equal(1.07D, line.OpenPrice)
+        Assert.Equal("edited", line.Comment)
         form.Close()
     End Sub
 
