@@ -24,7 +24,7 @@ End Class
 
 Public Module Api
     ' VERB path action collection shape(r: Row, m: MultiRows) options. Path prefixes: A admin, T trading, L login, C chart, F financial standings.
-    ' {id}: ids of the collection; {u}: user ids (an account and all under it); *: any segment.
+    ' {id}: ids of the collection; {u}: user ids (an account and all under it); *: any segment, kept as the option * (a report's type).
     ' Options: t=reflection token (client:dealer by userType),|c|t channel, by=field holding the ids in the body, to=new parent field,
     ' as=name of the new id in the reply, w=field:value|value (or :!value) filter, s=field:value set on each row, m=money type booked per row, pub=no login needed.
     Private Const Table As String = "
@@ -231,7 +231,7 @@ GET F/report/finance/margin/call margin - m"
             Dim q As New Q With {.Verb = verb, .Act = r(2), .Coll = r(3), .Shape = r(4)}
             Dim ok = True
             For i = 0 To rs.Length - 1
-                If rs(i) = "*" Then Continue For
+                If rs(i) = "*" Then q.Opt("*") = segs(i) : Continue For
                 If rs(i).StartsWith("{") Then
                     If Not Text.RegularExpressions.Regex.IsMatch(segs(i), "^\d+(,\d+)*$") Then ok = False : Exit For
                     If rs(i) = "{id}" Then q.Ids.AddRange(Nums(segs(i))) Else q.Users.AddRange(Nums(segs(i)))
@@ -324,7 +324,14 @@ GET F/report/finance/margin/call margin - m"
         ' The reports' filters (the Transactions report's action, type and sub-type; the Journal's action and action type): none or 0 is all.
         Dim picks = {"trxLogActionTypeId", "trxLogTransTypeId", "trxSubTypeId", "journalActionType:journalActionTypeId", "apiNameId"}.Select(Function(p) p.Split(":"c)).Where(Function(p) Val(q.Query?(p(0))) <> 0).ToList()
         r = r.Where(Function(x) picks.All(Function(p) Store.N(x, p.Last()) = Val(q.Query(p(0)))))
-        Return r.Where(Function(x) InRange(q, x)).ToList()
+        Return r.Where(Function(x) InRange(q, x) AndAlso Picked(q, x)).ToList()
+    End Function
+
+    ''' <summary>A report's row of the symbols it asks for (currencyIds; none is all) and of the type in its path (posType, an order's orderType; 0 is all).</summary>
+    Public Function Picked(q As Q, x As JObject) As Boolean
+        Dim ids = Nums(q.Query?("currencyIds")), field = {"posCurrencyId", "orderCurrencyId", "currencyId"}.FirstOrDefault(Function(f) Store.G(x, f) IsNot Nothing)
+        If ids.Count > 0 AndAlso Not ids.Contains(CLng(Store.N(x, field))) Then Return False
+        Return Val(q.O("*")) = 0 OrElse Store.N(x, If(q.Coll = "orders", "orderType", "posType")) = Val(q.O("*"))
     End Function
 
     ''' <summary>A report's rows between its fromDate and toDate, by the row's own date.</summary>

@@ -108,9 +108,9 @@ Public Module Trading
                 Return New JArray(Open(q.Users).Select(Function(p) New JObject From {{"posTypeId", p("posType")}, {"posOpenAmount", Left(p)}, {"posPrice", p("posPrice")},
                     {"openCommission", p("openCommission")}, {"posCurrencyId", p("posCurrencyId")}, {"openForId", p("userId")}}))
             Case "closesum"
-                Return New JArray(Mine(q, "closed").Select(Function(c) New JObject From {{"posTypeId", c("posType")}, {"closeAmount", c("closeAmount")}, {"posPrice", c("openPrice")},
+                Return New JArray(Mine(q, "closed").Where(Function(c) Api.InRange(q, c)).Select(Function(c) New JObject From {{"posTypeId", c("posType")}, {"closeAmount", c("closeAmount")}, {"posPrice", c("openPrice")},
                     {"closePrice", c("closePrice")}, {"closeCommission", c("closeCommission")}, {"posCurrencyId", c("currencyId")}, {"closeForId", c("userId")}, {"closeProfit", c("closeProfit")}, {"closeRefCurrencyPrice", c("closeRefCurrencyPrice")}}))
-            Case "openpos" : Return New JArray(Open(q.Users).Where(Function(p) Api.InRange(q, p)).Select(Function(p) p.DeepClone()))
+            Case "openpos" : Return New JArray(Open(q.Users).Where(Function(p) Api.InRange(q, p) AndAlso Api.Picked(q, p)).Select(Function(p) p.DeepClone()))
             Case "open" : Return OpenPositions(q)
             Case "settle" : Return Settle(q)
             Case "close", "hedge"

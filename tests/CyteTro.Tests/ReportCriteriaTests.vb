@@ -16,11 +16,11 @@ Public Class ReportCriteriaTests
     End Sub
 
     ''' <summary>A manual position for the user, sent as frmManualNewPosition sends it; returns its comment.</summary>
-    Private Shared Function OpenPosition(userId As Long, currencyId As Long) As String
+    Private Shared Function OpenPosition(userId As Long, currencyId As Long, Optional type As General.NewPosition_Enum = General.NewPosition_Enum.Buy) As String
         Dim comment = "h17 " & Guid.NewGuid().ToString("N")
         Dim model As New ManualNewMarketModel With {.ManualMultiNewMarketForm = New DisposableList(Of MultiManualNewPosition)}
         model.ManualMultiNewMarketForm.Add(New MultiManualNewPosition With {.UserId = userId, .PosCurrencyId = currencyId, .PosAmount = 2, .PosPrice = 1.5D,
-            .PosType = General.NewPosition_Enum.Buy, .PosOpenCommission = -1, .PosComment = comment,
+            .PosType = type, .PosOpenCommission = -1, .PosComment = comment,
             .PosDate = mGeneral.FormatSystemDateTime(mGeneral.AppNow, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, True, False, True)})
         mServer.RequestCreateManualNewPosition(model, False, Forms.frmManualNewPosition, Nothing)
         Assert.True(ServerFixture.WaitFor(Function() Forms.frmManualNewPosition.lblNote.Text <> ""))
@@ -34,20 +34,31 @@ Public Class ReportCriteriaTests
     End Function
 
     <Fact>
-    Public Sub OpenPositionsReportFromItsMenuItemListsAPositionMadeFirst()
-        Dim comment = OpenPosition(3, 10)
+    Public Sub OpenPositionsAndOpenHistoryReportsListOnlyTheTypeAndSymbolPicked()
+        Dim comment = OpenPosition(3, 10), sell = OpenPosition(3, 10, General.NewPosition_Enum.Sell), other = OpenPosition(3, 11)
         Forms.frmMDI.RadMenuItemDetailedOpenPositions.PerformClick()
         Dim criteria = Forms.frmOpenPositionsReport
         Assert.True(criteria.btnRequestReport.Enabled)
-        ' An emptied list disables the request; picking its first item again enables it.
+        ' An emptied list disables the request; picking Buy enables it.
         criteria.DropDownType.SelectedIndex = -1
         Assert.False(criteria.btnRequestReport.Enabled)
-        criteria.DropDownType.SelectedIndex = 0
+        criteria.DropDownType.SelectedIndex = 1
         Assert.True(criteria.btnRequestReport.Enabled)
+        criteria.DropDownCurrencies.SelectedValue = 10L
         ' What a click on the account in the navigator does while the criteria form is open.
         criteria.ReportDropDownObj.AddUserItemToReportDropDown(3)
         criteria.btnRequestReport.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() ReportHolds(comment)))
+        Assert.False(ReportHolds(sell) OrElse ReportHolds(other))
+        ' The open history asked for the same Buy of the symbol.
+        Forms.frmMDI.RadMenuItemDetailedOpenHistoryReport.PerformClick()
+        Dim history = Forms.frmOpenHistoryReport
+        history.DropDownType.SelectedIndex = 1
+        history.DropDownCurrencies.SelectedValue = 10L
+        history.ReportDropDownObj.AddUserItemToReportDropDown(3)
+        history.btnRequestReport.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() Not history.Visible AndAlso ReportHolds(comment)))
+        Assert.False(ReportHolds(sell) OrElse ReportHolds(other))
     End Sub
 
     <Fact>
@@ -62,6 +73,29 @@ Public Class ReportCriteriaTests
         Dim rows = Function() Forms.FrmReports.dgrdReport.Rows.Select(Function(r) TryCast(r.DataBoundItem, NetOpenPositionsReportItem)).Where(Function(n) n IsNot Nothing AndAlso n.UserId = 4 AndAlso n.PosCurrencyID = 11 AndAlso n.PosType = General.NewPosition_Enum.Buy).ToList()
         Assert.True(ServerFixture.WaitFor(Function() Forms.FrmReports.Visible AndAlso rows().Count > 0))
         Assert.True(rows().Single().OpenAmount >= 4)
+    End Sub
+
+    <Fact>
+    Public Sub ClosedSummaryOfASpecificPeriodListsOnlyTheClosesOfThePeriod()
+        ' A deal of client1's closed today, as frmManualClosePosition sends it.
+        Dim comment = OpenPosition(3, 12), trading = mGeneral._LannoVia.TradingService
+        Dim ticket = Task.Run(Function() trading.GetHistoryAsync(3, Date.MinValue, Date.MaxValue)).Result.Data.Single(Function(h) h.Comment = comment).id
+        Task.Run(Function() trading.ManualClosePositionAsync(New ManualCloseMarketModel With {.ManualMultiCloseMarketForm = New DisposableList(Of MultiManualClose) From {
+            New MultiManualClose With {.OpenTicketId = ticket, .CloseAmount = 2}}})).Wait()
+        ' A click on the account in the navigator asks for its closes of the last day.
+        Dim tree = Forms.frmNavigator.TreeViewAccounts
+        tree.GetType().GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree, {New Windows.Forms.TreeNodeMouseClickEventArgs(tree.GetNodeByName("3"), Windows.Forms.MouseButtons.Left, 1, 0, 0)})
+        Dim grid = Forms.frmClosedSummary.dgrdClosedSummary
+        Assert.True(ServerFixture.WaitFor(Function() grid.Rows.Any(Function(r) CStr(r.Cells(frmClosedSummaryColumns.CurrencyId).Value) = "12")))
+        Forms.frmClosedSummary.RadMenuItemSpecificPeriod.PerformClick()
+        Dim period = Forms.frmSpecificPeriod
+        period.chkFromBeginning.Checked = False
+        period.chkTilNow.Checked = False
+        period.TPTrxFromTime.Value = #1/1/2024#
+        period.TPTrxToTime.Value = #12/31/2024 11:59:59 PM#
+        period.btnRequestReport.PerformClick()
+        Assert.True(ServerFixture.WaitFor(Function() Not period.Visible))
+        Assert.Empty(grid.Rows)
     End Sub
 
     <Fact>
