@@ -414,6 +414,11 @@ Namespace Telerik.WinControls.UI
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public ReadOnly Property DateTimePickerElement As New RadDateTimePickerElement(Me)
+        ''' <summary>A Custom format left empty shows the date and time, where Mono's picker would show nothing.</summary>
+        Public Sub New()
+            Dim dtf = Globalization.CultureInfo.CurrentCulture.DateTimeFormat
+            CustomFormat = dtf.ShortDatePattern & " " & dtf.LongTimePattern
+        End Sub
         ''' <summary>A value outside the range the picker can show (the designer's New Date(0)) is kept as set and shown clamped, until the value changes.</summary>
         Private outside As Date?
         Public Shadows Property Value As Date
