@@ -348,7 +348,7 @@ Partial Module mGeneral
     End Sub
 
     Public Sub CreateNewMarketPosition(model As NewMarketModel, CallerForm As frmMarketTrading, generalCallerForm As Form, PriroVelCallerForm As frmPriroVelBuySellOrders, LegacyViewCallerForm As frmLegacyViewMarketTrading)
-        CallNewMarketPosition(model, CallerForm, generalCallerForm, PriroVelCallerForm, LegacyViewCallerForm)
+        If CallerForm IsNot Nothing Then NewFXMarketOrder(model, CallerForm, generalCallerForm, PriroVelCallerForm, LegacyViewCallerForm) Else CallNewMarketPosition(model, CallerForm, generalCallerForm, PriroVelCallerForm, LegacyViewCallerForm)
     End Sub
 
     Public Sub CreateNewEntryOrder(model As NewEntryOrderModel, CallerForm As frmMarketTrading, PriroVelCallerForm As frmPriroVelBuySellOrders, LegacyViewCallerForm As frmLegacyViewMarketTrading)

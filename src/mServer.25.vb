@@ -232,6 +232,7 @@ Partial Friend Module mServer
                                 errorMessageResult = GetCurrencyName(CStr(model.MultiNewMarketForm.First.PosCurrencyId)) & String.Format(" Position Successfully Taken With {0} Amount.", model.MultiNewMarketForm.First.PosAmount)
                             End If
                             PlaySound(General.Sounds_Enum.AddDeal)
+                            SetNote(CallerForm.lblNote, errorMessageResult, True)
                             If CloseMarketTradingOnSuccess Then
                                 CallerForm.HandleSuccessOpenButton(errorMessageResult)
                             End If

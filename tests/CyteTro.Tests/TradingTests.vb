@@ -51,8 +51,18 @@ Public Class TradingTests
     End Function
 
     <Fact>
-    Public Sub MarketBuyFromTheTicketShowsADealWithItsProfitOrLoss()
-        Dim position = BuyFromTicket(11)
+    Public Sub MarketBuyFromTheTicketShowsADealWithItsProfitOrLossAndTheTicketTakesTheNextOrder()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 11)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        Dim place = ticket.btnBuy.Location
+        ticket.btnBuy.PerformClick()
+        ' The answer shows on the ticket, whose Buy and Sell take the next order, Buy where it was inside its tab.
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any() AndAlso ticket.btnBuy.Enabled AndAlso ticket.btnSellPlace.Enabled))
+        Assert.Equal("Your deal has been placed.", ticket.lblNote.Text)
+        Assert.True(ticket.btnBuy.Visible AndAlso ticket.btnBuy.Location = place AndAlso ticket.btnBuy.Bottom <= ticket.TabEnterMarket.Height)
+        ticket.Close()
+        Dim position = mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First())
         Assert.Equal(General.NewPosition_Enum.Buy, position.PosType)
         Assert.Equal(1D, position.PosOpenAmount)
         ' Bought at the ask, valued at the bid: the spread of one lot (100,000) is a loss shown at once.
