@@ -198,9 +198,10 @@ Public Module Trading
             Case "fshist" : Return New JArray(Clients(q.Users).Select(Function(u) New JObject(Fin(u)) From {{"id", u("id")}, {"createdDate", Now.ToString("s")}, {"totalPnL", Fin(u)("currentPL")}}).Where(Function(x) Api.InRange(q, x)))
             Case "margin" : Return New JArray(Clients(Api.Nums(q.Query("userIds"))).Select(Function(u) Fin(u)).Where(AddressOf InMarginCall))
             Case "reset"
+                ' A reset for a money settlement (tag true) leaves the balance for the program to settle as withdrawal or deposit.
                 For Each id In Api.Nums(q.Query("userIds"))
                     Dim f = Fin(Item("users", id))
-                    If N(f, "balance") <> 0 Then Book(q, id, 5, -N(f, "balance"), "Financial standings reset")
+                    If N(f, "balance") <> 0 AndAlso q.Query("tag").ToLower() <> "true" Then Book(q, id, 5, -N(f, "balance"), "Financial standings reset")
                 Next
                 Api.Reflect(q, New JObject From {{"token", q.Token}, {"tag", q.Query("tag")}}, , q.User("id"))
                 Return Nothing

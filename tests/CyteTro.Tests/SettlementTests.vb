@@ -86,14 +86,16 @@ Public Class SettlementTests
             AccountJobsTests.Answer("Yes")
             Forms.FrmReports.RadMenuItemOpenSettledPositions.PerformClick()
             Assert.True(AccountJobsTests.Until(Function() OpenPositionsHold(" - " & comment)))
-            ' Money settlement: the form's choice, the confirmation, and once the server has reset the
-            ' standings, the standings report and the question whether to go on.
+            ' Money settlement on the balance: the form's choice, the confirmation, and once the server has reset the
+            ' standings, the standings report and the question whether to go on; the balance is withdrawn (or made up) to nothing.
             Forms.FrmReports.RadMenuItemMoneySettlement.PerformClick()
             Assert.True(Forms.frmMoneySettlement.Visible)
             AccountJobsTests.Answer("Yes")
             Forms.frmMoneySettlement.btnSubmit.PerformClick()
-            AccountJobsTests.Answer("No")
-            Assert.True(AccountJobsTests.Until(Function() mGeneral.LastRequestedReport = General.ReportType_Enum.FinancialStandingsReport))
+            AccountJobsTests.Answer("Yes")
+            Dim trading = mGeneral._LannoVia.TradingService
+            Assert.True(AccountJobsTests.Until(Function() Task.Run(Function() trading.GetHistoryAsync(4, Date.MinValue, Date.MaxValue)).Result.Data.Any(Function(h) h.HistoryType = General.History_Enum.Money AndAlso h.Comment.StartsWith("Balance Base Money Settlement ("))))
+            Assert.Equal(0D, Task.Run(Function() trading.GetFinancialStandingsReportAsync(New List(Of Long) From {4}, False, False)).Result.Data.Single().Balance)
         Finally
             mGeneral.isEnableLocalSettlement = flag
         End Try

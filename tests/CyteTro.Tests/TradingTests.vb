@@ -227,11 +227,12 @@ Public Class TradingTests
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
         Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
         ticket.optPendingOrder.IsChecked = True
-        ' A buy limit at the tick (EURUSD's prices go by 5 points) under the ask and a buy stop at the one over it: the prices soon reach one of them.
+        ' A buy limit and a buy stop at the prices the ticket suggests (its "-" on an empty price), a tick under and over the ask: Place takes them, and the prices soon reach one.
         For Each opt In {ticket.optBuyLimit, ticket.optBuyStop}
             opt.IsChecked = True
-            Dim ask = mGeneral.symbolsDic(10).Ask
-            ticket.txtEntryPrice.Text = CStr(If(opt Is ticket.optBuyStop, Math.Ceiling((ask + 0.00001D) / 0.00005D), Math.Floor((ask - 0.00001D) / 0.00005D)) * 0.00005D)
+            ticket.txtEntryPrice.Text = ""
+            JobSteps.Raise(ticket.btnMinusPendingPrice, "OnClick", EventArgs.Empty)
+            Assert.True(ticket.btnSellPlace.Enabled, ticket.txtEntryPrice.Text)
             ticket.btnSellPlace.PerformClick()
             Dim placed = mGeneral.vSelectedUser.OrdersDic.Keys.Except(orders).Count()
             Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OrdersDic.Keys.Except(orders).Count() > placed OrElse mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(deals).Any()))
@@ -256,7 +257,7 @@ Public Class TradingTests
         Dim trade = Forms.FrmTrade.dgrdOpenPositions
         trade.CurrentRow = trade.Rows.First(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
         Forms.FrmTrade.RadMenuItemPlaceExitOrder.PerformClick()
-        ' SL at the tick (EURUSD's prices go by 5 points) under the bid the form shows and TP at the one over it: the prices soon reach one of them.
+        ' SL on a 5-point step under the bid the form shows and TP on the one over it: the prices soon reach one of them.
         Dim exitOrder = Forms.frmExitOrder
         exitOrder.txtSLPrice.Text = CStr(Math.Floor((CDec(exitOrder.lblSLPrice.Text) - 0.00001D) / 0.00005D) * 0.00005D)
         exitOrder.txtTPPrice.Text = CStr(Math.Ceiling((CDec(exitOrder.lblTPPrice.Text) + 0.00001D) / 0.00005D) * 0.00005D)
