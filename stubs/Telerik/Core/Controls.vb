@@ -397,11 +397,8 @@ Namespace Telerik.WinControls.UI
             End Get
             Set(value As Boolean)
                 _showTime = value
-                If value AndAlso owner IsNot Nothing AndAlso owner.Format <> DateTimePickerFormat.Custom AndAlso owner.Format <> DateTimePickerFormat.Time Then
-                    Dim dtf = Globalization.CultureInfo.CurrentCulture.DateTimeFormat
-                    owner.CustomFormat = dtf.ShortDatePattern & " " & dtf.LongTimePattern
-                    owner.Format = DateTimePickerFormat.Custom
-                End If
+                ' The picker's own custom format (the date and time unless the code set another) then shows.
+                If value AndAlso owner IsNot Nothing AndAlso owner.Format <> DateTimePickerFormat.Custom AndAlso owner.Format <> DateTimePickerFormat.Time Then owner.Format = DateTimePickerFormat.Custom
             End Set
         End Property
     End Class
