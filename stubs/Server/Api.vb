@@ -367,13 +367,14 @@ GET F/report/finance/margin/call margin - m"
         Return t
     End Function
 
-    ''' <summary>The journal's action type (apiNameId) of each collection's new, update, delete, copy (or override) and transfer; 0 where it has none.</summary>
+    ''' <summary>The journal's action type (apiNameId) of each collection's new, update, delete, copy (or override) and transfer; 0 where it has none, which is not journalled.</summary>
     Private Const ApiNames As String = "units 1 2 3 currencies 4 5 6 7 8 branches 9 10 11 items 13 14 15 notes 16 copier 17 18 19 20 21 agent 22 23 24 25 26 ccp 27 28 29 30 31 " &
         "cgp 32 33 34 35 dcp 36 37 0 38 39 dgp 40 41 0 42 robo 43 44 45 46 47 users 72 73 74 0 76 mails 82 83 84 settings 93 94 95 falerts 97 98 99 alerts 100 101 102"
 
     Private Sub Journal(q As Q, action As Integer, item As JObject)
         Dim ids = Text.RegularExpressions.Regex.Match(ApiNames, "\b" & q.Coll & " ([\d ]+)").Groups(1).Value.Split({" "c}, StringSplitOptions.RemoveEmptyEntries), i = If(q.Act = "copy", 3, If(q.Act = "move", 4, action - 1))
-        Store.Coll("journal").Add(New JObject From {{"id", Store.NewId()}, {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}, {"apiNameId", If(i < ids.Length, CInt(ids(i)), 0)}, {"journalActionTypeId", action}, {"ipAddress", "127.0.0.1"}, {"affectedName", q.Coll & " " & Store.S(item, Store.Key(q.Coll))}})
+        If i >= ids.Length OrElse ids(i) = "0" Then Return
+        Store.Coll("journal").Add(New JObject From {{"id", Store.NewId()}, {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}, {"apiNameId", CInt(ids(i))}, {"journalActionTypeId", action}, {"ipAddress", "127.0.0.1"}, {"affectedName", q.Coll & " " & Store.S(item, Store.Key(q.Coll))}})
     End Sub
 
     Private Function Reply(q As Q, item As JObject) As JToken

@@ -649,7 +649,7 @@ Public Module Trading
         Dim e As New JObject From {{"id", NewId()}, {"ticketOrderId", If(x("closeTicketId"), If(x("ticketID"), If(x("trxId"), x(Key(q.Coll)))))}, {"userId", x("userId")}, {"amount", amount},
             {"trxLogActionTypeId", action}, {"trxLogTransTypeId", kind}, {"trxSubTypeId", If(x("trxType"), If(x("posType"), x("orderType")))}, {"ipAddress", "127.0.0.1"},
             {"comment", If(x("posComment"), If(x("closeComment"), If(x("trxComment"), If(x("orderComment"), x("comment")))))}, {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")},
-            {"price", price}, {"currencyId", If(x("posCurrencyId"), If(x("currencyId"), x("orderCurrencyId")))}, {"currencyName", x("currencyName")}, {"slPrice", x("orderSLPrice")}, {"tpPrice", x("orderTPPrice")},
+            {"price", price}, {"currencyId", If(x("posCurrencyId"), If(x("currencyId"), x("orderCurrencyId")))}, {"currencyName", If(x("currencyName"), Store.Find("currencies", CLng(N(x, "orderCurrencyId")))?("name"))}, {"slPrice", x("orderSLPrice")}, {"tpPrice", x("orderTPPrice")},
             {"closePrice", x("closePrice")}, {"closeProfit", x("closeProfit")}, {"openPositionId", If(x("openTicketId"), x("posTicketID"))}, {"method", If(x("methodType"), "")}}
         Coll("trx").Add(e)
         Program.Publish("transactions_log_reflection", New JObject From {{"FUNCTION_TOKEN", CInt(Val(q.O("t")))}, {"AFFECTED_ID", e("userId")}, {"success", True}, {"data", Api.Clean(e.DeepClone())}})

@@ -129,20 +129,26 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
-    Public Sub TransactionsReportListsACreditLoanButNotUnderEntry()
+    Public Sub TransactionsReportListsACreditLoanAndUnderEntryAnEntryOrderWithItsSymbol()
         Dim comment = NewLoan()
+        ' An entry order of client1 on EURUSD placed by the dealer from elsewhere.
+        Dim order = "h7 " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("dealer", "dealer1234")("token").ToString()
+        ServerCall("POST", "trading/api/v1/entryOrder", "{""entryOrderCreateForms"":[{""userId"":3,""currencyId"":10,""entryOrderType"":4,""orderAmount"":1,""price"":1.02,""comment"":""" & order & """}]}", token)
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemTransactionsReport, Forms.frmTransactionsReport, "3", General.ReportType_Enum.LiveTransactionsReport)
         Assert.Contains(Forms.FrmReports.dgrdReport.Rows, Function(r) CStr(r.Cells("comment").Value) = comment)
-        ' The type Entry picked (after All) leaves the loan out.
+        ' The type Entry picked (after All) leaves the loan out and lists the entry order, named by its symbol.
         Forms.frmMDI.RadMenuItemTransactionsReport.PerformClick()
         Forms.frmTransactionsReport.DropDownTrxType.SelectedIndex = 1
         Report(Forms.frmMDI.RadMenuItemTransactionsReport, Forms.frmTransactionsReport, "3", General.ReportType_Enum.LiveTransactionsReport)
         Assert.DoesNotContain(Forms.FrmReports.dgrdReport.Rows, Function(r) CStr(r.Cells("comment").Value) = comment)
+        Assert.Equal("EURUSD", Forms.FrmReports.dgrdReport.Rows.Single(Function(r) CStr(r.Cells("comment").Value) = order).Cells("currencyName").Value)
     End Sub
 
     <Fact>
-    Public Sub JournalNamesTheActionTypeOfAnAmountUnitCreated()
+    Public Sub JournalNamesTheActionTypeOfAnAmountUnitCreatedAndOfEveryRow()
+        ' A credit loan, which no journal action type names, made first.
+        NewLoan()
         Forms.frmMDI.btnElementAmountUnits.PerformClick()
         Dim name = "k8" & Date.Now.Ticks Mod 100000
         Forms.frmAmountUnits.txtUnitName.Text = name
@@ -153,6 +159,7 @@ Public Class ReportJobsTests
         Dim id = mGeneral.amountUnitsDic.Values.First(Function(u) u.UnitName = name).UnitId
         Report(Forms.frmMDI.RadMenuItemJournalReport, Forms.frmJournalReport, "1", General.ReportType_Enum.JournalReport)
         Assert.Equal("Create Amount Unit", Forms.FrmReports.dgrdReport.Rows.Single(Function(r) CStr(r.Cells("AffectedName").Value) = "units " & id).Cells("ActionTypeName").Value)
+        Assert.All(Forms.FrmReports.dgrdReport.Rows, Sub(r) Assert.NotEqual("", CStr(r.Cells("ActionTypeName").Value)))
     End Sub
 
     <Fact>

@@ -83,6 +83,35 @@ Public Class RoboTests
     End Sub
 
     <Fact>
+    Public Sub ARequoteTypedAndEndedWithEnterIsAcceptedForItsOwnOrder()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        Dim first = CLng(BuyAndFindPending().Cells(frmPendingPositionsColumns.Id).Value), second = CLng(BuyAndFindPending().Cells(frmPendingPositionsColumns.Id).Value)
+        ' A double-click on the first order's Requested Price cell, the requote typed, Enter, as the keys reach the grid.
+        Dim view = DirectCast(GetType(RadGridView).GetField("View", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Forms.frmChattingScreen.dgrdItems), Windows.Forms.DataGridView)
+        Dim col = Function(name As String) view.Columns.Cast(Of Windows.Forms.DataGridViewColumn).First(Function(c) DirectCast(c.Tag, GridViewColumn).Name = name).Index
+        Dim cell = view.GetCellDisplayRectangle(col(frmPendingPositionsColumns.RequestedPriceString), Enumerable.Range(0, view.RowCount).First(Function(i) CLng(view(col(frmPendingPositionsColumns.Id), i).Value) = first), False)
+        Assert.False(cell.IsEmpty)
+        view.Focus()
+        For Each clicks In {1, 2}
+            Dim e As New Windows.Forms.MouseEventArgs(Windows.Forms.MouseButtons.Left, clicks, cell.X + cell.Width \ 2, cell.Y + cell.Height \ 2, 0)
+            JobSteps.Raise(view, "OnMouseDown", e)
+            JobSteps.Raise(view, "OnMouseUp", e)
+        Next
+        Assert.True(WaitFor(Function() view.EditingControl IsNot Nothing))
+        view.EditingControl.Text = "1.07777"
+        Dim enter = Windows.Forms.Message.Create(view.EditingControl.Handle, &H100, New IntPtr(Windows.Forms.Keys.Enter), IntPtr.Zero)
+        view.EditingControl.PreProcessMessage(enter)
+        Forms.frmChattingScreen.btnAccept.PerformClick()
+        AssertHandled(first)
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        Assert.Equal(1.07777D, mGeneral.vSelectedUser.OpenPositionsDic(mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Single()).PosPrice)
+        ' The other order still waits; rejected, it leaves.
+        Forms.frmChattingScreen.dgrdItems.CurrentRow = Forms.frmChattingScreen.dgrdItems.Rows.Single(Function(r) CLng(r.Cells(frmPendingPositionsColumns.Id).Value) = second)
+        Forms.frmChattingScreen.btnReject.PerformClick()
+        AssertHandled(second)
+    End Sub
+
+    <Fact>
     Public Sub RejectDropsTheOrderAndOpensNoDeal()
         Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
         Dim row = BuyAndFindPending()

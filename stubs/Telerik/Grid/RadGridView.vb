@@ -9,6 +9,12 @@ Namespace Telerik.WinControls.UI
         Public Sub New()
             DoubleBuffered = True
         End Sub
+        ''' <summary>Enter that ends an edit leaves the current row where it is.</summary>
+        Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+            If keyData <> Keys.Enter OrElse Not IsCurrentCellInEditMode Then Return MyBase.ProcessDialogKey(keyData)
+            EndEdit()
+            Return True
+        End Function
     End Class
 
     ''' <summary>Lists the columns shown in the chooser; unticking one hides it.</summary>
