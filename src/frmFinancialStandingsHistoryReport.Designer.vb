@@ -143,6 +143,7 @@ Partial Class frmFinancialStandingsHistoryReport
         'chkTilNow
         '
         Me.chkTilNow.Location = New System.Drawing.Point(212, 108)
+        Me.chkTilNow.Size = New System.Drawing.Size(190, 22)
         Me.chkTilNow.Text = "Till Now"
         Me.chkTilNow.Name = "chkTilNow"
         Me.chkTilNow.ThemeName = "ControlDefault"
@@ -150,6 +151,7 @@ Partial Class frmFinancialStandingsHistoryReport
         'chkFromBeginning
         '
         Me.chkFromBeginning.Location = New System.Drawing.Point(12, 108)
+        Me.chkFromBeginning.Size = New System.Drawing.Size(190, 22)
         Me.chkFromBeginning.Text = "From Beginning"
         Me.chkFromBeginning.Name = "chkFromBeginning"
         Me.chkFromBeginning.ThemeName = "ControlDefault"
