@@ -18,11 +18,11 @@ Public Class CurrenciesMultiEditTests
         If Not Forms.frmClientsPolicies.Visible Then Forms.frmClientsPolicies = Nothing
     End Sub
 
-    Private Shared Function ViewOf(grid As RadGridView) As DataGridView
+    Friend Shared Function ViewOf(grid As RadGridView) As DataGridView
         Return DirectCast(GetType(RadGridView).GetField("View", Hidden).GetValue(grid), DataGridView)
     End Function
 
-    Private Shared Function ColumnOf(view As DataGridView, name As String) As Integer
+    Friend Shared Function ColumnOf(view As DataGridView, name As String) As Integer
         Return view.Columns.Cast(Of DataGridViewColumn).First(Function(c) DirectCast(c.Tag, GridViewColumn).Name = name).Index
     End Function
 

@@ -87,8 +87,8 @@ Public Class RoboTests
         Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
         Dim first = CLng(BuyAndFindPending().Cells(frmPendingPositionsColumns.Id).Value), second = CLng(BuyAndFindPending().Cells(frmPendingPositionsColumns.Id).Value)
         ' A double-click on the first order's Requested Price cell, the requote typed, Enter, as the keys reach the grid.
-        Dim view = DirectCast(GetType(RadGridView).GetField("View", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Forms.frmChattingScreen.dgrdItems), Windows.Forms.DataGridView)
-        Dim col = Function(name As String) view.Columns.Cast(Of Windows.Forms.DataGridViewColumn).First(Function(c) DirectCast(c.Tag, GridViewColumn).Name = name).Index
+        Dim view = CurrenciesMultiEditTests.ViewOf(Forms.frmChattingScreen.dgrdItems)
+        Dim col = Function(name As String) CurrenciesMultiEditTests.ColumnOf(view, name)
         Dim cell = view.GetCellDisplayRectangle(col(frmPendingPositionsColumns.RequestedPriceString), Enumerable.Range(0, view.RowCount).First(Function(i) CLng(view(col(frmPendingPositionsColumns.Id), i).Value) = first), False)
         Assert.False(cell.IsEmpty)
         view.Focus()

@@ -277,7 +277,7 @@ Public Class SessionJobsTests
                 Raise(pick.lblForgotPassword, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(pick.lblForgotPassword.Links(0)))
                 pick.txtSearch.Text = broker.Substring(0, 3)
                 listed = pick.dgrdServers.Rows.Count
-                Dim view = DirectCast(GetType(Telerik.WinControls.UI.RadGridView).GetField("View", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(pick.dgrdServers), DataGridView)
+                Dim view = CurrenciesMultiEditTests.ViewOf(pick.dgrdServers)
                 ServerFixture.WaitFor(Function() view.RowCount > 0)
                 Raise(view, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
             End Sub)
