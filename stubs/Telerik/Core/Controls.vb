@@ -131,8 +131,38 @@ Namespace Telerik.WinControls.UI
         Private Sub SupportInit() Implements ISupportInitialize.BeginInit, ISupportInitialize.EndInit
         End Sub
         Public Property ShowClearButton As Boolean
+        Private hint As String
+        ''' <summary>Drawn in grey while the box is empty (and, unless ShowNullText, not focused); Text stays empty.</summary>
         Public Property NullText As String
+            Get
+                Return hint
+            End Get
+            Set(value As String)
+                hint = value
+                Invalidate()
+            End Set
+        End Property
         Public Property ShowNullText As Boolean
+        ''' <summary>A TextBox raises no OnPaint: the hint is drawn over the box after it paints itself.</summary>
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            MyBase.WndProc(m)
+            If m.Msg <> &HF OrElse TextLength > 0 OrElse String.IsNullOrEmpty(hint) OrElse (Focused AndAlso Not ShowNullText) Then Return
+            Using g = CreateGraphics()
+                TextRenderer.DrawText(g, hint, Font, ClientRectangle, SystemColors.GrayText, BackColor, TextFormatFlags.TextBoxControl)
+            End Using
+        End Sub
+        Protected Overrides Sub OnTextChanged(e As EventArgs)
+            MyBase.OnTextChanged(e)
+            Invalidate()
+        End Sub
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e)
+            Invalidate()
+        End Sub
+        Protected Overrides Sub OnLostFocus(e As EventArgs)
+            MyBase.OnLostFocus(e)
+            Invalidate()
+        End Sub
     End Class
 
     Partial Public Class RadCheckBox
