@@ -397,6 +397,8 @@ GET F/report/finance/margin/call margin - m"
             Store.Coll(q.Coll).Add(x)
             Journal(q, 1, x)
             Reflect(q, x)
+            ' A sign-up's deposit is booked as the new account's opening deposit, as the seeded clients have theirs.
+            If q.O("pub") <> "" AndAlso Store.N(x, "deposit") > 0 Then Trading.Book(q, CLng(x("id")), 1, Store.N(x, "deposit"), "Opening deposit")
             last = x
         Next
         Return Reply(q, last)

@@ -163,7 +163,7 @@ Public Class WorkspaceTests
         Assert.Equal("Demo Account Has Been Created Successfully, Please Check Your Email To Verify Your Account.", verify.lblNote.Text)
         Assert.Equal(user & "@localhost.test", verify.txtEmail.Text)
         ' The token the sign-up issued to the user, read from the user's record that a login gives back; another one is refused.
-        Dim token = LogInElsewhere(user, "dee12345")("verifyToken").ToString()
+        Dim session = LogInElsewhere(user, "dee12345"), token = session("verifyToken").ToString()
         verify.txtToken.Text = If(token = "123456", "654321", "123456")
         verify.btnVerify.PerformClick()
         Assert.True(ServerFixture.WaitFor(Function() verify.lblNote.Text = "Invalid token." AndAlso verify.btnVerify.Enabled))
@@ -175,6 +175,11 @@ Public Class WorkspaceTests
         Assert.True(Forms.frmLogin.Visible)
         Assert.False(demo.Visible)
         If verify.Visible Then verify.Close()
+        ' The new user (its terms accepted at the server, as NewClient does) has the deposit it signed up with as its balance.
+        ServerCall("PUT", "admin/api/v1/user/acceptTerms", "", session("token").ToString())
+        Assert.True(LogIn(user, "dee12345", CLng(session("id"))))
+        Assert.True(ServerFixture.WaitFor(Function() mGeneral.vSelectedUser?.UserId = CLng(session("id")) AndAlso mGeneral.vSelectedUser.FinancialStandings IsNot Nothing))
+        Assert.Equal(1000D, mGeneral.vSelectedUser.FinancialStandings.Balance)
         LogInRoot()
     End Sub
 
