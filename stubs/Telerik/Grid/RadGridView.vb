@@ -613,7 +613,11 @@ Namespace Telerik.WinControls.UI
                 If cell.HasStyle Then
                     If cell.Style.ForeColor <> Color.Empty Then e.CellStyle.ForeColor = cell.Style.ForeColor
                     If cell.Style.BackColor <> Color.Empty Then e.CellStyle.BackColor = cell.Style.BackColor
-                    If cell.Style.Font IsNot Nothing Then e.CellStyle.Font = cell.Style.Font
+                    If cell.Style.Font IsNot Nothing Then
+                        e.CellStyle.Font = cell.Style.Font
+                        ' Mono draws no text in a cell lower than its font: the row grows to hold it, never shrinks.
+                        If View.Rows(e.RowIndex).Height < cell.Style.Font.Height + 8 Then View.Rows(e.RowIndex).Height = cell.Style.Font.Height + 8
+                    End If
                 End If
             End If
         End Sub
