@@ -125,7 +125,7 @@ Public Class AccountsTreeViewDropDown
         End If
     End Sub
 
-    Private Sub TreeViewAccounts_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewAccounts.KeyUp
+    Private Sub TreeViewAccounts_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewAccounts.PreviewKeyDown
         If e.KeyCode = Keys.Up Then
             ' Pressing Up on the first root node returns focus to the filter box, mirroring Down
             ' from the filter box into the tree.
@@ -336,19 +336,20 @@ Public Class AccountsTreeViewDropDown
                                                                            Me.TreeViewAccounts.UseWaitCursor = True
                                                                            Me.TreeViewAccounts.Nodes.Clear()
                                                                            Me.txtFilter.Enabled = False
-                                                                       End Sub)
-                               Me.TreeViewAccounts.BeginUpdate()
-                               For Each _User As User In mGeneral.usersDictionary.Values
-                                   ' Only clients and offices are added, although the parents they
-                                   ' need are added on demand.
-                                   If _User.UserTypeId = General.UsersTypes_Enum.Client Or _User.UserTypeId = General.UsersTypes_Enum.Office Then
-                                       FillUserIntoTree(_User)
-                                   End If
-                               Next
-                               Extensions.InvokeIfRequired(callerForm, Sub()
-                                                                           Me.TreeViewAccounts.EndUpdate()
-                                                                           Me.TreeViewAccounts.UseWaitCursor = False
-                                                                           Me.txtFilter.Enabled = True
+                                                                           Me.TreeViewAccounts.BeginUpdate()
+                                                                           Try
+                                                                               For Each _User As User In mGeneral.usersDictionary.Values
+                                                                                   ' Only clients and offices are added, although the parents they
+                                                                                   ' need are added on demand.
+                                                                                   If _User.UserTypeId = General.UsersTypes_Enum.Client Or _User.UserTypeId = General.UsersTypes_Enum.Office Then
+                                                                                       FillUserIntoTree(_User)
+                                                                                   End If
+                                                                               Next
+                                                                           Finally
+                                                                               Me.TreeViewAccounts.EndUpdate()
+                                                                               Me.TreeViewAccounts.UseWaitCursor = False
+                                                                               Me.txtFilter.Enabled = True
+                                                                           End Try
                                                                        End Sub)
                            End Sub)
 
@@ -386,7 +387,12 @@ Public Class AccountsTreeViewDropDown
             Case General.DistributionType_Enum.EquityDistribution
                 Dim _usersIds As List(Of Int64) = New List(Of Int64)
                 _usersIds = Me.clientsDic.Select(Function(x) x.Value.Id).ToList
-                Dim _usersStandings As MultiRows(Of FinancialStandingsReportItem) = Await mGeneral._LannoVia.TradingService.GetFinancialStandingsReportAsync(_usersIds, True, False)
+                Dim _usersStandings As MultiRows(Of FinancialStandingsReportItem) = Nothing
+                Try
+                    _usersStandings = Await mGeneral._LannoVia.TradingService.GetFinancialStandingsReportAsync(_usersIds, True, False)
+                Catch ex As Exception
+                    mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}", General.LogType_Enum._Error, ex)
+                End Try
                 If _usersStandings IsNot Nothing AndAlso _usersStandings.Success AndAlso _usersStandings.Data IsNot Nothing Then
                     ' Only positive equity of clients still ticked counts toward the total. For
                     ' example, equities 600, 400 and -50 on an amount of 1000 give 600 and 400,
