@@ -334,11 +334,11 @@ Public Class MyIntegersZeroToHundredDropDown
         Get
             If TypeOf (OwnerElement) Is GridCellElement Then
                 Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
-                If Not IsNumeric(theElement.Text) Then
+                If Not IsNumeric(theElement.Text) OrElse CDbl(theElement.Text) <= Integer.MinValue - 0.5 OrElse CDbl(theElement.Text) >= Integer.MaxValue + 0.5 Then
                     Return 0
                 Else
                     ' CInt rounds half to even, so a typed 12.5 returns "12" and 13.5 returns
-                    ' "14". Text outside the Integer range throws OverflowException.
+                    ' "14". Text outside the Integer range returns 0 above.
                     Return CStr(CInt(theElement.Text))
                 End If
             Else
