@@ -21,10 +21,10 @@ Public Class CartVisualItem
 
     Private selectedCurrency As Currency
     ''' <summary>
-    ''' Holds the last scaled price written into priceElement.Text, so the handler can tell its own
-    ''' write apart from a new ask.
+    ''' Holds the last scaled price written into priceElement.Text.
     ''' </summary>
     Dim lastPrice As Decimal
+    Private writingPrice As Boolean
 
     Private myData As OrderItem
 
@@ -175,6 +175,9 @@ Public Class CartVisualItem
                 ' Binds the element's Text to the currency's AskString, so every ask update raises
                 ' TextChanged.
                 MapPricesLabels(priceElement, selectedCurrency, "AskString")
+            Else
+                selectedCurrency = Nothing
+                MapPricesLabels(priceElement, Nothing, "AskString")
             End If
         Catch ex As Exception
 
@@ -215,14 +218,19 @@ Public Class CartVisualItem
             Exit Sub
         End If
 
-        ' Writing Text below raises this handler again. That pass sees the value already equal to
-        ' lastPrice and stops here instead of multiplying by the weight a second time.
-        If CDec(priceElement.Text) = lastPrice Then
+        ' Writing Text below raises this handler again. That pass sees writingPrice set and stops
+        ' here instead of multiplying by the weight a second time.
+        If writingPrice Then
             Exit Sub
         End If
 
         lastPrice = selectedCurrency.FormatPriceDigits(CDec(priceElement.Text) * CDec(priceElement.Tag))
-        priceElement.Text = lastPrice
+        writingPrice = True
+        Try
+            priceElement.Text = lastPrice
+        Finally
+            writingPrice = False
+        End Try
 
         If myData IsNot Nothing Then
             myData.Price = lastPrice
