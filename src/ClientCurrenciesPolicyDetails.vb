@@ -328,7 +328,7 @@ Public Class ClientCurrenciesPolicyDetails
             Return _maximumValueString
         End Get
         Set(value As String)
-            If (value <> _maximumValueString) Then
+            If (Not String.Equals(value, _maximumValueString)) Then
                 ' Text that is not numeric, or is below zero, means no limit: the screen shows the
                 ' NoLimitation text and MaximumValue becomes -1. For example, "abc" or "-5" gives
                 ' -1, and "250.5" gives the text "250.5" and the value 250.5.
@@ -370,7 +370,7 @@ Public Class ClientCurrenciesPolicyDetails
             Return _percentageString
         End Get
         Set(value As String)
-            If (value <> _percentageString) Then
+            If (Not String.Equals(value, _percentageString)) Then
                 ' Same rule as MaximumValueString: text that is not numeric, or is negative, shows
                 ' the Disabled text and sets Percentage to -1. For example, "12" gives 12, and ""
                 ' gives -1.
