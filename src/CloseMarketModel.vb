@@ -25,9 +25,8 @@ Public Class CloseMarketModel
     Protected Sub Dispose(disposing As Boolean)
         If Not _disposed Then
             If disposing Then
-                ' There is no null check, so MultiCloseMarket must be assigned before Dispose is
-                ' called.
-                MultiCloseMarket.Dispose()
+                ' MultiCloseMarket may be unassigned, so it is only disposed when present.
+                MultiCloseMarket?.Dispose()
             End If
 
             ' Note: free unmanaged resources here, this shouldn't be a problem since we are not doing any unmanaged allocations itself.
