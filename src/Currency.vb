@@ -18,15 +18,19 @@ Public Class Currency
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     ''' <summary>
-    ''' Exceptions thrown by a handler are swallowed here. A failing handler also stops any handlers
+    ''' Exceptions thrown by a handler are logged here. A failing handler does not stop the handlers
     ''' after it from being called.
     ''' </summary>
     Private Sub NotifyPropertyChanged(info As String)
-        Try
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(info))
-        Catch ex As Exception
-
-        End Try
+        Dim handlers As PropertyChangedEventHandler = PropertyChangedEvent
+        If handlers Is Nothing Then Exit Sub
+        For Each handler As PropertyChangedEventHandler In handlers.GetInvocationList()
+            Try
+                handler(Me, New PropertyChangedEventArgs(info))
+            Catch ex As Exception
+                AddLog($"Error in {System.Reflection.MethodBase.GetCurrentMethod().Name}: {ex.Message}", General.LogType_Enum._Error, ex)
+            End Try
+        Next
     End Sub
 
 #Region "Properties"
