@@ -94,7 +94,7 @@ Public Class DealerCurrenciesTreeViewDropDown
         End If
     End Sub
 
-    Private Sub TreeViewDealerCurrenciesPolicies_KeyUp(ByVal sender As Object, e As KeyEventArgs) Handles TreeViewDealerCurrenciesPolicies.KeyUp
+    Private Sub TreeViewDealerCurrenciesPolicies_PreviewKeyDown(ByVal sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewDealerCurrenciesPolicies.PreviewKeyDown
         ' Up on the first root node moves focus back to the filter box.
         If e.KeyCode = Keys.Up AndAlso TreeViewDealerCurrenciesPolicies.SelectedNode IsNot Nothing AndAlso TreeViewDealerCurrenciesPolicies.SelectedNode.Parent Is Nothing AndAlso TreeViewDealerCurrenciesPolicies.SelectedNode.Index = 0 Then
             txtFilter.Focus()
