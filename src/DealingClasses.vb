@@ -57,11 +57,9 @@ Public Class PendingPositionItem : Implements IDisposable, INotifyPropertyChange
         End Get
         Set(ByVal value As Date?)
             _RequestDate = value
-            ' Only a non-null date raises RequestDateString, and RequestDate itself is never
-            ' raised. Assigning Nothing raises no event.
-            If _RequestDate.HasValue Then
-                NotifyPropertyChanged("RequestDateString")
-            End If
+            ' RequestDate and RequestDateString are raised on every assignment, including Nothing.
+            NotifyPropertyChanged("RequestDate")
+            NotifyPropertyChanged("RequestDateString")
         End Set
     End Property
     Dim _Comment As String
@@ -89,6 +87,9 @@ Public Class PendingPositionItem : Implements IDisposable, INotifyPropertyChange
                 ' and ProfitString. It is refreshed only when the id actually changes.
                 _currency = GetCurrencyById(_CurrencyId)
                 NotifyPropertyChanged("CurrencyId")
+                NotifyPropertyChanged("OpenAmount")
+                NotifyPropertyChanged("RequestedPriceString")
+                NotifyPropertyChanged("ProfitString")
             End If
         End Set
     End Property
@@ -146,9 +147,10 @@ Public Class PendingPositionItem : Implements IDisposable, INotifyPropertyChange
         Set(ByVal value As Decimal)
             If value <> _Amount Then
                 _Amount = value
-                ' Only the derived OpenAmount is raised; bindings to Amount itself receive no
-                ' event.
+                ' Amount and the derived OpenAmount and ProfitString are raised.
+                NotifyPropertyChanged("Amount")
                 NotifyPropertyChanged("OpenAmount")
+                NotifyPropertyChanged("ProfitString")
             End If
         End Set
     End Property
@@ -162,6 +164,7 @@ Public Class PendingPositionItem : Implements IDisposable, INotifyPropertyChange
                 _ClosedAmount = value
                 ' OpenAmount shows Amount minus ClosedAmount, so either change refreshes it.
                 NotifyPropertyChanged("OpenAmount")
+                NotifyPropertyChanged("ProfitString")
             End If
         End Set
     End Property
@@ -251,7 +254,9 @@ Public Class PendingPositionItem : Implements IDisposable, INotifyPropertyChange
                 ' if it should differ.
                 Me.RequestedPriceString = _RequestedPrice
                 ' OpenAmount shows the price in Manual mode, so it must be refreshed with it.
+                NotifyPropertyChanged("RequestedPrice")
                 NotifyPropertyChanged("OpenAmount")
+                NotifyPropertyChanged("ProfitString")
             End If
         End Set
     End Property
@@ -262,8 +267,9 @@ Public Class PendingPositionItem : Implements IDisposable, INotifyPropertyChange
         End Get
         Set(value As Decimal)
             If value <> _OpenPositionPrice Then
-                ' No event is raised. This price is read only when ProfitString recomputes P&L.
+                ' This price is read only when ProfitString recomputes P&L, so ProfitString is raised.
                 _OpenPositionPrice = value
+                NotifyPropertyChanged("ProfitString")
             End If
         End Set
     End Property
