@@ -312,7 +312,6 @@ Public Class FrmGaldaRixManager
 
     Private Sub btnUpdate_Click(sender As Object, e As EventArgs) Handles btnUpdate.Click
         Try
-            FreezeUnFreezeControls(True)
             If GaldaRixPageView.SelectedPage Is ItemsPageViewPage Then
                 If dgrdItems.SelectedRows.Count > 0 Then
                     Dim ItemId As Long = 0
@@ -329,6 +328,7 @@ Public Class FrmGaldaRixManager
                         Next
 
                         ' The update model carries a list, so the single item is wrapped in it.
+                        FreezeUnFreezeControls(True)
                         mServer.RequestUpdateGaldaRixItem(New UpdateSouqItemModel With {.UpdateSoukItemForms = New DisposableList(Of SouqItemForm) From {
                                                         New SouqItemForm With {.Id = ItemId,
                                                         .CurrencyId = CLng(DropDownCurrencies.SelectedValue),
@@ -354,6 +354,7 @@ Public Class FrmGaldaRixManager
                 If mGeneral.souqBranchesDic.ContainsKey(BranchesId) AndAlso mGeneral.Message(
                         String.Format("{0} {1} {2} ?", My.Resources.GeneralStrings.DoYouWantToUpdate, My.Resources.GeneralStrings.Branch, mGeneral.souqBranchesDic.Item(BranchesId).Name), String.Format("{0} {1}", My.Resources.GeneralStrings.Branch, mGeneral.souqBranchesDic.Item(BranchesId).Name), MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Question) = DialogResult.Yes Then
 
+                    FreezeUnFreezeControls(True)
                     mServer.RequestUpdateGaldaRixBranch(New UpdateSouqBranchModel With {.UpdateBranchForms = New DisposableList(Of SouqBranchForm) From {
                             New SouqBranchForm With {.Id = BranchesId, .Name = txtBranchName.Text.Trim, .Address = txtAddress.Text.Trim}}}, Me)
                 End If
