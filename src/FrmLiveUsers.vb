@@ -75,7 +75,7 @@ Public Class FrmLiveUsers
     Private Sub dgrdLiveUsers_CellDoubleClick(sender As Object, e As Telerik.WinControls.UI.GridViewCellEventArgs) Handles dgrdLiveUsers.CellDoubleClick
         ' The header row has index -1, so double-clicking a header opens nothing.
         If e.RowIndex > -1 Then
-            Dim lUserId As Long = e.Row.Cells(frmLiveTransactionsColumns.userId).Value
+            Dim lUserId As Long = e.Row.Cells(frmLiveUsersColumns.UserId).Value
             SelectUser(lUserId, False, False, Me)
         End If
     End Sub
