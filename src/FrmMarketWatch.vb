@@ -75,7 +75,9 @@ Public Class FrmMarketWatch
     End Sub
     Sub SetCompanyLogo()
         If System.IO.File.Exists(loginLogoPath) Then
-            Me.PictureBoxCompany.BackgroundImage = System.Drawing.Image.FromFile(generalMediaPath2)
+            Using fileImage As System.Drawing.Image = System.Drawing.Image.FromFile(loginLogoPath)
+                Me.PictureBoxCompany.BackgroundImage = New System.Drawing.Bitmap(fileImage)
+            End Using
         End If
         Me.radLabelCompanyName.Text = SelectedBroker.CompanyName
     End Sub
@@ -156,6 +158,7 @@ Public Class FrmMarketWatch
     End Function
 
     Private Sub MoveRows(dragGrid As RadGridView, dragRow As GridViewRowInfo, index As Integer)
+        Dim updateEnded As Boolean = False
         Try
             dragGrid.BeginUpdate()
             Dim hostRow = TryCast(dragRow, GridViewRowInfo)
@@ -201,6 +204,7 @@ Public Class FrmMarketWatch
             ' The update is ended before rows are selected, so the selection applies to the
             ' rebuilt rows.
             dragGrid.EndUpdate(True)
+            updateEnded = True
 
             hostRow.IsCurrent = True
             hostRow.IsSelected = True
@@ -210,6 +214,11 @@ Public Class FrmMarketWatch
                 newRow.IsCurrent = True
             End If
         Catch exp As Exception
+            AddLog(String.Format("Error in {0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & exp.Message, LogType_Enum._Error, exp)
+        Finally
+            If Not updateEnded Then
+                dragGrid.EndUpdate(True)
+            End If
         End Try
     End Sub
 
@@ -273,8 +282,8 @@ Public Class FrmMarketWatch
     End Sub
     ''' <summary>
     ''' Telerik reuses cell elements while scrolling, so every cell that gets no price colour has
-    ''' its local fill, gradient and back colour reset; otherwise one instrument's colour would show
-    ''' up on another row.
+    ''' its local fill, gradient, back and fore colour reset; otherwise one instrument's colour would
+    ''' show up on another row.
     ''' </summary>
     Sub CellFormatting(sender As Object, e As Telerik.WinControls.UI.CellFormattingEventArgs)
         ' Formatting is skipped while the system is finalizing.
@@ -318,6 +327,7 @@ Public Class FrmMarketWatch
                         e.CellElement.ResetValue(LightVisualElement.DrawFillProperty, ValueResetFlags.Local)
                         e.CellElement.ResetValue(LightVisualElement.GradientStyleProperty, ValueResetFlags.Local)
                         e.CellElement.ResetValue(VisualElement.BackColorProperty, ValueResetFlags.Local)
+                        e.CellElement.ResetValue(VisualElement.ForeColorProperty, ValueResetFlags.Local)
                     End If
                 ElseIf e.ColumnIndex = dgrdSymbols.Columns(frmMarketWatchColumns.Ask).Index Then
                     If _currency.LastAsk > 0 Then
@@ -340,11 +350,13 @@ Public Class FrmMarketWatch
                         e.CellElement.ResetValue(LightVisualElement.DrawFillProperty, ValueResetFlags.Local)
                         e.CellElement.ResetValue(LightVisualElement.GradientStyleProperty, ValueResetFlags.Local)
                         e.CellElement.ResetValue(VisualElement.BackColorProperty, ValueResetFlags.Local)
+                        e.CellElement.ResetValue(VisualElement.ForeColorProperty, ValueResetFlags.Local)
                     End If
                 Else
                     e.CellElement.ResetValue(LightVisualElement.DrawFillProperty, ValueResetFlags.Local)
                     e.CellElement.ResetValue(LightVisualElement.GradientStyleProperty, ValueResetFlags.Local)
                     e.CellElement.ResetValue(VisualElement.BackColorProperty, ValueResetFlags.Local)
+                    e.CellElement.ResetValue(VisualElement.ForeColorProperty, ValueResetFlags.Local)
                 End If
 
                 _currency = Nothing
@@ -356,6 +368,7 @@ Public Class FrmMarketWatch
             e.CellElement.ResetValue(LightVisualElement.DrawFillProperty, ValueResetFlags.Local)
             e.CellElement.ResetValue(LightVisualElement.GradientStyleProperty, ValueResetFlags.Local)
             e.CellElement.ResetValue(VisualElement.BackColorProperty, ValueResetFlags.Local)
+            e.CellElement.ResetValue(VisualElement.ForeColorProperty, ValueResetFlags.Local)
         End If
     End Sub
 
