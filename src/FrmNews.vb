@@ -11,6 +11,10 @@ Public Class FrmNews
     ''' </summary>
     Public LastNewTime As String = ""
 
+    Private ReadOnly NewsFetchLock As New Object()
+    Private NewsProviderVersion As Integer = 0
+    Private NewsFetchedVersion As Integer = 0
+
 
     Public Sub New()
 
@@ -71,7 +75,7 @@ Public Class FrmNews
                 Return
             End If
             Dim request As HttpWebRequest = WebRequest.Create(url)
-            Dim response As HttpWebResponse = request.GetResponse()
+            Using response As HttpWebResponse = request.GetResponse()
             If response.StatusCode = HttpStatusCode.OK Then
                 Dim receiveStream As Stream = response.GetResponseStream()
                 Dim readStream As New StreamReader(receiveStream)
@@ -106,8 +110,6 @@ Public Class FrmNews
 
                     Exited = True
                     Return
-                Else
-                    LastNewTime = newdate
                 End If
 
                 For Each XmlNewsNode As XmlNode In MyNewsNodes
@@ -149,8 +151,10 @@ Public Class FrmNews
                     End If
 
                 Next
+                LastNewTime = newdate
 
             End If
+            End Using
         Catch ex As Exception
         End Try
 
@@ -175,12 +179,9 @@ Public Class FrmNews
     End Sub
 
     Private Sub DropDownNewsProvider_SelectedIndexChanged(sender As Object, e As Telerik.WinControls.UI.Data.PositionChangedEventArgs) Handles DropDownNewsProvider.SelectedIndexChanged
-        ' The cache and LastNewTime are cleared so the new provider's list replaces the old one.
+        ' The next fetch clears the cache and LastNewTime so the new provider's list replaces the old one.
         systemSettings.vSelectedNewsProviderIndex = Me.DropDownNewsProvider.SelectedIndex
-        If NewsDic IsNot Nothing Then
-            NewsDic.Clear()
-        End If
-        LastNewTime = String.Empty
+        NewsProviderVersion += 1
 
         CallRefreshNews()
     End Sub
@@ -192,17 +193,31 @@ Public Class FrmNews
                 Return
             End If
             'Call RefreshNews as a Sub to improve performance by an asynchronous call through threading
+            Dim CurrentProviderURL As String = ""
+            Dim CurrentProviderTitle As String = ""
+            If DropDownNewsProvider.SelectedItem IsNot Nothing Then
+                CurrentProviderURL = CStr(DropDownNewsProvider.SelectedItem.Tag)
+                CurrentProviderTitle = CStr(DropDownNewsProvider.SelectedItem.Text)
+            End If
+            Dim ProviderVersion As Integer = NewsProviderVersion
             Dim t As Thread = New Thread(
                 Sub()
 
                     Dim Exited As Boolean
-                    Dim CurrentProviderURL As String = ""
-                    Dim CurrentProviderTitle As String = ""
-                    If DropDownNewsProvider.SelectedItem IsNot Nothing Then
-                        CurrentProviderURL = CStr(DropDownNewsProvider.SelectedItem.Tag)
-                        CurrentProviderTitle = CStr(DropDownNewsProvider.SelectedItem.Text)
-                    End If
-                    RefreshNewsAccordingToItem(CurrentProviderURL, CurrentProviderTitle, Exited)
+                    SyncLock NewsFetchLock
+                        If ProviderVersion < NewsFetchedVersion Then
+                            Exited = True
+                        Else
+                            If ProviderVersion > NewsFetchedVersion Then
+                                If NewsDic IsNot Nothing Then
+                                    NewsDic.Clear()
+                                End If
+                                LastNewTime = String.Empty
+                                NewsFetchedVersion = ProviderVersion
+                            End If
+                            RefreshNewsAccordingToItem(CurrentProviderURL, CurrentProviderTitle, Exited)
+                        End If
+                    End SyncLock
                     ' Grid binding runs on the main form's thread (the grid has no handle while the
                     ' panel is hidden) and is skipped when the fetch reported Exited.
                     Application.OpenForms("frmMDI").InvokeIfRequired(
@@ -222,8 +237,8 @@ Public Class FrmNews
 
     End Sub
     ''' <summary>
-    ''' Fires every 60000 ms, which is one minute. Each tick starts its own thread and does not wait
-    ''' for earlier fetches.
+    ''' Fires every 60000 ms, which is one minute. Each tick starts its own thread; the threads
+    ''' fetch one at a time under NewsFetchLock.
     ''' </summary>
     Private Sub RefreshTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshTimer.Tick
         Try
