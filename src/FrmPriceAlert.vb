@@ -586,6 +586,8 @@ Public Class FrmPriceAlert
 
         ApplyAlertTypeUIEffects()
 
+        ValidateData()
+
     End Sub
 
     Private Sub optFrequentAlert_ToggleStateChanged(sender As Object, args As StateChangedEventArgs) Handles optFrequentAlert.ToggleStateChanged
