@@ -10,6 +10,7 @@ Partial Public Class FrmReports
     Inherits Telerik.WinControls.UI.RadForm
 
 #Region "Fields"
+    Private summaryFont As Font
 #End Region
 #Region "Settlement"
     Private Sub RadMenuItemCloseAllAsExpiry_Click(sender As Object, e As EventArgs) Handles RadMenuItemCloseAllAsExpiry.Click
@@ -62,8 +63,10 @@ Partial Public Class FrmReports
             Dim fontStyle As FontStyle
             fontStyle = FontStyle.Regular
             fontStyle = fontStyle Or FontStyle.Bold
-            Dim font As Font = New Font(dgrdReport.Font.Name, dgrdReport.Font.Size, fontStyle)
-            e.CellElement.Font = font
+            If summaryFont Is Nothing OrElse summaryFont.Name <> dgrdReport.Font.Name OrElse summaryFont.Size <> dgrdReport.Font.Size Then
+                summaryFont = New Font(dgrdReport.Font.Name, dgrdReport.Font.Size, fontStyle)
+            End If
+            e.CellElement.Font = summaryFont
         End If
     End Sub
     Private Sub dgrdReport_KeyDown(sender As Object, e As KeyEventArgs) Handles dgrdReport.KeyDown
