@@ -67,7 +67,7 @@ Partial Public Class FrmReports
                                Select position).ToDictionary(Function(p) p.Key, Function(p) p.Value)
                 returnMessage = Await mGeneral.CloseAllByHedge(filter1, filter2, "", Nothing, Me)
                 If returnMessage = "" Then
-                    messageOnFinish = returnMessage
+                    messageOnFinish = "Close all by hedge finished successfully."
                 End If
             Next
         Next
@@ -87,6 +87,7 @@ Partial Public Class FrmReports
         End If
         mGeneral.CloseSettlementInProcess = True
         Dim manualClosedForm As New ManualCloseMarketModel()
+        Try
         manualClosedForm.ManualMultiCloseMarketForm = New DisposableList(Of MultiManualClose)
         Dim positionCounter As Integer = 0
         Dim settlementDic As New Dictionary(Of String, Settlement)
@@ -184,8 +185,10 @@ Partial Public Class FrmReports
                                             mGeneral.ShowPopupMessage("Settlement finished successfully.", "", True)
                                         End If
                                     End Sub)
-        mGeneral.CloseSettlementInProcess = False
-        manualClosedForm.Dispose()
+        Finally
+            mGeneral.CloseSettlementInProcess = False
+            manualClosedForm.Dispose()
+        End Try
     End Sub
 
 #End Region
