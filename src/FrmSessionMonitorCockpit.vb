@@ -168,6 +168,10 @@ Public Class FrmSessionMonitorCockpit
                 If dr = Windows.Forms.DialogResult.Yes Then
                     ' An update is a delete followed by an add, so the key follows the edited
                     ' address text rather than staying fixed.
+                    If txtAddress.Text <> selectedKey AndAlso SessionMonitorCockpitManager.SessionsAddresses.ContainsKey(txtAddress.Text) Then
+                        SetNote(lblNote, My.Resources.GeneralStrings.AlreadyExist, False)
+                        Exit Sub
+                    End If
                     DeleteAddressFromDictionary(selectedKey)
                     Dim newSessionMonitorAddress As New SessionAddress
                     newSessionMonitorAddress.Address = txtAddress.Text
