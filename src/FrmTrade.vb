@@ -167,8 +167,8 @@ Public Class FrmTrade
         If Not mGeneral.systemSettings.EnablePnlPricesColoring Then Exit Sub
 
         ' Only the current price and PnL cells of data rows are coloured. Grid cell elements are
-        ' reused while scrolling, so every other cell has its local fill, gradient and back colour
-        ' reset.
+        ' reused while scrolling, so every other cell has its local fill, gradient, back and fore
+        ' colour reset.
         If e.Row IsNot Nothing AndAlso e.RowIndex > -1 AndAlso (e.ColumnIndex = dgrdOpenPositions.Columns(frmTradeColumns.CurrentPrice).Index Or e.ColumnIndex = dgrdOpenPositions.Columns(frmTradeColumns.PnL).Index) Then
             'Get status
             Dim vTicketId As Object = dgrdOpenPositions.Rows(e.RowIndex).Cells(frmTradeColumns.TicketID).Value
@@ -204,6 +204,7 @@ Public Class FrmTrade
                         e.CellElement.ResetValue(LightVisualElement.DrawFillProperty, ValueResetFlags.Local)
                         e.CellElement.ResetValue(LightVisualElement.GradientStyleProperty, ValueResetFlags.Local)
                         e.CellElement.ResetValue(VisualElement.BackColorProperty, ValueResetFlags.Local)
+                        e.CellElement.ResetValue(VisualElement.ForeColorProperty, ValueResetFlags.Local)
                     End If
                 ElseIf e.ColumnIndex = dgrdOpenPositions.Columns(frmTradeColumns.PnL).Index Then
                     e.CellElement.DrawFill = True
@@ -227,6 +228,7 @@ Public Class FrmTrade
                     e.CellElement.ResetValue((LightVisualElement.DrawFillProperty), ValueResetFlags.Local)
                     e.CellElement.ResetValue((LightVisualElement.GradientStyleProperty), ValueResetFlags.Local)
                     e.CellElement.ResetValue(VisualElement.BackColorProperty, ValueResetFlags.Local)
+                    e.CellElement.ResetValue(VisualElement.ForeColorProperty, ValueResetFlags.Local)
                 End If
                 vOpenPosition = Nothing
             End If
@@ -236,6 +238,7 @@ Public Class FrmTrade
             e.CellElement.ResetValue((LightVisualElement.DrawFillProperty), ValueResetFlags.Local)
             e.CellElement.ResetValue((LightVisualElement.GradientStyleProperty), ValueResetFlags.Local)
             e.CellElement.ResetValue(VisualElement.BackColorProperty, ValueResetFlags.Local)
+            e.CellElement.ResetValue(VisualElement.ForeColorProperty, ValueResetFlags.Local)
         End If
 
     End Sub
@@ -569,6 +572,9 @@ Public Class FrmTrade
 
 #Region "Status Bar Link"
 
+    Private ReadOnly statusHoverFont As New Font("Tahoma", 8, FontStyle.Bold Or FontStyle.Underline)
+    Private ReadOnly statusNormalFont As New Font("Tahoma", 8, FontStyle.Bold)
+
     ''' <summary>
     ''' Remove hover effect on status bar control
     ''' </summary>
@@ -577,18 +583,9 @@ Public Class FrmTrade
         ' The designer font is 8.25 pt; after the first hover the label uses 8 pt Tahoma in both
         ' states.
         If isHover Then
-            Dim vFontStyle As FontStyle = FontStyle.Regular
-            vFontStyle = vFontStyle Or FontStyle.Underline
-            vFontStyle = vFontStyle Or FontStyle.Bold
-
-            Dim vFont As New Font("Tahoma", 8, vFontStyle)
-            lblCloseChecked.Font = vFont
+            lblCloseChecked.Font = statusHoverFont
         Else
-            Dim vFontStyle As FontStyle = FontStyle.Regular
-            vFontStyle = vFontStyle Or FontStyle.Bold
-
-            Dim vFont As New Font("Tahoma", 8, vFontStyle)
-            lblCloseChecked.Font = vFont
+            lblCloseChecked.Font = statusNormalFont
         End If
     End Sub
 
@@ -598,18 +595,9 @@ Public Class FrmTrade
     ''' <remarks></remarks>
     Private Sub HoverDuplicateAll(ByVal isHover As Boolean)
         If isHover Then
-            Dim vFontStyle As FontStyle = FontStyle.Regular
-            vFontStyle = vFontStyle Or FontStyle.Underline
-            vFontStyle = vFontStyle Or FontStyle.Bold
-
-            Dim vFont As New Font("Tahoma", 8, vFontStyle)
-            lblDuplicateChecked.Font = vFont
+            lblDuplicateChecked.Font = statusHoverFont
         Else
-            Dim vFontStyle As FontStyle = FontStyle.Regular
-            vFontStyle = vFontStyle Or FontStyle.Bold
-
-            Dim vFont As New Font("Tahoma", 8, vFontStyle)
-            lblDuplicateChecked.Font = vFont
+            lblDuplicateChecked.Font = statusNormalFont
         End If
     End Sub
 
@@ -619,18 +607,9 @@ Public Class FrmTrade
     ''' <remarks></remarks>
     Private Sub HoverHedgeAll(ByVal isHover As Boolean)
         If isHover Then
-            Dim vFontStyle As FontStyle = FontStyle.Regular
-            vFontStyle = vFontStyle Or FontStyle.Underline
-            vFontStyle = vFontStyle Or FontStyle.Bold
-
-            Dim vFont As New Font("Tahoma", 8, vFontStyle)
-            lblHedgeChecked.Font = vFont
+            lblHedgeChecked.Font = statusHoverFont
         Else
-            Dim vFontStyle As FontStyle = FontStyle.Regular
-            vFontStyle = vFontStyle Or FontStyle.Bold
-
-            Dim vFont As New Font("Tahoma", 8, vFontStyle)
-            lblHedgeChecked.Font = vFont
+            lblHedgeChecked.Font = statusNormalFont
         End If
     End Sub
 
