@@ -179,6 +179,7 @@ Public Class GaldaRixItem
                     imageElement = img
                 Else
                     Dim newImg = ResizeImage(img, 64, 64)
+                    img.Dispose()
 
                     If newImg IsNot Nothing Then
                         imageElement = newImg
@@ -232,12 +233,16 @@ Public Class GaldaRixItem
         GC.SuppressFinalize(Me)
     End Sub
     ''' <summary>
-    ''' Only sets the flag, so any later call returns at once.
+    ''' Releases the downloaded image and sets the flag, so any later call returns at once.
     ''' </summary>
     Protected Sub Dispose(disposing As Boolean)
         If _disposed Then
             'already disposed
             Return
+        End If
+        If disposing AndAlso imageElement IsNot Nothing Then
+            imageElement.Dispose()
+            imageElement = Nothing
         End If
         _disposed = True
     End Sub
