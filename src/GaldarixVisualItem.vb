@@ -258,12 +258,16 @@ Public Class GaldarixVisualItem
 
 
             'selected currency
+            lastPrice = 0
             If symbolsDic.ContainsKey(myData.ScriptId) Then
                 selectedCurrency = symbolsDic.Item(myData.ScriptId)
                 ' SynchronizeProperties runs on every refresh, so the check keeps the form from
                 ' being added to PopupForms more than once.
                 If Not selectedCurrency.PopupForms.Contains(frmGaldaRix) Then selectedCurrency.PopupForms.Add(frmGaldaRix)
                 MapPricesLabels(priceElement, selectedCurrency, "AskString")
+            Else
+                selectedCurrency = Nothing
+                MapPricesLabels(priceElement, Nothing, "AskString")
             End If
 
         Catch ex As Exception
@@ -276,6 +280,7 @@ Public Class GaldarixVisualItem
         ' Old bindings are cleared first so a reused element is never bound to the previous item's
         ' currency as well as the new one.
         lbl.DataBindings.Clear()
+        lbl.Text = String.Empty
         ' When there is no currency, the price shows blank rather than keeping a stale value.
         If currency Is Nothing Then
             lbl.Text = String.Empty
