@@ -276,10 +276,11 @@ Public Class LiveTransaction
             ' it must run before the field is overwritten. For example, 0 to 3.5 subtracts 3.5
             ' from TotalOpenCommission, and 3.5 to 2 adds 1.5. It runs even when the value is
             ' unchanged, which adds zero.
+            value = MathRound(value, 2, False)
             If Not IsNothing(liveTransactionsTotals) Then _
              liveTransactionsTotals.TotalOpenCommission += (value - _openCommission) * -1
-            ' Rounding applies only to the stored value. The total above has already moved by the
-            ' raw, unrounded difference.
+            ' The value is rounded before the total moves, so the total and the stored value use
+            ' the same rounded figure.
             If value <> _openCommission Then _openCommission = MathRound(value, 2, False) : NotifyPropertyChanged("openCommissionString")
         End Set
     End Property
@@ -398,6 +399,7 @@ Public Class LiveTransaction
             Return _closeCommission
         End Get
         Set(value As Decimal)
+            value = MathRound(value, 2, False)
             If value <> _closeCommission Then
                 ' This works like the open commission. The negated difference goes into
                 ' TotalCloseCommission before _closeCommission is replaced, but only when the
