@@ -116,7 +116,7 @@ Public Class LoginService
     Public Async Function ResendVerificationTokenAsync(email As String) As Task(Of Row(Of Dummy)) Implements ILoginService.ResendVerificationTokenAsync
         Try
             ' The address is the last path segment, and no body is sent.
-            Dim url = $"{_url}/resend/verify/email/{email}"
+            Dim url = $"{_url}/resend/verify/email/{Uri.EscapeDataString(email)}"
 
             Dim request = Await RestClient.Put(url, Nothing, False, $"{NameOf(ResendVerificationTokenAsync)}")
             Return request.Get(Of Row(Of Dummy))()
