@@ -25,6 +25,7 @@ Public Class MyAutoDropDown
             Dim element As Telerik.WinControls.UI.RadDropDownListElement = TryCast(EditorElement, Telerik.WinControls.UI.RadDropDownListElement)
             ' DropDown style allows typed amounts beside the two presets.
             element.DropDownStyle = Telerik.WinControls.RadDropDownStyle.DropDown
+            element.Items.Clear()
             element.Items.Add(1000000)
             element.Items.Add(0)
 
