@@ -20,6 +20,7 @@ Public Class MyFSTradingView
     Public Sub New(webView As Object, userId As Long)
         Try
             Task.Run(Sub()
+                         Try
                          Dim FSChartLink As String = mGeneral.FSChartLink
                          Me.userId = userId
                          Me.webView = webView
@@ -38,6 +39,9 @@ Public Class MyFSTradingView
                          ' Runs inside the task after LoadUrlAndWait, so the page exists when
                          ' InitParams is queued. The constructor returns before this point.
                          Me.webView.QueueScriptCall(String.Format("InitParams('{0}','{1}','{2}','{3}')", DefaultScriptName, _symbolList, theme, mGeneral.globalGMTOffset))
+                         Catch ex As Exception
+                             AddLog(ex.Message, General.LogType_Enum._Error, ex)
+                         End Try
                      End Sub)
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
@@ -51,6 +55,7 @@ Public Class MyFSTradingView
     Public Sub onChartDragged(ByVal interval As String, ByVal symbolInfo As String, ByVal beforeDate As String, ByVal rows As Long)
         Try
             Task.Run(Sub()
+                         Try
                          ' userId is a Long, so comparing with Nothing means comparing with 0; an
                          ' id of 0 counts as unset.
                          If Not Me.webView Is Nothing AndAlso Me.userId <> Nothing Then
@@ -148,6 +153,9 @@ Public Class MyFSTradingView
                                  candleItemsResult = Nothing
                              End If
                          End If
+                         Catch ex As Exception
+                             AddLog(ex.Message, General.LogType_Enum._Error, ex)
+                         End Try
                      End Sub)
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
@@ -162,6 +170,7 @@ Public Class MyFSTradingView
         Try
 
             Task.Run(Sub()
+                         Try
                          If Not Me.webView Is Nothing AndAlso Me.userId <> Nothing Then
                              If Not (mGeneral.systemSettings?.EnableFSCharting = False).GetValueOrDefault() AndAlso Not mGeneral.vSelectedUser Is Nothing AndAlso mGeneral.vSelectedUser.UserId = userId Then
                                  Dim singleRecord As FSChartRecord = Nothing
@@ -188,6 +197,9 @@ Public Class MyFSTradingView
                                  End If
                              End If
                          End If
+                         Catch ex As Exception
+                             AddLog(ex.Message, General.LogType_Enum._Error, ex)
+                         End Try
                      End Sub)
 
 
@@ -218,15 +230,15 @@ Public Class MyFSTradingView
                     ' new value is compared with the last value pushed for any series.
                     Dim newValue As Double = Val(param)
                     If (newValue = mGeneral.vSelectedUser?.FinancialStandings?.TotalPnL) Then Exit Sub
-                    param = mGeneral.vSelectedUser?.FinancialStandings?.TotalPnL
+                    param = Convert.ToString(mGeneral.vSelectedUser?.FinancialStandings?.TotalPnL, CultureInfo.InvariantCulture)
                 Case cGeneralStrings.ChartEquity
                     Dim newValue As Double = Val(param)
                     If (newValue = mGeneral.vSelectedUser?.FinancialStandings?.Equity) Then Exit Sub
-                    param = mGeneral.vSelectedUser?.FinancialStandings?.Equity
+                    param = Convert.ToString(mGeneral.vSelectedUser?.FinancialStandings?.Equity, CultureInfo.InvariantCulture)
                 Case cGeneralStrings.ChartMarginLevel
                     Dim newValue As Double = Val(param)
                     If (newValue = mGeneral.vSelectedUser?.FinancialStandings?.MarginLevel) Then Exit Sub
-                    param = mGeneral.vSelectedUser?.FinancialStandings?.MarginLevel
+                    param = Convert.ToString(mGeneral.vSelectedUser?.FinancialStandings?.MarginLevel, CultureInfo.InvariantCulture)
             End Select
 
             ' For an unmatched symbolName, the previously pushed value is sent again with the
