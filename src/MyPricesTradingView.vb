@@ -7,6 +7,7 @@ Public Class MyPricesTradingView
     Public webView As Object
     Public currentInterval As String
     Public WithEvents currency As Currency
+    Private ReadOnly currencyLock As New Object
 
     ''' <summary>
     ''' Construction returns at once. The page load and chart setup run on a background task, so the
@@ -41,7 +42,7 @@ Public Class MyPricesTradingView
                          Dim defaultSymbol As String = scriptName.ToUpper()
 
                          ' The last argument joins broker name and user id with "##".
-                         Me.webView.QueueScriptCall($"InitParams('{defaultSymbol}','{jsonString}','{theme}','{globalGMTOffset}','1','{SelectedBroker?.CompanyName}##{loggedUserID}')") 'define datafeed using JS method
+                         Me.webView.QueueScriptCall($"InitParams('{EscapeForScript(defaultSymbol)}','{EscapeForScript(jsonString)}','{theme}','{globalGMTOffset}','1','{EscapeForScript(SelectedBroker?.CompanyName)}##{loggedUserID}')") 'define datafeed using JS method
 
                      End Sub)
         Catch ex As Exception
@@ -104,14 +105,21 @@ Public Class MyPricesTradingView
         End Select
     End Function
 
+    Private Shared Function EscapeForScript(value As String) As String
+        Return If(value, "").Replace("\", "\\").Replace("'", "\'")
+    End Function
+
 
 #Region "Called by JavaScript"
     Public Sub onChartDragged(interval As String, symbolInfo As String, beforeDate As String, rows As Long)
         Try
             Task.Run(Async Function()
+                         Try
                          ' Assigning the WithEvents field moves the BidChanged subscription to the
                          ' newly shown symbol.
-                         currency = GetCurrencyByNameCaseInsensitive(symbolInfo)
+                         SyncLock currencyLock
+                             currency = GetCurrencyByNameCaseInsensitive(symbolInfo)
+                         End SyncLock
 
                          If webView Is Nothing OrElse currency Is Nothing Then
                              Return Nothing
@@ -148,6 +156,9 @@ Public Class MyPricesTradingView
                          webView.QueueScriptCall($"postChartData('{allDataForJS}')")
 
                          chartData = Nothing
+                         Catch ex As Exception
+                             AddLog(ex.Message, General.LogType_Enum._Error, ex)
+                         End Try
                          Return Nothing
                      End Function)
         Catch ex As Exception
@@ -158,6 +169,7 @@ Public Class MyPricesTradingView
     Public Sub getLiveData(interval As String, symbolInfo As String, beforeDate As String, rows As Object)
         Try
             Task.Run(Async Function()
+                         Try
                          ' No live data until onChartDragged has set currency.
                          If webView Is Nothing OrElse currency Is Nothing Then
                              Return Nothing
@@ -194,6 +206,9 @@ Public Class MyPricesTradingView
                          End If
 
                          chartData = Nothing
+                         Catch ex As Exception
+                             AddLog(ex.Message, General.LogType_Enum._Error, ex)
+                         End Try
                          Return Nothing
                      End Function)
         Catch ex As Exception
@@ -206,8 +221,8 @@ Public Class MyPricesTradingView
         Try
             Task.Run(Sub()
                          If webView IsNot Nothing AndAlso currency IsNot Nothing Then
-                             ' CStr formats with the current culture.
-                             Dim newPrice As String = CStr(currency.SourceBid)
+                             ' Formatted with the invariant culture.
+                             Dim newPrice As String = currency.SourceBid.ToString(CultureInfo.InvariantCulture)
 
                              webView.QueueScriptCall($"updateLiveTickData('{newPrice}')")
                          End If
