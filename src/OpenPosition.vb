@@ -333,8 +333,9 @@ Public Class OpenPosition
                 PosLastCurrentPrice = _posCurrentPrice
                 _posCurrentPrice = value
 
-                If Not currency Is Nothing Then
-                    PosCurrentPriceString = currency.FormatPriceDigits(_posCurrentPrice)
+                Dim cur As Currency = currency
+                If Not cur Is Nothing Then
+                    PosCurrentPriceString = cur.FormatPriceDigits(_posCurrentPrice)
                 Else
                     PosCurrentPriceString = value
                 End If
@@ -472,8 +473,9 @@ Public Class OpenPosition
             If value <> _posValue Then
                 ' The account total moves by this position's change, so totals stay the sum of all
                 ' positions without a full recount.
-                mGeneral.vSelectedUser.FinancialStandings.TotalValues += (value - _posValue)
-                _posValue = mGeneral.MathRound(value, 2, False)
+                Dim rounded As Decimal = mGeneral.MathRound(value, 2, False)
+                mGeneral.vSelectedUser.FinancialStandings.TotalValues += (rounded - _posValue)
+                _posValue = rounded
                 NotifyPropertyChanged("PosValueString")
             End If
         End Set
@@ -508,11 +510,12 @@ Public Class OpenPosition
 #Region "Calculation"
     Public Function CalculatePosPnL() As Decimal
         ' Before the system is ready or while it is finalizing, all calculations give 0.
-        If currency Is Nothing Or mGeneral.systemIsReady = False Or mGeneral.finalizingSystem Then
+        Dim cur As Currency = currency
+        If cur Is Nothing Or mGeneral.systemIsReady = False Or mGeneral.finalizingSystem Then
             Return 0
         End If
 
-        Dim res As Decimal = currency.CalculatePnL(PosOpenAmount, PosPrice, PosType, True, -1, -1)
+        Dim res As Decimal = cur.CalculatePnL(PosOpenAmount, PosPrice, PosType, True, -1, -1)
         If mGeneral.vSelectedUser IsNot Nothing Then
             ' The flag is set when price or side is zero, which marks the result as not
             ' calculatable.
