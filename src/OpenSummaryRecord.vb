@@ -96,6 +96,7 @@ Public Class OpenSummaryRecord
                 _sellAmountsSB = MathRound(value, 2, True)
                 NotifyPropertyChanged("NetAmountBRString")
                 NotifyPropertyChanged("NetAmountSBString")
+                NotifyPropertyChanged("NetValueBRString")
                 If CurrencyId <> -1 Then SellPnLSB = CalculatePosPnLSB(NewPosition_Enum.Sell)
             End If
         End Set
@@ -111,6 +112,7 @@ Public Class OpenSummaryRecord
                 _buyAmountsSB = MathRound(value, 2, True)
                 NotifyPropertyChanged("NetAmountBRString")
                 NotifyPropertyChanged("NetAmountSBString")
+                NotifyPropertyChanged("NetValueBRString")
                 If CurrencyId <> -1 Then BuyPnLSB = CalculatePosPnLSB(NewPosition_Enum.Buy)
             End If
         End Set
@@ -507,8 +509,10 @@ Public Class OpenSummaryRecord
             NotifyPropertyChanged("BidPriceString")
             NotifyPropertyChanged("AskPriceString")
             NotifyPropertyChanged("PnLString")
-            NotifyPropertyChanged("NetPLBR")
-            NotifyPropertyChanged("NetPLSB")
+            NotifyPropertyChanged("BuyPnLString")
+            NotifyPropertyChanged("SellPnLString")
+            NotifyPropertyChanged("NetPLBRString")
+            NotifyPropertyChanged("NetPLSBString")
             NotifyPropertyChanged("NetValueBRString")
 
         End If
