@@ -310,7 +310,7 @@ Imports Newtonsoft.Json
                     ElseIf (_orderType = General.OrderType_Enum.SellLimit Or _orderType = General.OrderType_Enum.SellStop) Then
                         OrderCurrentPrice = currency.Bid
                     ElseIf _orderType = General.OrderType_Enum.SLTP Then
-                        If _openTicketId IsNot Nothing Then
+                        If _openTicketId IsNot Nothing AndAlso vSelectedUser IsNot Nothing Then
                             If vSelectedUser.OpenPositionsDic.ContainsKey(_openTicketId) Then
                                 If vSelectedUser.OpenPositionsDic(_openTicketId).PosType = General.NewPosition_Enum.Buy Then
                                     OrderCurrentPrice = currency.Bid
@@ -479,7 +479,7 @@ Imports Newtonsoft.Json
         If (_orderType = General.OrderType_Enum.BuyLimit Or _orderType = General.OrderType_Enum.BuyStop) Then
             OrderCurrentPrice = currency.Ask
         ElseIf _orderType = General.OrderType_Enum.SLTP Then
-            If _openTicketId IsNot Nothing Then
+            If _openTicketId IsNot Nothing AndAlso vSelectedUser IsNot Nothing Then
                 If vSelectedUser.OpenPositionsDic.ContainsKey(_openTicketId) Then
                     If vSelectedUser.OpenPositionsDic(_openTicketId).PosType = General.NewPosition_Enum.Sell Then
                         OrderCurrentPrice = currency.Ask
@@ -502,7 +502,7 @@ Imports Newtonsoft.Json
         If (_orderType = General.OrderType_Enum.SellLimit Or _orderType = General.OrderType_Enum.SellStop) Then
             OrderCurrentPrice = currency.Bid
         ElseIf _orderType = General.OrderType_Enum.SLTP Then
-            If _openTicketId IsNot Nothing Then
+            If _openTicketId IsNot Nothing AndAlso vSelectedUser IsNot Nothing Then
                 If vSelectedUser.OpenPositionsDic.ContainsKey(_openTicketId) Then
                     If vSelectedUser.OpenPositionsDic(_openTicketId).PosType = General.NewPosition_Enum.Buy Then
                         OrderCurrentPrice = currency.Bid
