@@ -165,9 +165,9 @@ Public Class OrdersReportItem
             Return _orderSLPrice
         End Get
         Set(value As String)
-            ' Under late binding the string is compared with 0 as a number, so "0" or "0.00" is
-            ' never stored and the field keeps its earlier value (Nothing on a new item).
-            If value <> _orderSLPrice And value <> 0 Then
+            ' Numeric text equal to 0, such as "0" or "0.00", is never stored and the field keeps
+            ' its earlier value (Nothing on a new item).
+            If value <> _orderSLPrice And Not (IsNumeric(value) AndAlso CDbl(value) = 0) Then
                 _orderSLPrice = value
             End If
         End Set
@@ -198,7 +198,7 @@ Public Class OrdersReportItem
             Return _orderTPPrice
         End Get
         Set(value As String)
-            If value <> _orderTPPrice And value <> 0 Then
+            If value <> _orderTPPrice And Not (IsNumeric(value) AndAlso CDbl(value) = 0) Then
                 _orderTPPrice = value
             End If
         End Set
@@ -223,7 +223,7 @@ Public Class OrdersReportItem
             Return _orderHitPrice
         End Get
         Set(value As String)
-            If value <> _orderHitPrice And value <> 0 Then
+            If value <> _orderHitPrice And Not (IsNumeric(value) AndAlso CDbl(value) = 0) Then
                 _orderHitPrice = value
             End If
         End Set
@@ -298,7 +298,7 @@ Public Class OrdersReportItem
             Return _orderPrice
         End Get
         Set(value As String)
-            If value <> _orderPrice And value <> 0 Then
+            If value <> _orderPrice And Not (IsNumeric(value) AndAlso CDbl(value) = 0) Then
                 _orderPrice = value
             End If
         End Set
@@ -342,7 +342,7 @@ Public Class OrdersReportItem
             Return _orderRefSymHitPrice
         End Get
         Set(value As String)
-            If value <> _orderRefSymHitPrice And value <> 0 Then
+            If value <> _orderRefSymHitPrice And Not (IsNumeric(value) AndAlso CDbl(value) = 0) Then
                 _orderRefSymHitPrice = value
             End If
         End Set
