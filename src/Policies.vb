@@ -9,6 +9,7 @@ Imports CyteTro.General
 Public Class RoboDealerPolicy
     Implements INotifyPropertyChanged, ICloneable, IDisposable
 
+    <NonSerialized>
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     ''' <summary>
     ''' A handler that throws is silenced, and handlers after it in the invocation list are not
@@ -122,7 +123,7 @@ Public Class RoboDealerPolicy
     End Property
     ''' <summary>
     ''' Deep copy through BinaryFormatter, so every object reachable from this one must be marked
-    ''' Serializable. Handlers attached to PropertyChanged are part of that graph too.
+    ''' Serializable. Handlers attached to PropertyChanged are not copied.
     ''' </summary>
     Public Function Clone() As Object Implements System.ICloneable.Clone
         Dim ms As New System.IO.MemoryStream()
@@ -156,6 +157,7 @@ End Class
 <Serializable>
 Public Class RoboDealerPolicyDetails
     Implements INotifyPropertyChanged, IDisposable
+    <NonSerialized>
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Private Sub NotifyPropertyChanged(info As String)
         Try
