@@ -87,7 +87,7 @@ Public Class CopierTreeViewDropDown
         If e.KeyCode = Keys.Down Then TreeViewCopierPolicies.Focus()
     End Sub
 
-    Private Sub TreeViewCopierPolicies_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewCopierPolicies.KeyUp
+    Private Sub TreeViewCopierPolicies_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewCopierPolicies.PreviewKeyDown
         ' Up on the first top-level node moves focus back to the search box, which mirrors Down in
         ' the box.
         If e.KeyCode = Keys.Up AndAlso TreeViewCopierPolicies.SelectedNode IsNot Nothing AndAlso TreeViewCopierPolicies.SelectedNode.Parent Is Nothing AndAlso TreeViewCopierPolicies.SelectedNode.Index = 0 Then
@@ -179,7 +179,7 @@ Public Class AgentTreeViewDropDown
         If e.KeyCode = Keys.Down Then TreeViewAgentPolicies.Focus()
     End Sub
 
-    Private Sub TreeViewAgentPolicies_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewAgentPolicies.KeyUp
+    Private Sub TreeViewAgentPolicies_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewAgentPolicies.PreviewKeyDown
         If e.KeyCode = Keys.Up AndAlso TreeViewAgentPolicies.SelectedNode IsNot Nothing AndAlso TreeViewAgentPolicies.SelectedNode.Parent Is Nothing AndAlso TreeViewAgentPolicies.SelectedNode.Index = 0 Then
             txtFilter.Focus()
         End If
