@@ -97,7 +97,7 @@ Public Class ReportCheckedDropDownList
                     Else
                         AddItem(New RadCheckedListDataItem() With {.Value = userId, .Text = GetUserNodeName(userId, False, True), .Checked = True})
                     End If
-                    Return True
+                    Return usersList.Contains(userId)
                 End If
             End If
         Catch ex As Exception
