@@ -153,12 +153,11 @@ Public Class frmMailEditor
     Private Sub btnReply_Click(sender As Object, e As EventArgs) Handles btnReply.Click
         ' Passes userId 0 so recipients are not filled from the tree; the sender is set as
         ' recipient afterwards.
-        ShowForm(frmMDI, vEmailBody, vEmailSubject, vSenderUsername, False, 0)
+        ' The quote header is passed with the body, so it is imported as HTML above the
+        ' original text.
+        ShowForm(frmMDI, "<br/>-----Original Body-----<br/>" & vEmailBody, vEmailSubject, vSenderUsername, False, 0)
         txtUsernames.Text = vSenderUsername
         txtSubject.Text = "RE:" & vEmailSubject
-        ' Runs after ShowForm has reloaded the body, so the quote header is placed above the
-        ' original text.
-        radRichTextEditorMailBody.Text = vbCrLf & "-----Original Body-----" & vbCrLf & radRichTextEditorMailBody.Text
     End Sub
 End Class
 End Namespace
