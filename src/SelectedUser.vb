@@ -94,6 +94,7 @@ Public Class SelectedUser
     Public CreditLoansDic As Dictionary(Of Long, CreditLoan)
     Public netTradeDic As Dictionary(Of String, NetTradeRecord) 'key is the netcurrencyId_NetType
     Public netTradeBindingSource As SafeBindingSource
+    Private ReadOnly dicLock As New Object
 
     Public Sub New()
         OpenPositionsDic = New Dictionary(Of String, OpenPosition)
@@ -119,8 +120,10 @@ Public Class SelectedUser
         If finalizingSystem Then Exit Sub
         If netTradeDic.ContainsKey(currencyIDNetType) Then
             netTradeBindingSource.Remove(netTradeDic(currencyIDNetType))
-            netTradeDic(currencyIDNetType).Dispose()
-            netTradeDic.Remove(currencyIDNetType)
+            SyncLock dicLock
+                netTradeDic(currencyIDNetType).Dispose()
+                netTradeDic.Remove(currencyIDNetType)
+            End SyncLock
             If netTradeDic.Count = 0 Then
                 netTradeBindingSource.DataSource = Nothing
             End If
@@ -131,7 +134,9 @@ Public Class SelectedUser
         If finalizingSystem Then Exit Sub
         ' A duplicate key is ignored, and the existing record is left as it is.
         If Not netTradeDic.ContainsKey(netRecord.NetCurrencyId & "_" & netRecord.NetType) Then
-            netTradeDic.Add(netRecord.NetCurrencyId & "_" & netRecord.NetType, netRecord)
+            SyncLock dicLock
+                netTradeDic.Add(netRecord.NetCurrencyId & "_" & netRecord.NetType, netRecord)
+            End SyncLock
             netTradeBindingSource.Add(netRecord)
             SetNetTradeText()
         End If
@@ -160,16 +165,14 @@ Public Class SelectedUser
                 ' 1.40 from 3 at 1.20 gives (3*1.20 - 1.40) / 2 = 1.10 again.
                 newNetAvgPrice = (netRecord.NetAmount * netRecord.NetAvgPrice + amount * price) / (netRecord.NetAmount + amount)
                 newNetAvgRefScriptPrice = (netRecord.NetAmount * netRecord.NetAvgRefScriptPrice + amount * refPrice) / (netRecord.NetAmount + amount)
+                ' The bid average is weighted the same way, so a delete backs out exactly what the
+                ' matching add put in.
+                If userCurrencyBidPrice <> 0 Then netRecord.UserCurrencyBidAvgPrice = (netRecord.NetAmount * netRecord.UserCurrencyBidAvgPrice + amount * userCurrencyBidPrice) / (netRecord.NetAmount + amount)
             End If
             netRecord.NetAvgPrice = newNetAvgPrice
             netRecord.NetAvgRefScriptPrice = newNetAvgRefScriptPrice
             netRecord.NetAmount += amount
             netRecord.NetOpenCommission += commission
-            If userCurrencyBidPrice <> 0 Then
-                netRecord.Count = netRecord.Count + 1
-                netRecord.UserCurrencyBidPriceSum += userCurrencyBidPrice
-                netRecord.UserCurrencyBidAvgPrice = netRecord.UserCurrencyBidPriceSum / netRecord.Count
-            End If
             ' The record is updated first and then dropped once its amount is zero or below, so a
             ' fully closed side is not left listed.
             If netRecord.NetAmount <= 0 Then
@@ -202,7 +205,9 @@ Public Class SelectedUser
         If Not OpenPositionsDic.ContainsKey(positionRef.TicketId) Then
             ' A zero reference currency price is stored as 1.
             Dim positionClass As New OpenPosition With {.PosId = positionRef.TicketId, .PosCurrencyId = positionRef.PosCurrencyId, .PosDate = positionRef.PosDate, .PosAmount = positionRef.PosAmount, .PosPrice = positionRef.PosPrice, .PosType = positionRef.PosType, .PosComment = positionRef.PosComment, .PosOpenCommission = positionRef.OpenCommission, .PosRefCurrencyPrice = IIf(positionRef.refCurrencyPrice = 0, 1, positionRef.refCurrencyPrice), .UserCurrencyBidPrice = positionRef.UserCurrencyBidPrice}
-            OpenPositionsDic.Add(positionClass.PosId, positionClass)
+            SyncLock dicLock
+                OpenPositionsDic.Add(positionClass.PosId, positionClass)
+            End SyncLock
             ' The open commission is taken from the balance only here. DeleteOpenPosition does not
             ' give it back.
             vSelectedUser.FinancialStandings.Balance = vSelectedUser.FinancialStandings.Balance - positionClass.PosOpenCommission
@@ -224,8 +229,10 @@ Public Class SelectedUser
             ' The item leaves the binding source before it is disposed, and the dictionary entry
             ' goes last. The grid no longer lists it by the time it is disposed.
             OpenPositionBindingSource.Remove(OpenPositionsDic(positionId))
-            OpenPositionsDic(positionId).Dispose()
-            OpenPositionsDic.Remove(positionId)
+            SyncLock dicLock
+                OpenPositionsDic(positionId).Dispose()
+                OpenPositionsDic.Remove(positionId)
+            End SyncLock
             SetTradeText()
             If OpenPositionsDic.Count = 0 Then
                 OpenPositionBindingSource.DataSource = Nothing
@@ -547,38 +554,42 @@ Public Class SelectedUser
     Public Sub RecalculatePnLAndValueForSpecificCurrency(currencyId As Long)
         If finalizingSystem Then Exit Sub
         'dont need to check for vselected user since it is called from calculation thread and always should be recalculated (even when no open positions for selected user) 
-        For Each openPos In OpenPositionsDic.Values
-            If openPos.PosCurrencyId = currencyId Then
-                openPos.PosPnL = openPos.CalculatePosPnL()
-                openPos.PosValue = openPos.CalculatePosValue()
-            End If
-        Next
-        For Each netTrade In netTradeDic.Values
-            If netTrade.NetCurrencyId = currencyId Then
-                netTrade.NetPnL = netTrade.CalculateNetPnL()
-                netTrade.NetValue = netTrade.CalculateNetValue()
-            End If
-        Next
+        SyncLock dicLock
+            For Each openPos In OpenPositionsDic.Values
+                If openPos.PosCurrencyId = currencyId Then
+                    openPos.PosPnL = openPos.CalculatePosPnL()
+                    openPos.PosValue = openPos.CalculatePosValue()
+                End If
+            Next
+            For Each netTrade In netTradeDic.Values
+                If netTrade.NetCurrencyId = currencyId Then
+                    netTrade.NetPnL = netTrade.CalculateNetPnL()
+                    netTrade.NetValue = netTrade.CalculateNetValue()
+                End If
+            Next
+        End SyncLock
     End Sub
     Public Sub RecalculateReqMargin(ForceReset As Boolean)
         ' With ForceReset every margin reads zero before recalculation. Without it, the old values
         ' are overwritten one by one.
-        If ForceReset Then
+        SyncLock dicLock
+            If ForceReset Then
+                For Each openPos In OpenPositionsDic.Values
+                    openPos.PosRequiredMargin = 0
+                Next
+                For Each netTrade In netTradeDic.Values
+                    netTrade.NetRequiredMargin = 0
+                Next
+                FinancialStandings.UsedMargin = 0
+            End If
             For Each openPos In OpenPositionsDic.Values
-                openPos.PosRequiredMargin = 0
+                openPos.PosRequiredMargin = openPos.CalculatePosRequiredMargin()
             Next
             For Each netTrade In netTradeDic.Values
-                netTrade.NetRequiredMargin = 0
+                netTrade.NetRequiredMargin = netTrade.CalculateNetRequiredMargin()
             Next
-            FinancialStandings.UsedMargin = 0
-        End If
-        For Each openPos In OpenPositionsDic.Values
-            openPos.PosRequiredMargin = openPos.CalculatePosRequiredMargin()
-        Next
-        For Each netTrade In netTradeDic.Values
-            netTrade.NetRequiredMargin = netTrade.CalculateNetRequiredMargin()
-        Next
-        CalculateUsedMargin()
+            CalculateUsedMargin()
+        End SyncLock
     End Sub
     Public Sub CalculateUsedMargin()
         Dim netTotals As New Dictionary(Of Long, OpenPositionsNettingTotals)
