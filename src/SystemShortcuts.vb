@@ -35,8 +35,8 @@ Public Class SystemShortcuts
     End Sub
 
     Public Sub OnShortcut(ByVal e As Telerik.WinControls.ShortcutEventArgs) Implements Telerik.WinControls.IShortcutProvider.OnShortcut
-        ' Any exception ends the handler without a message, so a failing shortcut just does
-        ' nothing.
+        ' Any exception ends the handler and its message is shown, so a failing shortcut is
+        ' reported.
         Try
             ' No shortcut acts before login (empty tokenID) or while the system is locked.
             If tokenID = "" Then Exit Sub
@@ -179,6 +179,7 @@ Public Class SystemShortcuts
             End If
 
         Catch ex As Exception
+            ShowGeneralMessage(ex.Message)
 
         End Try
     End Sub
