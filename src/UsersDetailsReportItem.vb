@@ -107,6 +107,7 @@ Public Class UsersDetailsReportItem : Implements IDisposable
                 ' level after the one the dealer controls. For example, with
                 ' CanControlPercentage2, PercentageLevel1 = 40 and PercentageLevel2 = 25 give 0.4
                 ' and 0.25, and Percentage shows 25 percent.
+                If mGeneral.loggedDealerGenericPolicy Is Nothing Then Exit Property
                 If mGeneral.loggedDealerGenericPolicy.CanControlPercentage1 Then
                     firstPercentageVal = 1
                     secondPercentageVal = mGeneral.usersDictionary(_userId).PercentageLevel1 / 100
