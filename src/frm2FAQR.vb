@@ -178,6 +178,11 @@ Public Class frm2FAQR
                            End Function)
         Catch ex As Exception
             mGeneral.AddLog(System.Reflection.MethodBase.GetCurrentMethod().Name, General.LogType_Enum._Error, ex)
+            Me.InvokeIfRequired(
+                Sub()
+                    mGeneral.SetNote(Me.lblNote, "Unable To Verify 2FA, Please Try Again Later.", False)
+                    Me.FreezeUnFreeze2FAControls(False)
+                End Sub)
         End Try
     End Sub
 
