@@ -3,6 +3,8 @@ Public Class frmAbout
 
 #Region "Constructor"
 
+    Private loadedLogo As Image
+
     Public Sub New()
 
         ' Returns before InitializeComponent when settings or broker are missing, so the form then
@@ -47,13 +49,32 @@ Public Class frmAbout
 
     ''' <summary>
     ''' The about logo wins over the login logo; if neither file exists the designer's Login image
-    ''' stays. Image.FromFile keeps the file open while the image is in use.
+    ''' stays. The file is read into an in-memory copy, so it is not kept open.
     ''' </summary>
     Public Sub SetCompanyLogo()
+        Dim previousLogo As Image = loadedLogo
         If System.IO.File.Exists(aboutLogoPath) Then
-            Me.logoPictureBox.BackgroundImage = Image.FromFile(aboutLogoPath)
+            loadedLogo = LoadLogoCopy(aboutLogoPath)
+            Me.logoPictureBox.BackgroundImage = loadedLogo
         ElseIf System.IO.File.Exists(loginLogoPath) Then
-            Me.logoPictureBox.BackgroundImage = Image.FromFile(loginLogoPath)
+            loadedLogo = LoadLogoCopy(loginLogoPath)
+            Me.logoPictureBox.BackgroundImage = loadedLogo
+        End If
+        If previousLogo IsNot Nothing AndAlso previousLogo IsNot loadedLogo Then
+            previousLogo.Dispose()
+        End If
+    End Sub
+
+    Private Function LoadLogoCopy(ByVal path As String) As Image
+        Using fileImage As Image = Image.FromFile(path)
+            Return New Bitmap(fileImage)
+        End Using
+    End Function
+
+    Private Sub frmAbout_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If loadedLogo IsNot Nothing Then
+            loadedLogo.Dispose()
+            loadedLogo = Nothing
         End If
     End Sub
 
