@@ -16,6 +16,7 @@ Public Class frmAcceptTerms
         ' A call made while the dialog is already visible only reloads the terms and does not open
         ' a second modal loop.
         If Me.Visible = False Then
+            btnAcceptTerms.Enabled = chkAcceptTerms.Checked
             Me.ShowDialog()
         End If
     End Sub
