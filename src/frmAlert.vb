@@ -11,6 +11,7 @@ Public Class frmAlert
         Me.txtMessage.Text = message
         Me.Text = title
         Counter = 20
+        If Timer IsNot Nothing Then Timer.Dispose()
         Timer = New Timer
         Timer.Interval = 1000
         Timer.Start()
@@ -24,6 +25,7 @@ Public Class frmAlert
         ' Counter starts at 20 and drops once per tick, so the button reads 19 down to 0 and OK
         ' fires on the next tick, about 21 seconds after ShowForm.
         If (Counter = 0) Then
+            Timer.Dispose()
             Timer = Nothing
             btnOk.PerformClick()
         Else
@@ -47,6 +49,7 @@ Public Class frmAlert
     End Sub
 
     Private Sub frmAlert_Closing(sender As Object, e As CancelEventArgs) Handles MyBase.Closing
+        If Me.Timer IsNot Nothing Then Me.Timer.Dispose()
         Me.Timer = Nothing
     End Sub
 End Class
