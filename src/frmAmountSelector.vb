@@ -29,7 +29,7 @@ Public Class frmAmountSelector
     End Sub
 
     Private Sub btnSubmit_Click(sender As Object, e As EventArgs) Handles btnSubmit.Click
-        vRequiredAmount = CDec(Val(txtAmount.Text))
+        vRequiredAmount = CDec(txtAmount.Text)
         Me.Close()
     End Sub
 
