@@ -30,7 +30,7 @@ Public Class frmChart
                     If IsDownloadFileExist(ChartDownloadLink) Then
                         ChartDownloader = New System.Net.WebClient
                         System.Net.ServicePointManager.Expect100Continue = True
-                        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Ssl3 Or System.Net.SecurityProtocolType.Tls Or System.Net.SecurityProtocolType.Tls11 Or System.Net.SecurityProtocolType.Tls12
+                        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
                         FakeChartDllPath = ChartDllPath & RandomString(4, False)
                         IsDownloadingChart = True
                         ChartDownloader.DownloadFileAsync(New System.Uri(ChartDownloadLink), FakeChartDllPath)
