@@ -204,11 +204,12 @@ Public Class frmChattingScreen
     End Sub
 
     Public Sub AcceptRejectChecked(isAccept As Boolean)
+        Dim pendingPositionsBLL As AcceptPendingPositionModel = Nothing
         Try
             ' With no current cell, nothing is sent, even when rows are ticked.
             If dgrdItems.CurrentRow Is Nothing Or dgrdItems.CurrentColumn Is Nothing Then Exit Sub
 
-            Dim pendingPositionsBLL As New AcceptPendingPositionModel
+            pendingPositionsBLL = New AcceptPendingPositionModel
             pendingPositionsBLL.AcceptPositionForms = New DisposableList(Of AcceptPendingPositionForm)()
 
             Dim cspw As New List(Of GridViewRowInfo)
@@ -268,9 +269,10 @@ Public Class frmChattingScreen
                 ' same batch.
                 FreezeUnFreezeTransferPositionsControls(True)
             End If
-            pendingPositionsBLL.Dispose()
         Catch ex As Exception
             mGeneral.AddLog(System.Reflection.MethodBase.GetCurrentMethod().Name, General.LogType_Enum._Error, ex)
+        Finally
+            pendingPositionsBLL?.Dispose()
         End Try
     End Sub
 
