@@ -178,11 +178,21 @@ Partial Public Class frmClientsPolicies
     End Function
 
     ''' <summary>
-    ''' Both margin call value and liquidation point must hold text CDec can parse, because CDec
-    ''' throws on empty or non-numeric text. policyIds stays Nothing because this request creates a
+    ''' Both margin call value and liquidation point must hold text CDec can parse. Otherwise a
+    ''' note is shown and nothing is sent. policyIds stays Nothing because this request creates a
     ''' new policy.
     ''' </summary>
     Private Sub btnGenericAdd_Click(sender As Object, e As System.EventArgs) Handles btnGenericAdd.Click
+
+        Dim vLiquidationPoint As Decimal
+        Dim vMarginCallValue As Decimal
+        Try
+            vLiquidationPoint = CDec(txtLiquidationPoint.Text)
+            vMarginCallValue = CDec(txtMarginCallValue.Text)
+        Catch ex As Exception
+            SetGenericNote(ex.Message, False)
+            Exit Sub
+        End Try
 
         Dim vClientGenericPolicyModel As New ClientGenericPolicyModel With {
             .policyIds = Nothing,
@@ -199,10 +209,10 @@ Partial Public Class frmClientsPolicies
             .CalculateCloseCommissionType = DropDownCloseCommissionHedge.SelectedValue,
             .OpenCommissionOnSameDayCloseId = DropDownOpenCommissionSameDay.SelectedValue,
             .CloseCommissionOnSameDayCloseId = DropDownCloseCommissionSameDay.SelectedValue,
-            .LiquidationPoint = CDec(txtLiquidationPoint.Text),
+            .LiquidationPoint = vLiquidationPoint,
             .LiquidationType = DropDownLiquidationType.SelectedValue,
             .MarginCallType = DropDownMarginCallType.SelectedValue,
-            .MarginCallValue = CDec(txtMarginCallValue.Text),
+            .MarginCallValue = vMarginCallValue,
             .MaxQuantityAllCurrencies = GetMaxQuantityTextValue(txtMaxQuantity.Text),
             .MonthlyStatement = GetGenericPrivilegeValueByID("monthlyStatement"),
             .PolicyName = txtGenericPolicyName.Text,
@@ -286,7 +296,7 @@ Partial Public Class frmClientsPolicies
         ' Only Client and Office users count toward the total, for example 12 assigned out of 480
         ' shows "(2.5% ...)". Both counts are Long and "/" divides as Double, so the percentage
         ' keeps its fraction before rounding to one decimal.
-        GroupGenericSelectedPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vClientGenPolicy.PolicyName, vUsersAssignedCount, My.Resources.GeneralStrings.UsersAssignedToThisPolicy, Math.Round((vUsersAssignedCount / vAllClientsCount) * 100, 1), My.Resources.GeneralStrings.OfUsers)
+        GroupGenericSelectedPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vClientGenPolicy.PolicyName, vUsersAssignedCount, My.Resources.GeneralStrings.UsersAssignedToThisPolicy, If(vAllClientsCount > 0, Math.Round((vUsersAssignedCount / vAllClientsCount) * 100, 1), 0), My.Resources.GeneralStrings.OfUsers)
         ' The Tag holds the policy ID on display. Delete falls back to it when no policy is
         ' checked, and it is Nothing when no policy is shown.
         GroupGenericSelectedPolicies.Tag = vClientGenPolicy.PolicyId
