@@ -61,10 +61,10 @@ Partial Public Class frmClientsPolicies
 
         ' Decimal.Parse depends on the update button being enabled only after ValidateGenericData
         ' has seen this text pass IsNumeric and be at least 0.
-        Dim pLiquidationPoint As Decimal = Decimal.Parse(txtLiquidationPoint.Text)
+        Dim pLiquidationPoint As Decimal = Decimal.Parse(txtLiquidationPoint.Text, System.Globalization.NumberStyles.Any)
         Dim pLiquidationType_Enum As General.LiquidationType_Enum = DropDownLiquidationType.SelectedValue
         Dim pMarginCallType_Enum As General.MarginCallType_Enum = DropDownMarginCallType.SelectedValue
-        Dim pMarginCallValue As Decimal = Decimal.Parse(txtMarginCallValue.Text)
+        Dim pMarginCallValue As Decimal = Decimal.Parse(txtMarginCallValue.Text, System.Globalization.NumberStyles.Any)
         ' Validation allows the max quantity text to be empty, so this value goes through
         ' GetMaxQuantityTextValue rather than Decimal.Parse.
         Dim pMaxQuantityValue As Decimal = GetMaxQuantityTextValue(txtMaxQuantity.Text)
