@@ -44,7 +44,7 @@ Partial Public Class frmClientsPolicies
     ' The share is counted Client and Office users holding this policy, rounded to one decimal.
     ' For example, 3 of 8 users gives 3 / 8 * 100 = 37.5. "/" on two Longs yields a Double, so the
     ' fraction is not truncated to zero.
-    GroupAgentCommissionSelectedPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vAgentCommissionPolicy.PolicyName, mSelectedPoliciesUsers, My.Resources.GeneralStrings.UsersAssignedToThisPolicy, Math.Round(mSelectedPoliciesUsers / mTotalUsers * 100, 1), My.Resources.GeneralStrings.OfUsers)
+    GroupAgentCommissionSelectedPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vAgentCommissionPolicy.PolicyName, mSelectedPoliciesUsers, My.Resources.GeneralStrings.UsersAssignedToThisPolicy, If(mTotalUsers > 0, Math.Round(mSelectedPoliciesUsers / mTotalUsers * 100, 1), 0), My.Resources.GeneralStrings.OfUsers)
     ' The Tag keeps the shown policy id. The Delete and Update buttons fall back to it when no
     ' tree node is checked.
     GroupAgentCommissionSelectedPolicies.Tag = vAgentCommissionPolicy.PolicyId
@@ -155,14 +155,14 @@ Partial Public Class frmClientsPolicies
 
     ' An update is offered only when at least one currency row changed or the name text differs.
     ' Otherwise the user is asked to change a value and nothing is sent.
-    If (mUpdateClientCurrencyPolicyDetailForm.Count > 0 Or mOriginalClientCurrenciesPolicy.PolicyName <> txtCurrenciesPolicyName.Text) Then
+    If (mUpdateClientCurrencyPolicyDetailForm.Count > 0 Or (mOriginalClientCurrenciesPolicy IsNot Nothing AndAlso mOriginalClientCurrenciesPolicy.PolicyName <> txtCurrenciesPolicyName.Text)) Then
 
       If (mGeneral.Message(My.Resources.GeneralStrings.DoYouWantToUpdate & " [" & mGeneral.GetPoliciesCheckedNodesConfirmationText(mPoliciesList, mGeneral.permessionedClientCurrenciesPoliciesDicc) & "] ?", My.Resources.GeneralStrings.ClientCurrenciesPolicies, MessageBoxButtons.YesNo, RadMessageIcon.Question) = System.Windows.Forms.DialogResult.Yes) Then
 
         ' PolicyName is sent only when exactly one policy is targeted and its name text differs
         ' from the stored name. With 3 checked policies it stays Nothing even if the text was
         ' edited, so one name is never applied to several policies.
-        Dim mUpdate As New UpdateClientCurrenciesPolicyModel() With {.PolicyIds = mPoliciesList, .PolicyName = IIf(mPoliciesList.Count > 1, Nothing, IIf(mOriginalClientCurrenciesPolicy.PolicyName = txtCurrenciesPolicyName.Text, Nothing, txtCurrenciesPolicyName.Text)), .UpdateClientCurrencyPolicyDetailForm = New DisposableList(Of UpdateClientCurrencyPolicyDetailForm)(mUpdateClientCurrencyPolicyDetailForm)}
+        Dim mUpdate As New UpdateClientCurrenciesPolicyModel() With {.PolicyIds = mPoliciesList, .PolicyName = If(mPoliciesList.Count > 1 OrElse mOriginalClientCurrenciesPolicy Is Nothing, Nothing, IIf(mOriginalClientCurrenciesPolicy.PolicyName = txtCurrenciesPolicyName.Text, Nothing, txtCurrenciesPolicyName.Text)), .UpdateClientCurrencyPolicyDetailForm = New DisposableList(Of UpdateClientCurrencyPolicyDetailForm)(mUpdateClientCurrencyPolicyDetailForm)}
         ' An empty detail list is sent as Nothing, so a rename-only update carries no detail rows.
         If mUpdateClientCurrencyPolicyDetailForm.Count = 0 Then
           mUpdate.UpdateClientCurrencyPolicyDetailForm = Nothing
@@ -381,10 +381,10 @@ Partial Public Class frmClientsPolicies
 
     ' The same rule as currency updates: at least one changed row or a changed name, judged
     ' against the displayed policy.
-    If (mUpdateRoboDealerPolicyDetailFormList.Count > 0 Or mOriginalRoboDealerPolicy.PolicyName <> txtRoboPolicyName.Text) Then
+    If (mUpdateRoboDealerPolicyDetailFormList.Count > 0 Or (mOriginalRoboDealerPolicy IsNot Nothing AndAlso mOriginalRoboDealerPolicy.PolicyName <> txtRoboPolicyName.Text)) Then
       If mGeneral.Message("Do you want to Update [" & mGeneral.GetPoliciesCheckedNodesConfirmationText(mPoliciesList, mGeneral.permessionedRoboDealerPoliciesDicc) & "] ?", "Update Robo Dealer Policy", MessageBoxButtons.YesNo, RadMessageIcon.Question) = Windows.Forms.DialogResult.Yes Then
         ' As for currencies, a name is sent only for a single target whose name changed.
-        Dim mUpdateRoboDealerPolicyModel = New UpdateRoboDealerPolicyModel() With {.PolicyIds = mPoliciesList, .PolicyName = IIf(mPoliciesList.Count > 1, Nothing, IIf(mOriginalRoboDealerPolicy.PolicyName = txtRoboPolicyName.Text, Nothing, txtRoboPolicyName.Text)), .UpdateRoboDealerPolicyDetailFormList = New DisposableList(Of UpdateRoboDealerPolicyDetailForm)(mUpdateRoboDealerPolicyDetailFormList)}
+        Dim mUpdateRoboDealerPolicyModel = New UpdateRoboDealerPolicyModel() With {.PolicyIds = mPoliciesList, .PolicyName = If(mPoliciesList.Count > 1 OrElse mOriginalRoboDealerPolicy Is Nothing, Nothing, IIf(mOriginalRoboDealerPolicy.PolicyName = txtRoboPolicyName.Text, Nothing, txtRoboPolicyName.Text)), .UpdateRoboDealerPolicyDetailFormList = New DisposableList(Of UpdateRoboDealerPolicyDetailForm)(mUpdateRoboDealerPolicyDetailFormList)}
         If mUpdateRoboDealerPolicyDetailFormList.Count = 0 Then
           mUpdateRoboDealerPolicyModel.UpdateRoboDealerPolicyDetailFormList = Nothing
         End If
@@ -427,11 +427,11 @@ Partial Public Class frmClientsPolicies
     End If
     ' The same rule as currency updates: at least one changed row or a changed name, judged
     ' against the displayed policy.
-    If (mUpdateAccountMirroringPolicyDetailFormList.Count > 0 Or mOriginalAccountCopierPolicy.PolicyName <> txtAccountCopierPolicyName.Text) Then
+    If (mUpdateAccountMirroringPolicyDetailFormList.Count > 0 Or (mOriginalAccountCopierPolicy IsNot Nothing AndAlso mOriginalAccountCopierPolicy.PolicyName <> txtAccountCopierPolicyName.Text)) Then
       If mGeneral.Message("Do you want to Update [" & mGeneral.GetPoliciesCheckedNodesConfirmationText(mPoliciesList, mGeneral.permessionedAccountCopierPoliciesDicc) & "] ?", "Update Account Copier Policy", MessageBoxButtons.YesNo, RadMessageIcon.Question) = Windows.Forms.DialogResult.Yes Then
         ' As for currencies, a name is sent only for a single target whose name changed. The
         ' detail list becomes Nothing below when empty.
-        Dim mUpdateAccountPlicyModel = New UpdateAccountMirroringPolicyModel() With {.PolicyIds = mPoliciesList, .PolicyName = IIf(mPoliciesList.Count > 1, Nothing, IIf(mOriginalAccountCopierPolicy.PolicyName = txtAccountCopierPolicyName.Text, Nothing, txtAccountCopierPolicyName.Text)), .UpdateAccountMirroringPolicyDetailFormList = New DisposableList(Of UpdateAccountMirroringPolicyDetailForm)(mUpdateAccountMirroringPolicyDetailFormList)}
+        Dim mUpdateAccountPlicyModel = New UpdateAccountMirroringPolicyModel() With {.PolicyIds = mPoliciesList, .PolicyName = If(mPoliciesList.Count > 1 OrElse mOriginalAccountCopierPolicy Is Nothing, Nothing, IIf(mOriginalAccountCopierPolicy.PolicyName = txtAccountCopierPolicyName.Text, Nothing, txtAccountCopierPolicyName.Text)), .UpdateAccountMirroringPolicyDetailFormList = New DisposableList(Of UpdateAccountMirroringPolicyDetailForm)(mUpdateAccountMirroringPolicyDetailFormList)}
         If mUpdateAccountMirroringPolicyDetailFormList.Count = 0 Then
           mUpdateAccountPlicyModel.UpdateAccountMirroringPolicyDetailFormList = Nothing
         End If
@@ -479,11 +479,11 @@ Partial Public Class frmClientsPolicies
 
     ' The same rule as currency updates: at least one changed row or a changed name, judged
     ' against the displayed policy.
-    If (mUpdateAgentCommissionPolicyDetailFormList.Count > 0 Or mOriginalCommissionGroupPolicy.PolicyName <> txtAgentCommissionPolicyName.Text) Then
+    If (mUpdateAgentCommissionPolicyDetailFormList.Count > 0 Or (mOriginalCommissionGroupPolicy IsNot Nothing AndAlso mOriginalCommissionGroupPolicy.PolicyName <> txtAgentCommissionPolicyName.Text)) Then
       If mGeneral.Message("Do you want to Update [" & mGeneral.GetPoliciesCheckedNodesConfirmationText(mPoliciesList, mGeneral.permessionedAgentCommissionPoliciesDicc) & "] ?", "Update Agent Commission Policy", MessageBoxButtons.YesNo, RadMessageIcon.Question) = Windows.Forms.DialogResult.Yes Then
 
         ' As for currencies, a name is sent only for a single target whose name changed.
-        Dim mUpdateAgentCommissionPolicyModel = New UpdateAgentCommissionPolicyModel() With {.PolicyIds = mPoliciesList, .PolicyName = IIf(mPoliciesList.Count > 1, Nothing, IIf(mOriginalCommissionGroupPolicy.PolicyName = txtAgentCommissionPolicyName.Text, Nothing, txtAgentCommissionPolicyName.Text)), .UpdateAgentCommissionPolicyDetailFormList = New DisposableList(Of UpdateAgentCommissionPolicyDetailForm)(mUpdateAgentCommissionPolicyDetailFormList)}
+        Dim mUpdateAgentCommissionPolicyModel = New UpdateAgentCommissionPolicyModel() With {.PolicyIds = mPoliciesList, .PolicyName = If(mPoliciesList.Count > 1 OrElse mOriginalCommissionGroupPolicy Is Nothing, Nothing, IIf(mOriginalCommissionGroupPolicy.PolicyName = txtAgentCommissionPolicyName.Text, Nothing, txtAgentCommissionPolicyName.Text)), .UpdateAgentCommissionPolicyDetailFormList = New DisposableList(Of UpdateAgentCommissionPolicyDetailForm)(mUpdateAgentCommissionPolicyDetailFormList)}
 
         If mUpdateAgentCommissionPolicyDetailFormList.Count = 0 Then
           mUpdateAgentCommissionPolicyModel.UpdateAgentCommissionPolicyDetailFormList = Nothing
