@@ -143,7 +143,7 @@ Public Class frmCreditLoansReport
         FillStatus()
         ToggleMultiUser.ToggleSwitchElement.ToolTipText = My.Resources.GeneralStrings.MultiSingleReportNote
         ' If there are no settings, Nothing converts to False, giving a single-user report.
-        ToggleMultiUser.Value = mGeneral.systemSettings?.isMultiReport
+        ToggleMultiUser.Value = If(mGeneral.systemSettings?.isMultiReport, False)
     End Sub
 
     Private Sub ToggleMultiUser_ValueChanged(sender As Object, e As EventArgs) Handles ToggleMultiUser.ValueChanged
