@@ -60,9 +60,8 @@ Partial Public Class frmDealersPolicies
         ' Long, so the percentage keeps its fraction. For example, 3 of 8 dealers gives 3 / 8 =
         ' 0.375, and times 100 that is 37.5. Math.Round with one digit and no rounding mode rounds
         ' midpoints to the even digit. When no Dealer or Department user is in usersDictionary,
-        ' the division is 0 / 0 on Doubles. That yields NaN instead of throwing, so the header
-        ' shows NaN in place of a number.
-        GroupSelectedGenericPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vDealerGenPolicy.PolicyName, dealerUsingCurrentPolicy, My.Resources.GeneralStrings.UsersAssignedToThisPolicy, Math.Round((dealerUsingCurrentPolicy / totalDealers) * 100, 1), My.Resources.GeneralStrings.OfUsers)
+        ' the division is skipped and the header shows a share of 0.
+        GroupSelectedGenericPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vDealerGenPolicy.PolicyName, dealerUsingCurrentPolicy, My.Resources.GeneralStrings.UsersAssignedToThisPolicy, If(totalDealers = 0, 0.0, Math.Round((dealerUsingCurrentPolicy / totalDealers) * 100, 1)), My.Resources.GeneralStrings.OfUsers)
         ' The Tag records the id of the policy the header was built for. It is set on both
         ' branches, including when the details are still to come from the server.
         GroupSelectedGenericPolicies.Tag = vDealerGenPolicy.PolicyId
