@@ -165,7 +165,7 @@ Partial Public Class frmDealersPolicies
         Next
         ' The percentage counts only Dealer and Department users. For example, 3 assigned out of 8
         ' gives 37.5%.
-        GroupSelectedCurrenciesPolicies.Text = $"[{vDealerCurPolicy.PolicyName} - {totalUsersAssinged} {My.Resources.GeneralStrings.UsersAssignedToThisPolicy} ({Math.Round((totalUsersAssinged / totalUsers) * 100, 1)}% {My.Resources.GeneralStrings.OfUsers})]"
+        GroupSelectedCurrenciesPolicies.Text = $"[{vDealerCurPolicy.PolicyName} - {totalUsersAssinged} {My.Resources.GeneralStrings.UsersAssignedToThisPolicy} ({If(totalUsers > 0, Math.Round((totalUsersAssinged / totalUsers) * 100, 1), 0.0)}% {My.Resources.GeneralStrings.OfUsers})]"
         GroupSelectedCurrenciesPolicies.Tag = vDealerCurPolicy.PolicyId
         txtCurrenciesPolicyName.Text = vDealerCurPolicy.PolicyName
         DropDownParent.SelectedValue = vDealerCurPolicy.ParentId
@@ -247,20 +247,20 @@ Partial Public Class frmDealersPolicies
             End If
         Next
         Dim oldPolicy As DealerCurrenciesPolicy = Nothing
-        If mGeneral.dealerCurrenciesPoliciesDicc.ContainsKey(GroupSelectedCurrenciesPolicies.Tag) Then
+        If GroupSelectedCurrenciesPolicies.Tag IsNot Nothing AndAlso mGeneral.dealerCurrenciesPoliciesDicc.ContainsKey(GroupSelectedCurrenciesPolicies.Tag) Then
             oldPolicy = mGeneral.dealerCurrenciesPoliciesDicc(GroupSelectedCurrenciesPolicies.Tag)
         End If
 
         ' The update goes ahead if at least one visibility changed or the name differs from the
         ' stored policy. Otherwise the user is told to change a value.
-        If vUpdatedDealerCurrencyPolicyList.Count > 0 Or oldPolicy.PolicyName <> txtCurrenciesPolicyName.Text Then
+        If vUpdatedDealerCurrencyPolicyList.Count > 0 OrElse (oldPolicy IsNot Nothing AndAlso oldPolicy.PolicyName <> txtCurrenciesPolicyName.Text) Then
             If mGeneral.Message($"{GeneralStrings.DoYouWantToUpdate} [{mGeneral.GetPoliciesCheckedNodesConfirmationText(vSelectedEditPolicyIds, mGeneral.permessionedDealerCurrenciesPoliciesDicc)}] ?",
                                 GeneralStrings.DealerCurrenciesPolicies, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Question) = Windows.Forms.DialogResult.Yes Then
 
 
                 Dim vUpdateDealerCurrencyPolicyModel As New UpdateDealerCurrencyPolicyModel With {
                    .PolicyIds = vSelectedEditPolicyIds,
-                    .PolicyName = IIf(vSelectedEditPolicyIds.Count > 1, Nothing, IIf(oldPolicy.PolicyName = txtCurrenciesPolicyName.Text, Nothing, txtCurrenciesPolicyName.Text)),
+                    .PolicyName = If(vSelectedEditPolicyIds.Count > 1 OrElse oldPolicy Is Nothing, Nothing, IIf(oldPolicy.PolicyName = txtCurrenciesPolicyName.Text, Nothing, txtCurrenciesPolicyName.Text)),
                     .UpdateDealerCurrencyPolicyDetailForm = New DisposableList(Of DealerCurrenciesPolicyDetails)(vUpdatedDealerCurrencyPolicyList)}
                 ' When only the name changed, the detail list is sent as Nothing instead of an
                 ' empty list.
