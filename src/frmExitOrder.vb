@@ -117,7 +117,7 @@ Public Class frmExitOrder
             Exit Sub
         End If
 
-        If symbolsDic.ContainsKey(vOpenPosition.PosCurrencyId) Then currency = symbolsDic(vOpenPosition.PosCurrencyId)
+        If symbolsDic.ContainsKey(vOpenPosition.PosCurrencyId) Then currency = symbolsDic(vOpenPosition.PosCurrencyId) Else currency = Nothing
         If currency Is Nothing Then
             ShowGeneralMessage(GeneralStrings.CurrencyNotAvailable)
             Exit Sub
@@ -244,7 +244,7 @@ Public Class frmExitOrder
         DropDownAmount.Items.Clear()
         ' Fractional amounts are listed first, then whole amounts up to 100. Only values inside
         ' min/max are kept; for example, min 2 and max 5 gives 2, 3, 4, 5.
-        For n = 0.1 To 0.9 Step 0.1
+        For n As Decimal = 0.1D To 0.9D Step 0.1D
             If currencyMinPD <= n And currencyMaxPD >= n Then DropDownAmount.Items.Add(n)
         Next
 
@@ -347,7 +347,7 @@ Public Class frmExitOrder
             ' is valid and the other is empty. Two empty prices keep it disabled. The amount must
             ' be positive, within the policy min/max, and pass ValidateAmountMultiplication
             ' against the minimum.
-            If IsNumeric(DropDownAmount.Text) AndAlso Val(DropDownAmount.Text) > 0 AndAlso Val(DropDownAmount.Text) <= currentCurrencyMaxPD AndAlso Val(DropDownAmount.Text) >= currentCurrencyMinPD AndAlso ValidateAmountMultiplication(Val(DropDownAmount.Text), currentCurrencyMinPD) AndAlso (tpPriceValid = True Or txtTPPrice.Text = "" And slPriceValid = True) AndAlso (slPriceValid = True Or txtSLPrice.Text = "" And tpPriceValid = True) Then
+            If IsNumeric(DropDownAmount.Text) AndAlso CDec(DropDownAmount.Text) > 0 AndAlso CDec(DropDownAmount.Text) <= currentCurrencyMaxPD AndAlso CDec(DropDownAmount.Text) >= currentCurrencyMinPD AndAlso ValidateAmountMultiplication(CDec(DropDownAmount.Text), currentCurrencyMinPD) AndAlso (tpPriceValid = True Or txtTPPrice.Text = "" And slPriceValid = True) AndAlso (slPriceValid = True Or txtSLPrice.Text = "" And tpPriceValid = True) Then
                 btnAdd.Enabled = True
             Else
                 btnAdd.Enabled = False
@@ -358,7 +358,7 @@ Public Class frmExitOrder
             Dim tpPriceValid As Boolean = IsNumeric(txtTPPrice.Text) AndAlso IsNumeric(lblTPPrice.Text) AndAlso CDec(txtTPPrice.Text) < CDec(lblTPPrice.Text) AndAlso isValidTickDigits(CDec(txtTPPrice.Text), currency)
             Dim slPriceValid As Boolean = IsNumeric(txtSLPrice.Text) AndAlso IsNumeric(lblSLPrice.Text) AndAlso CDec(txtSLPrice.Text) > CDec(lblSLPrice.Text) AndAlso isValidTickDigits(CDec(txtSLPrice.Text), currency)
 
-            If IsNumeric(DropDownAmount.Text) AndAlso CDbl(DropDownAmount.Text) > 0 AndAlso (tpPriceValid = True Or txtTPPrice.Text = "" And slPriceValid = True) AndAlso (slPriceValid = True Or txtSLPrice.Text = "" And tpPriceValid = True) Then
+            If IsNumeric(DropDownAmount.Text) AndAlso CDec(DropDownAmount.Text) > 0 AndAlso CDec(DropDownAmount.Text) <= currentCurrencyMaxPD AndAlso CDec(DropDownAmount.Text) >= currentCurrencyMinPD AndAlso ValidateAmountMultiplication(CDec(DropDownAmount.Text), currentCurrencyMinPD) AndAlso (tpPriceValid = True Or txtTPPrice.Text = "" And slPriceValid = True) AndAlso (slPriceValid = True Or txtSLPrice.Text = "" And tpPriceValid = True) Then
                 btnAdd.Enabled = True
             Else
                 btnAdd.Enabled = False
