@@ -24,7 +24,7 @@ Public Class frmFontSettings
             FontFamilyItem.Text = fontFamily.Name
             FontFamilyItem.Value = fontFamily.Name
 
-            DropDownFontName.Items.Add(fontFamily.Name)
+            DropDownFontName.Items.Add(FontFamilyItem)
 
         Next
         Me.Text = My.Resources.GeneralStrings.FontSettings & " (" & frmName & ")"
@@ -92,6 +92,7 @@ Public Class frmFontSettings
             Dim newFont As New Drawing.Font(Name, IIf(Size > 0, Size, 8), myFont)
             lblSample.Font = newFont
         Catch ex As Exception
+            btnApply.Enabled = False
         End Try
     End Sub
 
