@@ -311,7 +311,9 @@ Public Class frmGaldaRix
                 If visualItem.imageElement.Image IsNot Nothing Then
                     ' A single screen tip instance is reused for every item, so its image is
                     ' replaced only when the item has one.
+                    Dim oldImage As Image = Me.screenTip.CaptionLabel.Image
                     Me.screenTip.CaptionLabel.Image = New Bitmap(visualItem.imageElement.Image, 24, 24)
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
                 End If
 
                 simpleListViewVisualItem.ScreenTip = Me.screenTip
