@@ -397,6 +397,9 @@ Public Class FrmHistory
             ' The checked rows are gathered here, before the worker starts. A cell whose value is
             ' not True, including an empty one, leaves its row out.
             SelectedRows = dgrdHistory.Rows.Where(Function(T) T.Cells(frmHistoryColumns.IsSelected).Value = True).ToList()
+            ' The focused row's type and id are read here on the UI thread, before the worker starts.
+            Dim FocusedType As Object = dgrdHistory.CurrentRow.Cells(frmHistoryColumns.HistoryType).Value
+            Dim FocusedId As Object = dgrdHistory.CurrentRow.Cells(frmHistoryColumns.id).Value
             Dim deleteThread As New Threading.Thread(
                 Sub()
                     If SelectedRows.Count > 0 Then
@@ -421,18 +424,18 @@ Public Class FrmHistory
                     Else
                         ' This runs only when no row is checked, so a delete with no check marks
                         ' acts on the focused row alone.
-                        If IsNumeric(Me.dgrdHistory.CurrentRow.Cells(frmHistoryColumns.HistoryType).Value) Then
+                        If IsNumeric(FocusedType) Then
 
-                            Dim selectedType = CType(Me.dgrdHistory.CurrentRow.Cells(frmHistoryColumns.HistoryType).Value, General.History_Enum)
+                            Dim selectedType = CType(FocusedType, General.History_Enum)
 
                             Select Case selectedType
                                 Case General.History_Enum.Open
-                                    If loggedDealerGenericPolicy Is Nothing OrElse loggedDealerGenericPolicy.CanUpdateDeletePosition Then SelectedOpenHistory.Add(Me.dgrdHistory.CurrentRow.Cells(frmHistoryColumns.id).Value)
+                                    If loggedDealerGenericPolicy Is Nothing OrElse loggedDealerGenericPolicy.CanUpdateDeletePosition Then SelectedOpenHistory.Add(FocusedId)
 
                                 Case General.History_Enum.Close
-                                    If loggedDealerGenericPolicy Is Nothing OrElse loggedDealerGenericPolicy.CanUpdateDeletePosition Then SelectedCloseHistory.Add(Me.dgrdHistory.CurrentRow.Cells(frmHistoryColumns.id).Value)
+                                    If loggedDealerGenericPolicy Is Nothing OrElse loggedDealerGenericPolicy.CanUpdateDeletePosition Then SelectedCloseHistory.Add(FocusedId)
                                 Case General.History_Enum.Money
-                                    If loggedDealerGenericPolicy Is Nothing OrElse loggedDealerGenericPolicy.CanUpdateDeleteMoneyTransaction Then SelectedMoneyHistory.Add(Me.dgrdHistory.CurrentRow.Cells(frmHistoryColumns.id).Value)
+                                    If loggedDealerGenericPolicy Is Nothing OrElse loggedDealerGenericPolicy.CanUpdateDeleteMoneyTransaction Then SelectedMoneyHistory.Add(FocusedId)
                                 Case Else
 
                             End Select
