@@ -433,7 +433,7 @@ Public Class frmLegacyViewMarketTrading
         End If
 
         DropDownAmount.Items.Clear()
-        For i As Double = 0.1 To 0.9 Step 0.1
+        For i As Decimal = 0.1D To 0.9D Step 0.1D
             If minPD <= i And maxPD >= i Then
                 DropDownAmount.Items.Add(CStr(i))
             End If
@@ -564,7 +564,7 @@ Public Class frmLegacyViewMarketTrading
         If vSelectedUser.TradingType = General.TradingType_Enum.Physical_Trading Then
             ' Physical trading asks for confirmation showing the quantity and currency; any answer
             ' other than Yes cancels.
-            If Message($"{My.Resources.GeneralStrings.AreyouSureYouWantTo} {My.Resources.GeneralStrings.Buy} {FormatAmount(CDec(DropDownAmount.Text))} {My.Resources.GeneralStrings.Quantity} {My.Resources.GeneralStrings._Of} {GetCurrencyName(CStr(DropDownCurrencies.SelectedValue))}?", My.Resources.GeneralStrings.Confirm, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Info) <> Windows.Forms.DialogResult.Yes Then Exit Sub
+            If Message($"{My.Resources.GeneralStrings.AreyouSureYouWantTo} {My.Resources.GeneralStrings.Buy} {FormatAmount(CDec(IIf(IsNumeric(DropDownAmount.Text), DropDownAmount.Text, 0)))} {My.Resources.GeneralStrings.Quantity} {My.Resources.GeneralStrings._Of} {GetCurrencyName(CStr(DropDownCurrencies.SelectedValue))}?", My.Resources.GeneralStrings.Confirm, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Info) <> Windows.Forms.DialogResult.Yes Then Exit Sub
         End If
 
 
@@ -595,7 +595,7 @@ Public Class frmLegacyViewMarketTrading
 
     Private Sub BtnSell_Click(sender As Object, e As EventArgs) Handles btnSell.Click
         If vSelectedUser.TradingType = General.TradingType_Enum.Physical_Trading Then
-            If Message($"{My.Resources.GeneralStrings.AreyouSureYouWantTo} {My.Resources.GeneralStrings.Sell} {FormatAmount(CDec(DropDownAmount.Text))} {My.Resources.GeneralStrings.Quantity} {My.Resources.GeneralStrings._Of} {GetCurrencyName(CStr(DropDownCurrencies.SelectedValue))}?", My.Resources.GeneralStrings.Confirm, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Info) <> Windows.Forms.DialogResult.Yes Then Exit Sub
+            If Message($"{My.Resources.GeneralStrings.AreyouSureYouWantTo} {My.Resources.GeneralStrings.Sell} {FormatAmount(CDec(IIf(IsNumeric(DropDownAmount.Text), DropDownAmount.Text, 0)))} {My.Resources.GeneralStrings.Quantity} {My.Resources.GeneralStrings._Of} {GetCurrencyName(CStr(DropDownCurrencies.SelectedValue))}?", My.Resources.GeneralStrings.Confirm, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Info) <> Windows.Forms.DialogResult.Yes Then Exit Sub
         End If
 
         Dim ModelNewMarket As New NewMarketModel
@@ -814,13 +814,13 @@ Public Class frmLegacyViewMarketTrading
             HedgedPositionsDic = (From position In vSelectedUser.OpenPositionsDic.Values
                                         Where position.PosType = General.NewPosition_Enum.Buy And position.PosCurrencyId = openPosition.PosCurrencyId).ToDictionary(Function(x) x.PosId)
         End If
+        DropDownHedgedTicketId.DataSource = Nothing
         If HedgedPositionsDic.Count = 0 Then
             HedgedPositionsDic = Nothing
             Exit Sub
         End If
 
 
-        DropDownHedgedTicketId.DataSource = Nothing
         DropDownHedgedTicketId.DisplayMember = "Value.PosId"
         DropDownHedgedTicketId.ValueMember = "Value.PosId"
         DropDownHedgedTicketId.DataSource = New BindingSource(HedgedPositionsDic, Nothing)
@@ -925,7 +925,6 @@ Public Class frmLegacyViewMarketTrading
     Private Sub frmLegacyViewMarketTrading_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If selectedCurrency IsNot Nothing Then
             selectedCurrency.PopupForms.Remove(Me)
-            selectedCurrency.Dispose()
             selectedCurrency = Nothing
         End If
     End Sub
@@ -937,7 +936,7 @@ Public Class frmLegacyViewMarketTrading
         If RequiredType = PriroVelPositionType_Enum.Market Then
             Return False
         End If
-        If selectedCurrency Is Nothing Then
+        If selectedCurrency Is Nothing OrElse Not vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
             Return False
         End If
         ' Only an empty or zero entry is replaced, so a typed price is never overwritten.
@@ -949,8 +948,6 @@ Public Class frmLegacyViewMarketTrading
             ' LimitOffset 20 and Ask 1.10000, the BuyLimit default is 1.10000 - 0.0002 - 0.00005 =
             ' 1.09975.
             Dim Ten2PointD As Decimal = 10 ^ (-1 * selectedCurrency.DecimalDigits)
-            ' Expects the selected currency to have an entry in the client's CurrenciesPropsDic;
-            ' the indexer throws KeyNotFoundException otherwise.
             Dim limitOffsetValue As Decimal = CDec(vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffset) * Ten2PointD
             Dim stopOffsetValue As Decimal = CDec(vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).StopOffset) * Ten2PointD
             Dim limitOffsetType As General.OffsetType_Enum = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffsetType
@@ -1018,10 +1015,10 @@ Public Class frmLegacyViewMarketTrading
         If RequiredType = PriroVelPositionType_Enum.Market Then
             Return False
         End If
-        If selectedCurrency Is Nothing Then
+        If selectedCurrency Is Nothing OrElse Not vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
             Return False
         End If
-        If Val(txtTP.Text) = 0 AndAlso Val(txtEntryPrice.Text) <> 0 Then
+        If Val(txtTP.Text) = 0 AndAlso Val(txtEntryPrice.Text) <> 0 AndAlso IsNumeric(txtEntryPrice.Text) Then
             TPFilled = True
             Dim Ten2PointD As Decimal = 10 ^ (-1 * selectedCurrency.DecimalDigits)
             Dim limitOffsetValue As Decimal = CDec(vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffset) * Ten2PointD
@@ -1052,10 +1049,10 @@ Public Class frmLegacyViewMarketTrading
         If RequiredType = PriroVelPositionType_Enum.Market Then
             Return False
         End If
-        If selectedCurrency Is Nothing Then
+        If selectedCurrency Is Nothing OrElse Not vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
             Return False
         End If
-        If Val(txtSL.Text) = 0 AndAlso Val(txtEntryPrice.Text) <> 0 Then
+        If Val(txtSL.Text) = 0 AndAlso Val(txtEntryPrice.Text) <> 0 AndAlso IsNumeric(txtEntryPrice.Text) Then
             SLFilled = True
             Dim Ten2PointD As Decimal = 10 ^ (-1 * selectedCurrency.DecimalDigits)
             Dim StopOffsetValue As Decimal = CDec(vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).StopOffset) * Ten2PointD
@@ -1109,7 +1106,7 @@ Public Class frmLegacyViewMarketTrading
                         openPossition = False
                     End If
 
-                    If openPossition Then
+                    If openPossition AndAlso vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
 
                         ' Policy offsets are counted in last-digit units. Example: DecimalDigits 5
                         ' gives tenPointD 0.00001, and a LimitOffset of 20 becomes 0.0002 in price
