@@ -140,8 +140,8 @@ Public Class frmLiquidationCockpit
     Private Sub BtnAdd_Click(sender As Object, e As EventArgs) Handles btnAdd.Click
         Dim parameter As LiquidationRuleParam_Enum = CType(DropDownParams.SelectedValue, LiquidationRuleParam_Enum)
         Dim operation As LiquidationRuleOperation_Enum = CType(DropDownOperations.SelectedValue, LiquidationRuleOperation_Enum)
-        ' Val reads only the leading number. For example "12abc" gives 12 and "" gives 0.
-        Dim point As Double = Val(txtPoint.Text)
+        ' CDbl reads the point with the current culture, the same way ValidateData checks it.
+        Dim point As Double = CDbl(txtPoint.Text)
         Dim enabled As Boolean = chkEnabled.Checked
         Dim percentage As Double = 100
         Dim cancellAllRulesWhenApplied As Boolean = False
@@ -241,7 +241,7 @@ Public Class frmLiquidationCockpit
                         .Enabled = chkEnabled.Checked,
                         .Operation = DropDownOperations.SelectedValue,
                         .Parameter = DropDownParams.SelectedValue,
-                        .Point = Val(txtPoint.Text),
+                        .Point = CDbl(txtPoint.Text),
                         .AccountId = accountId,
                         .Percentage = percentage,
                         .Action = IIf(rdClosePositions.IsChecked, LiquidationCockpitAction_Enum.ClosePositions, LiquidationCockpitAction_Enum.CoverPositions),
