@@ -48,13 +48,24 @@ Public Class frmLogin
     End Sub
     
 
+    Private loadedLogo As Drawing.Image
+    Private loadedIcon As Icon
+
     Public Sub SetCompanyLogo()
         If (System.IO.File.Exists(loginLogoPath)) Then
-            PictureBoxCompany.BackgroundImage = Drawing.Image.FromFile(loginLogoPath)
+            Dim oldLogo As Drawing.Image = loadedLogo
+            Using fileImage As Drawing.Image = Drawing.Image.FromFile(loginLogoPath)
+                loadedLogo = New Drawing.Bitmap(fileImage)
+            End Using
+            PictureBoxCompany.BackgroundImage = loadedLogo
+            If oldLogo IsNot Nothing Then oldLogo.Dispose()
         End If
         If (System.IO.File.Exists(desktopIcon)) Then
             Dim newIcon As Icon = New Icon(desktopIcon)
+            Dim oldIcon As Icon = loadedIcon
             Me.Icon = newIcon
+            loadedIcon = newIcon
+            If oldIcon IsNot Nothing Then oldIcon.Dispose()
         End If
     End Sub
 
