@@ -143,7 +143,7 @@ ContinueLoad:
             If IsDownloadFileExist(newVersionLink) Then
                 newVersionDownloader = New WebClient
                 ServicePointManager.Expect100Continue = True
-                ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls12 Or SecurityProtocolType.Ssl3
+                ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
                 newVersionDownloader.DownloadFileAsync(New Uri(newVersionLink), newVersionDestinationExe)
             Else
                 Message(My.Resources.GeneralStrings.DownloadLinkIsInvalid, My.Resources.GeneralStrings.NewVersionAvailable, MessageBoxButtons.OK, RadMessageIcon.Info)
@@ -223,7 +223,7 @@ next_function:
                 If IsDownloadFileExist(newVersionLink) Then
                     newVersionDownloader = New WebClient
                     ServicePointManager.Expect100Continue = True
-                    ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls12 Or SecurityProtocolType.Ssl3
+                    ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
                     newVersionDownloader.DownloadFileAsync(New Uri(newVersionLink), newVersionDestinationExe)
                 Else
                     Message(My.Resources.GeneralStrings.DownloadLinkIsInvalid, My.Resources.GeneralStrings.NewVersionAvailable, MessageBoxButtons.OK, RadMessageIcon.Info)
