@@ -275,25 +275,25 @@ Partial Public Class frmMDI
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Light)
                 ' Light and Dark use generalMediaPath2 for the start button image, and the other
                 ' themes use generalMediaPath1. The image is only replaced when the file exists.
-                If File.Exists(mGeneral.generalMediaPath2) Then RibbonBar.StartButtonImage = System.Drawing.Image.FromFile(mGeneral.generalMediaPath2)
+                SetStartButtonImage(mGeneral.generalMediaPath2)
 
             Case General.Current_Theme_Enum.Blue
                 mGeneral.ApplyTheme("Default")
                 mGeneral.systemSettings.vCurrentTheme = CStr(3)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Blue)
-                If File.Exists(mGeneral.generalMediaPath1) Then RibbonBar.StartButtonImage = System.Drawing.Image.FromFile(mGeneral.generalMediaPath1)
+                SetStartButtonImage(mGeneral.generalMediaPath1)
 
             Case General.Current_Theme_Enum.Silver
                 mGeneral.ApplyTheme(Office2007SilverTheme1.ThemeName)
                 mGeneral.systemSettings.vCurrentTheme = CStr(4)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Silver)
-                If File.Exists(mGeneral.generalMediaPath1) Then RibbonBar.StartButtonImage = System.Drawing.Image.FromFile(mGeneral.generalMediaPath1)
+                SetStartButtonImage(mGeneral.generalMediaPath1)
 
             Case General.Current_Theme_Enum.Black
                 mGeneral.ApplyTheme(Office2007BlackTheme1.ThemeName)
                 mGeneral.systemSettings.vCurrentTheme = CStr(5)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Black)
-                If File.Exists(mGeneral.generalMediaPath1) Then RibbonBar.StartButtonImage = System.Drawing.Image.FromFile(mGeneral.generalMediaPath1)
+                SetStartButtonImage(mGeneral.generalMediaPath1)
 
             Case General.Current_Theme_Enum.Fluent
                 mGeneral.ApplyTheme(FluentTheme1.ThemeName)
@@ -307,15 +307,22 @@ Partial Public Class frmMDI
                     mGeneral.ColorMarketTradingInstances()
                 End If
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Fluent)
-                If File.Exists(mGeneral.generalMediaPath1) Then RibbonBar.StartButtonImage = System.Drawing.Image.FromFile(mGeneral.generalMediaPath1)
+                SetStartButtonImage(mGeneral.generalMediaPath1)
 
             ' Dark and any unrecognised value both end up here.
             Case Else
                 mGeneral.ApplyTheme(VisualStudio2012DarkTheme1.ThemeName)
                 mGeneral.systemSettings.vCurrentTheme = CStr(1)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Dark)
-                If File.Exists(mGeneral.generalMediaPath2) Then RibbonBar.StartButtonImage = System.Drawing.Image.FromFile(mGeneral.generalMediaPath2)
+                SetStartButtonImage(mGeneral.generalMediaPath2)
         End Select
+    End Sub
+
+    Private Sub SetStartButtonImage(imagePath As String)
+        If Not File.Exists(imagePath) Then Exit Sub
+        Dim oldImage = RibbonBar.StartButtonImage
+        RibbonBar.StartButtonImage = System.Drawing.Image.FromFile(imagePath)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
 #End Region
