@@ -551,8 +551,8 @@ Partial Public Class frmMDI
             ' selection, or UserId 0, the bare address is used.
             If mGeneral.vSelectedUser IsNot Nothing AndAlso mGeneral.vSelectedUser.UserId > 0 Then
                 ' Example: url "abc", username "u1" and account 7 give "abc?username=u1&id=7".
-                ' Both values are inserted exactly as returned.
-                urlNavigate = String.Format("{0}?username={1}&id={2}", url, mGeneral.GetUserUsername(mGeneral.vSelectedUser.UserId), mGeneral.vSelectedUser.AccountId)
+                ' The username is escaped for the query string; the account id is inserted as returned.
+                urlNavigate = String.Format("{0}?username={1}&id={2}", url, Uri.EscapeDataString(CStr(mGeneral.GetUserUsername(mGeneral.vSelectedUser.UserId))), mGeneral.vSelectedUser.AccountId)
             Else
                 urlNavigate = url
             End If
