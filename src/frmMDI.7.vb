@@ -500,6 +500,7 @@ Partial Public Class frmMDI
 
         LocalLocation = control.DropDown.Location
 
+        RemoveHandler control.DropDown.LocationChanged, AddressOf DropDown_LocationChanged
         AddHandler control.DropDown.LocationChanged, AddressOf DropDown_LocationChanged
 
     End Sub
@@ -596,6 +597,10 @@ Partial Public Class frmMDI
     Private Sub newVersionDownloader_DownloadFileCompleted(sender As Object, e As AsyncCompletedEventArgs) Handles newVersionDownloader.DownloadFileCompleted
         ' The download is written under a temporary name and renamed to its final path only after
         ' it completes. The final paths therefore never hold a partial file.
+        If e.Cancelled OrElse e.Error IsNot Nothing Then
+            AddLog("Update download did not complete", General.LogType_Enum._Error, e.Error)
+            Exit Sub
+        End If
         If isFullSetup Then
             RenameFile(FakeSetupPath, SetupPath)
         Else
@@ -615,6 +620,7 @@ Partial Public Class frmMDI
                     StartProcess(SetupPath)
                     ExitApplication()
                 Catch ex As Exception
+                    AddLog("Exception on starting update setup", General.LogType_Enum._Error, ex)
                     IO.File.Delete(SetupPath)
                 End Try
             Else ''IsWeb
@@ -623,6 +629,7 @@ Partial Public Class frmMDI
                     ' at NewExePath.
                     ReplaceRunningExe()
                 Catch ex As Exception
+                    AddLog("Exception on replacing running executable", General.LogType_Enum._Error, ex)
                     IO.File.Delete(NewExePath)
                 End Try
             End If
