@@ -268,6 +268,8 @@ Public Class frmManualClosePosition
                 Me.Text = My.Resources.GeneralStrings.UpdateClosePosition & " (" & UpdatedPositionId & ") " & My.Resources.GeneralStrings.User & " (" & Name & ")"
                 btnAdd.Tag = cGeneralStrings.Update
 
+                ' Updates keep the stored close time, so the live-time refresh is turned off.
+                chkCustomized.Checked = False
                 TPTrxTime.Value = mGeneral.FormatSystemDateTime(TicketInHistory.DateTime, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.FromServer, True, False, True)
 
                 DropDownAmount.Text = TicketInHistory.CloseAmount
@@ -336,7 +338,7 @@ Public Class frmManualClosePosition
         'fill dropdown with lessers lots depending on user open position amounts
         DropDownAmount.Items.Clear()
 
-        For i As Double = 0.1 To 0.9 Step 0.1
+        For i As Decimal = 0.1D To 0.9D Step 0.1D
             ' Only lots within the user's per-deal range for this currency are offered. For
             ' example, min 2 and max 50 list 2 through 50 and none of the tenths.
             If selectedUserPositionMin <= i And selectedUserPositionMax >= i Then DropDownAmount.Items.Add(i)
