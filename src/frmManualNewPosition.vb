@@ -203,9 +203,11 @@ Public Class frmManualNewPosition
             DropDownCurrencies.Enabled = False
             DropDownUsers.Enabled = False
 
+            ' Updates keep the stored open time, so the live-time refresh is turned off.
+            chkCustomized.Checked = False
             TPTrxTime.Value = mGeneral.FormatSystemDateTime(PosDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.FromServer, True, False, True)
             DropDownCurrencies.SelectedValue = PosCurrencyId
-            DropDownBuySell.SelectedValue = CStr(PosTrxType)
+            DropDownBuySell.SelectedValue = PosTrxType
             DropDownAmount.Text = PosAmount
             DropDownOpenCommission.Text = PosCommission
             txtPrice.Text = PosPrice
@@ -301,7 +303,7 @@ Public Class frmManualNewPosition
 
         DropDownAmount.Items.Clear()
 
-        For i As Double = 0.1 To 0.9 Step 0.1
+        For i As Decimal = 0.1D To 0.9D Step 0.1D
             If MinimumAmountPerDeal <= i And MaximumAmountPerDeal >= i Then DropDownAmount.Items.Add(i)
         Next
         For i As Integer = 1 To 100 Step 1
@@ -316,7 +318,8 @@ Public Class frmManualNewPosition
         End If
 
 
-        ' These are kept for ValidateData. A minimum of 0 skips the minimum check.
+        ' These are kept for ValidateData. A minimum of 0 skips the minimum check, and a maximum
+        ' of 0 skips the maximum check.
         currentCurrencyMinPD = MinimumAmountPerDeal
         currentCurrencyMaxPD = MaximumAmountPerDeal
     End Sub
@@ -451,10 +454,11 @@ Public Class frmManualNewPosition
 
     Public Sub ValidateData()
         ' Add is disabled when any of these hold: no currency or side, an amount that is
-        ' non-numeric, zero or less, or below a nonzero minimum, a commission that is neither
+        ' non-numeric, zero or less, below a nonzero minimum or above a nonzero maximum, a
+        ' commission that is neither
         ' numeric nor Auto, a negative commission, or a non-numeric or negative price. Each CDbl
         ' runs only after its guard passes.
-        If DropDownCurrencies.Text = "" Or DropDownBuySell.Text = "" Or DropDownCurrencies.SelectedValue Is Nothing Or (Not IsNumeric(DropDownAmount.Text) OrElse CDbl(DropDownAmount.Text) <= 0 OrElse (currentCurrencyMinPD <> 0 AndAlso CDbl(DropDownAmount.Text) < currentCurrencyMinPD)) Or (Not IsNumeric(DropDownOpenCommission.Text) And DropDownOpenCommission.Text <> My.Resources.GeneralStrings.AutoCalculate) OrElse (DropDownOpenCommission.Text <> My.Resources.GeneralStrings.AutoCalculate AndAlso CDbl(DropDownOpenCommission.Text) < 0.0) Or (Not IsNumeric(txtPrice.Text) OrElse CDbl(txtPrice.Text) < 0.0) Then
+        If DropDownCurrencies.Text = "" Or DropDownBuySell.Text = "" Or DropDownCurrencies.SelectedValue Is Nothing Or (Not IsNumeric(DropDownAmount.Text) OrElse CDbl(DropDownAmount.Text) <= 0 OrElse (currentCurrencyMinPD <> 0 AndAlso CDbl(DropDownAmount.Text) < currentCurrencyMinPD) OrElse (currentCurrencyMaxPD <> 0 AndAlso CDbl(DropDownAmount.Text) > currentCurrencyMaxPD)) Or (Not IsNumeric(DropDownOpenCommission.Text) And DropDownOpenCommission.Text <> My.Resources.GeneralStrings.AutoCalculate) OrElse (DropDownOpenCommission.Text <> My.Resources.GeneralStrings.AutoCalculate AndAlso CDbl(DropDownOpenCommission.Text) < 0.0) Or (Not IsNumeric(txtPrice.Text) OrElse CDbl(txtPrice.Text) < 0.0) Then
             btnAdd.Enabled = False
         Else
             btnAdd.Enabled = True
@@ -484,7 +488,7 @@ Public Class frmManualNewPosition
     Private Sub DropDownUsers_SelectedIndexChanged(ByVal sender As Object, ByVal e As Telerik.WinControls.UI.Data.PositionChangedEventArgs) Handles DropDownUsers.SelectedIndexChanged
         If btnAdd.Tag = cGeneralStrings.Add Then
             If DropDownUsers.SelectedValue IsNot Nothing Then
-                Me.Text = My.Resources.GeneralStrings.ManualNewPosition & " - " & My.Resources.GeneralStrings.User & " " & "(" & DropDownUsers.SelectedText & ")"
+                Me.Text = My.Resources.GeneralStrings.ManualNewPosition & " - " & My.Resources.GeneralStrings.User & " " & "(" & DropDownUsers.SelectedItem.Text & ")"
             Else
                 Me.Text = My.Resources.GeneralStrings.ManualNewPosition & " - " & My.Resources.GeneralStrings.User & " " & "(" & mGeneral.usersDictionary(mGeneral.vSelectedUser.UserId).NodeText & ")"
             End If
