@@ -42,7 +42,7 @@ Public Class frmMarginCall
     End Sub
 
     Private Sub RadMenuItemFontSettings_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadMenuItemFontSettings.Click
-        frmFontSettings.ShowForm(frmMDI, dgrdMarginCall, My.Resources.GeneralStrings.LiveTransactions)
+        frmFontSettings.ShowForm(frmMDI, dgrdMarginCall, My.Resources.GeneralStrings.MarginCall)
     End Sub
 
     Private Sub RadMenuItemColumnChooser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadMenuItemColumnChooser.Click
@@ -50,7 +50,7 @@ Public Class frmMarginCall
     End Sub
     Private Sub ShowColumnChooser()
         dgrdMarginCall.ColumnChooser.StartPosition = Windows.Forms.FormStartPosition.CenterScreen
-        dgrdMarginCall.ColumnChooser.Text = My.Resources.GeneralStrings.ColumnChooser + " - " + My.Resources.GeneralStrings.LiveTransactions
+        dgrdMarginCall.ColumnChooser.Text = My.Resources.GeneralStrings.ColumnChooser + " - " + My.Resources.GeneralStrings.MarginCall
         ' Showing it only when hidden means repeated clicks don't reopen it.
         If dgrdMarginCall.ColumnChooser.Visible = False Then
             dgrdMarginCall.ColumnChooser.Show(Me)
