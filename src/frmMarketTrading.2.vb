@@ -109,7 +109,9 @@ Partial Public Class frmMarketTrading
         Me.TabbedFormControl.SelectedTab = TabEnterMarket
         If usersDictionary.Count = 1 Then
             DropDownUsers.Visible = False
-            DropDownCurrencies.Width *= 2
+            If DropDownCurrencies.Left <> DropDownUsers.Left Then
+                DropDownCurrencies.Width *= 2
+            End If
             DropDownCurrencies.Left = DropDownUsers.Left
         Else
             DropDownUsers.Text = lastSelectedUserName
@@ -373,7 +375,7 @@ Partial Public Class frmMarketTrading
                 DropDownAmount.Items.Add(v)
                 DropDownCloseAmount.Items.Add(v)
             End If
-            v += 0.1
+            v = Math.Round(v + 0.1, 1)
         End While
 
         Dim I As Integer = 1
