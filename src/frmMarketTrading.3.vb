@@ -288,7 +288,7 @@ Partial Public Class frmMarketTrading
         If vSelectedUser.TradingType = General.TradingType_Enum.Physical_Trading Then
             ' Any answer other than Yes cancels the order.
             If Not mGeneral.Message(String.Format("{0} {1} {2} {3} {4} {5}?", _
-                             My.Resources.GeneralStrings.AreyouSureYouWantTo, My.Resources.GeneralStrings.Buy, mGeneral.FormatAmount(CDec(DropDownAmount.Text)), My.Resources.GeneralStrings.Quantity, _
+                             My.Resources.GeneralStrings.AreyouSureYouWantTo, My.Resources.GeneralStrings.Buy, mGeneral.FormatAmount(CDec(IIf(IsNumeric(DropDownAmount.Text), DropDownAmount.Text, 0))), My.Resources.GeneralStrings.Quantity, _
                              My.Resources.GeneralStrings._Of, mGeneral.GetCurrencyName(DropDownCurrencies.SelectedValue)), My.Resources.GeneralStrings.Confirm, System.Windows.Forms.MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Info) = System.Windows.Forms.DialogResult.Yes Then
                 Exit Sub
             End If
@@ -364,7 +364,7 @@ Partial Public Class frmMarketTrading
     Private Sub MarketSell()
         If vSelectedUser.TradingType = General.TradingType_Enum.Physical_Trading Then
             If Not mGeneral.Message(String.Format("{0} {1} {2} {3} {4} {5}?", _
-                             My.Resources.GeneralStrings.AreyouSureYouWantTo, My.Resources.GeneralStrings.Sell, mGeneral.FormatAmount(CDec(DropDownAmount.Text)), My.Resources.GeneralStrings.Quantity, _
+                             My.Resources.GeneralStrings.AreyouSureYouWantTo, My.Resources.GeneralStrings.Sell, mGeneral.FormatAmount(CDec(IIf(IsNumeric(DropDownAmount.Text), DropDownAmount.Text, 0))), My.Resources.GeneralStrings.Quantity, _
                              My.Resources.GeneralStrings._Of, mGeneral.GetCurrencyName(DropDownCurrencies.SelectedValue)), My.Resources.GeneralStrings.Confirm, System.Windows.Forms.MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Info) = System.Windows.Forms.DialogResult.Yes Then
                 Exit Sub
             End If
