@@ -267,8 +267,9 @@ Partial Public Class frmMarketTrading
             openPositionComps = (From x As OpenPosition In vSelectedUser.OpenPositionsDic.Values Where x.PosCurrencyId = openPosition.PosCurrencyId AndAlso x.PosType = General.NewPosition_Enum.Buy AndAlso x.PosOpenAmount = openPosition.PosOpenAmount AndAlso x.PosId <> openPosition.PosId).ToDictionary(Function(x) x.PosId)
         End If
 
-        ' When nothing matches, the hedge dropdown is left with its previous binding.
+        ' When nothing matches, the hedge dropdown is unbound and left empty.
         If openPositionComps.Count = 0 Then
+            DropDownHedgedTicketId.DataSource = Nothing
             openPositionComps = Nothing
             Exit Sub
         End If
