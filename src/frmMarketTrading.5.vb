@@ -12,10 +12,9 @@ Partial Public Class frmMarketTrading
     End Sub
     Private Sub frmMarketTrading_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If selectedCurrency IsNot Nothing Then
-            ' The form unregisters from the currency's popup list before the currency is disposed.
-            ' Clearing the reference makes a repeated FormClosing skip this block.
+            ' The form unregisters from the currency's popup list; the currency itself is shared
+            ' and stays in use. Clearing the reference makes a repeated FormClosing skip this block.
             selectedCurrency.PopupForms.Remove(Me)
-            selectedCurrency.Dispose()
 
             selectedCurrency = Nothing
         End If
@@ -112,7 +111,7 @@ Partial Public Class frmMarketTrading
     Private Function FillDefaultEntryPrice() As Boolean
         ' A default is written only into an empty field. The return value tells IncreasePrice
         ' whether this call consumed the press.
-        If txtEntryPrice.Text = "" Then
+        If txtEntryPrice.Text = "" AndAlso vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
             Dim currencyTick As Decimal = 10 ^ (-selectedCurrency.DecimalDigits)
 
             Dim OffsetPrice As Decimal = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffset * currencyTick
@@ -149,7 +148,7 @@ Partial Public Class frmMarketTrading
     Private Function FillDefaultTPPrice() As Boolean
         ' Take-profit defaults need an entry price to measure from. For buys the default sits
         ' above the entry, for sells below it, one tick past the LimitOffset.
-        If txtTP.Text = "" AndAlso txtEntryPrice.Text <> "" Then
+        If txtTP.Text = "" AndAlso txtEntryPrice.Text <> "" AndAlso IsNumeric(txtEntryPrice.Text) AndAlso vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
             Dim currencyTick As Decimal = 10 ^ (-selectedCurrency.DecimalDigits)
 
             Dim OffsetPrice As Decimal = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffset * currencyTick
@@ -173,7 +172,7 @@ Partial Public Class frmMarketTrading
     Private Function FillDefaultSLPrice() As Boolean
         ' Stop-loss defaults sit on the opposite side from take-profit, one tick past the
         ' StopOffset.
-        If txtSL.Text = "" AndAlso txtEntryPrice.Text <> "" Then
+        If txtSL.Text = "" AndAlso txtEntryPrice.Text <> "" AndAlso IsNumeric(txtEntryPrice.Text) AndAlso vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
             Dim currencyTick As Decimal = 10 ^ (-selectedCurrency.DecimalDigits)
 
             Dim OffsetPrice As Decimal = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).StopOffset * currencyTick
@@ -215,7 +214,7 @@ Partial Public Class frmMarketTrading
                 CanSetNewOrder = txtEntryPrice.Text <> "" AndAlso IsNumeric(txtEntryPrice.Text) AndAlso Val(txtEntryPrice.Text) > 0 AndAlso isValidTickDigits(CDec(Val(txtEntryPrice.Text)), selectedCurrency) AndAlso
                     (txtSL.Text = "" OrElse (IsNumeric(txtSL.Text) AndAlso Val(txtSL.Text) > 0 AndAlso isValidTickDigits(CDec(Val(txtSL.Text)), selectedCurrency))) AndAlso
                     (txtTP.Text = "" OrElse (IsNumeric(txtTP.Text) AndAlso Val(txtTP.Text) > 0 AndAlso isValidTickDigits(CDec(Val(txtTP.Text)), selectedCurrency)))
-                If CanSetNewOrder Then
+                If CanSetNewOrder AndAlso vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
                     Dim currencyTick As Decimal = 10 ^ (-selectedCurrency.DecimalDigits)
 
                     Dim OffsetPrice As Decimal = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffset * currencyTick
