@@ -192,6 +192,7 @@ Partial Public Class frmMarketTrading
                 OneClickDic.Clear()
                 OneClickBindingSource.Clear()
                 OneClickBindingSource.DataSource = Nothing
+                OneClickCurrencyId = Nothing
             End If
 
             ' The ladder is rebound on every call with the highest price first, so the top row is
@@ -309,6 +310,7 @@ Partial Public Class frmMarketTrading
                 SLTPOneClickDic.Clear()
                 SLTPOneClickBindingSource.Clear()
                 SLTPOneClickBindingSource.DataSource = Nothing
+                SLTPOneClickPositionId = Nothing
             End If
 
             SLTPOneClickBindingSource.DataSource = SLTPOneClickDic.Values.OrderByDescending(Function(x) x.Price).ToList()
