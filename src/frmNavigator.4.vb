@@ -360,7 +360,7 @@ Partial Public Class frmNavigator
                 If mGeneral.usersDictionary(e.Node.Name).UserTypeId = General.UsersTypes_Enum.Dealer Then
 
                     '//Check if the logged in user can modify dealers.
-                    If mGeneral.loggedDealerGenericPolicy.CanUpdateDeleteDealer Then
+                    If mGeneral.loggedDealerGenericPolicy IsNot Nothing AndAlso mGeneral.loggedDealerGenericPolicy.CanUpdateDeleteDealer Then
                         mServer.RequestGetUserByID(e.Node.Name, Me, e.Node)
                     End If
 
