@@ -8,14 +8,16 @@ Partial Public Class frmNavigator
 
 #Region "Control Events"
 
+    Private Sub TreeViewAccounts_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewAccounts.PreviewKeyDown
+        ' This runs before the tree moves the selection, so Up on the first top-level node returns
+        ' focus to the search box.
+        If e.KeyCode = Keys.Up AndAlso TreeViewAccounts.SelectedNode Is Nothing = False AndAlso TreeViewAccounts.SelectedNode.Parent Is Nothing AndAlso TreeViewAccounts.SelectedNode.Index = 0 Then
+            txtSelectAccount.Focus()
+        End If
+    End Sub
+
     Private Sub TreeViewAccounts_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewAccounts.KeyUp
-        If e.KeyCode = Keys.Up Then
-            ' This runs on KeyUp, after the tree has already moved the selection. Reaching the
-            ' first top-level node therefore returns focus to the search box.
-            If TreeViewAccounts.SelectedNode Is Nothing = False AndAlso TreeViewAccounts.SelectedNode.Parent Is Nothing AndAlso TreeViewAccounts.SelectedNode.Index = 0 Then
-                txtSelectAccount.Focus()
-            End If
-        ElseIf e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter Then
             ' Dealer and Department sessions also wait for their policy, because the Dealers
             ' branch below reads it. Or evaluates every operand, but none of them has side
             ' effects.
@@ -350,6 +352,7 @@ Partial Public Class frmNavigator
                     ' and Start returns right away, so the confirmation dialog is closed before
                     ' any update finishes.
                     Dim mUpdateThread As New Thread(Async Sub()
+                                                        Try
                                                         For Each childUser In mChildClientsDictionary.Values
                                                             Dim mClientModelToUpdate As CreateUpdateUserModel = New CreateUpdateUserModel With {.PercentageLevel1 = mToBeUpdatedCommissionsBetTypesPercentage, .PercentageLevel2 = mToBeUpdatedSportsBetTypesPercentage, .PercentageLevel3 = mToBeUpdatedCasinoLiveBetTypesPercentage, .PercentageLevel4 = mToBeUpdatedGamingLotteryKenoBingoDigitsBetTypesPercentage}
                                                             ' Updates are awaited one at a time, in dictionary
@@ -358,6 +361,12 @@ Partial Public Class frmNavigator
                                                             Await mServer.CallUpdateUser(childUser.Id, mClientModelToUpdate, Nothing, Nothing)
                                                             mClientModelToUpdate.Dispose()
                                                         Next
+                                                        Catch ex As Exception
+                                                            Me.InvokeIfRequired(Sub()
+                                                                                    mGeneral.ShowGeneralMessage(ex.Message)
+                                                                                End Sub)
+                                                            Exit Sub
+                                                        End Try
 
                                                         ' The success message is shown only after the loop
                                                         ' ends, from a non-UI thread, so it is marshalled
