@@ -412,7 +412,7 @@ Partial Public Class frmNewEditClient
             ' Nothing. Anything else sends the newly parsed list.
             If txtAccountCopierAccountId.Text.Trim() = "" AndAlso vAccountCopierAccountIds?.Count > 0 Then
                 UpdateUsersModel.AccountMirroringAccountIds = New List(Of Long)()
-            ElseIf txtAccountCopierAccountId.Text.Trim() = "" AndAlso (vAccountCopierAccountIds Is Nothing OrElse vAccountCopierAccountIds.Count = 0) OrElse txtAccountCopierAccountId.Text.Trim().Split(",").Select(AddressOf Long.Parse).ToList().SequenceEqual(vAccountCopierAccountIds) Then
+            ElseIf txtAccountCopierAccountId.Text.Trim() = "" AndAlso (vAccountCopierAccountIds Is Nothing OrElse vAccountCopierAccountIds.Count = 0) OrElse vAccountCopierAccountIds IsNot Nothing AndAlso txtAccountCopierAccountId.Text.Trim().Split(",").Select(AddressOf Long.Parse).ToList().SequenceEqual(vAccountCopierAccountIds) Then
                 UpdateUsersModel.AccountMirroringAccountIds = Nothing
             Else
                 UpdateUsersModel.AccountMirroringAccountIds = txtAccountCopierAccountId.Text.Trim().Split(",").Select(AddressOf Long.Parse).ToList()
