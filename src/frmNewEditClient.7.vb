@@ -55,10 +55,10 @@ Partial Public Class frmNewEditClient
         ' ValidateData.
         If mGeneral.ShowFormNewEditClientFormInProccess = True Then Exit Sub
 
-        mGeneral.ShowFormNewEditClientFormInProccess = True
-
         ' Only dealer or department users may open this form.
         If Not mGeneral.CheckUserTypeValidity(General.UsersTypes_Enum.Dealer) And Not mGeneral.CheckUserTypeValidity(General.UsersTypes_Enum.Department) Then Exit Sub
+
+        mGeneral.ShowFormNewEditClientFormInProccess = True
 
         Dim note = ""
 
