@@ -51,9 +51,9 @@ Partial Public Class frmNewEditDealer
         Me.lblCurrency.Visible = False
         Me.DropDownCurrencies.Visible = False
 
-        ShowFormNewEditDealerFormInProccess = True
-
         If Not CheckUserTypeValidity(General.UsersTypes_Enum.Dealer) And Not CheckUserTypeValidity(General.UsersTypes_Enum.Department) Then Exit Sub
+
+        ShowFormNewEditDealerFormInProccess = True
         ' This reads the mode of the previous showing, before it is overwritten. Fields that a
         ' prior multi-edit disabled are re-enabled before this mode sets them up again.
         If Me._NewOrUpdate = General.New_Update_Enum._MultiUpdate Then
