@@ -378,7 +378,7 @@ Public Class frmOptions
                 ' Only a path ending in ".wav", in any letter case, is written back. Any other
                 ' extension, including an empty path, leaves that sound's stored setting
                 ' unchanged, so a rejected file from the browse dialog is dropped here.
-                If Path.GetExtension(itemSound.SoundFullPath).ToLower() = ".wav" Then
+                If String.Equals(Path.GetExtension(itemSound.SoundFullPath), ".wav", StringComparison.OrdinalIgnoreCase) Then
                     ' Rows are routed by their hidden SoundType, not by position. Every type added
                     ' in FillSounds needs a matching Case here, or its choice is never saved.
                     Select Case itemSound.SoundType
@@ -607,6 +607,7 @@ Public Class frmOptions
                 ' Limits the open dialog to WAV files, the only type SaveSounds accepts.
                 dialog.Filter = "WAV files (.wav)|*.wav"
                 dialog.DefaultExt = ".wav"
+                RemoveHandler browseEditor.DialogClosed, AddressOf Me.element_DialogClosed
                 AddHandler browseEditor.DialogClosed, AddressOf Me.element_DialogClosed
             End If
         Catch ex As Exception
