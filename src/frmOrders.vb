@@ -532,6 +532,7 @@ Public Class frmOrders
               e.CellElement.ResetValue(Telerik.WinControls.UI.LightVisualElement.DrawFillProperty, Telerik.WinControls.ValueResetFlags.Local)
               e.CellElement.ResetValue(Telerik.WinControls.UI.LightVisualElement.GradientStyleProperty, Telerik.WinControls.ValueResetFlags.Local)
               e.CellElement.ResetValue(Telerik.WinControls.VisualElement.BackColorProperty, Telerik.WinControls.ValueResetFlags.Local)
+              e.CellElement.ResetValue(Telerik.WinControls.VisualElement.ForeColorProperty, Telerik.WinControls.ValueResetFlags.Local)
 
             End If
 
@@ -540,6 +541,7 @@ Public Class frmOrders
             e.CellElement.ResetValue(Telerik.WinControls.UI.LightVisualElement.DrawFillProperty, Telerik.WinControls.ValueResetFlags.Local)
             e.CellElement.ResetValue(Telerik.WinControls.UI.LightVisualElement.GradientStyleProperty, Telerik.WinControls.ValueResetFlags.Local)
             e.CellElement.ResetValue(Telerik.WinControls.VisualElement.BackColorProperty, Telerik.WinControls.ValueResetFlags.Local)
+            e.CellElement.ResetValue(Telerik.WinControls.VisualElement.ForeColorProperty, Telerik.WinControls.ValueResetFlags.Local)
 
           End If
 
@@ -548,11 +550,17 @@ Public Class frmOrders
 
         End If
 
+        e.CellElement.ResetValue(Telerik.WinControls.UI.LightVisualElement.DrawFillProperty, Telerik.WinControls.ValueResetFlags.Local)
+        e.CellElement.ResetValue(Telerik.WinControls.UI.LightVisualElement.GradientStyleProperty, Telerik.WinControls.ValueResetFlags.Local)
+        e.CellElement.ResetValue(Telerik.WinControls.VisualElement.BackColorProperty, Telerik.WinControls.ValueResetFlags.Local)
+        e.CellElement.ResetValue(Telerik.WinControls.VisualElement.ForeColorProperty, Telerik.WinControls.ValueResetFlags.Local)
+
       Else
 
         e.CellElement.ResetValue(Telerik.WinControls.UI.LightVisualElement.DrawFillProperty, Telerik.WinControls.ValueResetFlags.Local)
         e.CellElement.ResetValue(Telerik.WinControls.UI.LightVisualElement.GradientStyleProperty, Telerik.WinControls.ValueResetFlags.Local)
         e.CellElement.ResetValue(Telerik.WinControls.VisualElement.BackColorProperty, Telerik.WinControls.ValueResetFlags.Local)
+        e.CellElement.ResetValue(Telerik.WinControls.VisualElement.ForeColorProperty, Telerik.WinControls.ValueResetFlags.Local)
 
       End If
 
@@ -599,14 +607,25 @@ Public Class frmOrders
       fs = fs Or FontStyle.Underline
       fs = fs Or FontStyle.Bold
       Dim fn As New Font("Tahoma", 8, fs)
-      lblCancelSelected.Font = fn
+      SetCancelSelectedFont(fn)
     Else
       Dim fs As New FontStyle
       fs = FontStyle.Regular
       fs = fs Or FontStyle.Bold
       Dim fn As New Font("Tahoma", 8, fs)
-      lblCancelSelected.Font = fn
+      SetCancelSelectedFont(fn)
     End If
+
+  End Sub
+
+  Private cancelSelectedFont As Font
+
+  Private Sub SetCancelSelectedFont(fn As Font)
+
+    Dim oldFont As Font = cancelSelectedFont
+    cancelSelectedFont = fn
+    lblCancelSelected.Font = fn
+    If oldFont IsNot Nothing Then oldFont.Dispose()
 
   End Sub
 
