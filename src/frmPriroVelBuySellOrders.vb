@@ -421,7 +421,7 @@ Public Class frmPriroVelBuySellOrders
 
         Dim currencyPolicy As ClientCurrenciesPolicy
         currencyPolicy = vSelectedUser.CurrencyPolicy
-        If currencyPolicy.CurrenciesPropsDic.ContainsKey(currencyId) Then
+        If currencyPolicy IsNot Nothing AndAlso currencyPolicy.CurrenciesPropsDic.ContainsKey(currencyId) Then
             With currencyPolicy.CurrenciesPropsDic(currencyId)
                 MinimumAmountPerDeal = .MinimumAmountPerDeal
                 MaximumAmountPerDeal = .MaximumAmountPerDeal
@@ -430,7 +430,7 @@ Public Class frmPriroVelBuySellOrders
 
         DropDownAmount.Items.Clear()
 
-        For i As Double = 0.1 To 0.9 Step 0.1
+        For i As Decimal = 0.1D To 0.9D Step 0.1D
             If MinimumAmountPerDeal <= i And MaximumAmountPerDeal >= i Then DropDownAmount.Items.Add(i)
         Next
 
@@ -484,14 +484,15 @@ Public Class frmPriroVelBuySellOrders
         decimalDigit = Math.Pow(10, 0 - selectedCurrency.DecimalDigits)
 
         ' Policy offsets are in price steps. LimitOffset 20 with 4 decimal digits becomes 0.0020.
-        ' The currency must be in the client's policy, since this indexer has no ContainsKey
-        ' guard.
-        limitOffset = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffset * decimalDigit
-        stopOffset = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).StopOffset * decimalDigit
-        ' Offset types are stored before MapLivePriceLabel, which picks the bound price property
-        ' from them.
-        limitOffsetType = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffsetType
-        stopOffsetType = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).StopOffsetType
+        ' They are read only when the currency is in the client's policy.
+        If vSelectedUser.CurrencyPolicy IsNot Nothing AndAlso vSelectedUser.CurrencyPolicy.CurrenciesPropsDic.ContainsKey(selectedCurrency.CurrencyId) Then
+            limitOffset = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffset * decimalDigit
+            stopOffset = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).StopOffset * decimalDigit
+            ' Offset types are stored before MapLivePriceLabel, which picks the bound price property
+            ' from them.
+            limitOffsetType = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).LimitOffsetType
+            stopOffsetType = vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(selectedCurrency.CurrencyId).StopOffsetType
+        End If
 
         MapLivePriceLabel()
 
