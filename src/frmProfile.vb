@@ -90,13 +90,13 @@ Public Class frmProfile
 
             End If
 
-            ' This runs after the user-type check, so it decides the final enabled state of
-            ' txtTelePass.
+            ' This runs after the user-type check and keeps txtTelePass disabled for Dealer and
+            ' Department users.
             If mGeneral.SelectedBroker IsNot Nothing AndAlso Not mGeneral.SelectedBroker.EnableEditEmailTelePass Then
                 txtTelePass.Enabled = False
                 txtEmail.Enabled = False
             Else
-                txtTelePass.Enabled = True
+                txtTelePass.Enabled = Not isOriginalClient
                 txtEmail.Enabled = True
             End If
 
@@ -316,6 +316,11 @@ Public Class frmProfile
             End If
         Catch ex As Exception
             mGeneral.AddLog(String.Format("Error in {0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, General.LogType_Enum._Error, ex)
+            Me.InvokeIfRequired(
+                Sub()
+                    mGeneral.SetNote(lblNote, "Unable To Update 2FA Value, Please Try Again Later.", False)
+                    FreezeUnFreeze2FAControls(False)
+                End Sub)
         End Try
     End Sub
 
