@@ -9,6 +9,7 @@ Public Class frmSessionDisconnected
         Counter = 20
         Text = "Session Disconnected"
         SetMessage()
+        If Timer IsNot Nothing Then Timer.Dispose()
         Timer = New System.Windows.Forms.Timer()
         Timer.Interval = 1000
         Timer.Start()
@@ -18,6 +19,7 @@ Public Class frmSessionDisconnected
     Private Sub timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer.Tick
         ' The automatic close goes through the same save-and-exit path as a manual OK.
         If Counter = 0 Then
+            Timer.Dispose()
             Timer = Nothing
             btnOk.PerformClick()
         Else
@@ -33,6 +35,7 @@ Public Class frmSessionDisconnected
     End Sub
 
     Private Sub frmSessionDisconnected_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        If Timer IsNot Nothing Then Timer.Dispose()
         Timer = Nothing
     End Sub
 
