@@ -39,6 +39,9 @@ Public Class frmSettlement
             End If
 
             Call ManageProcessUI()
+            If vSettlementProcessType <> General.SettlementProcessTypeEnum.MoneySettlement Then
+                Call DisableEnablePickers()
+            End If
 
 
             Call ValidateData()
@@ -295,7 +298,7 @@ Public Class frmSettlement
         Call FillBases()
 
         Me.ToggleMultiUser.ToggleSwitchElement.ToolTipText = My.Resources.GeneralStrings.MultiSingleReportNote
-        Me.ToggleMultiUser.Value = mGeneral.systemSettings?.isMultiReport
+        Me.ToggleMultiUser.Value = If(mGeneral.systemSettings?.isMultiReport, False)
         ' A saved value of 0, which is the ALL entry, compares equal to Nothing here and is not
         ' re-applied. The list then keeps its default entry.
         If mGeneral.lastSettlementType <> Nothing Then
