@@ -36,8 +36,9 @@ Public Class frmSettlementPicker
 
             End If
 
-            ' With several files it is cleared, so only a submit sets the path.
+            ' With several files both are cleared, so only a submit sets the path and the OK.
             requestedSettledPositionsPath = ""
+            settlementDialogResult = Windows.Forms.DialogResult.Cancel
 
             DropDownFiles.SelectedIndex = 0
 
