@@ -441,7 +441,7 @@ Public Class frmSymbolsManager
 
                 .RefDirectCalculation = IIf(dgrdSelectedSymbol.Columns("✓").IsVisible = False OrElse (dgrdSelectedSymbol.Columns("✓").IsVisible = True And GetIfPropertyChecked("refDirectCalculation") = True), GetBooleanPrivilegeValueByID("refDirectCalculation"), Nothing)
                 .ReferenceCurrencyId = IIf(dgrdSelectedSymbol.Columns("✓").IsVisible = False OrElse (dgrdSelectedSymbol.Columns("✓").IsVisible = True And GetIfPropertyChecked("referenceCurrencyId") = True), GetCurrencyID(GetValueByID("referenceCurrencyId")), Nothing)
-                .Requotable = IIf(dgrdSelectedSymbol.Columns("✓").IsVisible = False OrElse (dgrdSelectedSymbol.Columns("✓").IsVisible = True And GetIfPropertyChecked("requotable") = True), GetBooleanPrivilegeValueByID("requotable"), Nothing)
+                .Requotable = IIf((dgrdSelectedSymbol.Columns("✓").IsVisible = False AndAlso vSelectedSymbolTable.Rows.Find("requotable") IsNot Nothing) OrElse (dgrdSelectedSymbol.Columns("✓").IsVisible = True And GetIfPropertyChecked("requotable") = True), GetBooleanPrivilegeValueByID("requotable"), Nothing)
                 .RowColor = IIf(dgrdSelectedSymbol.Columns("✓").IsVisible = False OrElse (dgrdSelectedSymbol.Columns("✓").IsVisible = True And GetIfPropertyChecked("rowColor") = True), GetValueByID("rowColor"), Nothing)
                 .SellOnly = IIf(dgrdSelectedSymbol.Columns("✓").IsVisible = False OrElse (dgrdSelectedSymbol.Columns("✓").IsVisible = True And GetIfPropertyChecked("sellOnly") = True), GetBooleanPrivilegeValueByID("sellOnly"), Nothing)
                 .SpreadFromBid = IIf(dgrdSelectedSymbol.Columns("✓").IsVisible = False OrElse (dgrdSelectedSymbol.Columns("✓").IsVisible = True And GetIfPropertyChecked("spreadFromBid") = True), GetBooleanPrivilegeValueByID("spreadFromBid"), Nothing)
@@ -660,7 +660,17 @@ Public Class frmSymbolsManager
 
         Else
             ' Dropping back to one or no checked node hides the column. Update then returns to
-            ' sending every property. The grid values are kept.
+            ' sending every property. When leaving multi-edit with one checked symbol, that
+            ' symbol is loaded; otherwise the grid values are kept.
+            If dgrdSelectedSymbol.Columns("✓").IsVisible = True AndAlso TreeViewSymbols.CheckedNodes.Count = 1 Then
+                Dim OnlyNode As UI.RadTreeNode = Nothing
+                For Each CheckedNode As UI.RadTreeNode In TreeViewSymbols.CheckedNodes
+                    OnlyNode = CheckedNode
+                Next
+                If OnlyNode IsNot Nothing AndAlso OnlyNode IsNot RootNode AndAlso symbolsDic.ContainsKey(CLng(OnlyNode.Name)) Then
+                    FillSelectedSymbol(symbolsDic(CLng(OnlyNode.Name)))
+                End If
+            End If
             dgrdSelectedSymbol.Columns("✓").IsVisible = False
         End If
 
@@ -1001,7 +1011,7 @@ Public Class frmSymbolsManager
         End If
     End Sub
 
-    Private Sub TreeViewSymbols_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewSymbols.KeyUp
+    Private Sub TreeViewSymbols_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewSymbols.PreviewKeyDown
         ' Up on the first top-level node returns focus to the filter box, pairing with Down in
         ' txtFilter_KeyUp.
         If e.KeyCode = Keys.Up Then
