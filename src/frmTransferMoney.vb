@@ -6,6 +6,7 @@ Public Class frmTransferMoney
     Private currentItemAmount As Decimal
     Private NetpositionsDic As New Dictionary(Of String, NetOpenPositionRecord)
     Private OpenPositionsDic As New Dictionary(Of Long, GetOpenPositionsResult)
+    Private positionsFetchId As Integer
     ''' <summary>
     ''' Nothing is shown without transfer permission. A non-empty positionKey opens the positions
     ''' tab first.
@@ -362,27 +363,40 @@ Public Class frmTransferMoney
 
     Public Sub FillSenderPositions()
         Try
-            ' This runs on a worker thread. FillOpenPositions passes the list binding back through
-            ' InvokeIfRequired.
+            ' The fetch runs on a worker thread. The dictionaries and the list binding are set back
+            ' on the UI thread, and only by the latest fetch.
+            positionsFetchId += 1
+            Dim fetchId As Integer = positionsFetchId
+            Dim senderId As Object = Nothing
+            If DropDownPositionsSender.Items.Count > 0 And DropDownPositionsSender.SelectedValue IsNot Nothing Then senderId = DropDownPositionsSender.SelectedValue
             Task.Run(Async Function()
-                         ' Both dictionaries are cleared first, so a failed or empty fetch leaves
+                         ' Both dictionaries start empty, so a failed or empty fetch leaves
                          ' the ticket list empty rather than showing the previous sender's
                          ' positions.
-                         OpenPositionsDic.Clear()
-                         NetpositionsDic.Clear()
-                         If DropDownPositionsSender.Items.Count > 0 And DropDownPositionsSender.SelectedValue IsNot Nothing Then
-                             Dim res = Await _LannoVia.TradingService.GetOpenPositionsAsync(DropDownPositionsSender.SelectedValue)
-                             If res IsNot Nothing AndAlso res.Data IsNot Nothing AndAlso res.Success Then
-                                 ' The dictionaries are replaced with new instances, not filled in
-                                 ' place. NetpositionsDic is built from the open positions just
-                                 ' loaded.
-                                 OpenPositionsDic = res.Data.ToDictionary(Function(x) x.TicketId)
-                                 NetpositionsDic = GiveMeNetTradeOf(OpenPositionsDic)
-                                 res.Dispose()
-                                 res = Nothing
+                         Dim openDic As New Dictionary(Of Long, GetOpenPositionsResult)
+                         Dim netDic As New Dictionary(Of String, NetOpenPositionRecord)
+                         Try
+                             If senderId IsNot Nothing Then
+                                 Dim res = Await _LannoVia.TradingService.GetOpenPositionsAsync(senderId)
+                                 If res IsNot Nothing AndAlso res.Data IsNot Nothing AndAlso res.Success Then
+                                     ' The dictionaries are replaced with new instances, not filled in
+                                     ' place. NetpositionsDic is built from the open positions just
+                                     ' loaded.
+                                     openDic = res.Data.ToDictionary(Function(x) x.TicketId)
+                                     netDic = GiveMeNetTradeOf(openDic)
+                                     res.Dispose()
+                                     res = Nothing
+                                 End If
                              End If
-                         End If
-                         FillOpenPositions(Me)
+                         Catch ex As Exception
+                             AddLog(ex.Message, General.LogType_Enum._Error, ex)
+                         End Try
+                         Me.InvokeIfRequired(Sub()
+                                                 If fetchId <> positionsFetchId Then Return
+                                                 OpenPositionsDic = openDic
+                                                 NetpositionsDic = netDic
+                                                 FillOpenPositions(Me)
+                                             End Sub)
                      End Function)
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
