@@ -28,20 +28,21 @@ Partial Module mGeneral
                     Exit Sub
                 End If
 
-                ' Only the first false flag in this ElseIf chain is tested. Once
-                ' CanOpenCloseMarketPosition is false, the entry and update checks below are not
-                ' reached.
+                ' Each false flag is tested on its own, so the entry and update checks below are
+                ' still reached when CanOpenCloseMarketPosition is false.
                 If Not loggedDealerGenericPolicy.CanOpenCloseMarketPosition Then
                     If AddOrUpdate = General.New_Update_Enum._New And (newOrClose = General.NewOrClose_Enum._New Or newOrClose = General.NewOrClose_Enum._Close) Then
                         ShowGeneralMessage(My.Resources.GeneralStrings.NoPermessionToOpenAndCloseMarketPositions)
                         Exit Sub
                     End If
-                ElseIf Not loggedDealerGenericPolicy.CanOpenEntryOrder Then
+                End If
+                If Not loggedDealerGenericPolicy.CanOpenEntryOrder Then
                     If AddOrUpdate = General.New_Update_Enum._New And newOrClose = General.NewOrClose_Enum._Entry Then
                         ShowGeneralMessage(My.Resources.GeneralStrings.NoPermessionToOpenEntry)
                         Exit Sub
                     End If
-                ElseIf Not loggedDealerGenericPolicy.CanUpdateDeleteEntryOrder Then
+                End If
+                If Not loggedDealerGenericPolicy.CanUpdateDeleteEntryOrder Then
                     If AddOrUpdate = General.New_Update_Enum._Update Then
                         ShowGeneralMessage(My.Resources.GeneralStrings.NoPermessionToUpdateEntry)
                         Exit Sub
