@@ -144,6 +144,8 @@ Partial Module mGeneral
 
             Dim serializedString As String = JsonConvert.SerializeObject(brokersDictionary, formatting:=Formatting.None)
 
+            If fi.Exists Then fi.Attributes = fi.Attributes And Not IO.FileAttributes.Hidden
+
             Dim MyStreamWriter As IO.StreamWriter
             MyStreamWriter = My.Computer.FileSystem.OpenTextFileWriter(SavePath, False)
             MyStreamWriter.WriteLine(serializedString)
@@ -152,7 +154,7 @@ Partial Module mGeneral
             MyStreamWriter.Dispose()
 
             IO.File.SetAttributes(
-                BrokersPath,
+                SavePath,
                 IO.FileAttributes.Hidden)
         Catch ex As Exception
             AddLog(String.Format("Error in {0}: ", MethodBase.GetCurrentMethod().Name) & ex.Message, General.LogType_Enum._Error, ex)
