@@ -272,8 +272,10 @@ Partial Module mGeneral
                     pdfExporter.ShowHeaderAndFooter = True
                     ' A logo is added only when the file exists, so a missing logo still yields a
                     ' PDF.
+                    Dim logoImage As Image = Nothing
                     If IO.File.Exists(loginLogoPath) Then
-                        pdfExporter.Logo = Image.FromFile(loginLogoPath)
+                        logoImage = Image.FromFile(loginLogoPath)
+                        pdfExporter.Logo = logoImage
                         pdfExporter.LogoAlignment = ContentAlignment.TopCenter
                         pdfExporter.LogoLayout = LogoLayout.None
                     End If
@@ -286,7 +288,11 @@ Partial Module mGeneral
 
                     Dim pdfRenderer = New PdfExportRenderer()
 
-                    pdfExporter.RunExport(stream, pdfRenderer)
+                    Try
+                        pdfExporter.RunExport(stream, pdfRenderer)
+                    Finally
+                        If logoImage IsNot Nothing Then logoImage.Dispose()
+                    End Try
                 Else
                     Dim spreadExporter As GridViewSpreadExport = New GridViewSpreadExport(gridView)
                     spreadExporter.ExportFormat = ExportFormat
