@@ -452,14 +452,14 @@ Partial Module mGeneral
 
 		' Only SL/TP orders that refer to an open ticket are applied.
 		If order.OpenTicketId Is Nothing OrElse order.OrderType <> General.OrderType_Enum.SLTP Then Return
-		If order.OrderSlString = "" And order.OrderTpString = "" Then Return
+		If order.OrderSlString = "" And order.OrderTpString = "" And Not isSLDelete And Not isTPDelete Then Return
 
         ' A delete zeroes the price before SetSl or SetTp, so the position receives 0.
         If isSLDelete = True Then order.OrderSl = 0
         If isTPDelete = True Then order.OrderTp = 0
 
-		' Orders for tickets the selected user does not hold are ignored.
-		If vSelectedUser.OpenPositionsDic.ContainsKey(order.OpenTicketId) Then
+		' Orders for tickets the selected user does not hold, or with no user selected, are ignored.
+		If vSelectedUser IsNot Nothing AndAlso vSelectedUser.OpenPositionsDic.ContainsKey(order.OpenTicketId) Then
 			Dim className As OpenPosition
 			className = vSelectedUser.OpenPositionsDic(order.OpenTicketId)
             If order.OrderSlString <> "" Or isSLDelete = True Then className.SetSl(order)
