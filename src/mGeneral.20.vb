@@ -105,7 +105,7 @@ Partial Module mGeneral
             frmMDI.navigatorHost.DockTo(DummyChartHost, DockPosition.Left)
             frmMDI.marketWatchHost.DockTo(frmMDI.navigatorHost, DockPosition.Top)
 
-            frmMDI.mailBoxHost.DockTo(frmMDI.mailBoxHost, DockPosition.Bottom)
+            frmMDI.mailBoxHost.DockTo(DummyChartHost, DockPosition.Bottom)
             frmMDI.alertsHost.DockTo(frmMDI.mailBoxHost, DockPosition.Fill)
             frmMDI.cashrequestsHost.DockTo(frmMDI.mailBoxHost, DockPosition.Fill)
             frmMDI.creditLoansHost.DockTo(frmMDI.mailBoxHost, DockPosition.Fill)
@@ -232,6 +232,9 @@ Partial Module mGeneral
         Try
             vResponse = vRequest.GetResponse
 
+        Catch wex As WebException
+            If wex.Response IsNot Nothing Then wex.Response.Close()
+            Return False
         Catch ex As Exception
             Return False
         End Try
