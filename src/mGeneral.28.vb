@@ -53,7 +53,7 @@ Partial Module mGeneral
             End With
 
             If ImportExportOpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK AndAlso ImportExportOpenFileDialog.FileName <> "" AndAlso System.IO.File.Exists(ImportExportOpenFileDialog.FileName) Then
-                Dim parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(ImportExportOpenFileDialog.FileName)
+                Using parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(ImportExportOpenFileDialog.FileName)
                 ' TextFieldParser treats quoted fields as single values even when they contain
                 ' commas. By default it also trims surrounding whitespace from every field.
                 parser.Delimiters = New String() {","}
@@ -197,6 +197,7 @@ Partial Module mGeneral
                         End While
 
                 End Select
+                End Using
 
             End If
         Catch ex As Exception
