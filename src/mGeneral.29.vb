@@ -82,12 +82,12 @@ Partial Module mGeneral
         ' All four OCHL values start at the current figure, so High and Low widen from there as
         ' updates arrive.
         ComingFSRecord = New FSChartRecord With {
-            .UserId = vSelectedUser?.UserId,
-            .Balance = SetOCHLDefaults(vSelectedUser?.FinancialStandings?.Balance),
-            .Credit = SetOCHLDefaults(vSelectedUser?.FinancialStandings?.Credit),
-            .Equity = SetOCHLDefaults(vSelectedUser?.FinancialStandings?.Equity),
-            .MarginLevel = SetOCHLDefaults(vSelectedUser?.FinancialStandings?.MarginLevel),
-            .PnL = SetOCHLDefaults(vSelectedUser?.FinancialStandings?.TotalPnL)
+            .UserId = (vSelectedUser?.UserId).GetValueOrDefault(),
+            .Balance = SetOCHLDefaults((vSelectedUser?.FinancialStandings?.Balance).GetValueOrDefault()),
+            .Credit = SetOCHLDefaults((vSelectedUser?.FinancialStandings?.Credit).GetValueOrDefault()),
+            .Equity = SetOCHLDefaults((vSelectedUser?.FinancialStandings?.Equity).GetValueOrDefault()),
+            .MarginLevel = SetOCHLDefaults((vSelectedUser?.FinancialStandings?.MarginLevel).GetValueOrDefault()),
+            .PnL = SetOCHLDefaults((vSelectedUser?.FinancialStandings?.TotalPnL).GetValueOrDefault())
         }
     End Sub
 
