@@ -244,10 +244,13 @@ Partial Module mGeneral
 
             ' Credit is read through null-conditional access, so with no selected user or no
             ' FinancialStandings the comparison gives Nothing, which If treats as False and the
-            ' credit caption stays as it was.
+            ' credit caption is collapsed.
             If vSelectedUser?.FinancialStandings?.Credit <> 0 Then
                 frmMDI.lblCreditDesc.Visibility = Telerik.WinControls.ElementVisibility.Visible
                 frmMDI.CommandBarSeparatorCredit.Visibility = Telerik.WinControls.ElementVisibility.Visible
+            Else
+                frmMDI.lblCreditDesc.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
+                frmMDI.CommandBarSeparatorCredit.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
             End If
 
             ' A Nothing systemSettings makes this test Nothing, which If treats as False, so the
@@ -255,16 +258,25 @@ Partial Module mGeneral
             If systemSettings?.ShowAssetsValue Then
                 frmMDI.lblAssetsValueDesc.Visibility = Telerik.WinControls.ElementVisibility.Visible
                 frmMDI.AssetsSeperator.Visibility = Telerik.WinControls.ElementVisibility.Visible
+            Else
+                frmMDI.lblAssetsValueDesc.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
+                frmMDI.AssetsSeperator.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
             End If
 
             If systemSettings?.ShowMarginLevel Then
                 frmMDI.lblMarginLevelDesc.Visibility = Telerik.WinControls.ElementVisibility.Visible
                 frmMDI.CommandBarSeparatorMarginLevel.Visibility = Telerik.WinControls.ElementVisibility.Visible
+            Else
+                frmMDI.lblMarginLevelDesc.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
+                frmMDI.CommandBarSeparatorMarginLevel.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
             End If
 
             If systemSettings?.ShowTotalValues Then
                 frmMDI.lblTotalValuesDesc.Visibility = Telerik.WinControls.ElementVisibility.Visible
                 frmMDI.TotalValuesSeperator.Visibility = Telerik.WinControls.ElementVisibility.Visible
+            Else
+                frmMDI.lblTotalValuesDesc.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
+                frmMDI.TotalValuesSeperator.Visibility = Telerik.WinControls.ElementVisibility.Collapsed
             End If
 
             frmMDI.lblBalanceDesc.Visibility = Telerik.WinControls.ElementVisibility.Visible
