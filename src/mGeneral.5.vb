@@ -236,6 +236,8 @@ Partial Module mGeneral
             ' replaced by a new Connect.
             If connection IsNot Nothing Then
                 If connection.IsConnected Then Return
+                connection.Dispose()
+                connection = Nothing
             End If
 
             ' With AbortOnConnectFail = False, Connect returns even when no server was reached,
@@ -423,8 +425,8 @@ Partial Module mGeneral
     End Sub
 
     ''' <summary>
-    ''' Any exception is swallowed. Fields assigned before the failure keep their new values, and
-    ''' later fields keep the previous user's values.
+    ''' Any exception is logged and not rethrown, and the logged user fields are then reset
+    ''' through ClearLoggedUserInfo.
     ''' </summary>
     Public Sub FillLoggedUserInfo(response As Row(Of LoginResult))
 
@@ -497,6 +499,9 @@ Partial Module mGeneral
             End If
 
         Catch ex As Exception
+
+            AddLog(String.Format("Error in {0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) + ex.Message, LogType_Enum._Error, ex)
+            ClearLoggedUserInfo()
 
         End Try
 
