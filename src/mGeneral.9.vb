@@ -135,18 +135,18 @@ Partial Module mGeneral
             If Not fileInfo.Directory.Exists Then Directory.CreateDirectory(fileInfo.DirectoryName)
 
             Dim binarySerializer As New BinaryFormatter()
-            Dim fileStream As New FileStream(SavePath, FileMode.OpenOrCreate)
-            Dim shownCurrenciesDic = (From x In symbolsDic.Values
-                                      Where x.IsShown
-                                      Select x).ToDictionary(Function(x) x.CurrencyId)
+            Using fileStream As New FileStream(SavePath, FileMode.Create)
+                Dim shownCurrenciesDic = (From x In symbolsDic.Values
+                                          Where x.IsShown
+                                          Select x).ToDictionary(Function(x) x.CurrencyId)
 
-            OrderScriptsIndices()
+                OrderScriptsIndices()
 
-            binarySerializer.Serialize(fileStream, shownCurrenciesDic)
-            fileStream.Close()
-            fileStream.Dispose()
+                binarySerializer.Serialize(fileStream, shownCurrenciesDic)
+            End Using
 
         Catch ex As Exception
+            AddLog(Reflection.MethodBase.GetCurrentMethod().Name, LogType_Enum._Error, ex)
         End Try
     End Sub
 
@@ -180,10 +180,9 @@ Partial Module mGeneral
             Dim shownCurrenciesDic As New Dictionary(Of Long, Currency)
             If File.Exists(LoadPath) Then
                 Dim binarySerializer As New BinaryFormatter()
-                Dim fileStream As New FileStream(LoadPath, FileMode.Open)
-                shownCurrenciesDic = CType(binarySerializer.Deserialize(fileStream), Dictionary(Of Long, Currency))
-                fileStream.Close()
-                fileStream.Dispose()
+                Using fileStream As New FileStream(LoadPath, FileMode.Open)
+                    shownCurrenciesDic = CType(binarySerializer.Deserialize(fileStream), Dictionary(Of Long, Currency))
+                End Using
             Else 'Take the first default symbols and add them
                 If Not initialLoad Then
                     For Each Currency In symbolsDic?.Values
@@ -219,7 +218,7 @@ Partial Module mGeneral
 
             BindMarketWatchGridView(True, newShownCurrencies, SortOrder.None, MWSortProperty.CurrencyName)
         Catch ex As Exception
-
+            AddLog(Reflection.MethodBase.GetCurrentMethod().Name, LogType_Enum._Error, ex)
         End Try
     End Sub
 
