@@ -97,7 +97,7 @@ Partial Module mGeneral
     Public FakeNewExePath As String
 
     Public desktopIcon As String = commonAppDataFolder + "\Media\CompanyDetails\desktop.ico"
-    Public ChartDownloadLink As String = "http://www.vendor.example/setup/Chart.dll"
+    Public ChartDownloadLink As String = "https://www.vendor.example/setup/Chart.dll"
     Public vEnablePricesAlert As Boolean
     Public checkedBOWhatsNew As Boolean
     Public checkedClientWhatsNew As Boolean
