@@ -130,8 +130,9 @@ Partial Module mReflections
             vSelectedUser.DeleteOpenPosition(st.Data.TicketId)
             vSelectedUser.DeleteHistory(st.Data.TicketId, General.History_Enum.Open)
 
-            st.Dispose()
         End If
+
+        st.Dispose()
     End Sub
 
     ''' <summary>
