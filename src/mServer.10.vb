@@ -14,8 +14,8 @@ Partial Module mServer
 
         Try
 
-            ' If this Await throws, only the outer Catch runs. It logs the error and shows nothing
-            ' to the user.
+            ' If this Await throws, only the outer Catch runs. It logs the error, tells the user and
+            ' unlocks the caller's controls.
             Dim Result As MultiRows(Of AcceptPendingPositionForm) = Await _LannoVia.AdminService.AcceptPendingPositionAsync(model)
 
             ' All message, sound and form calls stay inside this delegate so they run through the
@@ -101,6 +101,8 @@ Partial Module mServer
 
                         AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
 
+                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+
                     End Try
 
                 End Sub
@@ -109,6 +111,18 @@ Partial Module mServer
         Catch ex As Exception
 
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
+
+            Try
+                CallerForm.InvokeIfRequired(
+                    Sub()
+                        ShowGeneralMessage("Unable To Accept Pending Position, Please Try Again Later.")
+                        PlaySound(General.Sounds_Enum.Failed)
+                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                    End Sub
+                )
+            Catch exUi As Exception
+                AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + exUi.Message, General.LogType_Enum._Error, exUi)
+            End Try
 
         End Try
 
@@ -198,6 +212,8 @@ Partial Module mServer
 
                         AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
 
+                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+
                     End Try
 
                 End Sub
@@ -206,6 +222,18 @@ Partial Module mServer
         Catch ex As Exception
 
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
+
+            Try
+                CallerForm.InvokeIfRequired(
+                    Sub()
+                        ShowGeneralMessage("Unable To Accept Loan Request Partially, Please Try Again Later.")
+                        PlaySound(General.Sounds_Enum.Failed)
+                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                    End Sub
+                )
+            Catch exUi As Exception
+                AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + exUi.Message, General.LogType_Enum._Error, exUi)
+            End Try
 
         End Try
 
@@ -291,6 +319,8 @@ Partial Module mServer
 
                         AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
 
+                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+
                     End Try
 
                 End Sub
@@ -299,6 +329,18 @@ Partial Module mServer
         Catch ex As Exception
 
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
+
+            Try
+                CallerForm.InvokeIfRequired(
+                    Sub()
+                        ShowGeneralMessage("Unable To Reject Loan Request, Please Try Again Later.")
+                        PlaySound(General.Sounds_Enum.Failed)
+                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                    End Sub
+                )
+            Catch exUi As Exception
+                AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + exUi.Message, General.LogType_Enum._Error, exUi)
+            End Try
 
         End Try
 
@@ -391,6 +433,8 @@ Partial Module mServer
 
                         AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
 
+                        CallerForm.FreezeUnFreezeControls(False)
+
                     End Try
 
                 End Sub
@@ -399,6 +443,18 @@ Partial Module mServer
         Catch ex As Exception
 
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
+
+            Try
+                CallerForm.InvokeIfRequired(
+                    Sub()
+                        SetNote(CallerForm.lblNote, "Unable To Create Frequent Alert, Please Try Again Later.", False)
+                        PlaySound(General.Sounds_Enum.Failed)
+                        CallerForm.FreezeUnFreezeControls(False)
+                    End Sub
+                )
+            Catch exUi As Exception
+                AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + exUi.Message, General.LogType_Enum._Error, exUi)
+            End Try
 
         End Try
 
