@@ -14,6 +14,7 @@ Partial Module mServer
             CallerForm.InvokeIfRequired(Sub() CallerForm.BindData(oReturn))
         Catch ex As Exception
             mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+            CallerForm.InvokeIfRequired(Sub() CallerForm.BindData(Nothing))
         End Try
     End Sub
 
@@ -61,15 +62,24 @@ Partial Module mServer
                                                     mGeneral.PlaySound(General.Sounds_Enum.Failed)
                                                 End If
                                                 ' Controls are re-enabled after every handled
-                                                ' outcome. The catch below does not do this.
+                                                ' outcome, and in the catch below.
                                                 CallerForm.FreezeUnFreezeControls(False)
                                             Catch ex As Exception
                                                 mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Withdraw Request, Please Try Again Later.", False)
                                                 mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+                                                CallerForm.FreezeUnFreezeControls(False)
                                             End Try
                                         End Sub)
         Catch ex As Exception
             mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+            Try
+                CallerForm.InvokeIfRequired(Sub()
+                                                mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Withdraw Request, Please Try Again Later.", False)
+                                                CallerForm.FreezeUnFreezeControls(False)
+                                            End Sub)
+            Catch ex2 As Exception
+                mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex2.Message, General.LogType_Enum._Error, ex2)
+            End Try
         End Try
     End Sub
 
@@ -111,16 +121,25 @@ Partial Module mServer
                                                     mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Loan Request, Please Try Again Later.", False)
                                                     mGeneral.PlaySound(General.Sounds_Enum.Failed)
                                                 End If
-                                                ' Controls are re-enabled here but not in the catch
+                                                ' Controls are re-enabled here and in the catch
                                                 ' below.
                                                 CallerForm.FreezeUnFreezeControls(False)
                                             Catch ex As Exception
                                                 mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Loan Request, Please Try Again Later.", False)
                                                 mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+                                                CallerForm.FreezeUnFreezeControls(False)
                                             End Try
                                         End Sub)
         Catch ex As Exception
             mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+            Try
+                CallerForm.InvokeIfRequired(Sub()
+                                                mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Loan Request, Please Try Again Later.", False)
+                                                CallerForm.FreezeUnFreezeControls(False)
+                                            End Sub)
+            Catch ex2 As Exception
+                mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex2.Message, General.LogType_Enum._Error, ex2)
+            End Try
         End Try
     End Sub
 
@@ -166,10 +185,19 @@ Partial Module mServer
                                             Catch ex As Exception
                                                 mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Frequent Alert, Please Try Again Later.", False)
                                                 mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+                                                CallerForm.FreezeUnFreezeControls(False)
                                             End Try
                                         End Sub)
         Catch ex As Exception
             mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+            Try
+                CallerForm.InvokeIfRequired(Sub()
+                                                mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Frequent Alert, Please Try Again Later.", False)
+                                                CallerForm.FreezeUnFreezeControls(False)
+                                            End Sub)
+            Catch ex2 As Exception
+                mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex2.Message, General.LogType_Enum._Error, ex2)
+            End Try
         End Try
     End Sub
 
