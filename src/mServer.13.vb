@@ -124,8 +124,9 @@ Partial Module mServer
             ' A section is only started when at least one table or a financial standing has
             ' something to show.
             If ClosedHistory.Count > 0 Or OpenedHistory.Count > 0 Or PendingHistory.Count > 0 Or floatingOpenPositions.Count > 0 Or StatementFSHTML <> "" Then
-                ' The document is set up only before the first user's section.
-                If CurrentStatementIndex = 0 Then
+                ' The document is set up before the first section, even when earlier users had
+                ' none.
+                If CurrentStatementIndex = 0 OrElse StatementHTML = "" Then
                     InitializeStatementHTML()
                 End If
                 StartUserStatement(UserId, fromDate, toDate, statementHeader)
@@ -139,7 +140,7 @@ Partial Module mServer
                     For Each item In ClosedHistory.Values
                         ' A Close whose Open is not in this period's history gets a star, and one
                         ' note explains it under the table.
-                        If item.HistoryType = History_Enum.Close AndAlso Not sortedHistory.ContainsKey(GetHistoryKey(CLng(item.OpenPositionId), History_Enum.Open)) Then
+                        If item.HistoryType = History_Enum.Close AndAlso Not item.OpenPositionId = "" AndAlso Not sortedHistory.ContainsKey(GetHistoryKey(CLng(item.OpenPositionId), History_Enum.Open)) Then
                             item.shouldAddStarInStatement = True
                             shouldPrintNote = True
                         End If
