@@ -52,6 +52,8 @@ Partial Module mServer
                         Else
                             openHistoryReportDic = result.Data
                         End If
+                    Else
+                        openHistoryReportDic = New List(Of OpenHistoryReportItem)()
                     End If
 
                     ' The caller form closes when rows exist. Otherwise it stays open with a note.
@@ -155,6 +157,8 @@ Partial Module mServer
                             If ignoreZeroCloseCommission Then
                                 closedPositionsReportDic = closedPositionsReportDic.Where(Function(item) item.CloseCommission > 0).ToList()
                             End If
+                        Else
+                            closedPositionsReportDic = New List(Of ClosedPositionsReportItem)()
                         End If
 
                         If closedPositionsReportDic.Count > 0 Then
