@@ -149,8 +149,8 @@ Partial Module mServer
 
 #Region "Amount Units"
     ''' <summary>
-    ''' Any exception from the service call is caught and dropped, so nothing is shown to the user
-    ''' in that case.
+    ''' Any exception from the service call is caught and reported to the user with a general
+    ''' message.
     ''' </summary>
     Public Async Sub CallGetAmountUnits(ByVal CallerForm As Form)
         Try
@@ -184,6 +184,10 @@ Partial Module mServer
                     End If
                 End Sub)
         Catch ex As Exception
+            CallerForm.InvokeIfRequired(
+                Sub()
+                    ShowGeneralMessage("Unable To Get Amount Units, Please Try Again Later.")
+                End Sub)
         End Try
     End Sub
 #End Region
@@ -247,6 +251,10 @@ Partial Module mServer
                     End If
                 End Sub)
         Catch ex As Exception
+            CallerForm.InvokeIfRequired(
+                Sub()
+                    ShowGeneralMessage("Unable To Get E-Souq Items, Please Try Again Later.")
+                End Sub)
         End Try
     End Sub
 #End Region
