@@ -46,6 +46,11 @@ Partial Module mServer
                                   CallerForm.FreezeUnFreezeControls(False)
                               End Sub)
         Catch ex As Exception
+            Extensions.InvokeIfRequired(CallerForm,
+                              Sub()
+                                  SetNote(CallerForm.lblNote, "Unable To Accept Terms, Please Try Again Later.", False)
+                                  CallerForm.FreezeUnFreezeControls(False)
+                              End Sub)
         End Try
     End Sub
 
@@ -282,6 +287,20 @@ Partial Module mServer
                                     End Sub)
             End If
         Catch ex As Exception
+            If Not CallerForm Is Nothing Then
+                Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                            SetNote(CallerForm.lblNote, "Unable To Get Financial Standings Report, Please Try Again Later.", False)
+                                                            CallerForm.FreezeUnFreezeControls(False)
+                                                        End Sub)
+            ElseIf generalCallerForm IsNot Nothing Then
+                Extensions.InvokeIfRequired(generalCallerForm,
+                                    Sub()
+                                        If isMoneySettlement Then
+                                            StopWaitingBar()
+                                        End If
+                                        ShowGeneralMessage("Unable To Get Financial Standings Report, Please Try Again Later.")
+                                    End Sub)
+            End If
         End Try
     End Sub
 
@@ -323,6 +342,11 @@ Partial Module mServer
                                   CallerForm.FreezeUnFreezeControls(False)
                               End Sub)
         Catch ex As Exception
+            Extensions.InvokeIfRequired(CallerForm,
+                              Sub()
+                                  SetNote(CallerForm.lblNote, "Unable To Get Financial Standings History Report, Please Try Again Later.", False)
+                                  CallerForm.FreezeUnFreezeControls(False)
+                              End Sub)
         End Try
     End Sub
 
