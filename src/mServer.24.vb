@@ -32,7 +32,7 @@ Partial Module mServer
     ''' </summary>
     Public Async Sub CallGetCreditLoansReport(userId As List(Of Long), fromDate As Date, toDate As Date, status As String, CallerForm As frmCreditLoansReport)
 
-        ' Any exception ends the call without filling the grid or showing a message.
+        ' Any exception ends the call without filling the grid and shows a general message.
         Try
 
             Dim creditLoanReportRows As MultiRows(Of CreditLoanReportItem) = Nothing
@@ -44,6 +44,7 @@ Partial Module mServer
                                         End Sub)
 
         Catch ex As Exception
+            CallerForm.InvokeIfRequired(Sub() ShowGeneralMessage("Unable To Get Credit Loans Report, Please Try Again Later."))
         End Try
 
     End Sub
@@ -54,7 +55,7 @@ Partial Module mServer
 
     Public Async Function CallGetFinancialStandings(userId As Long, CallerForm As Form) As Task
 
-        ' Any exception ends the call without a message to the user.
+        ' Any exception ends the call with a general message to the user.
         Try
 
             Dim row As Row(Of GetFinancialStandingsResult) = Nothing
@@ -95,6 +96,7 @@ Partial Module mServer
                                         End Sub)
 
         Catch ex As Exception
+            CallerForm.InvokeIfRequired(Sub() ShowGeneralMessage("Unable To Get Financial Standings, Please Try Again Later."))
         End Try
 
     End Function
@@ -161,7 +163,7 @@ Partial Module mServer
                                         End Sub)
 
         Catch ex As Exception
-
+            CallerForm.InvokeIfRequired(Sub() ShowGeneralMessage("Unable To Get Symbols, Please Try Again Later."))
         End Try
 
     End Function
@@ -289,10 +291,11 @@ Partial Module mServer
 #Region " MailServer "
 
     ''' <summary>
-    ''' This is an Async Sub with no Try, so the caller cannot await it or observe a failure of the
-    ''' send.
+    ''' This is an Async Sub, so the caller cannot await it; a failure of the send is shown as a
+    ''' note on the form.
     ''' </summary>
     Public Async Sub CallSendMail(model As SendMailModel, CallerForm As frmMailEditor)
+        Try
         Dim row As Row(Of Dummy) = Nothing
 
         row = Await _LannoVia.AdminService.SendMailAsync(model)
@@ -318,6 +321,14 @@ Partial Module mServer
                                         CallerForm.FreezeUnFreezeControls(False)
 
                                     End Sub)
+
+        Catch ex As Exception
+            CallerForm.InvokeIfRequired(Sub()
+                                            SetNote(CallerForm.lblNote, "Unable To Send Mail, Please Try Again Later.")
+                                            PlaySound(Sounds_Enum.Failed)
+                                            CallerForm.FreezeUnFreezeControls(False)
+                                        End Sub)
+        End Try
 
     End Sub
 
