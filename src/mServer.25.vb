@@ -54,7 +54,7 @@ Partial Friend Module mServer
                             Dim errorMessage As String = ""
                             If result.Data IsNot Nothing Then
                                 For Each ItResult As ManualNewMarketResult In result.Data
-                                    errorMessage = ItResult.Message & "."
+                                    errorMessage &= If(errorMessage = "", "", " ") & ItResult.Message & "."
                                 Next
                             End If
                             ' Any entry in Data counts as a failure, even one with an empty
@@ -90,7 +90,7 @@ Partial Friend Module mServer
                                     If symbolsDic.ContainsKey(ItResult.PosCurrencyId) Then
                                         PositionSymbol = symbolsDic(ItResult.PosCurrencyId).CurrencyName
                                     End If
-                                    Dim posUserName As String = CStr(IIf(usersDictionary.ContainsKey(ItResult.UserId), usersDictionary(ItResult.UserId).FirstName, ""))
+                                    Dim posUserName As String = CStr(If(usersDictionary.ContainsKey(ItResult.UserId), usersDictionary(ItResult.UserId).FirstName, ""))
                                     Dim errorStr As String = ItResult.Message
                                     ' Entries are joined by a blank line, and the name and symbol
                                     ' parts are dropped when they are not found, e.g. "User (name)
