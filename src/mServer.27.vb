@@ -335,10 +335,12 @@ Partial Module mServer
                                                        If result.Success = True Then
                                                            Dim msg As String = ""
 
+                                                           Dim hasFailedRow As Boolean = False
                                                            If result.Data IsNot Nothing Then
                                                                For Each closeOpenPositionResult As CloseMarketResult In result.Data
                                                                    Dim openPosTickId As String = closeOpenPositionResult.OpenTicketId
                                                                    Dim errMsg As String = closeOpenPositionResult.Message
+                                                                   If mGeneral.IsErrorContainsSuccessMessage(errMsg) = False Then hasFailedRow = True
 
                                                                    If msg = "" Then
                                                                        ' Here the check runs per row, so a row reads either
@@ -352,13 +354,13 @@ Partial Module mServer
                                                                Next
                                                            End If
 
-                                                           ' This check runs on the joined text of every row,
-                                                           ' so the whole batch takes one path: a single popup
-                                                           ' listing all rows, or the success sound plus
+                                                           ' This check uses the per-row result, so the whole
+                                                           ' batch takes one path: a single popup listing all
+                                                           ' rows when any row failed, or the success sound plus
                                                            ' after-trade processing. An empty msg, which comes
                                                            ' from Nothing or empty Data, takes the success
                                                            ' path.
-                                                           If mGeneral.IsErrorContainsSuccessMessage(msg) = False AndAlso msg <> "" Then
+                                                           If hasFailedRow Then
                                                                ShowPopupMessage(msg, "", False)
                                                                PlaySound(Sounds_Enum.Failed)
                                                            Else
