@@ -192,6 +192,7 @@ Partial Module mServer
                     End Sub
                 )
         Catch ex As Exception
+            CallerForm.InvokeIfRequired(Sub() ShowGeneralMessage("Unable To Get User Info, Please Try Again Later."))
         End Try
 
 
@@ -246,6 +247,7 @@ Partial Module mServer
                            End If
                        End Sub)
         Catch ex As Exception
+            CallerForm.InvokeIfRequired(Sub() ShowGeneralMessage("Unable To Get Profile Info, Please Try Again Later."))
         End Try
     End Sub
 
