@@ -62,7 +62,7 @@ Partial Module mServer
 
 #Region "Live Users"
     Public Async Sub CallGetLiveUsers(CallerForm As Form)
-        ' If the awaited call fails, the failure ends in the empty Catch and no message is shown.
+        ' If the awaited call fails, the Catch reports a general failure message.
         Try
             Dim Result As MultiRows(Of GetLiveUsersResult) = Await _LannoVia.AdminService.GetLiveUsersAsync()
             CallerForm.InvokeIfRequired(Sub()
@@ -87,6 +87,7 @@ Partial Module mServer
                                             End If
                                         End Sub)
         Catch ex As Exception
+            CallerForm.InvokeIfRequired(Sub() ShowGeneralMessage("Unable To Get Live Users, Please Try Again Later."))
         End Try
     End Sub
 #End Region
