@@ -82,7 +82,7 @@ Partial Module mServer
                                                 ' The list is cleared before the result is checked,
                                                 ' so a failed or empty reply leaves the grid empty
                                                 ' instead of showing alerts from an earlier load.
-                                                vSelectedUser?.PriceAlertsDic?.Clear()
+                                                If vSelectedUser IsNot Nothing AndAlso vSelectedUser.UserId = UserId Then vSelectedUser.PriceAlertsDic?.Clear()
                                                 If operationResult IsNot Nothing Then
                                                     If operationResult.Success Then
                                                         ' The selection can change while the request is
@@ -149,7 +149,7 @@ Partial Module mServer
             Dim operationResult As MultiRows(Of CashRequestForm) = Await _LannoVia.TradingService.GetCashRequestsAsync(UserId)
             CallerForm.InvokeIfRequired(Sub()
                                             Try
-                                                vSelectedUser?.CashRequestsDic?.Clear()
+                                                If vSelectedUser IsNot Nothing AndAlso vSelectedUser.UserId = UserId Then vSelectedUser.CashRequestsDic?.Clear()
                                                 If operationResult IsNot Nothing Then
                                                     If operationResult.Success Then
                                                         ' A reply for a user who is no longer selected is
@@ -258,7 +258,7 @@ Partial Module mServer
             Dim operationResult As MultiRows(Of CreditLoanForm) = Await _LannoVia.AdminService.GetCreditLoansAsync(UserId)
             CallerForm.InvokeIfRequired(Sub()
                                             Try
-                                                vSelectedUser?.CreditLoansDic?.Clear()
+                                                If vSelectedUser IsNot Nothing AndAlso vSelectedUser.UserId = UserId Then vSelectedUser.CreditLoansDic?.Clear()
                                                 If operationResult IsNot Nothing Then
                                                     If operationResult.Success Then
                                                         ' A reply for a user who is no longer selected is
@@ -300,7 +300,7 @@ Partial Module mServer
 
                                         End Sub)
         Catch ex As Exception
-
+            AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, General.LogType_Enum._Error, ex)
         End Try
     End Sub
 
