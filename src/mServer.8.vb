@@ -242,11 +242,21 @@ Partial Module mServer
                                             Catch ex As Exception
                                                 SetNote(CallerForm.lblNote, "Unable To Create Alert, Please Try Again Later.")
                                                 AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex.Message, LogType_Enum._Error, ex)
+                                                CallerForm.FreezeUnFreezeControls(False)
                                             End Try
                                         End Sub)
 
         Catch ex As Exception
             AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex.Message, LogType_Enum._Error, ex)
+            Try
+                CallerForm.InvokeIfRequired(Sub()
+                                                SetNote(CallerForm.lblNote, "Unable To Create Alert, Please Try Again Later.")
+                                                PlaySound(Sounds_Enum.Failed)
+                                                CallerForm.FreezeUnFreezeControls(False)
+                                            End Sub)
+            Catch ex2 As Exception
+                AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex2.Message, LogType_Enum._Error, ex2)
+            End Try
         End Try
     End Sub
 
@@ -280,11 +290,21 @@ Partial Module mServer
                                             Catch ex As Exception
                                                 SetNote(CallerForm.lblNote, "Unable To Do Settlemnt, Please Try Again Later.")
                                                 AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex.Message, LogType_Enum._Error, ex)
+                                                CallerForm.FreezeUnFreezeControls(False)
                                             End Try
                                         End Sub)
 
         Catch ex As Exception
             AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex.Message, LogType_Enum._Error, ex)
+            Try
+                CallerForm.InvokeIfRequired(Sub()
+                                                SetNote(CallerForm.lblNote, "Unable To Do Settlemnt, Please Try Again Later.")
+                                                PlaySound(Sounds_Enum.Failed)
+                                                CallerForm.FreezeUnFreezeControls(False)
+                                            End Sub)
+            Catch ex2 As Exception
+                AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex2.Message, LogType_Enum._Error, ex2)
+            End Try
         End Try
     End Sub
 
