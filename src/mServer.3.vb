@@ -426,6 +426,8 @@ Partial Module mServer
                             End If
                     End Select
 
+                Catch wex As WebException
+                    If wex.Response IsNot Nothing Then wex.Response.Close()
                 Catch ex As Exception
 
                 End Try
