@@ -236,6 +236,31 @@ Public Class TradingTests
     End Sub
 
     <Fact>
+    Public Sub ExitOrderUpdatedFromItsSLToATPLeavesTheDealNoSL()
+        Dim position = BuyFromTicket(10)
+        Dim trade = Forms.FrmTrade.dgrdOpenPositions
+        Dim tradeRow = Function() trade.Rows.First(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+        trade.CurrentRow = tradeRow()
+        Forms.FrmTrade.RadMenuItemPlaceExitOrder.PerformClick()
+        Forms.frmExitOrder.txtSLPrice.Text = "1.0"
+        Forms.frmExitOrder.btnAdd.PerformClick()
+        Dim orders = Forms.frmOrders.dgrdOrders
+        Dim row = Function() orders.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmOrdersColumns.OpenTicketId).Value) = position.PosId)
+        Assert.True(WaitFor(Function() row() IsNot Nothing AndAlso CDec(tradeRow().Cells(frmTradeColumns.PosSl).Value) = 1D))
+        Forms.frmExitOrder.Close()
+        ' Update Order: the SL emptied and a TP given instead.
+        orders.CurrentRow = row()
+        Forms.frmOrders.RadMenuItemUpdateOrder.PerformClick()
+        Forms.frmExitOrder.txtSLPrice.Text = ""
+        Forms.frmExitOrder.txtTPPrice.Text = "1.3"
+        Forms.frmExitOrder.btnAdd.PerformClick()
+        Assert.True(WaitFor(Function() Val(tradeRow().Cells(frmTradeColumns.PosTp).Value) = 1.3))
+        Assert.True(WaitFor(Function() CStr(tradeRow().Cells(frmTradeColumns.PosSl).Value) = ""), CStr(tradeRow().Cells(frmTradeColumns.PosSl).Value))
+        Forms.frmExitOrder.Close()
+        CancelChecked(row)
+    End Sub
+
+    <Fact>
     Public Sub EntryOrderReachedOpensItsDeal()
         Dim orders = mGeneral.vSelectedUser.OrdersDic.Keys.ToList(), deals = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
