@@ -85,4 +85,33 @@ Public Class SymbolsTests
         form.Close()
     End Sub
 
+    <Fact>
+    Public Sub SymbolLeftAloneTickedAfterAMultiEditIsUpdatedWithItsOwnValues()
+        Forms.frmMDI.btnElementSymbolsManager.PerformClick()
+        Dim form = Forms.frmSymbolsManager, tree = form.TreeViewSymbols
+        Dim name = "SM" & Date.Now.Ticks Mod 100000
+        Open(form, 10)
+        SetProperty(form, "currencyName", name)
+        form.btnAdd.PerformClick()
+        Assert.True(TradingTests.WaitFor(Function() NodesOf(tree, name).Count = 1 AndAlso form.btnAdd.Enabled), form.lblNote.Text)
+        Dim id = CLng(NodesOf(tree, name)(0).Name)
+
+        ' Ticked with another symbol the editor turns to multi-edit; that one unticked, the update is of this one alone.
+        tree.GetNodeByName(CStr(id)).Checked = True
+        tree.GetNodeByName("11").Checked = True
+        tree.GetNodeByName("11").Checked = False
+        SetProperty(form, "description", name & " desc")
+        AccountJobsTests.Answer("Yes")
+        form.btnUpdate.PerformClick()
+        Assert.True(TradingTests.WaitFor(Function() mGeneral.symbolsDic(id).Description = name & " desc" AndAlso form.btnUpdate.Enabled), form.lblNote.Text)
+        Assert.Equal(name, mGeneral.symbolsDic(id).CurrencyName)
+
+        tree.GetNodeByName(CStr(id)).Checked = False
+        Open(form, id)
+        AccountJobsTests.Answer("Yes")
+        form.btnDelete.PerformClick()
+        Assert.True(TradingTests.WaitFor(Function() Not mGeneral.symbolsDic.ContainsKey(id) AndAlso form.btnDelete.Enabled), form.lblNote.Text)
+        form.Close()
+    End Sub
+
 End Class
