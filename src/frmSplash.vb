@@ -32,10 +32,12 @@ Public NotInheritable Class frmSplash
 
     Public Sub SetCompanyLogo()
         ' Splash logo wins over login logo; with neither file, the built-in image stays.
-        If IO.File.Exists(splashLogoPath) Then
-            logoPictureBox.BackgroundImage = Image.FromFile(splashLogoPath)
-        ElseIf IO.File.Exists(loginLogoPath) Then
-            logoPictureBox.BackgroundImage = Image.FromFile(loginLogoPath)
+        ' The file is read into an in-memory copy, so it is not kept open.
+        Dim logoPath As String = If(IO.File.Exists(splashLogoPath), splashLogoPath, loginLogoPath)
+        If IO.File.Exists(logoPath) Then
+            Using fileImage As Image = Image.FromFile(logoPath)
+                logoPictureBox.BackgroundImage = New Bitmap(fileImage)
+            End Using
         End If
 
         ' Without the icon file, the default form icon stays.
