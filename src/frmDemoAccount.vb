@@ -36,9 +36,11 @@ Public Class frmDemoAccount
 
     Public Sub SetCompanyLogo()
         If System.IO.File.Exists(loginLogoPath) Then
-            ' Image.FromFile keeps the logo file open for as long as the image is in use. If
-            ' loginLogoPath is missing, the designer image stays.
-            PictureBoxCompany.BackgroundImage = Drawing.Image.FromFile(loginLogoPath)
+            ' The file is read into an in-memory copy, so it is not kept open. If loginLogoPath is
+            ' missing, the designer image stays.
+            Using fileImage As Drawing.Image = Drawing.Image.FromFile(loginLogoPath)
+                PictureBoxCompany.BackgroundImage = New Drawing.Bitmap(fileImage)
+            End Using
         End If
 
         ' Without the icon file, the form keeps its designer icon.
