@@ -80,7 +80,7 @@ Public Class frmClosedPositionsReport
         ReportDropDownObj = New ReportCheckedDropDownList(DropDownRequiredUsers, True)
         FillCurrencies()
         ToggleMultiUser.ToggleSwitchElement.ToolTipText = My.Resources.GeneralStrings.MultiSingleReportNote
-        ToggleMultiUser.Value = systemSettings?.isMultiReport
+        ToggleMultiUser.Value = If(systemSettings?.isMultiReport, False)
 
     End Sub
 
