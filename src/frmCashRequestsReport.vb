@@ -123,7 +123,7 @@ Public Class frmCashRequestsReport
         ToggleMultiUser.ToggleSwitchElement.ToolTipText = My.Resources.GeneralStrings.MultiSingleReportNote
 
         'setting-----------------------------
-        ToggleMultiUser.Value = systemSettings?.isMultiReport
+        ToggleMultiUser.Value = If(systemSettings?.isMultiReport, False)
     End Sub
 
     Private Sub ToggleMultiUser_ValueChanged(sender As Object, e As EventArgs) Handles ToggleMultiUser.ValueChanged
