@@ -115,7 +115,7 @@ Public Class frmOpenHistoryReport
         FillCurrencies()
         FillTypes()
         ToggleMultiUser.ToggleSwitchElement.ToolTipText = My.Resources.GeneralStrings.MultiSingleReportNote
-        ToggleMultiUser.Value = mGeneral.systemSettings?.isMultiReport
+        ToggleMultiUser.Value = If(mGeneral.systemSettings?.isMultiReport, False)
     End Sub
 
     Private Sub ToggleMultiUser_ValueChanged(sender As Object, e As EventArgs) Handles ToggleMultiUser.ValueChanged
