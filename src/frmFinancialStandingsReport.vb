@@ -51,7 +51,7 @@ Public Class frmFinancialStandingsReport
         ReportDropDownObj = New ReportCheckedDropDownList(DropDownRequiredUsers, True)
 
         ToggleMultiUser.ToggleSwitchElement.ToolTipText = My.Resources.GeneralStrings.MultiSingleReportNote
-        ToggleMultiUser.Value = systemSettings?.isMultiReport
+        ToggleMultiUser.Value = If(systemSettings?.isMultiReport, False)
     End Sub
 
     Private Sub ToggleMultiUser_ValueChanged(sender As Object, e As EventArgs) Handles ToggleMultiUser.ValueChanged
