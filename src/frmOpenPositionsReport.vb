@@ -191,7 +191,7 @@ Public Class frmOpenPositionsReport
         ToggleMultiUser.ToggleSwitchElement.ToolTipText = My.Resources.GeneralStrings.MultiSingleReportNote
         ' This runs before the form is visible, so ValueChanged does not write the value back to
         ' systemSettings.
-        ToggleMultiUser.Value = systemSettings?.isMultiReport
+        ToggleMultiUser.Value = If(systemSettings?.isMultiReport, False)
 
     End Sub
 
