@@ -187,4 +187,19 @@ Public Class ShopTests
         shop.Close()
     End Sub
 
+    <Fact>
+    Public Sub UpdateAnsweredNoLeavesTheManagersButtonsEnabled()
+        Assert.True(Until(Function() mGeneral.systemIsReady AndAlso mGeneral.loggedDealerGenericPolicy IsNot Nothing AndAlso mGeneral.GaldarixIsReady))
+        Forms.frmMDI.btnElementeSouqManager.PerformClick()
+        Dim manager = Forms.FrmGaldaRixManager
+        manager.GaldaRixPageView.SelectedPage = manager.BranchesPageViewPage
+        ClickRow(manager.dgrdBranches, manager.dgrdBranches.Rows.First(Function(r) CStr(r.Cells("Name").Value) = "Harbour"))
+        Assert.True(manager.btnUpdate.Enabled)
+        ' Nothing is sent when the user answers No, so nothing will release the buttons later.
+        AccountJobsTests.Answer("No")
+        manager.btnUpdate.PerformClick()
+        Assert.True(manager.btnAdd.Enabled AndAlso manager.btnUpdate.Enabled AndAlso manager.btnDelete.Enabled)
+        manager.Close()
+    End Sub
+
 End Class
