@@ -395,4 +395,27 @@ Public Class TradingTests
         Assert.True(WaitFor(Function() row() Is Nothing))
     End Sub
 
+    <Fact>
+    Public Sub ExitOrderOfASellKeepsAddDisabledForAnAmountAboveThePolicysMaximum()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ticket.btnSellPlace.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        Dim sold = mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First()
+        ticket.Close()
+        Dim trade = Forms.FrmTrade.dgrdOpenPositions
+        Assert.True(WaitFor(Function() trade.Rows.Any(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = sold)))
+        trade.CurrentRow = trade.Rows.First(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = sold)
+        Forms.FrmTrade.RadMenuItemPlaceExitOrder.PerformClick()
+        Dim exitOrder = Forms.frmExitOrder
+        ' A sell's SL is over the ask and its TP under it.
+        exitOrder.txtSLPrice.Text = "1.2"
+        exitOrder.txtTPPrice.Text = "1.0"
+        Assert.True(exitOrder.btnAdd.Enabled)
+        exitOrder.DropDownAmount.Text = CStr(mGeneral.vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(10).MaximumAmountPerDeal * 2)
+        Assert.False(exitOrder.btnAdd.Enabled)
+        exitOrder.Close()
+    End Sub
+
 End Class
