@@ -23,9 +23,7 @@ Public Class AcceptCreditLoanModel
     Protected Sub Dispose(disposing As Boolean)
         If Not _disposed Then
             If disposing Then
-                ' There is no null check, so AcceptCreditLoanForms must be assigned before
-                ' Dispose is called.
-                AcceptCreditLoanForms.Dispose()
+                AcceptCreditLoanForms?.Dispose()
             End If
 
             ' Note: free unmanaged resources here, this shouldn't be a problem since we are not doing any unmanaged allocations itself.
