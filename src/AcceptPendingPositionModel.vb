@@ -25,9 +25,7 @@ Public Class AcceptPendingPositionModel
     Protected Sub Dispose(disposing As Boolean)
         If Not _disposed Then
             If disposing Then
-                ' There is no null check, so AcceptPositionForms must be assigned before Dispose
-                ' is called.
-                AcceptPositionForms.Dispose()
+                AcceptPositionForms?.Dispose()
             End If
 
             ' Note: free unmanaged resources here, this shouldn't be a problem since we are not doing any unmanaged allocations itself.
