@@ -178,9 +178,7 @@ Public Class CheckoutModel
     Protected Sub Dispose(disposing As Boolean)
         If Not _disposed Then
             If disposing Then
-                ' There is no null check, so MultiCheckout must be assigned before Dispose is
-                ' called.
-                MultiCheckout.Dispose()
+                MultiCheckout?.Dispose()
             End If
 
             ' Note: free unmanaged resources here, this shouldn't be a problem since we are not doing any unmanaged allocations itself.
