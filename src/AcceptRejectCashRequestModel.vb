@@ -25,9 +25,7 @@ Public Class AcceptRejectCashRequestModel
     Protected Sub Dispose(disposing As Boolean)
         If Not _disposed Then
             If disposing Then
-                ' There is no null check, so CashDeliveryForms must be assigned before Dispose is
-                ' called.
-                CashDeliveryForms.Dispose()
+                CashDeliveryForms?.Dispose()
             End If
 
             ' Note: free unmanaged resources here, this shouldn't be a problem since we are not doing any unmanaged allocations itself.
