@@ -93,7 +93,7 @@ Public Class ClientCurrenciesTreeViewDropDown
         End If
     End Sub
 
-    Private Sub TreeViewClientCurrenciesPolicies_KeyUp(ByVal sender As Object, e As KeyEventArgs) Handles TreeViewClientCurrenciesPolicies.KeyUp
+    Private Sub TreeViewClientCurrenciesPolicies_PreviewKeyDown(ByVal sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewClientCurrenciesPolicies.PreviewKeyDown
         ' Up on the first root node moves focus back to the filter box.
         If e.KeyCode = Keys.Up AndAlso TreeViewClientCurrenciesPolicies.SelectedNode IsNot Nothing AndAlso TreeViewClientCurrenciesPolicies.SelectedNode.Parent Is Nothing AndAlso TreeViewClientCurrenciesPolicies.SelectedNode.Index = 0 Then
             txtFilter.Focus()
