@@ -102,7 +102,7 @@ Public Class RoboTreeViewDropDown
         End If
     End Sub
 
-    Private Sub TreeViewRoboPolicies_KeyUp(ByVal sender As Object, e As KeyEventArgs) Handles TreeViewRoboPolicies.KeyUp
+    Private Sub TreeViewRoboPolicies_PreviewKeyDown(ByVal sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewRoboPolicies.PreviewKeyDown
         ' Up on the first root node moves focus back to the filter box.
         If e.KeyCode = Keys.Up AndAlso TreeViewRoboPolicies.SelectedNode IsNot Nothing AndAlso TreeViewRoboPolicies.SelectedNode.Parent Is Nothing AndAlso TreeViewRoboPolicies.SelectedNode.Index = 0 Then
             txtFilter.Focus()
