@@ -50,13 +50,13 @@ Partial Public Class frmClientsPolicies
         TreeViewAgent.Filter = txtAgentFilter.Text
     End Sub
     Private Sub txtClientCurrenciesFilter_KeyUp(sender As Object, e As KeyEventArgs) Handles txtClientCurrenciesFilter.KeyUp
-        ' Down moves from the filter box into the tree. With the tree's KeyUp handler, Up on the
-        ' first top-level node comes back here.
+        ' Down moves from the filter box into the tree. With the tree's PreviewKeyDown handler, Up
+        ' on the first top-level node comes back here.
         If e.KeyCode = Keys.Down Then
             TreeViewClientCurrencies.Focus()
         End If
     End Sub
-    Private Sub TreeViewClientCurrencies_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewClientCurrencies.KeyUp
+    Private Sub TreeViewClientCurrencies_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewClientCurrencies.PreviewKeyDown
         ' Parent Is Nothing together with Index 0 means the first top-level node, so Up anywhere
         ' else keeps its normal movement inside the tree.
         If e.KeyCode = Keys.Up AndAlso TreeViewClientCurrencies.SelectedNode IsNot Nothing AndAlso TreeViewClientCurrencies.SelectedNode.Parent Is Nothing AndAlso TreeViewClientCurrencies.SelectedNode.Index = 0 Then
@@ -73,7 +73,7 @@ Partial Public Class frmClientsPolicies
             TreeViewRobo.Focus()
         End If
     End Sub
-    Private Sub TreeViewRobo_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewRobo.KeyUp
+    Private Sub TreeViewRobo_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewRobo.PreviewKeyDown
         If e.KeyCode = Keys.Up AndAlso TreeViewRobo.SelectedNode IsNot Nothing AndAlso TreeViewRobo.SelectedNode.Parent Is Nothing AndAlso TreeViewRobo.SelectedNode.Index = 0 Then
             txtRoboFilter.Focus()
         End If
@@ -87,7 +87,7 @@ Partial Public Class frmClientsPolicies
             TreeViewCopier.Focus()
         End If
     End Sub
-    Private Sub TreeViewCopier_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewCopier.KeyUp
+    Private Sub TreeViewCopier_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewCopier.PreviewKeyDown
         If e.KeyCode = Keys.Up AndAlso TreeViewCopier.SelectedNode IsNot Nothing AndAlso TreeViewCopier.SelectedNode.Parent Is Nothing AndAlso TreeViewCopier.SelectedNode.Index = 0 Then
             txtCopierFilter.Focus()
         End If
@@ -101,7 +101,7 @@ Partial Public Class frmClientsPolicies
             TreeViewAgent.Focus()
         End If
     End Sub
-    Private Sub TreeViewAgent_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewAgent.KeyUp
+    Private Sub TreeViewAgent_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewAgent.PreviewKeyDown
         If e.KeyCode = Keys.Up AndAlso TreeViewAgent.SelectedNode IsNot Nothing AndAlso TreeViewAgent.SelectedNode.Parent Is Nothing AndAlso TreeViewAgent.SelectedNode.Index = 0 Then
             txtAgentFilter.Focus()
         End If
