@@ -149,7 +149,7 @@ Public Class frmAdvancedAssignment
             Me.TreeViewClientCurrencies.Focus()
         End If
     End Sub
-    Private Sub TreeViewClientCurrencies_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewClientCurrencies.KeyUp
+    Private Sub TreeViewClientCurrencies_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewClientCurrencies.PreviewKeyDown
         'MANUAL SUPPORT FOR KEY UP
         If e.KeyCode = Keys.Up Then
             ' Only the first root node hands focus back, so Up still moves normally between the
@@ -177,7 +177,7 @@ Public Class frmAdvancedAssignment
             Me.TreeViewRobo.Focus()
         End If
     End Sub
-    Private Sub TreeViewRobo_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewRobo.KeyUp
+    Private Sub TreeViewRobo_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewRobo.PreviewKeyDown
         'MANUAL SUPPORT FOR KEY UP
         If e.KeyCode = Keys.Up Then
             If Me.TreeViewRobo.SelectedNode IsNot Nothing Then
@@ -202,7 +202,7 @@ Public Class frmAdvancedAssignment
             Me.TreeViewCopier.Focus()
         End If
     End Sub
-    Private Sub TreeViewCopier_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewCopier.KeyUp
+    Private Sub TreeViewCopier_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewCopier.PreviewKeyDown
         'MANUAL SUPPORT FOR KEY UP
         If e.KeyCode = Keys.Up Then
             If Me.TreeViewCopier.SelectedNode IsNot Nothing Then
@@ -227,7 +227,7 @@ Public Class frmAdvancedAssignment
             Me.TreeViewAgent.Focus()
         End If
     End Sub
-    Private Sub TreeViewAgent_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewAgent.KeyUp
+    Private Sub TreeViewAgent_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewAgent.PreviewKeyDown
         'MANUAL SUPPORT FOR KEY UP
         If e.KeyCode = Keys.Up Then
             If Me.TreeViewAgent.SelectedNode IsNot Nothing Then
