@@ -365,7 +365,7 @@ Partial Public Class frmNewEditDealer
         End If
     End Sub
 
-    Private Sub TreeViewClientCurrencies_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewClientCurrencies.KeyUp
+    Private Sub TreeViewClientCurrencies_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewClientCurrencies.PreviewKeyDown
         ' Focus goes back to the filter only on the first top-level node, where Up has nowhere
         ' further to go in the tree.
         If e.KeyCode = Keys.Up AndAlso TreeViewClientCurrencies.SelectedNode IsNot Nothing AndAlso TreeViewClientCurrencies.SelectedNode.Parent Is Nothing AndAlso TreeViewClientCurrencies.SelectedNode.Index = 0 Then
@@ -392,7 +392,7 @@ Partial Public Class frmNewEditDealer
         End If
     End Sub
 
-    Private Sub TreeViewDealerCurrencies_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewDealerCurrencies.KeyUp
+    Private Sub TreeViewDealerCurrencies_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewDealerCurrencies.PreviewKeyDown
         If e.KeyCode = Keys.Up AndAlso TreeViewDealerCurrencies.SelectedNode IsNot Nothing AndAlso TreeViewDealerCurrencies.SelectedNode.Parent Is Nothing AndAlso TreeViewDealerCurrencies.SelectedNode.Index = 0 Then
             txtDealerCurrenciesFilter.Focus()
         End If
@@ -417,7 +417,7 @@ Partial Public Class frmNewEditDealer
         End If
     End Sub
 
-    Private Sub TreeViewRobo_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewRobo.KeyUp
+    Private Sub TreeViewRobo_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewRobo.PreviewKeyDown
         If e.KeyCode = Keys.Up AndAlso TreeViewRobo.SelectedNode IsNot Nothing AndAlso TreeViewRobo.SelectedNode.Parent Is Nothing AndAlso TreeViewRobo.SelectedNode.Index = 0 Then
             txtRoboFilter.Focus()
         End If
@@ -442,7 +442,7 @@ Partial Public Class frmNewEditDealer
         End If
     End Sub
 
-    Private Sub TreeViewCopier_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewCopier.KeyUp
+    Private Sub TreeViewCopier_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewCopier.PreviewKeyDown
         If e.KeyCode = Keys.Up AndAlso TreeViewCopier.SelectedNode IsNot Nothing AndAlso TreeViewCopier.SelectedNode.Parent Is Nothing AndAlso TreeViewCopier.SelectedNode.Index = 0 Then
             txtCopierFilter.Focus()
         End If
@@ -467,7 +467,7 @@ Partial Public Class frmNewEditDealer
         End If
     End Sub
 
-    Private Sub TreeViewAgent_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewAgent.KeyUp
+    Private Sub TreeViewAgent_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewAgent.PreviewKeyDown
         If e.KeyCode = Keys.Up AndAlso TreeViewAgent.SelectedNode IsNot Nothing AndAlso TreeViewAgent.SelectedNode.Parent Is Nothing AndAlso TreeViewAgent.SelectedNode.Index = 0 Then
             txtAgentFilter.Focus()
         End If
