@@ -364,7 +364,7 @@ Partial Public Class frmDealersPolicies
             FillSelectedCurrenciesPolicy(policy)
         End If
     End Sub
-    Private Sub TreeViewDealerCurrencies_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewDealerCurrencies.KeyUp
+    Private Sub TreeViewDealerCurrencies_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewDealerCurrencies.PreviewKeyDown
         If e.KeyCode = Keys.Up Then
             If Not TreeViewDealerCurrencies.SelectedNode Is Nothing Then
                 If TreeViewDealerCurrencies.SelectedNode.Parent Is Nothing Then
