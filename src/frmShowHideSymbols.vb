@@ -222,7 +222,7 @@ Public Class frmShowHideSymbols
         End If
     End Sub
 
-    Private Sub TreeViewSymbols_KeyUp(sender As Object, e As KeyEventArgs) Handles TreeViewSymbols.KeyUp
+    Private Sub TreeViewSymbols_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TreeViewSymbols.PreviewKeyDown
         ' Pressing Up on the first top-level node moves focus back to the filter box, mirroring
         ' Down in txtFilter_KeyUp.
         If e.KeyCode = Keys.Up AndAlso
