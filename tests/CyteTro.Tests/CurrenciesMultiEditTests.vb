@@ -96,4 +96,37 @@ Public Class CurrenciesMultiEditTests
         form.Close()
     End Sub
 
+    <Fact>
+    Public Sub SpreadTypedPastTheIntegerRangeIsTakenAsZero()
+        Forms.frmMDI.btnElementClientsPolicies.PerformClick()
+        Dim form = Forms.frmClientsPolicies, tree = form.TreeViewClientCurrencies, grid = form.dgrdCurrenciesSelectedPolicy
+        Assert.True(TradingTests.WaitFor(Function() form.Visible))
+        form.RadTabbedFormControls.SelectedTab = form.TabClientCurrenciesPolicies
+        Dim name = $"SP {Date.Now.Ticks Mod 1000000}"
+        form.txtCurrenciesPolicyName.Text = name
+        form.btnCurrenciesAdd.PerformClick()
+        Assert.True(TradingTests.WaitFor(Function() PolicyTests.NodeOf(tree, name) IsNot Nothing AndAlso form.btnCurrenciesAdd.Enabled), form.lblCurrenciesNote.Text)
+        PolicyTests.DoubleClick(tree, PolicyTests.NodeOf(tree, name))
+        Dim id = CLng(form.GroupCurrenciesSelectedPolicies.Tag), view = ViewOf(grid)
+        Assert.True(TradingTests.WaitFor(Function() mGeneral.clientCurrenciesPoliciesDicc(id).CurrenciesDetails IsNot Nothing AndAlso view.RowCount > 0 AndAlso grid.Rows.All(Function(r) form.CurrentDic.ContainsValue(r.DataBoundItem))))
+        form.DropDownParams.SelectedValue = General.ParametersTypes_Enum.Spread
+        Pump()
+        Dim row = Enumerable.Range(0, view.RowCount).First(Function(i) CStr(view(ColumnOf(view, "cSymbolName"), i).Value) = "EURUSD")
+
+        ' A spread of 3000000000 typed in EURUSD's cell (F2, typed, Enter) is past the whole numbers the cell takes: it reads 0.
+        ClickCell(view, row, ColumnOf(view, "cSpread"))
+        Raise(view, "OnKeyDown", New KeyEventArgs(Keys.F2))
+        Assert.True(TradingTests.WaitFor(Function() view.Controls.OfType(Of ComboBox).Any()))
+        Dim editor = view.Controls.OfType(Of ComboBox).First()
+        editor.Text = "3000000000"
+        Raise(editor, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.False(view.Controls.OfType(Of ComboBox).Any())
+        Assert.Equal(0D, CDec(grid.Rows.First(Function(r) CStr(r.Cells("cSymbolName").Value) = "EURUSD").Cells("cSpread").Value))
+
+        AccountJobsTests.Answer("Yes")
+        form.btnCurrenciesDelete.PerformClick()
+        Assert.True(TradingTests.WaitFor(Function() Not mGeneral.clientCurrenciesPoliciesDicc.ContainsKey(id)))
+        form.Close()
+    End Sub
+
 End Class
