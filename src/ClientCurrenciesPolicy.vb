@@ -5,6 +5,7 @@ Imports System.ComponentModel
 Public Class ClientCurrenciesPolicy
     Implements INotifyPropertyChanged, ICloneable, IDisposable
 
+    <NonSerialized>
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Private Sub NotifyPropertyChanged(info As String)
 
@@ -120,7 +121,7 @@ Public Class ClientCurrenciesPolicy
 
     ''' <summary>
     ''' This is a deep copy through binary serialization, so every object reachable from here must
-    ''' be serializable, including handlers attached to PropertyChanged, or Serialize throws.
+    ''' be serializable, or Serialize throws. Handlers attached to PropertyChanged are not copied.
     ''' </summary>
     Public Function Clone() As Object Implements ICloneable.Clone
         Dim ms As New IO.MemoryStream
