@@ -14,6 +14,7 @@ Public Class AccountCopierPolicy
     Implements IDisposable
 
 #Region "DECLARES"
+    <NonSerialized()>
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     ''' <summary>
     ''' Exceptions thrown by any handler are swallowed, so a setter never fails because of a
@@ -150,8 +151,7 @@ Public Class AccountCopierPolicy
 #Region "METHODS"
     ''' <summary>
     ''' Deep copy through BinaryFormatter, so every object reachable from this policy must be
-    ''' Serializable. Handlers attached to PropertyChanged are part of that graph, so a subscriber
-    ''' of a non-serializable type makes Serialize throw.
+    ''' Serializable. Handlers attached to PropertyChanged are not copied.
     ''' </summary>
     Public Function Clone() As Object Implements ICloneable.Clone
         Dim listMemoryStream As New MemoryStream()
@@ -193,6 +193,7 @@ Public Class AccountCopierPolicyDetails
     Implements IDisposable
 
 #Region "DECLARES"
+    <NonSerialized()>
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Private Sub NotifyPropertyChanged(info As String)
         Try
