@@ -201,7 +201,7 @@ Partial Public Class frmClientsPolicies
         ' rounding to one decimal. For example, 3 assigned out of 8 client and office users shows
         ' 37.5.
         GroupCurrenciesSelectedPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vClientCurPolicy.PolicyName, AssignedCurrenciesClientsCount, My.Resources.GeneralStrings.UsersAssignedToThisPolicy,
-                                                       Math.Round(AssignedCurrenciesClientsCount / AllCurrenciesClientsCount * 100, 1), My.Resources.GeneralStrings.OfUsers)
+                                                       If(AllCurrenciesClientsCount > 0, Math.Round(AssignedCurrenciesClientsCount / AllCurrenciesClientsCount * 100, 1), 0), My.Resources.GeneralStrings.OfUsers)
         ' The Tag keeps the id of the policy whose caption is shown.
         GroupCurrenciesSelectedPolicies.Tag = vClientCurPolicy.PolicyId
 
@@ -243,7 +243,7 @@ Partial Public Class frmClientsPolicies
         ' The divisor counts every client and office user, not only those on robo policies. For
         ' example, 3 of 8 gives 37.5.
         GroupRoboSelectedPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vRoboPolicy.PolicyName, AssignedRoboClientsCount, My.Resources.GeneralStrings.UsersAssignedToThisPolicy,
-                                                       Math.Round(AssignedRoboClientsCount / AllRoboClientsCount * 100, 1), My.Resources.GeneralStrings.OfUsers)
+                                                       If(AllRoboClientsCount > 0, Math.Round(AssignedRoboClientsCount / AllRoboClientsCount * 100, 1), 0), My.Resources.GeneralStrings.OfUsers)
         GroupRoboSelectedPolicies.Tag = vRoboPolicy.PolicyId
 
         txtRoboPolicyName.Text = vRoboPolicy.PolicyName
@@ -283,7 +283,7 @@ Partial Public Class frmClientsPolicies
         ' The divisor counts every client and office user, not only those on account copier
         ' policies. For example, 3 of 8 gives 37.5.
         GroupAccountCopierSelectedPolicies.Text = String.Format("[{0} - {1} {2} ({3}% {4})]", vAccountCopierPolicy.PolicyName, AssignedAccountCopierClientsCount, My.Resources.GeneralStrings.UsersAssignedToThisPolicy,
-                                                       Math.Round(AssignedAccountCopierClientsCount / AllAccountCopierClientsCount * 100, 1), My.Resources.GeneralStrings.OfUsers)
+                                                       If(AllAccountCopierClientsCount > 0, Math.Round(AssignedAccountCopierClientsCount / AllAccountCopierClientsCount * 100, 1), 0), My.Resources.GeneralStrings.OfUsers)
         GroupAccountCopierSelectedPolicies.Tag = vAccountCopierPolicy.PolicyId
 
         txtAccountCopierPolicyName.Text = vAccountCopierPolicy.PolicyName
