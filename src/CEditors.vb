@@ -34,6 +34,7 @@ Public Class MyAmountUnitIdDropDown
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             ' DropDownList style restricts the choice to the listed unit names.
             theElement.DropDownStyle = RadDropDownStyle.DropDownList
+            theElement.Items.Clear()
             ' Items appear in the order the dictionary enumerates its Values.
             For Each Unit As AmountUnit In mGeneral.amountUnitsDic.Values
                 theElement.Items.Add(Unit.UnitName)
@@ -61,6 +62,7 @@ Public Class MyYesNoDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDownList
+            theElement.Items.Clear()
             ' The cell holds the approve or decline string itself, not a Boolean.
             theElement.Items.Add(General.ApproveString)
             theElement.Items.Add(General.DeclineString)
@@ -87,6 +89,7 @@ Public Class MyDaysDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDownList
+            theElement.Items.Clear()
             ' The list starts at Sunday. The cell stores the day name string, not an index.
             theElement.Items.Add(cWeekDaysStrings.Sunday)
             theElement.Items.Add(cWeekDaysStrings.Monday)
@@ -118,6 +121,7 @@ Public Class MyCurrencyTypeDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDownList
+            theElement.Items.Clear()
             ' Only the Currency and Group types are offered, as their display strings.
             theElement.Items.Add(mGeneral.GetCurrencyTypeString(General.CurrencyType_Enum.Currency))
             theElement.Items.Add(mGeneral.GetCurrencyTypeString(General.CurrencyType_Enum.Group))
@@ -144,6 +148,7 @@ Public Class MyDecimalDigitsDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDownList
+            theElement.Items.Clear()
             ' Eight entries, Zero through Seven.
             theElement.Items.Add(cDecimalDigitsStrings.Zero)
             theElement.Items.Add(cDecimalDigitsStrings.One)
@@ -252,6 +257,7 @@ Public Class MyParentsDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDownList
+            theElement.Items.Clear()
             ' Offers the names of symbolsDic entries whose type is Group.
             For Each Cur As KeyValuePair(Of Long, Currency) In (From CurrencyRow As KeyValuePair(Of Long, Currency) In symbolsDic
                                                                 Where CurrencyRow.Value.CurrencyTypeId = General.CurrencyType_Enum.Group)
@@ -280,6 +286,7 @@ Public Class MyReferenceCurrencyDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDownList
+            theElement.Items.Clear()
             ' Offers Currency-type entries plus the entry whose id is SuperRootCurrencyID,
             ' whatever its type.
             For Each Cur As KeyValuePair(Of Long, Currency) In (From CurrencyRow As KeyValuePair(Of Long, Currency) In symbolsDic
@@ -316,6 +323,7 @@ Public Class MyZeroToHundredDropDown
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             ' DropDown style lets the user type values outside the listed 0 to 100.
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             For i As Integer = 0 To 100
                 theElement.Items.Add(i)
             Next
@@ -348,6 +356,7 @@ Public Class MyIntegersZeroToHundredDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             For i As Integer = 0 To 100
                 theElement.Items.Add(i)
             Next
@@ -382,6 +391,7 @@ Public Class MyOneToSixHundredDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             ' The list holds the 300 entries from 1 to 300.
             For i As Integer = 1 To 300
                 theElement.Items.Add(i)
@@ -414,6 +424,7 @@ Public Class MyDecimalsZeroToHundredDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             For i As Integer = 0 To 100
                 theElement.Items.Add(i)
             Next
@@ -445,6 +456,7 @@ Public Class MyOneToFiveThousandsDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             ' The list is 1 followed by 500 through 5000 in steps of 500, eleven entries in all.
             theElement.Items.Add(1)
             For i As Integer = 500 To 5000 Step 500
@@ -479,6 +491,7 @@ Public Class MyAmountsDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             ' Fractions from 0.1 in 0.1 steps come first, then whole numbers from 1 to 100.
             For j As Double = 0.1 To 0.9 Step 0.1
                 theElement.Items.Add(j)
@@ -514,6 +527,7 @@ Public Class MyMaxQuantityDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             ' 1000000 is listed first, ahead of the fractions and whole numbers.
             theElement.Items.Add(1000000)
             For j As Double = 0.1 To 0.9 Step 0.1
@@ -546,6 +560,7 @@ Public Class MyMaxValueDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             theElement.Items.Add(My.Resources.GeneralStrings.NoLimitation)
             ' 100 through 10000 in steps of 100 gives 100 numeric entries after the NoLimitation
             ' item.
@@ -576,6 +591,7 @@ Public Class MyPercentageDropDown
         Set(ByVal value As Object)
             Dim theElement As RadDropDownListElement = TryCast(EditorElement, RadDropDownListElement)
             theElement.DropDownStyle = RadDropDownStyle.DropDown
+            theElement.Items.Clear()
             theElement.Items.Add(My.Resources.GeneralStrings.Disabled)
             ' The Disabled item is followed by 101 entries, 0 through 100.
             For i As Double = 0 To 100 Step 1
