@@ -236,6 +236,31 @@ Public Class TradingTests
     End Sub
 
     <Fact>
+    Public Sub ExitOrderUpdatedFromItsSLToATPLeavesTheDealNoSL()
+        Dim position = BuyFromTicket(10)
+        Dim trade = Forms.FrmTrade.dgrdOpenPositions
+        Dim tradeRow = Function() trade.Rows.First(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+        trade.CurrentRow = tradeRow()
+        Forms.FrmTrade.RadMenuItemPlaceExitOrder.PerformClick()
+        Forms.frmExitOrder.txtSLPrice.Text = "1.0"
+        Forms.frmExitOrder.btnAdd.PerformClick()
+        Dim orders = Forms.frmOrders.dgrdOrders
+        Dim row = Function() orders.Rows.FirstOrDefault(Function(r) CStr(r.Cells(frmOrdersColumns.OpenTicketId).Value) = position.PosId)
+        Assert.True(WaitFor(Function() row() IsNot Nothing AndAlso CDec(tradeRow().Cells(frmTradeColumns.PosSl).Value) = 1D))
+        Forms.frmExitOrder.Close()
+        ' Update Order: the SL emptied and a TP given instead.
+        orders.CurrentRow = row()
+        Forms.frmOrders.RadMenuItemUpdateOrder.PerformClick()
+        Forms.frmExitOrder.txtSLPrice.Text = ""
+        Forms.frmExitOrder.txtTPPrice.Text = "1.3"
+        Forms.frmExitOrder.btnAdd.PerformClick()
+        Assert.True(WaitFor(Function() Val(tradeRow().Cells(frmTradeColumns.PosTp).Value) = 1.3))
+        Assert.True(WaitFor(Function() CStr(tradeRow().Cells(frmTradeColumns.PosSl).Value) = ""), CStr(tradeRow().Cells(frmTradeColumns.PosSl).Value))
+        Forms.frmExitOrder.Close()
+        CancelChecked(row)
+    End Sub
+
+    <Fact>
     Public Sub EntryOrderReachedOpensItsDeal()
         Dim orders = mGeneral.vSelectedUser.OrdersDic.Keys.ToList(), deals = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
         mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
@@ -368,6 +393,29 @@ Public Class TradingTests
         AccountJobsTests.Answer("Yes")
         Forms.frmOrders.RadMenuItemCancelChecked.PerformClick()
         Assert.True(WaitFor(Function() row() Is Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub ExitOrderOfASellKeepsAddDisabledForAnAmountAboveThePolicysMaximum()
+        Dim before = mGeneral.vSelectedUser.OpenPositionsDic.Keys.ToList()
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, "", Nothing, 10)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        ticket.btnSellPlace.PerformClick()
+        Assert.True(WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Any()))
+        Dim sold = mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).First()
+        ticket.Close()
+        Dim trade = Forms.FrmTrade.dgrdOpenPositions
+        Assert.True(WaitFor(Function() trade.Rows.Any(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = sold)))
+        trade.CurrentRow = trade.Rows.First(Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = sold)
+        Forms.FrmTrade.RadMenuItemPlaceExitOrder.PerformClick()
+        Dim exitOrder = Forms.frmExitOrder
+        ' A sell's SL is over the ask and its TP under it.
+        exitOrder.txtSLPrice.Text = "1.2"
+        exitOrder.txtTPPrice.Text = "1.0"
+        Assert.True(exitOrder.btnAdd.Enabled)
+        exitOrder.DropDownAmount.Text = CStr(mGeneral.vSelectedUser.CurrencyPolicy.CurrenciesPropsDic(10).MaximumAmountPerDeal * 2)
+        Assert.False(exitOrder.btnAdd.Enabled)
+        exitOrder.Close()
     End Sub
 
 End Class
