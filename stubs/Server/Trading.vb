@@ -205,7 +205,9 @@ Public Module Trading
                     Dim f = Fin(Item("users", id))
                     If N(f, "balance") <> 0 AndAlso q.Query("tag").ToLower() <> "true" Then Book(q, id, 5, -N(f, "balance"), "Financial standings reset")
                 Next
-                Api.Reflect(q, New JObject From {{"token", q.Token}, {"tag", q.Query("tag")}}, , q.User("id"))
+                ' The reset is a job behind the reply: its finish goes out once the reply has reached the program.
+                Dim finished As New JObject From {{"token", q.Token}, {"tag", q.Query("tag")}}
+                Threading.Tasks.Task.Delay(500).ContinueWith(Sub(t) Api.Reflect(q, finished, , q.User("id")))
                 Return Nothing
             Case "chart" : Return Chart(q)
             Case "checkout" : Return Checkout(q)
