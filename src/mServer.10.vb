@@ -112,17 +112,13 @@ Partial Module mServer
 
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
 
-            Try
-                CallerForm.InvokeIfRequired(
-                    Sub()
-                        ShowGeneralMessage("Unable To Accept Pending Position, Please Try Again Later.")
-                        PlaySound(General.Sounds_Enum.Failed)
-                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
-                    End Sub
-                )
-            Catch exUi As Exception
-                AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + exUi.Message, General.LogType_Enum._Error, exUi)
-            End Try
+            CallerForm.InvokeIfRequired(
+                Sub()
+                    ShowGeneralMessage("Unable To Accept Pending Position, Please Try Again Later.")
+                    PlaySound(General.Sounds_Enum.Failed)
+                    CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                End Sub
+            )
 
         End Try
 
@@ -223,17 +219,13 @@ Partial Module mServer
 
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
 
-            Try
-                CallerForm.InvokeIfRequired(
-                    Sub()
-                        ShowGeneralMessage("Unable To Accept Loan Request Partially, Please Try Again Later.")
-                        PlaySound(General.Sounds_Enum.Failed)
-                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
-                    End Sub
-                )
-            Catch exUi As Exception
-                AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + exUi.Message, General.LogType_Enum._Error, exUi)
-            End Try
+            CallerForm.InvokeIfRequired(
+                Sub()
+                    ShowGeneralMessage("Unable To Accept Loan Request Partially, Please Try Again Later.")
+                    PlaySound(General.Sounds_Enum.Failed)
+                    CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                End Sub
+            )
 
         End Try
 
@@ -330,17 +322,13 @@ Partial Module mServer
 
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
 
-            Try
-                CallerForm.InvokeIfRequired(
-                    Sub()
-                        ShowGeneralMessage("Unable To Reject Loan Request, Please Try Again Later.")
-                        PlaySound(General.Sounds_Enum.Failed)
-                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
-                    End Sub
-                )
-            Catch exUi As Exception
-                AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + exUi.Message, General.LogType_Enum._Error, exUi)
-            End Try
+            CallerForm.InvokeIfRequired(
+                Sub()
+                    ShowGeneralMessage("Unable To Reject Loan Request, Please Try Again Later.")
+                    PlaySound(General.Sounds_Enum.Failed)
+                    CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                End Sub
+            )
 
         End Try
 
@@ -444,17 +432,13 @@ Partial Module mServer
 
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + ex.Message, General.LogType_Enum._Error, ex)
 
-            Try
-                CallerForm.InvokeIfRequired(
-                    Sub()
-                        SetNote(CallerForm.lblNote, "Unable To Create Frequent Alert, Please Try Again Later.", False)
-                        PlaySound(General.Sounds_Enum.Failed)
-                        CallerForm.FreezeUnFreezeControls(False)
-                    End Sub
-                )
-            Catch exUi As Exception
-                AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod.Name) + exUi.Message, General.LogType_Enum._Error, exUi)
-            End Try
+            CallerForm.InvokeIfRequired(
+                Sub()
+                    SetNote(CallerForm.lblNote, "Unable To Create Frequent Alert, Please Try Again Later.", False)
+                    PlaySound(General.Sounds_Enum.Failed)
+                    CallerForm.FreezeUnFreezeControls(False)
+                End Sub
+            )
 
         End Try
 

@@ -72,14 +72,10 @@ Partial Module mServer
                                         End Sub)
         Catch ex As Exception
             mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
-            Try
-                CallerForm.InvokeIfRequired(Sub()
-                                                mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Withdraw Request, Please Try Again Later.", False)
-                                                CallerForm.FreezeUnFreezeControls(False)
-                                            End Sub)
-            Catch ex2 As Exception
-                mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex2.Message, General.LogType_Enum._Error, ex2)
-            End Try
+            CallerForm.InvokeIfRequired(Sub()
+                                            mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Withdraw Request, Please Try Again Later.", False)
+                                            CallerForm.FreezeUnFreezeControls(False)
+                                        End Sub)
         End Try
     End Sub
 
@@ -132,14 +128,10 @@ Partial Module mServer
                                         End Sub)
         Catch ex As Exception
             mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
-            Try
-                CallerForm.InvokeIfRequired(Sub()
-                                                mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Loan Request, Please Try Again Later.", False)
-                                                CallerForm.FreezeUnFreezeControls(False)
-                                            End Sub)
-            Catch ex2 As Exception
-                mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex2.Message, General.LogType_Enum._Error, ex2)
-            End Try
+            CallerForm.InvokeIfRequired(Sub()
+                                            mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Loan Request, Please Try Again Later.", False)
+                                            CallerForm.FreezeUnFreezeControls(False)
+                                        End Sub)
         End Try
     End Sub
 
@@ -190,14 +182,10 @@ Partial Module mServer
                                         End Sub)
         Catch ex As Exception
             mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
-            Try
-                CallerForm.InvokeIfRequired(Sub()
-                                                mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Frequent Alert, Please Try Again Later.", False)
-                                                CallerForm.FreezeUnFreezeControls(False)
-                                            End Sub)
-            Catch ex2 As Exception
-                mGeneral.AddLog($"{System.Reflection.MethodBase.GetCurrentMethod.Name}: " & ex2.Message, General.LogType_Enum._Error, ex2)
-            End Try
+            CallerForm.InvokeIfRequired(Sub()
+                                            mGeneral.SetNote(CallerForm.lblNote, "Unable To Update Frequent Alert, Please Try Again Later.", False)
+                                            CallerForm.FreezeUnFreezeControls(False)
+                                        End Sub)
         End Try
     End Sub
 

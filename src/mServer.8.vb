@@ -248,15 +248,11 @@ Partial Module mServer
 
         Catch ex As Exception
             AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex.Message, LogType_Enum._Error, ex)
-            Try
-                CallerForm.InvokeIfRequired(Sub()
-                                                SetNote(CallerForm.lblNote, "Unable To Create Alert, Please Try Again Later.")
-                                                PlaySound(Sounds_Enum.Failed)
-                                                CallerForm.FreezeUnFreezeControls(False)
-                                            End Sub)
-            Catch ex2 As Exception
-                AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex2.Message, LogType_Enum._Error, ex2)
-            End Try
+            CallerForm.InvokeIfRequired(Sub()
+                                            SetNote(CallerForm.lblNote, "Unable To Create Alert, Please Try Again Later.")
+                                            PlaySound(Sounds_Enum.Failed)
+                                            CallerForm.FreezeUnFreezeControls(False)
+                                        End Sub)
         End Try
     End Sub
 
@@ -296,15 +292,11 @@ Partial Module mServer
 
         Catch ex As Exception
             AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex.Message, LogType_Enum._Error, ex)
-            Try
-                CallerForm.InvokeIfRequired(Sub()
-                                                SetNote(CallerForm.lblNote, "Unable To Do Settlemnt, Please Try Again Later.")
-                                                PlaySound(Sounds_Enum.Failed)
-                                                CallerForm.FreezeUnFreezeControls(False)
-                                            End Sub)
-            Catch ex2 As Exception
-                AddLog(MethodBase.GetCurrentMethod.Name & ": " & ex2.Message, LogType_Enum._Error, ex2)
-            End Try
+            CallerForm.InvokeIfRequired(Sub()
+                                            SetNote(CallerForm.lblNote, "Unable To Do Settlemnt, Please Try Again Later.")
+                                            PlaySound(Sounds_Enum.Failed)
+                                            CallerForm.FreezeUnFreezeControls(False)
+                                        End Sub)
         End Try
     End Sub
 
