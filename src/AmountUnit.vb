@@ -60,15 +60,7 @@ Public Class AmountUnit : Implements INotifyPropertyChanged, IDisposable
 
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     Private Sub NotifyPropertyChanged(ByVal info As String)
-        Dim handlers As PropertyChangedEventHandler = PropertyChangedEvent
-        If handlers Is Nothing Then Exit Sub
-        For Each handler As PropertyChangedEventHandler In handlers.GetInvocationList()
-            Try
-                handler(Me, New PropertyChangedEventArgs(info))
-            Catch ex As Exception
-                AddLog($"Error in {System.Reflection.MethodBase.GetCurrentMethod().Name}: {ex.Message}", LogType_Enum._Error, ex)
-            End Try
-        Next
+        RaisePropertyChangedToEach(PropertyChangedEvent, Me, info)
     End Sub
 
 

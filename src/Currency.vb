@@ -22,15 +22,7 @@ Public Class Currency
     ''' after it from being called.
     ''' </summary>
     Private Sub NotifyPropertyChanged(info As String)
-        Dim handlers As PropertyChangedEventHandler = PropertyChangedEvent
-        If handlers Is Nothing Then Exit Sub
-        For Each handler As PropertyChangedEventHandler In handlers.GetInvocationList()
-            Try
-                handler(Me, New PropertyChangedEventArgs(info))
-            Catch ex As Exception
-                AddLog($"Error in {System.Reflection.MethodBase.GetCurrentMethod().Name}: {ex.Message}", General.LogType_Enum._Error, ex)
-            End Try
-        Next
+        RaisePropertyChangedToEach(PropertyChangedEvent, Me, info)
     End Sub
 
 #Region "Properties"

@@ -443,6 +443,21 @@ Partial Module mGeneral
         End Select
     End Sub
 
+    ''' <summary>
+    ''' Calls each PropertyChanged handler on its own, so a handler that throws is logged and the
+    ''' handlers after it are still called.
+    ''' </summary>
+    Public Sub RaisePropertyChangedToEach(handlers As ComponentModel.PropertyChangedEventHandler, sender As Object, info As String)
+        If handlers Is Nothing Then Exit Sub
+        For Each handler As ComponentModel.PropertyChangedEventHandler In handlers.GetInvocationList()
+            Try
+                handler(sender, New ComponentModel.PropertyChangedEventArgs(info))
+            Catch ex As Exception
+                AddLog($"Error in {System.Reflection.MethodBase.GetCurrentMethod().Name}: {ex.Message}", General.LogType_Enum._Error, ex)
+            End Try
+        Next
+    End Sub
+
 #End Region
 
     Public Sub SetOpenPositionSLTP(ByVal order As Order, Optional isSLDelete As Boolean = False, Optional isTPDelete As Boolean = False)
