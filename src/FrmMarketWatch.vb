@@ -75,9 +75,7 @@ Public Class FrmMarketWatch
     End Sub
     Sub SetCompanyLogo()
         If System.IO.File.Exists(loginLogoPath) Then
-            Using fileImage As System.Drawing.Image = System.Drawing.Image.FromFile(loginLogoPath)
-                Me.PictureBoxCompany.BackgroundImage = New System.Drawing.Bitmap(fileImage)
-            End Using
+            Me.PictureBoxCompany.BackgroundImage = LoadLogoCopy(loginLogoPath)
         End If
         Me.radLabelCompanyName.Text = SelectedBroker.CompanyName
     End Sub

@@ -65,12 +65,6 @@ Public Class frmAbout
         End If
     End Sub
 
-    Private Function LoadLogoCopy(ByVal path As String) As Image
-        Using fileImage As Image = Image.FromFile(path)
-            Return New Bitmap(fileImage)
-        End Using
-    End Function
-
     Private Sub frmAbout_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         If loadedLogo IsNot Nothing Then
             loadedLogo.Dispose()

@@ -38,9 +38,7 @@ Public Class frmDemoAccount
         If System.IO.File.Exists(loginLogoPath) Then
             ' The file is read into an in-memory copy, so it is not kept open. If loginLogoPath is
             ' missing, the designer image stays.
-            Using fileImage As Drawing.Image = Drawing.Image.FromFile(loginLogoPath)
-                PictureBoxCompany.BackgroundImage = New Drawing.Bitmap(fileImage)
-            End Using
+            PictureBoxCompany.BackgroundImage = LoadLogoCopy(loginLogoPath)
         End If
 
         ' Without the icon file, the form keeps its designer icon.

@@ -54,9 +54,7 @@ Public Class frmLogin
     Public Sub SetCompanyLogo()
         If (System.IO.File.Exists(loginLogoPath)) Then
             Dim oldLogo As Drawing.Image = loadedLogo
-            Using fileImage As Drawing.Image = Drawing.Image.FromFile(loginLogoPath)
-                loadedLogo = New Drawing.Bitmap(fileImage)
-            End Using
+            loadedLogo = LoadLogoCopy(loginLogoPath)
             PictureBoxCompany.BackgroundImage = loadedLogo
             If oldLogo IsNot Nothing Then oldLogo.Dispose()
         End If

@@ -35,9 +35,7 @@ Public NotInheritable Class frmSplash
         ' The file is read into an in-memory copy, so it is not kept open.
         Dim logoPath As String = If(IO.File.Exists(splashLogoPath), splashLogoPath, loginLogoPath)
         If IO.File.Exists(logoPath) Then
-            Using fileImage As Image = Image.FromFile(logoPath)
-                logoPictureBox.BackgroundImage = New Bitmap(fileImage)
-            End Using
+            logoPictureBox.BackgroundImage = LoadLogoCopy(logoPath)
         End If
 
         ' Without the icon file, the default form icon stays.

@@ -468,4 +468,13 @@ Partial Module mGeneral
 
 #End Region
 
+    ''' <summary>
+    ''' An in-memory copy of the image file, so the file is not kept open while the image is shown.
+    ''' </summary>
+    Public Function LoadLogoCopy(ByVal path As String) As Image
+        Using fileImage As Image = Image.FromFile(path)
+            Return New Bitmap(fileImage)
+        End Using
+    End Function
+
 End Module
