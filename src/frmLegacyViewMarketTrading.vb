@@ -925,6 +925,7 @@ Public Class frmLegacyViewMarketTrading
     Private Sub frmLegacyViewMarketTrading_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If selectedCurrency IsNot Nothing Then
             selectedCurrency.PopupForms.Remove(Me)
+            selectedCurrency.Dispose()
             selectedCurrency = Nothing
         End If
     End Sub

@@ -12,9 +12,10 @@ Partial Public Class frmMarketTrading
     End Sub
     Private Sub frmMarketTrading_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If selectedCurrency IsNot Nothing Then
-            ' The form unregisters from the currency's popup list; the currency itself is shared
-            ' and stays in use. Clearing the reference makes a repeated FormClosing skip this block.
+            ' The form unregisters from the currency's popup list before the currency is disposed.
+            ' Clearing the reference makes a repeated FormClosing skip this block.
             selectedCurrency.PopupForms.Remove(Me)
+            selectedCurrency.Dispose()
 
             selectedCurrency = Nothing
         End If
