@@ -12,8 +12,8 @@ Partial Module mServer
     Public Async Sub CallCreateCreditLoan(model As NewCreditLoanModel, CallerForm As frmCreateUpdateCreditLoan)
         Try
 
-            ' If the service call throws, the outer Catch only logs it, and nothing is shown on
-            ' the form.
+            ' If the service call throws, the outer Catch logs it, shows the same generic note and
+            ' unfreezes the form.
             Dim Result As MultiRows(Of CreditLoanResult) = Await _LannoVia.AdminService.CreateCreditLoanAsync(model)
             ' The handler reads and writes form controls, which may only be touched on the thread
             ' that created the form.
@@ -30,7 +30,7 @@ Partial Module mServer
                                                                             ' The appended "." makes errorMsg non-empty even
                                                                             ' when a row's Message is empty or Nothing, so a
                                                                             ' single row is enough to keep the window open.
-                                                                            errorMsg = item.Message & "."
+                                                                            errorMsg &= If(errorMsg = "", "", " ") & item.Message & "."
                                                                         Next
                                                                     End If
                                                                     If errorMsg <> "" Then
@@ -71,6 +71,11 @@ Partial Module mServer
                                                     End Sub)
         Catch ex As Exception
             mGeneral.AddLog(MethodBase.GetCurrentMethod().Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        SetNote(CallerForm.lblNote, "Unable To Create Loan Request, Please Try Again Later.", False)
+                                                        mGeneral.PlaySound(General.Sounds_Enum.Failed)
+                                                        CallerForm.FreezeUnFreezeControls(False)
+                                                    End Sub)
         End Try
     End Sub
 
@@ -85,8 +90,8 @@ Partial Module mServer
     Public Async Sub CallCreateCashRequest(model As NewCashRequestModel, CallerForm As frmCreateUpdateCashRequest)
         Try
 
-            ' A failure of the awaited call is logged by the outer Catch, with nothing shown on
-            ' the form.
+            ' A failure of the awaited call is logged by the outer Catch, which also shows a note
+            ' and unfreezes the form.
             Dim Result As MultiRows(Of CashRequestResult) = Await _LannoVia.TradingService.CreateCashRequestAsync(model)
             Extensions.InvokeIfRequired(CallerForm, Sub()
                                                         Try
@@ -96,7 +101,7 @@ Partial Module mServer
                                                                     If Result.Data IsNot Nothing Then
 
                                                                         For Each item In Result.Data
-                                                                            errorMsg = item.Message & "."
+                                                                            errorMsg &= If(errorMsg = "", "", " ") & item.Message & "."
                                                                         Next
                                                                     End If
                                                                     ' Any returned row keeps the window open, because
@@ -128,6 +133,11 @@ Partial Module mServer
                                                     End Sub)
         Catch ex As Exception
             mGeneral.AddLog(MethodBase.GetCurrentMethod().Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        SetNote(CallerForm.lblNote, "Unable To Create Cash Request, Please Try Again Later.")
+                                                        mGeneral.PlaySound(General.Sounds_Enum.Failed)
+                                                        CallerForm.FreezeUnFreezeControls(False)
+                                                    End Sub)
         End Try
     End Sub
 
@@ -201,6 +211,11 @@ Partial Module mServer
                                                     End Sub)
         Catch ex As Exception
             mGeneral.AddLog(MethodBase.GetCurrentMethod().Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        ShowGeneralMessage("Unable To Accept/Reject Withdraw Request, Please Try Again Later.")
+                                                        mGeneral.PlaySound(General.Sounds_Enum.Failed)
+                                                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                                                    End Sub)
         End Try
     End Sub
 
@@ -257,9 +272,14 @@ Partial Module mServer
                                                         End Try
                                                     End Sub)
         Catch ex As Exception
-            ' Only failures of the awaited call itself reach this Catch, and they are logged
-            ' without a message to the user.
+            ' Only failures of the awaited call itself reach this Catch; they are logged, reported
+            ' to the user, and the pending list is unfrozen.
             mGeneral.AddLog(MethodBase.GetCurrentMethod().Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        ShowGeneralMessage("Unable To Accept & Withdraw Cash Request, Please Try Again Later.")
+                                                        mGeneral.PlaySound(General.Sounds_Enum.Failed)
+                                                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                                                    End Sub)
         End Try
     End Sub
 
@@ -319,8 +339,13 @@ Partial Module mServer
                                                         End Try
                                                     End Sub)
         Catch ex As Exception
-            ' The awaited call failed; this is logged only, and nothing is shown to the user.
+            ' The awaited call failed; this is logged, reported to the user, and the list is unfrozen.
             mGeneral.AddLog(MethodBase.GetCurrentMethod().Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        ShowGeneralMessage("Unable To Accept Loan Request, Please Try Again Later.")
+                                                        mGeneral.PlaySound(General.Sounds_Enum.Failed)
+                                                        CallerForm.FreezeUnFreezeTransferPositionsControls(False)
+                                                    End Sub)
         End Try
     End Sub
 
