@@ -202,10 +202,10 @@ Partial Module mServer
                                                         Dim Message As String = ""
                                                         If response.Data IsNot Nothing Then
                                                             For Each res As PriceAlertResult In response.Data
-                                                                ' Each pass overwrites Message, so only the last
-                                                                ' row's text, with a full stop added, reaches the
+                                                                ' Each row's text, with a full stop added, is joined
+                                                                ' to Message with a space, so every row reaches the
                                                                 ' note.
-                                                                Message = res.Message & "."
+                                                                Message &= If(Message = "", "", " ") & res.Message & "."
                                                             Next
                                                         End If
 
