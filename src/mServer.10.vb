@@ -366,11 +366,10 @@ Partial Module mServer
 
                                     For Each Data As FrequentPriceAlertResult In Result.Data
 
-                                        ' Each row replaces strMessage instead of appending to it,
-                                        ' so only the last row's Message plus "." remains. Any row
-                                        ' at all makes strMessage non-empty, because "." is always
-                                        ' added.
-                                        strMessage = Data.Message & "."
+                                        ' Each row's Message plus "." is added to strMessage,
+                                        ' separated by a space. Any row at all makes strMessage
+                                        ' non-empty, because "." is always added.
+                                        strMessage &= If(strMessage = "", "", " ") & Data.Message & "."
 
                                     Next
 
