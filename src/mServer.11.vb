@@ -31,12 +31,12 @@ Partial Module mServer
                                                     If oReturn.Success = True Then
                                                         Dim strMessage As String = ""
                                                         If Not oReturn.Data Is Nothing Then
-                                                            ' Each item overwrites the message, so only the last
-                                                            ' one is kept. Items "A" and "B" give "B.". Because
+                                                            ' Each item's message is added, separated by a space.
+                                                            ' Items "A" and "B" give "A. B.". Because
                                                             ' "." is appended, any item at all makes the text
                                                             ' non-empty, even one with an empty Message.
                                                             For Each item As CashRequestResult In oReturn.Data
-                                                                strMessage = item.Message & "."
+                                                                strMessage &= If(strMessage = "", "", " ") & item.Message & "."
                                                             Next
                                                         End If
                                                         ' Any message from a successful call is shown as a
@@ -92,10 +92,10 @@ Partial Module mServer
                                                     If oReturn.Success = True Then
                                                         Dim strMessage As String = ""
                                                         If Not oReturn.Data Is Nothing Then
-                                                            ' Only the last item's message is kept. Any item
+                                                            ' Each item's message is added, separated by a space. Any item
                                                             ' produces a non-empty text because "." is appended.
                                                             For Each item As CreditLoanResult In oReturn.Data
-                                                                strMessage = item.Message & "."
+                                                                strMessage &= If(strMessage = "", "", " ") & item.Message & "."
                                                             Next
                                                         End If
                                                         ' A message on success counts as a failure. The form
@@ -147,10 +147,10 @@ Partial Module mServer
                                                     If oReturn.Success = True Then
                                                         Dim strMessage As String = ""
                                                         If Not oReturn.Data Is Nothing Then
-                                                            ' Only the last item's message is kept, and any item
+                                                            ' Each item's message is added, separated by a space, and any item
                                                             ' makes the text non-empty.
                                                             For Each item As FrequentPriceAlertResult In oReturn.Data
-                                                                strMessage = item.Message & "."
+                                                                strMessage &= If(strMessage = "", "", " ") & item.Message & "."
                                                             Next
                                                         End If
                                                         ' A message on success keeps the form open as a
