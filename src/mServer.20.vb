@@ -93,7 +93,7 @@ Partial Module mServer
                                 sMessage = ""
                                 If oResult.Data IsNot Nothing Then
                                     For Each oRow In oResult.Data
-                                        sMessage = oRow.Message & "."
+                                        sMessage &= If(sMessage = "", "", " ") & oRow.Message & "."
                                     Next
                                 End If
 
@@ -146,7 +146,7 @@ Partial Module mServer
                                 sMessage = ""
                                 If oResult.Data IsNot Nothing Then
                                     For Each oRow In oResult.Data
-                                        sMessage = oRow.Message & "."
+                                        sMessage &= If(sMessage = "", "", " ") & oRow.Message & "."
                                     Next
                                 End If
 
