@@ -27,13 +27,13 @@ Partial Module mServer
                                                                 Msg = ""
                                                                 If (Res.Data IsNot Nothing) Then
                                                                     For Each item As SouqBranchResult In Res.Data
-                                                                        Msg = item.Message & "."
+                                                                        Msg &= If(Msg = "", "", " ") & item.Message & "."
                                                                     Next
                                                                 End If
                                                                 ' A successful response that still carries rows is
-                                                                ' reported as a failure. The loop above replaces Msg
-                                                                ' on each row, so the note shows only the last row's
-                                                                ' message with a period added.
+                                                                ' reported as a failure. The loop above adds each
+                                                                ' row's message, separated by a space, so the note
+                                                                ' shows every row's message with a period added.
                                                                 If Not Msg = "" Then
                                                                     SetNote(CallerForm.lblNote, Msg, False)
                                                                     PlaySound(Sounds_Enum.Failed)
@@ -78,12 +78,12 @@ Partial Module mServer
                                                                     Msg = ""
                                                                     If (Res.Data IsNot Nothing) Then
                                                                         For Each item As SouqItemResult In Res.Data
-                                                                            Msg = item.Message & "."
+                                                                            Msg &= If(Msg = "", "", " ") & item.Message & "."
                                                                         Next
                                                                     End If
                                                                     ' As in branch deletion, rows on a successful
-                                                                    ' response mean failure, and only the last row's
-                                                                    ' message reaches the note.
+                                                                    ' response mean failure, and every row's message
+                                                                    ' reaches the note.
                                                                     If Not Msg = "" Then
                                                                         SetNote(CallerForm.lblNote, Msg, False)
                                                                         PlaySound(Sounds_Enum.Failed)
