@@ -190,11 +190,11 @@ Partial Module mServer
 
                                                     If rows.Data IsNot Nothing Then
                                                         For Each row In rows.Data
-                                                            ' Each row overwrites the message, so only the last
-                                                            ' row's text is shown. A row with an empty Message
+                                                            ' Each row's message is added, separated by a space.
+                                                            ' A row with an empty Message
                                                             ' still gives ".", which is not empty and so counts
                                                             ' as a failure.
-                                                            message = row.Message & "."
+                                                            message &= If(message = "", "", " ") & row.Message & "."
                                                         Next
                                                     End If
 
