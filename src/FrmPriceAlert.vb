@@ -273,7 +273,7 @@ Public Class FrmPriceAlert
                 Dim strMessage As String = ""
                 If oReturn.Data IsNot Nothing Then
                     For Each item As PriceAlertResult In oReturn.Data
-                        strMessage = item.Message & "."
+                        strMessage &= If(strMessage = "", "", " ") & item.Message & "."
                     Next
                 End If
                 If strMessage <> "" Then
