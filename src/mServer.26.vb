@@ -407,12 +407,12 @@ Partial Module mServer
 
                                                         For Each itemre As NewEntryOrderResult In result.Data
 
-                                                            ' The loop overwrites message on each pass, so only
-                                                            ' the last entry's text is kept. Because "." is
+                                                            ' Each entry's text is added to message, separated
+                                                            ' by a space. Because "." is
                                                             ' always appended, any returned entry leads to the
                                                             ' failure branch. Success is shown only when Data is
                                                             ' Nothing or empty.
-                                                            message = itemre.Message & "."
+                                                            message &= If(message = "", "", " ") & itemre.Message & "."
 
                                                         Next
 
@@ -468,12 +468,12 @@ Partial Module mServer
 
                                                                For Each itemre As NewEntryOrderResult In result.Data
 
-                                                                   ' The loop overwrites message on each pass, so only
-                                                                   ' the last entry's text is kept. Because "." is
+                                                                   ' Each entry's text is added to message, separated
+                                                                   ' by a space. Because "." is
                                                                    ' always appended, any returned entry leads to the
                                                                    ' failure branch. Success is shown only when Data is
                                                                    ' Nothing or empty.
-                                                                   message = itemre.Message & "."
+                                                                   message &= If(message = "", "", " ") & itemre.Message & "."
 
                                                                Next
 
@@ -522,12 +522,12 @@ Partial Module mServer
 
                                                                   For Each itemre As NewEntryOrderResult In result.Data
 
-                                                                      ' The loop overwrites message on each pass, so only
-                                                                      ' the last entry's text is kept. Because "." is
+                                                                      ' Each entry's text is added to message, separated
+                                                                      ' by a space. Because "." is
                                                                       ' always appended, any returned entry leads to the
                                                                       ' failure branch. Success is shown only when Data is
                                                                       ' Nothing or empty.
-                                                                      message = itemre.Message & "."
+                                                                      message &= If(message = "", "", " ") & itemre.Message & "."
 
                                                                   Next
 
