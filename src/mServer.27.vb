@@ -30,14 +30,14 @@ Partial Module mServer
                                                     Dim msg As String = ""
 
                                                     If result.Data IsNot Nothing Then
-                                                        ' msg keeps only the last row's message plus ".", so
-                                                        ' the note shows one row even when several come
-                                                        ' back. Any row makes msg non-empty, even one whose
+                                                        ' Each row's message plus "." is added to msg,
+                                                        ' separated by a space, so the note shows every row.
+                                                        ' Any row makes msg non-empty, even one whose
                                                         ' Message is Nothing (it becomes "."). The success
                                                         ' note therefore appears only when Data is Nothing
                                                         ' or empty.
                                                         For Each exitOrderResult As NewExitOrderResult In result.Data
-                                                            msg = exitOrderResult.Message & "."
+                                                            msg &= If(msg = "", "", " ") & exitOrderResult.Message & "."
                                                         Next
                                                     End If
 
@@ -89,11 +89,11 @@ Partial Module mServer
                                                             Dim msg As String = ""
 
                                                             If result.Data IsNot Nothing Then
-                                                                ' In the one-click path msg again keeps only the
-                                                                ' last row's message. Any row means failure, and the
+                                                                ' In the one-click path msg again joins every row's
+                                                                ' message the same way. Any row means failure, and the
                                                                 ' note is written to lblCloseNote.
                                                                 For Each exitOrderResult As NewExitOrderResult In result.Data
-                                                                    msg = exitOrderResult.Message & "."
+                                                                    msg &= If(msg = "", "", " ") & exitOrderResult.Message & "."
                                                                 Next
                                                             End If
 
@@ -146,12 +146,12 @@ Partial Module mServer
                                                     Dim msg As String = ""
 
                                                     If result.Data IsNot Nothing Then
-                                                        ' msg keeps only the last row's message plus ".",
-                                                        ' and any row marks the close as failed on this
+                                                        ' Each row's message plus "." is added to msg, separated
+                                                        ' by a space, and any row marks the close as failed on this
                                                         ' form. The success note requires Data to be Nothing
                                                         ' or empty.
                                                         For Each closeOpenPositionResult As ManualCloseMarketResult In result.Data
-                                                            msg = closeOpenPositionResult.Message & "."
+                                                            msg &= If(msg = "", "", " ") & closeOpenPositionResult.Message & "."
                                                         Next
                                                     End If
 
