@@ -49,7 +49,7 @@ Public Class SettlementTests
     End Function
 
     <Fact>
-    Public Sub CloseAllByHedgeClosesEachBuyAgainstASellOfItsCurrency()
+    Public Sub CloseAllByHedgeClosesEachBuyAgainstASellOfItsCurrencyAndEndsWithItsFinishNote()
         Dim buy = OpenPosition(General.NewPosition_Enum.Buy)
         Dim sell = OpenPosition(General.NewPosition_Enum.Sell)
         Assert.True(OpenPositionsHold(buy) AndAlso OpenPositionsHold(sell))
@@ -57,6 +57,9 @@ Public Class SettlementTests
         Forms.FrmReports.RadMenuItemCloseAllByHedge.PerformClick()
         ' Other tests' buys of the user may take the sell first; the sell is closed either way.
         Assert.True(AccountJobsTests.Until(Function() Not OpenPositionsHold(sell)))
+        Dim notes = Function() Application.OpenForms.OfType(Of frmMultiMessage).ToList()
+        Assert.True(AccountJobsTests.Until(Function() notes().Any(Function(f) DirectCast(Part(f, "txtMessage"), Telerik.WinControls.UI.RadTextBox).Text = "Close all by hedge finished successfully.")))
+        notes().ForEach(Sub(f) f.Close())
     End Sub
 
     <Fact>
@@ -171,17 +174,5 @@ Public Class SettlementTests
         AccountJobsTests.Answer("Yes")
         Forms.FrmReports.RadMenuItemCancelAllOrders.PerformClick()
         Assert.True(AccountJobsTests.Until(Function() Not Request(Forms.frmMDI.RadMenuItemOrdersReport, Forms.frmOrdersReport, comment)))
-    End Sub
-
-    <Fact>
-    Public Sub CloseAllByHedgeEndsWithItsFinishNote()
-        Dim buy = OpenPosition(General.NewPosition_Enum.Buy)
-        Dim sell = OpenPosition(General.NewPosition_Enum.Sell)
-        Assert.True(OpenPositionsHold(buy) AndAlso OpenPositionsHold(sell))
-        AccountJobsTests.Answer("Yes")
-        Forms.FrmReports.RadMenuItemCloseAllByHedge.PerformClick()
-        Dim notes = Function() Application.OpenForms.OfType(Of frmMultiMessage).ToList()
-        Assert.True(AccountJobsTests.Until(Function() notes().Any(Function(f) DirectCast(Part(f, "txtMessage"), Telerik.WinControls.UI.RadTextBox).Text = "Close all by hedge finished successfully.")))
-        notes().ForEach(Sub(f) f.Close())
     End Sub
 End Class
