@@ -47,13 +47,16 @@ Public Class CurrenciesMultiEditTests
     End Sub
 
 
-    <Fact>
-    Public Sub TickedSymbolsTakeTheMultiEditValueAndTheServerStoresIt()
+    ''' <summary>
+    ''' Adds a client currencies policy named prefix and a number in Admin › Clients Policies and opens it, its details
+    ''' read from the server and bound; the policy's name.
+    ''' </summary>
+    Private Shared Function AddAndOpenPolicy(prefix As String) As String
         Forms.frmMDI.btnElementClientsPolicies.PerformClick()
         Dim form = Forms.frmClientsPolicies, tree = form.TreeViewClientCurrencies, grid = form.dgrdCurrenciesSelectedPolicy
         Assert.True(TradingTests.WaitFor(Function() form.Visible))
         form.RadTabbedFormControls.SelectedTab = form.TabClientCurrenciesPolicies
-        Dim name = $"ME {Date.Now.Ticks Mod 1000000}"
+        Dim name = $"{prefix} {Date.Now.Ticks Mod 1000000}"
         form.txtCurrenciesPolicyName.Text = name
         form.btnCurrenciesAdd.PerformClick()
         Assert.True(TradingTests.WaitFor(Function() PolicyTests.NodeOf(tree, name) IsNot Nothing AndAlso form.btnCurrenciesAdd.Enabled), form.lblCurrenciesNote.Text)
@@ -61,6 +64,14 @@ Public Class CurrenciesMultiEditTests
         Dim id = CLng(form.GroupCurrenciesSelectedPolicies.Tag), view = ViewOf(grid)
         ' The details are read from the server, then bound.
         Assert.True(TradingTests.WaitFor(Function() mGeneral.clientCurrenciesPoliciesDicc(id).CurrenciesDetails IsNot Nothing AndAlso view.RowCount > 0 AndAlso grid.Rows.All(Function(r) form.CurrentDic.ContainsValue(r.DataBoundItem))))
+        Return name
+    End Function
+
+    <Fact>
+    Public Sub TickedSymbolsTakeTheMultiEditValueAndTheServerStoresIt()
+        Dim name = AddAndOpenPolicy("ME")
+        Dim form = Forms.frmClientsPolicies, tree = form.TreeViewClientCurrencies, grid = form.dgrdCurrenciesSelectedPolicy
+        Dim id = CLng(form.GroupCurrenciesSelectedPolicies.Tag), view = ViewOf(grid)
         Pump()
         Dim symbolAt = Function(symbol As String) Enumerable.Range(0, view.RowCount).First(Function(i) CStr(view(ColumnOf(view, "cSymbolName"), i).Value) = symbol)
 
@@ -98,17 +109,9 @@ Public Class CurrenciesMultiEditTests
 
     <Fact>
     Public Sub SpreadTypedPastTheIntegerRangeIsTakenAsZero()
-        Forms.frmMDI.btnElementClientsPolicies.PerformClick()
-        Dim form = Forms.frmClientsPolicies, tree = form.TreeViewClientCurrencies, grid = form.dgrdCurrenciesSelectedPolicy
-        Assert.True(TradingTests.WaitFor(Function() form.Visible))
-        form.RadTabbedFormControls.SelectedTab = form.TabClientCurrenciesPolicies
-        Dim name = $"SP {Date.Now.Ticks Mod 1000000}"
-        form.txtCurrenciesPolicyName.Text = name
-        form.btnCurrenciesAdd.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() PolicyTests.NodeOf(tree, name) IsNot Nothing AndAlso form.btnCurrenciesAdd.Enabled), form.lblCurrenciesNote.Text)
-        PolicyTests.DoubleClick(tree, PolicyTests.NodeOf(tree, name))
+        AddAndOpenPolicy("SP")
+        Dim form = Forms.frmClientsPolicies, grid = form.dgrdCurrenciesSelectedPolicy
         Dim id = CLng(form.GroupCurrenciesSelectedPolicies.Tag), view = ViewOf(grid)
-        Assert.True(TradingTests.WaitFor(Function() mGeneral.clientCurrenciesPoliciesDicc(id).CurrenciesDetails IsNot Nothing AndAlso view.RowCount > 0 AndAlso grid.Rows.All(Function(r) form.CurrentDic.ContainsValue(r.DataBoundItem))))
         form.DropDownParams.SelectedValue = General.ParametersTypes_Enum.Spread
         Pump()
         Dim row = Enumerable.Range(0, view.RowCount).First(Function(i) CStr(view(ColumnOf(view, "cSymbolName"), i).Value) = "EURUSD")

@@ -43,16 +43,21 @@ Public Class SymbolsTests
         form.dgrdSelectedSymbol.Rows.First(Function(r) CStr(r.Cells("Privilege ID").Value) = key).Cells("Value").Value = value
     End Sub
 
+    ''' <summary>Adds a symbol named name from symbol 10's values in the manager; its id.</summary>
+    Private Shared Function AddSymbol(form As frmSymbolsManager, name As String) As Long
+        Open(form, 10)
+        SetProperty(form, "currencyName", name)
+        form.btnAdd.PerformClick()
+        Assert.True(TradingTests.WaitFor(Function() NodesOf(form.TreeViewSymbols, name).Count = 1 AndAlso form.btnAdd.Enabled), form.lblNote.Text)
+        Return CLng(NodesOf(form.TreeViewSymbols, name)(0).Name)
+    End Function
+
     <Fact>
     Public Sub SymbolIsCreatedUpdatedCopiedTransferredAndDeleted()
         Forms.frmMDI.btnElementSymbolsManager.PerformClick()
         Dim form = Forms.frmSymbolsManager, tree = form.TreeViewSymbols
         Dim name = "SY" & Date.Now.Ticks Mod 100000
-        Open(form, 10)
-        SetProperty(form, "currencyName", name)
-        form.btnAdd.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() NodesOf(tree, name).Count = 1 AndAlso form.btnAdd.Enabled), form.lblNote.Text)
-        Dim id = CLng(NodesOf(tree, name)(0).Name)
+        Dim id = AddSymbol(form, name)
         Assert.Equal(name, mGeneral.symbolsDic(id).CurrencyName)
 
         ' The market watch's Show/Hide Symbols lists it.
@@ -90,11 +95,7 @@ Public Class SymbolsTests
         Forms.frmMDI.btnElementSymbolsManager.PerformClick()
         Dim form = Forms.frmSymbolsManager, tree = form.TreeViewSymbols
         Dim name = "SM" & Date.Now.Ticks Mod 100000
-        Open(form, 10)
-        SetProperty(form, "currencyName", name)
-        form.btnAdd.PerformClick()
-        Assert.True(TradingTests.WaitFor(Function() NodesOf(tree, name).Count = 1 AndAlso form.btnAdd.Enabled), form.lblNote.Text)
-        Dim id = CLng(NodesOf(tree, name)(0).Name)
+        Dim id = AddSymbol(form, name)
 
         ' Ticked with another symbol the editor turns to multi-edit; that one unticked, the update is of this one alone.
         tree.GetNodeByName(CStr(id)).Checked = True
