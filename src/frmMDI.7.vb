@@ -840,9 +840,9 @@ Partial Public Class frmMDI
                     ' This runs on every connected report. The pattern is removed before it is
                     ' added again, rather than being subscribed on top of an existing
                     ' subscription.
-                    If srediReq IsNot Nothing Then
-                        srediReq.Unsubscribe("slOpenPositions:*")
-                        srediReq.Subscribe("slOpenPositions:*")
+                    If redisReq IsNot Nothing Then
+                        redisReq.Unsubscribe("slOpenPositions:*")
+                        redisReq.Subscribe("slOpenPositions:*")
                     End If
                 ElseIf btnElementSignalBroadcaster.IsChecked Then
                     canChangeSignalToogle = True

@@ -9,7 +9,7 @@ Partial Public Class frmMDI
     ''' The signal server's subscription to the shared open positions; SetSignalStatus renews it
     ''' when the server reports connected.
     ''' </summary>
-    Friend srediReq As StackExchange.Redis.ISubscriber
+    Friend redisReq As StackExchange.Redis.ISubscriber
 
     Private fsChartCancellation As CancellationTokenSource
 

@@ -366,8 +366,8 @@ NewObject:
                          Try
                              signalObj.Start(CInt(port))
                              SignalBroadcastingEnabled = True
-                             mdi.srediReq = connection.GetSubscriber()
-                             mdi.srediReq.Subscribe("slOpenPositions:*", Sub(channel, message) BroadcastSignalMessage(channel, message))
+                             mdi.redisReq = connection.GetSubscriber()
+                             mdi.redisReq.Subscribe("slOpenPositions:*", Sub(channel, message) BroadcastSignalMessage(channel, message))
                              AddLog("Signal Server Started on port " & port, General.LogType_Enum._Info, Nothing)
                          Catch ex As Exception
                              mdi.SetSignalStatus(False)
@@ -385,8 +385,8 @@ NewObject:
     Public Sub StopSignalServer()
 
         Try
-            frmMDI.srediReq?.Unsubscribe("slOpenPositions:*")
-            frmMDI.srediReq = Nothing
+            frmMDI.redisReq?.Unsubscribe("slOpenPositions:*")
+            frmMDI.redisReq = Nothing
             signalObj?.Stop()
             SignalBroadcastingEnabled = False
             frmMDI.SetSignalStatus(False)
