@@ -193,16 +193,16 @@ Public NotInheritable Class FrmLoading
         Run(CallerForm, Sub() CallDeletePriceAlertAsync(model, CallerForm))
     End Sub
     Public Shared Sub DeleteCashRequest(model As DeleteCashRequestModel, CallerForm As Form)
-        Dim target As New mServer.pk With {.dxe = model, .dxf = CallerForm}
-        Run(CallerForm, AddressOf target.dxg)
+        Dim target As New mServer.DeleteCashRequestCall With {.Model = model, .CallerForm = CallerForm}
+        Run(CallerForm, AddressOf target.Run)
     End Sub
     Public Shared Sub DeleteCreditLoan(model As DeleteCreditLoanModel, CallerForm As Form)
-        Dim target As New mServer.pl With {.dxh = model, .dxi = CallerForm}
-        Run(CallerForm, AddressOf target.dxj)
+        Dim target As New mServer.DeleteCreditLoanCall With {.Model = model, .CallerForm = CallerForm}
+        Run(CallerForm, AddressOf target.Run)
     End Sub
     Public Shared Sub DeleteFrequentPriceAlert(model As DeleteFrequentPriceAlertModel, CallerForm As Form)
-        Dim target As New mServer.pm With {.dxk = model, .dxl = CallerForm}
-        Run(CallerForm, AddressOf target.dxm)
+        Dim target As New mServer.DeleteFrequentPriceAlertCall With {.Model = model, .CallerForm = CallerForm}
+        Run(CallerForm, AddressOf target.Run)
     End Sub
 #End Region
 
@@ -284,12 +284,12 @@ Public NotInheritable Class FrmLoading
         Run(CallerForm, Sub() CallGetPendingPositionsAsync(handlingModeType, posType, withDemo, CallerForm))
     End Sub
     Public Shared Sub GetClientGenericPolicies(withDetails As Boolean, CallerForm As Form)
-        Dim target As New mServer.pn With {.dxn = withDetails, .dxo = CallerForm}
-        Run(CallerForm, AddressOf target.dxp)
+        Dim target As New mServer.GetClientGenericPoliciesCall With {.WithDetails = withDetails, .CallerForm = CallerForm}
+        Run(CallerForm, AddressOf target.Run)
     End Sub
     Public Shared Sub GetCurrencies(CallerForm As Form)
-        Dim target As New mServer.po With {.dxq = CallerForm}
-        Run(CallerForm, AddressOf target.dxr)
+        Dim target As New mServer.GetCurrenciesCall With {.CallerForm = CallerForm}
+        Run(CallerForm, AddressOf target.Run)
     End Sub
 #End Region
 

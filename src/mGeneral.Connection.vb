@@ -35,8 +35,8 @@ Partial Module mGeneral
     End Sub
 
     Public Sub CheckSession(CallerForm As Form)
-        Dim target As New mServer.qp With {.ebb = CallerForm}
-        target.ebc()
+        Dim target As New mServer.CheckSessionCall With {.CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     'The heartbeat's answer; runs on the caller form's thread. An expired session is offered a relogin.
@@ -114,58 +114,58 @@ Partial Module mGeneral
 #Region "Policies"
 
     Public Sub GetDealerGenericPolicies(withDetails As Boolean, CallerForm As Form)
-        Dim target As New mServer.pq With {.dxw = withDetails, .dxx = CallerForm}
-        target.dxy()
+        Dim target As New mServer.GetDealerGenericPoliciesCall With {.WithDetails = withDetails, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetDealerCurrenciesPolicies(CallerForm As Form)
-        Dim target As New mServer.pr With {.dxz = CallerForm}
-        target.dya()
+        Dim target As New mServer.GetDealerCurrenciesPoliciesCall With {.CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetClientCurrenciesPolicies(CallerForm As Form)
-        Dim target As New mServer.ps With {.dyb = CallerForm}
-        target.dyc()
+        Dim target As New mServer.GetClientCurrenciesPoliciesCall With {.CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetRoboDealerPolicies(CallerForm As Form)
-        Dim target As New mServer.pt With {.dyd = CallerForm}
-        target.dye()
+        Dim target As New mServer.GetRoboDealerPoliciesCall With {.CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetAccountCopierPolicies(CallerForm As Form)
-        Dim target As New mServer.pu With {.dyf = CallerForm}
-        target.dyg()
+        Dim target As New mServer.GetAccountCopierPoliciesCall With {.CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetAgentCommissionPolicies(CallerForm As Form)
-        Dim target As New mServer.pv With {.dyh = CallerForm}
-        target.dyi()
+        Dim target As New mServer.GetAgentCommissionPoliciesCall With {.CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetCurrenciesPolicyDetails(policyId As Long, UserType As UsersTypes_Enum, selectedUserId As Long, CallerForm As Form)
-        Dim target As New mServer.px With {.dyj = UserType, .dyk = policyId, .dyl = selectedUserId, .dym = CallerForm}
-        target.dyn()
+        Dim target As New mServer.GetCurrenciesPolicyDetailsCall With {.UserType = UserType, .PolicyId = policyId, .SelectedUserId = selectedUserId, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetRoboDealerPolicyDetails(policyId As Long, CallerForm As Form)
-        Dim target As New mServer.py With {.dyo = policyId, .dyp = CallerForm}
-        target.dyq()
+        Dim target As New mServer.GetRoboDealerPolicyDetailsCall With {.PolicyId = policyId, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetAccountCopierPolicyDetails(policyId As Long, CallerForm As Form)
-        Dim target As New mServer.pz With {.dyr = policyId, .dys = CallerForm}
-        target.dyt()
+        Dim target As New mServer.GetAccountCopierPolicyDetailsCall With {.PolicyId = policyId, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetAgentCommissionPolicyDetails(policyId As Long, CallerForm As Form)
-        Dim target As New mServer.qa With {.dyu = policyId, .dyv = CallerForm}
-        target.dyw()
+        Dim target As New mServer.GetAgentCommissionPolicyDetailsCall With {.PolicyId = policyId, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetGenericPolicyDetails(policyId As Long, UserType As UsersTypes_Enum, selectedUserId As Long, isInitializingCall As Boolean, CallerForm As Form)
-        Dim target As New mServer.qb With {.dyx = UserType, .dyy = policyId, .dyz = selectedUserId, .dza = isInitializingCall, .dzb = CallerForm}
-        target.dzc()
+        Dim target As New mServer.GetGenericPolicyDetailsCall With {.UserType = UserType, .PolicyId = policyId, .SelectedUserId = selectedUserId, .IsInitializingCall = isInitializingCall, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub OverrideClientCurrenciesPolicy(UserId As Long, CallerForm As Form)
@@ -229,23 +229,23 @@ Partial Module mGeneral
 #Region "Users, currencies and mails"
 
     Public Sub GetLiveUsers(CallerForm As Form)
-        Dim target As New mServer.qc With {.dzd = CallerForm}
-        target.dze()
+        Dim target As New mServer.GetLiveUsersCall With {.CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetUserByID(UserID As String, CallerForm As Form, CurrentNode As Telerik.WinControls.UI.RadTreeNode)
-        Dim target As New mServer.qd With {.dzf = UserID, .dzg = CallerForm, .dzh = CurrentNode}
-        target.dzi()
+        Dim target As New mServer.GetUserByIDCall With {.UserID = UserID, .CallerForm = CallerForm, .CurrentNode = CurrentNode}
+        target.Run()
     End Sub
 
     Public Sub GetProfileInfo(isForcePwProcess As Boolean, CallerForm As Form)
-        Dim target As New mServer.qe With {.dzj = isForcePwProcess, .dzk = CallerForm}
-        target.dzl()
+        Dim target As New mServer.GetProfileInfoCall With {.IsForcePwProcess = isForcePwProcess, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetUsersAndPolicies(CallerForm As Form, usersOnly As Boolean)
-        Dim target As New mServer.qf With {.dzm = CallerForm, .dzn = usersOnly}
-        target.dzo()
+        Dim target As New mServer.GetUsersAndPoliciesCall With {.CallerForm = CallerForm, .UsersOnly = usersOnly}
+        target.Run()
     End Sub
 
     Public Sub TransferUser(model As TransferUserModel, CallerForm As Form)
@@ -297,8 +297,8 @@ Partial Module mGeneral
 #Region "Trading"
 
     Public Sub GetOpenPositions(UserId As Long, CallerForm As Form)
-        Dim target As New mServer.qh With {.dzt = UserId, .dzu = CallerForm}
-        target.dzv()
+        Dim target As New mServer.GetOpenPositionsCall With {.UserId = UserId, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     'Exit orders come last: they end the user's selection and bind the orders grid
@@ -309,13 +309,13 @@ Partial Module mGeneral
     End Sub
 
     Public Sub GetHistory(UserId As Long, fromDate As DateTime, toDate As DateTime, CallerForm As Form)
-        Dim target As New mServer.qj With {.eaa = UserId, .eab = fromDate, .eac = toDate, .ead = CallerForm}
-        target.eae()
+        Dim target As New mServer.GetHistoryCall With {.UserId = UserId, .FromDate = fromDate, .ToDate = toDate, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetStatementForAllUsersInside(UserId As Long, fromDate As Date, toDate As Date, CallerForm As Form, CheckClient As List(Of Long), hideOrdersFromStatement As Boolean)
-        Dim target As New mServer.ql With {.eaj = UserId, .eak = CheckClient, .eal = fromDate, .eam = toDate, .ean = hideOrdersFromStatement, .eao = CallerForm}
-        target.eap()
+        Dim target As New mServer.GetStatementForAllUsersInsideCall With {.UserId = UserId, .CheckedUserIds = CheckClient, .FromDate = fromDate, .ToDate = toDate, .HideOrdersFromStatement = hideOrdersFromStatement, .CallerForm = CallerForm}
+        target.Run()
     End Sub
 
     Public Sub GetClosedSummary(UserId As Long, fromDate As DateTime, toDate As DateTime, CallerForm As Form)

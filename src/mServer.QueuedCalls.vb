@@ -21,224 +21,224 @@ Imports CyteTro.Models.Requests.Reports
 Imports CyteTro.Models.Responses
 Imports CyteTro.Models.Requests
 Partial Module mServer
-    Partial Friend NotInheritable Class pk
+    Partial Friend NotInheritable Class DeleteCashRequestCall
         ''' <summary>
         ''' Each of these classes holds the arguments for one call so it can run through a
         ''' parameterless Sub.
         ''' </summary>
-        Public dxe As DeleteCashRequestModel
-        Public dxf As Form
-        Friend Sub dxg()
-            CallDeleteCashRequestAsync(dxe, dxf)
+        Public Model As DeleteCashRequestModel
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallDeleteCashRequestAsync(Model, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pl
-        Public dxh As DeleteCreditLoanModel
-        Public dxi As Form
-        Friend Sub dxj()
-            CallDeleteCreditLoanAsync(dxh, dxi)
+    Friend NotInheritable Class DeleteCreditLoanCall
+        Public Model As DeleteCreditLoanModel
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallDeleteCreditLoanAsync(Model, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pm
-        Public dxk As DeleteFrequentPriceAlertModel
-        Public dxl As Form
-        Friend Sub dxm()
-            CallDeleteFrequentPriceAlertAsync(dxk, dxl)
+    Friend NotInheritable Class DeleteFrequentPriceAlertCall
+        Public Model As DeleteFrequentPriceAlertModel
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallDeleteFrequentPriceAlertAsync(Model, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pn
-        Public dxn As Boolean
-        Public dxo As Form
-        Friend Sub dxp()
-            CallGetClientGenericPolicies(dxn, dxo)
+    Friend NotInheritable Class GetClientGenericPoliciesCall
+        Public WithDetails As Boolean
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetClientGenericPolicies(WithDetails, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class po
-        Public dxq As Form
+    Friend NotInheritable Class GetCurrenciesCall
+        Public CallerForm As Form
         ''' <summary>
         ''' Async Sub: the caller gets control back at the first Await and has no task to wait on.
         ''' </summary>
-        Friend Async Sub dxr()
-            Await CallGetCurrencies(dxq)
+        Friend Async Sub Run()
+            Await CallGetCurrencies(CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pq
-        Public dxw As Boolean
-        Public dxx As Form
-        Friend Sub dxy()
-            CallGetDealerGenericPolicies(dxw, dxx)
+    Friend NotInheritable Class GetDealerGenericPoliciesCall
+        Public WithDetails As Boolean
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetDealerGenericPolicies(WithDetails, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pr
-        Public dxz As Form
-        Friend Sub dya()
-            CallGetDealerCurrenciesPolicies(dxz)
+    Friend NotInheritable Class GetDealerCurrenciesPoliciesCall
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetDealerCurrenciesPolicies(CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class ps
-        Public dyb As Form
-        Friend Sub dyc()
-            CallGetClientCurrenciesPolicies(dyb)
+    Friend NotInheritable Class GetClientCurrenciesPoliciesCall
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetClientCurrenciesPolicies(CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pt
-        Public dyd As Form
-        Friend Sub dye()
-            CallGetRoboDealerPolicies(dyd)
+    Friend NotInheritable Class GetRoboDealerPoliciesCall
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetRoboDealerPolicies(CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pu
-        Public dyf As Form
-        Friend Sub dyg()
-            CallGetAccountCopierPolicies(dyf)
+    Friend NotInheritable Class GetAccountCopierPoliciesCall
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetAccountCopierPolicies(CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pv
-        Public dyh As Form
-        Friend Sub dyi()
-            CallGetAgentCommissionPolicies(dyh)
+    Friend NotInheritable Class GetAgentCommissionPoliciesCall
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetAgentCommissionPolicies(CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class px
-        Public dyj As General.UsersTypes_Enum
-        Public dyk As Long
-        Public dyl As Long
-        Public dym As Form
-        Friend Sub dyn()
+    Friend NotInheritable Class GetCurrenciesPolicyDetailsCall
+        Public UserType As General.UsersTypes_Enum
+        Public PolicyId As Long
+        Public SelectedUserId As Long
+        Public CallerForm As Form
+        Friend Sub Run()
             ' Any user type other than Client or Dealer leads to no call.
-            If dyj = General.UsersTypes_Enum.Client Then
+            If UserType = General.UsersTypes_Enum.Client Then
 
-                CallGetClientCurrenciesPolicyDetails(dyk, dyl, dym)
-            ElseIf dyj = General.UsersTypes_Enum.Dealer Then
-                CallGetDealerCurrenciesPolicyDetails(dyk, dyl, dym)
+                CallGetClientCurrenciesPolicyDetails(PolicyId, SelectedUserId, CallerForm)
+            ElseIf UserType = General.UsersTypes_Enum.Dealer Then
+                CallGetDealerCurrenciesPolicyDetails(PolicyId, SelectedUserId, CallerForm)
             End If
         End Sub
     End Class
-    Friend NotInheritable Class py
-        Public dyo As Long
-        Public dyp As Form
-        Friend Sub dyq()
-            CallGetRoboDealerPolicyDetails(dyo, dyp)
+    Friend NotInheritable Class GetRoboDealerPolicyDetailsCall
+        Public PolicyId As Long
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetRoboDealerPolicyDetails(PolicyId, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class pz
-        Public dyr As Long
-        Public dys As Form
-        Friend Sub dyt()
-            CallGetAccountCopierPolicyDetails(dyr, dys)
+    Friend NotInheritable Class GetAccountCopierPolicyDetailsCall
+        Public PolicyId As Long
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetAccountCopierPolicyDetails(PolicyId, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class qa
-        Public dyu As Long
-        Public dyv As Form
-        Friend Sub dyw()
-            CallGetAgentCommissionPolicyDetails(dyu, dyv)
+    Friend NotInheritable Class GetAgentCommissionPolicyDetailsCall
+        Public PolicyId As Long
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetAgentCommissionPolicyDetails(PolicyId, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class qb
-        Public dyx As General.UsersTypes_Enum
-        Public dyy As Long
-        Public dyz As Long
-        Public dza As Boolean
-        Public dzb As Form
-        Friend Sub dzc()
+    Friend NotInheritable Class GetGenericPolicyDetailsCall
+        Public UserType As General.UsersTypes_Enum
+        Public PolicyId As Long
+        Public SelectedUserId As Long
+        Public IsInitializingCall As Boolean
+        Public CallerForm As Form
+        Friend Sub Run()
             ' As above, only Client and Dealer lead to a call.
-            If dyx = General.UsersTypes_Enum.Client Then
+            If UserType = General.UsersTypes_Enum.Client Then
 
-                CallGetClientGenericPolicyDetails(dyy, dyz, dza, dzb)
-            ElseIf dyx = General.UsersTypes_Enum.Dealer Then
-                CallGetDealerGenericPolicyDetails(dyy, dyz, dza, dzb)
+                CallGetClientGenericPolicyDetails(PolicyId, SelectedUserId, IsInitializingCall, CallerForm)
+            ElseIf UserType = General.UsersTypes_Enum.Dealer Then
+                CallGetDealerGenericPolicyDetails(PolicyId, SelectedUserId, IsInitializingCall, CallerForm)
             End If
         End Sub
     End Class
-    Friend NotInheritable Class qc
-        Public dzd As Form
-        Friend Sub dze()
-            CallGetLiveUsers(dzd)
+    Friend NotInheritable Class GetLiveUsersCall
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallGetLiveUsers(CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class qd
-        Public dzf As String
-        Public dzg As Form
-        Public dzh As Telerik.WinControls.UI.RadTreeNode
-        Friend Sub dzi()
+    Friend NotInheritable Class GetUserByIDCall
+        Public UserID As String
+        Public CallerForm As Form
+        Public CurrentNode As Telerik.WinControls.UI.RadTreeNode
+        Friend Sub Run()
             ' CLng throws InvalidCastException when the string is not numeric.
-            CallGetUserByID(CLng(dzf), dzg, dzh)
+            CallGetUserByID(CLng(UserID), CallerForm, CurrentNode)
         End Sub
     End Class
-    Friend NotInheritable Class qe
-        Public dzj As Boolean
-        Public dzk As Form
-        Friend Sub dzl()
+    Friend NotInheritable Class GetProfileInfoCall
+        Public IsForcePwProcess As Boolean
+        Public CallerForm As Form
+        Friend Sub Run()
             ' The id comes from the logged-in user, not from a field.
-            CallGetProfileInfo(mGeneral.loggedUserID, dzj, dzk)
+            CallGetProfileInfo(mGeneral.loggedUserID, IsForcePwProcess, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class qf
-        Public dzm As Form
-        Public dzn As Boolean
-        Friend Async Sub dzo()
+    Friend NotInheritable Class GetUsersAndPoliciesCall
+        Public CallerForm As Form
+        Public UsersOnly As Boolean
+        Friend Async Sub Run()
             ' Users and currencies are awaited first, so the policy requests below start only
             ' after both finish.
-            Await CallGetUsers(dzm)
-            Await CallGetCurrencies(dzm)
+            Await CallGetUsers(CallerForm)
+            Await CallGetCurrencies(CallerForm)
             ' When the flag is True, only users and currencies are loaded.
-            If Not dzn Then
-                RequestGetGaldaRixItemsBranches(dzm)
+            If Not UsersOnly Then
+                RequestGetGaldaRixItemsBranches(CallerForm)
                 ' Dealer and Department users get all policy sets and request client generic
                 ' policies with True; any other user gets only the two client sets, with False.
                 If mGeneral.loggedUserTypeID = General.UsersTypes_Enum.Dealer Or mGeneral.loggedUserTypeID = General.UsersTypes_Enum.Department Then
-                    RequestGetDealerGenericPolicies(False, dzm)
-                    RequestGetDealerCurrenciesPolicies(dzm)
-                    RequestGetClientGenericPolicies(True, dzm)
-                    RequestGetClientCurrenciesPolicies(dzm)
+                    RequestGetDealerGenericPolicies(False, CallerForm)
+                    RequestGetDealerCurrenciesPolicies(CallerForm)
+                    RequestGetClientGenericPolicies(True, CallerForm)
+                    RequestGetClientCurrenciesPolicies(CallerForm)
 
-                    RequestGetRoboDealerPolicies(dzm)
-                    RequestGetAccountCopierPolicies(dzm)
-                    RequestGetAgentCommissionPolicies(dzm)
+                    RequestGetRoboDealerPolicies(CallerForm)
+                    RequestGetAccountCopierPolicies(CallerForm)
+                    RequestGetAgentCommissionPolicies(CallerForm)
                 Else
-                    RequestGetClientGenericPolicies(False, dzm)
-                    RequestGetClientCurrenciesPolicies(dzm)
+                    RequestGetClientGenericPolicies(False, CallerForm)
+                    RequestGetClientCurrenciesPolicies(CallerForm)
                 End If
 
             End If
         End Sub
     End Class
-    Friend NotInheritable Class qh
-        Public dzt As Long
-        Public dzu As Form
-        Friend Async Sub dzv()
+    Friend NotInheritable Class GetOpenPositionsCall
+        Public UserId As Long
+        Public CallerForm As Form
+        Friend Async Sub Run()
             ' Open positions are awaited before entry and exit orders are requested.
-            Await CallGetOpenPositions(dzt, dzu)
-            RequestGetEntryAndExitOrders(dzt, dzu)
+            Await CallGetOpenPositions(UserId, CallerForm)
+            RequestGetEntryAndExitOrders(UserId, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class qj
-        Public eaa As Long
-        Public eab As Date
-        Public eac As Date
-        Public ead As Form
-        Friend Async Sub eae()
+    Friend NotInheritable Class GetHistoryCall
+        Public UserId As Long
+        Public FromDate As Date
+        Public ToDate As Date
+        Public CallerForm As Form
+        Friend Async Sub Run()
             ' Both flags False, where the statement path passes True for the first.
-            Await CallGetHistory(eaa, eab, eac, False, False, ead)
+            Await CallGetHistory(UserId, FromDate, ToDate, False, False, CallerForm)
         End Sub
     End Class
-    Friend NotInheritable Class ql
-        Public eaj As Long
-        Public eak As List(Of Long)
-        Public eal As Date
-        Public eam As Date
-        Public ean As Boolean
-        Public eao As Form
-        Friend Async Sub eap()
+    Friend NotInheritable Class GetStatementForAllUsersInsideCall
+        Public UserId As Long
+        Public CheckedUserIds As List(Of Long)
+        Public FromDate As Date
+        Public ToDate As Date
+        Public HideOrdersFromStatement As Boolean
+        Public CallerForm As Form
+        Friend Async Sub Run()
             ' The user id is stored before any branch runs, so it is set even when the run closes
             ' early or produces nothing.
-            mGeneral.StatementUserId = eaj
+            mGeneral.StatementUserId = UserId
 
             ' An empty id list means one statement run for this user alone; a non-empty list means
             ' the checked users, and this user id is not used to pick them.
-            If eak.Count = 0 Then
-                Dim luser = mGeneral.GetUserById(eaj)
+            If CheckedUserIds.Count = 0 Then
+                Dim luser = mGeneral.GetUserById(UserId)
                 If luser IsNot Nothing Then
 
 
@@ -246,7 +246,7 @@ Partial Module mServer
                     ' history call here and the period form is not closed here.
                     If luser.UserTypeId = General.UsersTypes_Enum.Client Then
                         mGeneral.StatementCount = 1
-                        Await CallGetHistory(luser.Id, eal, eam, True, ean, eao)
+                        Await CallGetHistory(luser.Id, FromDate, ToDate, True, HideOrdersFromStatement, CallerForm)
                     ElseIf luser.UserTypeId = General.UsersTypes_Enum.Office Then
 
                         ' Only clients under this office are taken, sorted by AccountId so
@@ -260,12 +260,12 @@ Partial Module mServer
                             For Each user In users.Values
                                 ' Each call is awaited, so the statements run one at a time and
                                 ' never overlap.
-                                Await CallGetHistory(user.Id, eal, eam, True, ean, eao)
+                                Await CallGetHistory(user.Id, FromDate, ToDate, True, HideOrdersFromStatement, CallerForm)
                             Next
                         Else
                             ' No client under this office: the period form is closed and no
                             ' history is requested.
-                            eao.InvokeIfRequired(Sub() frmSpecificPeriod.Close())
+                            CallerForm.InvokeIfRequired(Sub() frmSpecificPeriod.Close())
                         End If
                     End If
                 End If
@@ -273,13 +273,13 @@ Partial Module mServer
 
                 ' Only ids whose type is Client are kept; the confirmation text below still lists
                 ' every id in the list.
-                Dim users = eak.Where(Function(id) GetUserType(id) = General.UsersTypes_Enum.Client).ToList
+                Dim users = CheckedUserIds.Where(Function(id) GetUserType(id) = General.UsersTypes_Enum.Client).ToList
                 mGeneral.StatementCount = users.Count
                 If mGeneral.StatementCount > 0 Then
 
                     Dim hasReport As Boolean = False
-                    eao.InvokeIfRequired(Sub()
-                                             If Message(String.Format("{0} {1} {2}?", My.Resources.GeneralStrings.DoYouWantToGenerateStatement, My.Resources.GeneralStrings._For, GetCheckedNodesConfirmationText(eak)), My.Resources.GeneralStrings.AccountStatement,
+                    CallerForm.InvokeIfRequired(Sub()
+                                             If Message(String.Format("{0} {1} {2}?", My.Resources.GeneralStrings.DoYouWantToGenerateStatement, My.Resources.GeneralStrings._For, GetCheckedNodesConfirmationText(CheckedUserIds)), My.Resources.GeneralStrings.AccountStatement,
                                Windows.Forms.MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Info) <> Windows.Forms.DialogResult.Yes Then
                                                  ' Set when the answer is anything but Yes; the run
                                                  ' then closes the period form and stops before any
@@ -289,27 +289,27 @@ Partial Module mServer
                                          End Sub)
 
                     If hasReport Then
-                        eao.InvokeIfRequired(Sub() frmSpecificPeriod.Close())
+                        CallerForm.InvokeIfRequired(Sub() frmSpecificPeriod.Close())
                         Exit Sub
                     End If
 
                     For Each user In users
 
-                        Await CallGetHistory(user, eal, eam, True, ean, eao)
+                        Await CallGetHistory(user, FromDate, ToDate, True, HideOrdersFromStatement, CallerForm)
 
 
                     Next
                 Else
                     ' No client among the ids: nothing is asked and the form is closed.
-                    eao.InvokeIfRequired(Sub() frmSpecificPeriod.Close())
+                    CallerForm.InvokeIfRequired(Sub() frmSpecificPeriod.Close())
                 End If
             End If
         End Sub
     End Class
-    Friend NotInheritable Class qp
-        Public ebb As Form
-        Friend Sub ebc()
-            CallCheckSession(ebb)
+    Friend NotInheritable Class CheckSessionCall
+        Public CallerForm As Form
+        Friend Sub Run()
+            CallCheckSession(CallerForm)
         End Sub
     End Class
 
