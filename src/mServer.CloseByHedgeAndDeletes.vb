@@ -2,29 +2,29 @@ Imports System.Web
 Imports ARK.WebApp.Model
 Partial Module mServer
 
-    Partial Friend Class acq
-        Public ggb As MultiRows(Of CloseMarketByHedgeResult)
-        Public ggc As frmMarketTrading
-        Public ggd As frmLegacyViewMarketTrading
+    Partial Friend Class CloseByHedgeCallback
+        Public Response As MultiRows(Of CloseMarketByHedgeResult)
+        Public CallerForm As frmMarketTrading
+        Public LegacyViewCallerForm As frmLegacyViewMarketTrading
 
         ''' <summary>
         ''' Copies the fields of other; Nothing leaves them unset.
         ''' </summary>
-        Public Sub New(ByVal other As acq)
+        Public Sub New(ByVal other As CloseByHedgeCallback)
             If other IsNot Nothing Then
-                ggb = other.ggb
-                ggc = other.ggc
-                ggd = other.ggd
+                Response = other.Response
+                CallerForm = other.CallerForm
+                LegacyViewCallerForm = other.LegacyViewCallerForm
             End If
         End Sub
 
         ''' <summary>
-        ''' The failed pairs of ggb, one sentence each, separated by a blank line; "" when none failed.
+        ''' The failed pairs of Response, one sentence each, separated by a blank line; "" when none failed.
         ''' </summary>
         Private Function FailedPairs() As String
             Dim msg As String = ""
-            If ggb.Data IsNot Nothing Then
-                For Each rsp As CloseMarketByHedgeResult In ggb.Data
+            If Response.Data IsNot Nothing Then
+                For Each rsp As CloseMarketByHedgeResult In Response.Data
                     msg = msg & IIf(msg = "", "", vbCrLf & vbCrLf) & "Positions " & rsp.OpenTicketID1 & " & " & rsp.OpenTicketID2 & " were not closed by hedge successfully due to " & rsp.Message & "."
                 Next
             End If
@@ -34,38 +34,38 @@ Partial Module mServer
         ''' <summary>
         ''' Shows a close-by-hedge response on the trading form, as CallMarketCloseByHedge does.
         ''' </summary>
-        Friend Sub gge()
-            If ggb IsNot Nothing Then
-                If ggb.Success = True Then
+        Friend Sub ShowResult()
+            If Response IsNot Nothing Then
+                If Response.Success = True Then
                     Dim msg As String = FailedPairs()
                     If msg = "" Then
-                        SetNote(ggc.lblCloseNote, "Positions closed by hedge successfully.", True)
+                        SetNote(CallerForm.lblCloseNote, "Positions closed by hedge successfully.", True)
                         PlaySound(General.Sounds_Enum.CloseDeal)
-                        If CloseMarketTradingOnSuccess = True Then ggc.HandleSuccessCloseButton("Positions closed by hedge successfully.")
+                        If CloseMarketTradingOnSuccess = True Then CallerForm.HandleSuccessCloseButton("Positions closed by hedge successfully.")
                     Else
                         ShowPopupMessage(msg, "", False)
                         PlaySound(General.Sounds_Enum.Failed)
                     End If
                 Else
-                    SetNote(ggc.lblCloseNote, ggb.Message, False)
+                    SetNote(CallerForm.lblCloseNote, Response.Message, False)
                     PlaySound(General.Sounds_Enum.Failed)
                 End If
-                ggb.Dispose()
-                ggb = Nothing
+                Response.Dispose()
+                Response = Nothing
             Else
-                SetNote(ggc.lblCloseNote, "Unable To Make Close Positions By Hedge, Please Try Again Later.", False)
+                SetNote(CallerForm.lblCloseNote, "Unable To Make Close Positions By Hedge, Please Try Again Later.", False)
                 PlaySound(General.Sounds_Enum.Failed)
             End If
-            ggc.FreezeUnFreezeExitMarketControls(False)
+            CallerForm.FreezeUnFreezeExitMarketControls(False)
         End Sub
 
         ''' <summary>
         ''' Shows a close-by-hedge response from any other form: a sound on success, a popup or a
         ''' general message on failure.
         ''' </summary>
-        Friend Sub ggf()
-            If ggb IsNot Nothing Then
-                If ggb.Success = True Then
+        Friend Sub ShowGeneralResult()
+            If Response IsNot Nothing Then
+                If Response.Success = True Then
                     Dim msg As String = FailedPairs()
                     If msg = "" Then
                         PlaySound(General.Sounds_Enum.CloseDeal)
@@ -74,11 +74,11 @@ Partial Module mServer
                         PlaySound(General.Sounds_Enum.Failed)
                     End If
                 Else
-                    ShowGeneralMessage(ggb.Message)
+                    ShowGeneralMessage(Response.Message)
                     PlaySound(General.Sounds_Enum.Failed)
                 End If
-                ggb.Dispose()
-                ggb = Nothing
+                Response.Dispose()
+                Response = Nothing
             Else
                 ShowGeneralMessage("Unable To Make Close Positions By Hedge, Please Try Again Later.")
                 PlaySound(General.Sounds_Enum.Failed)
@@ -87,20 +87,20 @@ Partial Module mServer
 
 
         ''' <summary>
-        ''' Shows a close-by-hedge response on the legacy view. ggd is read on every path, so it
-        ''' must be set before this runs, even when ggb is Nothing.
+        ''' Shows a close-by-hedge response on the legacy view. LegacyViewCallerForm is read on every path, so it
+        ''' must be set before this runs, even when Response is Nothing.
         ''' </summary>
-        Friend Sub ggg()
-            If ggb IsNot Nothing Then
-                If ggb.Success = True Then
+        Friend Sub ShowLegacyViewResult()
+            If Response IsNot Nothing Then
+                If Response.Success = True Then
 
                     Dim msg As String = ""
 
-                    If ggb.Data IsNot Nothing Then
+                    If Response.Data IsNot Nothing Then
 
                         ' Every entry in Data counts as a failed pair. An empty or Nothing Data
                         ' means all pairs closed, and the success note is shown.
-                        For Each rsp As CloseMarketByHedgeResult In ggb.Data
+                        For Each rsp As CloseMarketByHedgeResult In Response.Data
                             Dim openTikcketID1 As String = rsp.OpenTicketID1
                             Dim openTikcketID2 As String = rsp.OpenTicketID2
                             Dim rspMsg As String = rsp.Message
@@ -121,26 +121,26 @@ Partial Module mServer
                         ShowPopupMessage(msg, "", False)
                         PlaySound(General.Sounds_Enum.Failed)
                     Else
-                        SetNote(ggd.lblNote, "Positions closed by hedge successfully.", True)
+                        SetNote(LegacyViewCallerForm.lblNote, "Positions closed by hedge successfully.", True)
                         PlaySound(General.Sounds_Enum.CloseDeal)
                     End If
 
                 Else
-                    SetNote(ggd.lblNote, ggb.Message, False)
+                    SetNote(LegacyViewCallerForm.lblNote, Response.Message, False)
                     PlaySound(General.Sounds_Enum.Failed)
                 End If
                 ' Because the field is cleared after disposal, a second call takes the "Unable"
                 ' branch instead of reading a disposed response.
-                ggb.Dispose()
-                ggb = Nothing
+                Response.Dispose()
+                Response = Nothing
             Else
-                SetNote(ggd.lblNote, "Unable To Make Close Positions By Hedge, Please Try Again Later.", False)
+                SetNote(LegacyViewCallerForm.lblNote, "Unable To Make Close Positions By Hedge, Please Try Again Later.", False)
                 PlaySound(General.Sounds_Enum.Failed)
             End If
 
             ' This runs on every path, so the form's controls are unfrozen whether the request
             ' succeeded, failed or returned Nothing.
-            ggd.FreezeUnFreezeControls(False)
+            LegacyViewCallerForm.FreezeUnFreezeControls(False)
         End Sub
 
     End Class
@@ -150,18 +150,18 @@ Partial Module mServer
         ' finished response when it is invoked.
         Dim rsp = Await _LannoVia.TradingService.ClosePositionByHedgeAsync(model)
 
-        With New acq(Nothing)
-            .ggb = rsp
-            .ggc = CallerForm
-            .ggd = LegacyViewCallerForm
+        With New CloseByHedgeCallback(Nothing)
+            .Response = rsp
+            .CallerForm = CallerForm
+            .LegacyViewCallerForm = LegacyViewCallerForm
             ' Only one handler runs, picked in this order. If all three forms are Nothing, the
             ' response is not shown.
             If CallerForm IsNot Nothing Then
-                CallerForm.InvokeIfRequired(AddressOf .gge)
+                CallerForm.InvokeIfRequired(AddressOf .ShowResult)
             ElseIf generalCallerForm IsNot Nothing Then
-                generalCallerForm.InvokeIfRequired(AddressOf .ggf)
+                generalCallerForm.InvokeIfRequired(AddressOf .ShowGeneralResult)
             ElseIf LegacyViewCallerForm IsNot Nothing Then
-                LegacyViewCallerForm.InvokeIfRequired(AddressOf .ggg) 'NOTE: Used only for LegacyView
+                LegacyViewCallerForm.InvokeIfRequired(AddressOf .ShowLegacyViewResult) 'NOTE: Used only for LegacyView
             End If
         End With
 
@@ -435,28 +435,28 @@ Partial Module mServer
         End With
     End Function
 
-    Friend Class ada
-        Public gik As MultiRows(Of DeletePositionResult)
+    Friend Class DeleteClosePositionCallback
+        Public Response As MultiRows(Of DeletePositionResult)
 
-        Public Sub New(ByVal other As ada)
+        Public Sub New(ByVal other As DeleteClosePositionCallback)
             If other IsNot Nothing Then
-                Me.gik = other.gik
+                Me.Response = other.Response
             End If
         End Sub
         ''' <summary>
-        ''' gil words each failure as "Close position". A Success of False shows the server message
+        ''' ShowResult words each failure as "Close position". A Success of False shows the server message
         ''' with no sound.
         ''' </summary>
-        Friend Sub gil()
-            If gik IsNot Nothing Then
-                If gik.Success = True Then
+        Friend Sub ShowResult()
+            If Response IsNot Nothing Then
+                If Response.Success = True Then
 
                     Dim msg As String = ""
 
-                    If gik.Data IsNot Nothing Then
-                        ' Each entry in gik.Data is a position that failed to delete. No entries
+                    If Response.Data IsNot Nothing Then
+                        ' Each entry in Response.Data is a position that failed to delete. No entries
                         ' plays the DeleteEntry sound.
-                        For Each rsp As DeletePositionResult In gik.Data
+                        For Each rsp As DeletePositionResult In Response.Data
                             Dim mTicketId As String = rsp.TicketId
                             Dim mMessage As String = rsp.Message
 
@@ -475,11 +475,11 @@ Partial Module mServer
                         PlaySound(General.Sounds_Enum.DeleteEntry)
                     End If
                 Else
-                    ShowGeneralMessage(gik.Message)
+                    ShowGeneralMessage(Response.Message)
                 End If
 
-                gik.Dispose()
-                gik = Nothing
+                Response.Dispose()
+                Response = Nothing
 
             Else
                 ShowGeneralMessage("Unable To Delete Close Position, Please Try Again Later.")

@@ -13,9 +13,9 @@ Partial Module mServer
 
         ' Controls are touched only inside this callback so the work runs on the form's thread,
         ' whichever thread the await resumed on.
-        With New ada(Nothing)
-            .gik = rw
-            CallerForm.InvokeIfRequired(AddressOf .gil)
+        With New DeleteClosePositionCallback(Nothing)
+            .Response = rw
+            CallerForm.InvokeIfRequired(AddressOf .ShowResult)
         End With
 
     End Function
