@@ -202,7 +202,7 @@ Partial Module mServer
             CurrentStatementIndex += 1
         End If
         CallerForm.InvokeIfRequired(Sub()
-                                        Call New wz With {.data = getHistory, .isStatement = isStatementHistory, .qUserId = UserId, .fromDate = fromDate, .toDate = toDate}.ProcessResult()
+                                        Call New HistoryCallback With {.data = getHistory, .isStatement = isStatementHistory, .qUserId = UserId, .fromDate = fromDate, .toDate = toDate}.ProcessResult()
                                     End Sub)
     End Function
 

@@ -1,6 +1,6 @@
 Partial Module mServer
 
-    Partial Class wz
+    Partial Class HistoryCallback
 
         Public data As MultiRows(Of History)
         Public isStatement As Boolean
