@@ -195,8 +195,8 @@ Partial Friend Module mServer
     ''' Make a new market trading order
     ''' </summary>
     <Extension()>
-    Public Async Sub NewFXMarketOrder(ByVal model As NewMarketModel, ByVal CallerForm As frmMarketTrading, ByVal CallerForm1 As Form,
-                                      ByVal CallerForm2 As frmPriroVelBuySellOrders, ByVal CallerForm3 As frmLegacyViewMarketTrading)
+    Public Async Sub NewFXMarketOrder(ByVal model As NewMarketModel, ByVal CallerForm As frmMarketTrading, ByVal generalCallerForm As Form,
+                                      ByVal PriroVelCallerForm As frmPriroVelBuySellOrders, ByVal LegacyViewCallerForm As frmLegacyViewMarketTrading)
 
         Dim result = Await _LannoVia.TradingService.NewMarketPositionAsync(model)
         CallerForm.InvokeIfRequired(
