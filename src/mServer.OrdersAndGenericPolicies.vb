@@ -8,7 +8,7 @@ Partial Module mServer
     Public Async Function CallGetEntryOrders(UserId As Long, CallerForm As Form) As Task
         Dim GetEntryOrdersResults = Await _LannoVia.TradingService.GetEntryOrdersAsync(UserId)
 
-        Dim _BindExUsersGridView As New MethodInvoker(
+        Dim _AddEntryOrders As New MethodInvoker(
             Sub()
                 If GetEntryOrdersResults IsNot Nothing Then
                     If GetEntryOrdersResults.Success Then
@@ -40,7 +40,7 @@ Partial Module mServer
                 End If
             End Sub)
 
-        CallerForm.InvokeIfRequired(_BindExUsersGridView)
+        CallerForm.InvokeIfRequired(_AddEntryOrders)
 
     End Function
 
@@ -48,7 +48,7 @@ Partial Module mServer
         Try
             Dim GetPendingPositionsResult = Await _LannoVia.TradingService.GetUserPendingPositionsAsync(UserId)
 
-            Dim _BindExUsersGridView As New MethodInvoker(
+            Dim _AddPendingRoboOrders As New MethodInvoker(
                 Sub()
                     If GetPendingPositionsResult IsNot Nothing Then
                         If GetPendingPositionsResult.Success Then
@@ -88,7 +88,7 @@ Partial Module mServer
                     End If
                 End Sub)
 
-            CallerForm.InvokeIfRequired(_BindExUsersGridView)
+            CallerForm.InvokeIfRequired(_AddPendingRoboOrders)
         Catch ex As Exception
             ' Failures are only logged, so a failed robo fetch leaves the client's order list
             ' unchanged without telling the user.
@@ -100,7 +100,7 @@ Partial Module mServer
     Public Async Function CallGetExitOrders(UserId As Long, CallerForm As Form) As Task
         Dim GetSLTPOrdersResults = Await _LannoVia.TradingService.GetExitOrdersAsync(UserId)
 
-        Dim _BindExUsersGridView As New MethodInvoker(
+        Dim _AddExitOrders As New MethodInvoker(
             Sub()
                 ' This call ends user selection. The flag is cleared on every path, even when the
                 ' result is missing or belongs to another user.
@@ -155,7 +155,7 @@ Partial Module mServer
                 BindOrdersGridView()
             End Sub)
 
-        CallerForm.InvokeIfRequired(_BindExUsersGridView)
+        CallerForm.InvokeIfRequired(_AddExitOrders)
 
     End Function
 

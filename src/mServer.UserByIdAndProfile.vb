@@ -204,28 +204,28 @@ Partial Module mServer
     ''' </summary>
     Public Async Sub CallGetProfileInfo(userId As Long, isForcePwProcess As Boolean, CallerForm As System.Windows.Forms.Form)
         Try
-            Dim getUserByID As Row(Of GetProfileInfoResult)
+            Dim profileInfo As Row(Of GetProfileInfoResult)
 
             ' userId is not sent to the service. It is only checked against usersDictionary and
             ' then passed on to frmProfile.
-            getUserByID = Await _LannoVia.AdminService.GetProfileInfoAsync()
+            profileInfo = Await _LannoVia.AdminService.GetProfileInfoAsync()
 
             CallerForm.InvokeIfRequired(
                        Sub()
-                           If getUserByID IsNot Nothing Then
-                               If getUserByID.Success Then
+                           If profileInfo IsNot Nothing Then
+                               If profileInfo.Success Then
                                    ' Unlike CallGetUserByID, there is no Nothing check on
                                    ' usersDictionary here, so it must already be loaded before
                                    ' this call.
                                    If usersDictionary.ContainsKey(userId) Then
-                                       Dim FirstName As String = IIf(getUserByID.Data.FirstName Is Nothing, "", getUserByID.Data.FirstName)          'First Name
-                                       Dim LastName As String = IIf(getUserByID.Data.LastName Is Nothing, "", getUserByID.Data.LastName)             'Last Name
-                                       Dim Email As String = IIf(getUserByID.Data.Email Is Nothing, "", getUserByID.Data.Email)                      ' Email 
-                                       Dim Mobile As String = IIf(getUserByID.Data.Mobile Is Nothing, "", getUserByID.Data.Mobile)                   'Mobile 
-                                       Dim Country As String = IIf(getUserByID.Data.Country Is Nothing, "", getUserByID.Data.Country)                'Country
-                                       Dim Username As String = IIf(getUserByID.Data.Username Is Nothing, "", getUserByID.Data.Username)             'Username
-                                       Dim TelePhonePass As String = IIf(getUserByID.Data.TelephonePass Is Nothing, "", getUserByID.Data.TelephonePass)            ' Tele Phone Pass
-                                       Dim Address As String = IIf(getUserByID.Data.Address Is Nothing, "", getUserByID.Data.Address)                'Address
+                                       Dim FirstName As String = IIf(profileInfo.Data.FirstName Is Nothing, "", profileInfo.Data.FirstName)          'First Name
+                                       Dim LastName As String = IIf(profileInfo.Data.LastName Is Nothing, "", profileInfo.Data.LastName)             'Last Name
+                                       Dim Email As String = IIf(profileInfo.Data.Email Is Nothing, "", profileInfo.Data.Email)                      ' Email 
+                                       Dim Mobile As String = IIf(profileInfo.Data.Mobile Is Nothing, "", profileInfo.Data.Mobile)                   'Mobile 
+                                       Dim Country As String = IIf(profileInfo.Data.Country Is Nothing, "", profileInfo.Data.Country)                'Country
+                                       Dim Username As String = IIf(profileInfo.Data.Username Is Nothing, "", profileInfo.Data.Username)             'Username
+                                       Dim TelePhonePass As String = IIf(profileInfo.Data.TelephonePass Is Nothing, "", profileInfo.Data.TelephonePass)            ' Tele Phone Pass
+                                       Dim Address As String = IIf(profileInfo.Data.Address Is Nothing, "", profileInfo.Data.Address)                'Address
 
                                        ' The profile form receives only the basic contact fields
                                        ' read above, and none of the policy or trading settings.
@@ -235,13 +235,13 @@ Partial Module mServer
                                        ShowGeneralMessage("User Does Not Exist!")
                                    End If
                                Else
-                                   ShowGeneralMessage(getUserByID.Message)
+                                   ShowGeneralMessage(profileInfo.Message)
                                End If
 
                                ' As in CallGetUserByID, the result is disposed on both the success
                                ' and failure branches, but only when it is not Nothing.
-                               getUserByID.Dispose()
-                               getUserByID = Nothing
+                               profileInfo.Dispose()
+                               profileInfo = Nothing
                            Else
                                ShowGeneralMessage("Unable To Get Profile Info, Please Try Again Later.")
                            End If
