@@ -90,7 +90,7 @@ Partial Friend Module mServer
                                     If symbolsDic.ContainsKey(ItResult.PosCurrencyId) Then
                                         PositionSymbol = symbolsDic(ItResult.PosCurrencyId).CurrencyName
                                     End If
-                                    Dim posUserName As String = CStr(If(usersDictionary.ContainsKey(ItResult.UserId), usersDictionary(ItResult.UserId).FirstName, ""))
+                                    Dim posUserName As String = If(usersDictionary.ContainsKey(ItResult.UserId), usersDictionary(ItResult.UserId).FirstName, "")
                                     Dim errorStr As String = ItResult.Message
                                     ' Entries are joined by a blank line, and the name and symbol
                                     ' parts are dropped when they are not found, e.g. "User (name)

@@ -204,7 +204,7 @@ Partial Module mServer
                                     ' Open commission is prorated by the share of the open
                                     ' position this row closes. For example, closing 40 of a 100
                                     ' position with open commission 10 adds 4.
-                                    tempItem.OpenCommission += ((CDec(item.CloseAmount) / CDec(item.OpenPosAmount)) * item.OpenCommission)
+                                    tempItem.OpenCommission += ((item.CloseAmount / item.OpenPosAmount) * item.OpenCommission)
                                     tempItem.CloseCommission += item.CloseCommission
 
                                     tempItem.CloseProfit += item.CloseProfit
@@ -219,7 +219,7 @@ Partial Module mServer
                                         newNetItem.OpenPosAmount = item.OpenPosAmount
                                         processedTickets.Add(item.OpenTicketID, item.OpenTicketID)
                                     End If
-                                    newNetItem.OpenCommission = ((CDec(item.CloseAmount) / CDec(item.OpenPosAmount)) * item.OpenCommission)
+                                    newNetItem.OpenCommission = ((item.CloseAmount / item.OpenPosAmount) * item.OpenCommission)
                                     newNetItem.CloseCommission = item.CloseCommission
                                     newNetItem.OpenPrice = item.OpenPrice
                                     newNetItem.ClosePrice = item.ClosePrice
