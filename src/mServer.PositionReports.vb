@@ -70,7 +70,6 @@ Partial Module mServer
                         netOpenHistoryReportDic = New Dictionary(Of String, NetOpenHistoryReportItem)
                         For Each item As OpenHistoryReportItem In openHistoryReportDic
                             Dim itemUserId As Long = item.UserId
-                            Dim posCurrencyId As Long = item.PosCurrencyID
                             ' Rows are netted per user, position currency and position type. The
                             ' key has the form "U<user>C<currency>T<type>", so the same parts must
                             ' be used at lookup and add.
@@ -174,7 +173,6 @@ Partial Module mServer
                             netClosedPositionsReportDic = New Dictionary(Of String, NetClosedPositionsReportItem)
                             For Each item As ClosedPositionsReportItem In closedPositionsReportDic
                                 Dim itemUserId As Long = item.UserId
-                                Dim posCurrencyId As Long = item.PosCurrencyID
                                 If netClosedPositionsReportDic.ContainsKey("U" & itemUserId & "C" & item.PosCurrencyID & "T" & item.PosType) Then
                                     Dim tempItem As NetClosedPositionsReportItem = netClosedPositionsReportDic.Item("U" & itemUserId & "C" & item.PosCurrencyID & "T" & item.PosType)
                                     ' The amount-weighted prices must be computed before
