@@ -41,7 +41,7 @@ Partial Public Class frmDealersPolicies
             Dim delGenericThread As New Task(
       Sub()
 
-          Dim deletion As New jr With {.crh = LOCAL_SelectedIds, .cri = Me}
+          Dim deletion As New GenericPoliciesDeletion With {.PolicyIds = LOCAL_SelectedIds, .Form = Me}
           deletion.DeleteGenericPolicies()
 
       End Sub)

@@ -13,19 +13,19 @@ Imports Telerik.WinControls.RichTextEditor.UI
 Partial Public Class frmDealersPolicies
     Inherits Telerik.WinControls.UI.RadTabbedForm
 
-    Partial NotInheritable Class jr
+    Partial NotInheritable Class GenericPoliciesDeletion
 
-        Public crh As List(Of Long)
-        Public cri As frmDealersPolicies
+        Public PolicyIds As List(Of Long)
+        Public Form As frmDealersPolicies
 
         Friend Async Sub DeleteGenericPolicies()
-            For Each Webid In crh
+            For Each Webid In PolicyIds
                 ' Each deletion is awaited before the next starts, so the server receives them one
                 ' at a time in list order.
-                Await mServer.CallDeleteDealerGenericPolicy(Webid, cri)
+                Await mServer.CallDeleteDealerGenericPolicy(Webid, Form)
             Next
             ' Refresh once, only after every deletion has completed.
-            Extensions.InvokeIfRequired(cri, AddressOf cri.cpq)
+            Extensions.InvokeIfRequired(Form, AddressOf Form.UnfreezeGenericControls)
         End Sub
 
     End Class
@@ -49,22 +49,23 @@ Partial Public Class frmDealersPolicies
             For Each Policy In PolicyIds
                 Await mServer.CallDeleteDealerCurrenciesPolicy(Policy, Form, False)
             Next
-            Extensions.InvokeIfRequired(Form, AddressOf Form.cpr)
+            Extensions.InvokeIfRequired(Form, AddressOf Form.UnfreezeCurrenciesControls)
         End Sub
 
     End Class
 
     ''' <summary>
-    ''' Releases the generic policy controls once jr has deleted every selected policy.
+    ''' Releases the generic policy controls once GenericPoliciesDeletion has deleted every
+    ''' selected policy.
     ''' </summary>
-    Friend Sub cpq()
+    Friend Sub UnfreezeGenericControls()
         FreezeUnFreezeGenericControls(False)
     End Sub
 
     ''' <summary>
     ''' Releases the currencies policy controls once CurrenciesPoliciesDeletion is done.
     ''' </summary>
-    Friend Sub cpr()
+    Friend Sub UnfreezeCurrenciesControls()
         FreezeUnFreezeCurrenciesControls(False)
     End Sub
 
