@@ -20,20 +20,20 @@ Partial Public Class frmDealersPolicies
     End Sub
 
     Private Sub btnGenericDelete_Click(sender As Object, e As EventArgs) Handles btnGenericDelete.Click
-        Dim LOCAL_SelectedIds = GetSelectedGenericPolicyIds()
+        Dim selectedIds = GetSelectedGenericPolicyIds()
 
-        If LOCAL_SelectedIds.Count = 0 Then
+        If selectedIds.Count = 0 Then
             ' With nothing checked, the ID stored in the group's Tag is deleted instead. CLng
             ' throws if that Tag is not numeric.
             If GroupSelectedGenericPolicies.Tag Is Nothing Then
                 SetGenericNote(My.Resources.GeneralStrings.SelectPolicy, False)
                 Exit Sub
             Else
-                LOCAL_SelectedIds.Add(CLng(GroupSelectedGenericPolicies.Tag))
+                selectedIds.Add(CLng(GroupSelectedGenericPolicies.Tag))
             End If
         End If
 
-        If Message(My.Resources.GeneralStrings.DoYouWantToDelete & " [" & GetPoliciesCheckedNodesConfirmationText(LOCAL_SelectedIds, permessionedDealerGenericPoliciesDicc) & "] " &
+        If Message(My.Resources.GeneralStrings.DoYouWantToDelete & " [" & GetPoliciesCheckedNodesConfirmationText(selectedIds, permessionedDealerGenericPoliciesDicc) & "] " &
       My.Resources.GeneralStrings.permanently, My.Resources.GeneralStrings.DealerGenericPolicies, MessageBoxButtons.YesNo, RadMessageIcon.Question) = DialogResult.Yes Then
             FreezeUnFreezeGenericControls(True)
             ' Deletes run off the UI thread, so DeleteGenericPolicy must not touch controls. An
@@ -41,7 +41,7 @@ Partial Public Class frmDealersPolicies
             Dim delGenericThread As New Task(
       Sub()
 
-          Dim deletion As New GenericPoliciesDeletion With {.PolicyIds = LOCAL_SelectedIds, .Form = Me}
+          Dim deletion As New GenericPoliciesDeletion With {.PolicyIds = selectedIds, .Form = Me}
           deletion.DeleteGenericPolicies()
 
       End Sub)

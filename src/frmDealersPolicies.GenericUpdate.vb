@@ -128,7 +128,7 @@ Partial Public Class frmDealersPolicies
             ' applies to "intradayCommissionValue", "openCommissionType" and
             ' "openedCommissionValue" below. The Boolean read here ends up in
             ' model.CloseCommissionValue as a Boolean?.
-            Dim careUpdateCloseCommissionValue As Boolean = GetGenericPrivilegeValueByID("closeCommissionValue", policy.canUpdatecloseCommissionValue)
+            Dim canUpdateCloseCommissionValue As Boolean = GetGenericPrivilegeValueByID("closeCommissionValue", policy.canUpdatecloseCommissionValue)
             Dim canUpdateIntradayCommissionType As Boolean = GetGenericPrivilegeValueByID("canUpdateIntradayCommissionType", policy.canUpdateIntradayCommissionType)
             Dim canUpdateIntradayCommissionValue As Boolean = GetGenericPrivilegeValueByID("intradayCommissionValue", policy.canUpdateIntradayCommissionValue)
             Dim canUpdateopenCommissionType As Boolean = GetGenericPrivilegeValueByID("openCommissionType", policy.canUpdateopenCommissionType)
@@ -250,7 +250,7 @@ Partial Public Class frmDealersPolicies
             .CanUpdateLimitOffsetType = CType(IIf(policy.canUpdateLimitOffsetType = canUpdateLimitOffsetType, Nothing, canUpdateLimitOffsetType), Boolean?),
             .CanUpdateStopOffsetType = CType(IIf(policy.canUpdateStopOffsetType = canUpdateStopOffsetType, Nothing, canUpdateStopOffsetType), Boolean?),
             .CanUpdatePercentage = CType(IIf(policy.canUpdatePercentage = canUpdatePercentage, Nothing, canUpdatePercentage), Boolean?),
-            .CloseCommissionValue = CType(IIf(policy.canUpdatecloseCommissionValue = careUpdateCloseCommissionValue, Nothing, careUpdateCloseCommissionValue), Boolean?),
+            .CloseCommissionValue = CType(IIf(policy.canUpdatecloseCommissionValue = canUpdateCloseCommissionValue, Nothing, canUpdateCloseCommissionValue), Boolean?),
             .canUpdateIntraDayCommissionValue = CType(IIf(policy.canUpdateIntradayCommissionValue = canUpdateIntradayCommissionValue, Nothing, canUpdateIntradayCommissionValue), Boolean?),
             .OpenCommissionType = CType(IIf(policy.canUpdateopenCommissionType = canUpdateopenCommissionType, Nothing, canUpdateopenCommissionType), Boolean?),
             .OpenedCommissionValue = CType(IIf(policy.canUpdateopenedCommissionValue = canUpdateopenedCommissionValue, Nothing, canUpdateopenedCommissionValue), Boolean?),
