@@ -120,19 +120,19 @@ Partial Public Class frmClientsPolicies
         If e.Column.Name = "cSelected" Then
             Dim group As GridViewGroupRowInfo = TryCast(e.Row.Parent, GridViewGroupRowInfo)
             If group IsNot Nothing Then
-                ' Despite its name, this flag turns True on the first unticked child, so the
-                ' group's Tag ends up True only when every child is ticked.
-                Dim allUnchecked As Boolean = False
+                ' This flag turns True on the first unticked child, so the group's Tag ends up
+                ' True only when every child is ticked.
+                Dim anyUnchecked As Boolean = False
                 For Each row As GridViewRowInfo In group.ChildRows
                     ' CBool treats a Nothing value as False, so a row with no value counts as
                     ' unticked.
                     If Not CBool(row.Cells("cSelected").Value) Then
-                        allUnchecked = True
+                        anyUnchecked = True
                         Exit For
                     End If
                 Next
                 ' An empty group never enters the loop and is tagged True.
-                group.Tag = Not allUnchecked
+                group.Tag = Not anyUnchecked
             End If
         End If
     End Sub
@@ -145,14 +145,14 @@ Partial Public Class frmClientsPolicies
         If e.Column.Name = "cSelected" Then
             Dim group As GridViewGroupRowInfo = TryCast(e.Row.Parent, GridViewGroupRowInfo)
             If group IsNot Nothing Then
-                Dim allUnchecked As Boolean = False
+                Dim anyUnchecked As Boolean = False
                 For Each row As GridViewRowInfo In group.ChildRows
                     If Not CBool(row.Cells("cSelected").Value) Then
-                        allUnchecked = True
+                        anyUnchecked = True
                         Exit For
                     End If
                 Next
-                group.Tag = Not allUnchecked
+                group.Tag = Not anyUnchecked
             End If
         End If
     End Sub
@@ -165,14 +165,14 @@ Partial Public Class frmClientsPolicies
         If e.Column.Name = "cSelected" Then
             Dim group As GridViewGroupRowInfo = TryCast(e.Row.Parent, GridViewGroupRowInfo)
             If group IsNot Nothing Then
-                Dim allUnchecked As Boolean = False
+                Dim anyUnchecked As Boolean = False
                 For Each row As GridViewRowInfo In group.ChildRows
                     If Not CBool(row.Cells("cSelected").Value) Then
-                        allUnchecked = True
+                        anyUnchecked = True
                         Exit For
                     End If
                 Next
-                group.Tag = Not allUnchecked
+                group.Tag = Not anyUnchecked
             End If
         End If
     End Sub
@@ -185,14 +185,14 @@ Partial Public Class frmClientsPolicies
         If e.Column.Name = "cSelected" Then
             Dim group As GridViewGroupRowInfo = TryCast(e.Row.Parent, GridViewGroupRowInfo)
             If group IsNot Nothing Then
-                Dim allUnchecked As Boolean = False
+                Dim anyUnchecked As Boolean = False
                 For Each row As GridViewRowInfo In group.ChildRows
                     If Not CBool(row.Cells("cSelected").Value) Then
-                        allUnchecked = True
+                        anyUnchecked = True
                         Exit For
                     End If
                 Next
-                group.Tag = Not allUnchecked
+                group.Tag = Not anyUnchecked
             End If
         End If
     End Sub

@@ -434,16 +434,16 @@ Partial Public Class frmDealersPolicies
         If e.Column.Name = "cSelected" Then
             Dim groupRow = TryCast(e.Row.Parent, Telerik.WinControls.UI.GridViewGroupRowInfo)
             If groupRow IsNot Nothing Then
-                Dim all = False
+                Dim anyUnselected = False
                 ' groupRow.Tag ends up True only when every child row's cSelected is True. One
                 ' unselected child makes it False.
                 For Each row As Telerik.WinControls.UI.GridViewRowInfo In groupRow.ChildRows
                     If CBool(row.Cells("cSelected").Value) = False Then
-                        all = True
+                        anyUnselected = True
                         Exit For
                     End If
                 Next
-                groupRow.Tag = Not all
+                groupRow.Tag = Not anyUnselected
             End If
         End If
     End Sub
