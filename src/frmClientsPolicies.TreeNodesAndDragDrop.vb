@@ -171,11 +171,9 @@ Partial Public Class frmClientsPolicies
             End If
 
             Dim newParentName As String
-            Dim newParentNameBeforeTrans As String
             ' newParentNode is Nothing when no node in this tree is named with the parent id. The
             ' dialog then shows the NoPrivNode text instead of a group name.
-            newParentNameBeforeTrans = If(newParentNode IsNot Nothing, newParentNode.Text, My.Resources.GeneralStrings.NoPrivNode)
-            newParentName = newParentNameBeforeTrans
+            newParentName = If(newParentNode IsNot Nothing, newParentNode.Text, My.Resources.GeneralStrings.NoPrivNode)
 
             ' Nothing is sent unless the user confirms with Yes. The text names the dragged node
             ' and the resolved parent.
@@ -259,9 +257,7 @@ Partial Public Class frmClientsPolicies
             End If
 
             Dim newParentName As String
-            Dim newParentNameBeforeTrans As String
-            newParentNameBeforeTrans = If(newParentNode IsNot Nothing, newParentNode.Text, My.Resources.GeneralStrings.NoPrivNode)
-            newParentName = newParentNameBeforeTrans
+            newParentName = If(newParentNode IsNot Nothing, newParentNode.Text, My.Resources.GeneralStrings.NoPrivNode)
 
             If mGeneral.Message(My.Resources.GeneralStrings.DoYouWantToTransfer & " [" & e.Node.Text & "] " & My.Resources.GeneralStrings._To & " [" & newParentName & "] " & My.Resources.GeneralStrings.permanently, My.Resources.GeneralStrings.RoboDealerPolicy, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 ' This cancel also applies on Yes. The server request is the only step that asks
@@ -340,9 +336,7 @@ Partial Public Class frmClientsPolicies
             End If
 
             Dim newParentName As String
-            Dim newParentNameBeforeTrans As String
-            newParentNameBeforeTrans = If(newParentNode IsNot Nothing, newParentNode.Text, My.Resources.GeneralStrings.NoPrivNode)
-            newParentName = newParentNameBeforeTrans
+            newParentName = If(newParentNode IsNot Nothing, newParentNode.Text, My.Resources.GeneralStrings.NoPrivNode)
 
             If mGeneral.Message(My.Resources.GeneralStrings.DoYouWantToTransfer & " [" & e.Node.Text & "] " & My.Resources.GeneralStrings._To & " [" & newParentName & "] " & My.Resources.GeneralStrings.permanently, My.Resources.GeneralStrings.AccountCopierPolicy, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 ' This cancel also applies on Yes. The server request is the only step that asks
@@ -421,9 +415,7 @@ Partial Public Class frmClientsPolicies
             End If
 
             Dim newParentName As String
-            Dim newParentNameBeforeTrans As String
-            newParentNameBeforeTrans = If(newParentNode IsNot Nothing, newParentNode.Text, My.Resources.GeneralStrings.NoPrivNode)
-            newParentName = newParentNameBeforeTrans
+            newParentName = If(newParentNode IsNot Nothing, newParentNode.Text, My.Resources.GeneralStrings.NoPrivNode)
 
             If mGeneral.Message(My.Resources.GeneralStrings.DoYouWantToTransfer & " [" & e.Node.Text & "] " & My.Resources.GeneralStrings._To & " [" & newParentName & "] " & My.Resources.GeneralStrings.permanently, My.Resources.GeneralStrings.AgentCommissionPolicy, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Question) = Windows.Forms.DialogResult.Yes Then
                 ' This cancel also applies on Yes. The server request is the only step that asks

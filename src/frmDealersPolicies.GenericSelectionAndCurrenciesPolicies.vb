@@ -314,8 +314,7 @@ Partial Public Class frmDealersPolicies
     ''' <returns>Boolean value</returns>
     ''' <remarks></remarks>
     Private Function GetCurrenciesPrivilegeValueByID(PrivID As String) As Boolean
-        Dim loc As Boolean = False
-        Return loc
+        Return False
     End Function
     Sub FillDefaultSelectedCurrenciesPolicy(Optional selectedPolicyId As Long = 0)
         If selectedPolicyId > 0 Then

@@ -424,8 +424,7 @@ Partial Public Class frmDealersPolicies
         txtDealerCurrenciesFilter.Text = currentFilterText
     End Sub
     Private Sub txtDealerCurrenciesFilter_TextChanged(sender As Object, e As EventArgs) Handles txtDealerCurrenciesFilter.TextChanged
-        Dim TextValue As String = txtDealerCurrenciesFilter.Text
-        Me.TreeViewDealerCurrencies.Filter = TextValue
+        Me.TreeViewDealerCurrencies.Filter = txtDealerCurrenciesFilter.Text
     End Sub
 
     Private Sub txtDealerCurrenciesFilter_KeyUp(sender As Object, e As KeyEventArgs) Handles txtDealerCurrenciesFilter.KeyUp
