@@ -257,24 +257,23 @@ Partial Public Class frmClientsPolicies
         End If
     End Sub
     Private Sub txtClientCurrenciesFilter_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtClientCurrenciesFilter.KeyPress
-        ' Character 27 is Escape. Clearing the box fires TextChanged, which also removes the tree
-        ' filter.
-        If (e.KeyChar = Convert.ToChar(27)) Then
+        ' Clearing the box fires TextChanged, which also removes the tree filter.
+        If (e.KeyChar = Convert.ToChar(Keys.Escape)) Then
             txtClientCurrenciesFilter.Clear()
         End If
     End Sub
     Private Sub txtRoboFilter_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtRoboFilter.KeyPress
-        If (e.KeyChar = Convert.ToChar(27)) Then
+        If (e.KeyChar = Convert.ToChar(Keys.Escape)) Then
             txtRoboFilter.Clear()
         End If
     End Sub
     Private Sub txtCopierFilter_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCopierFilter.KeyPress
-        If (e.KeyChar = Convert.ToChar(27)) Then
+        If (e.KeyChar = Convert.ToChar(Keys.Escape)) Then
             txtCopierFilter.Clear()
         End If
     End Sub
     Private Sub txtAgentFilter_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtAgentFilter.KeyPress
-        If (e.KeyChar = Convert.ToChar(27)) Then
+        If (e.KeyChar = Convert.ToChar(Keys.Escape)) Then
             txtAgentFilter.Clear()
         End If
     End Sub
