@@ -1,7 +1,7 @@
 ' Stand-in for the apigateway server: the paths the services call, one generic handler per kind of job.
 Imports System.Collections.Specialized
 
-Public Class Q
+Public Class ApiRequest
     Public Verb, Act, Coll, Shape, Token As String
     Public Opt As New Dictionary(Of String, String)
     Public Ids As New List(Of Long), Users As New List(Of Long)
@@ -223,12 +223,12 @@ GET F/report/finance/margin/call margin - m"
         End SyncLock
     End Function
 
-    Private Function Match(verb As String, path As String) As Q
+    Private Function Match(verb As String, path As String) As ApiRequest
         Dim segs = path.Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
         For Each r In Routes
             Dim rs = r(1).Split({"/"c}, StringSplitOptions.RemoveEmptyEntries)
             If r(0) <> verb OrElse rs.Length <> segs.Length Then Continue For
-            Dim q As New Q With {.Verb = verb, .Act = r(2), .Coll = r(3), .Shape = r(4)}
+            Dim q As New ApiRequest With {.Verb = verb, .Act = r(2), .Coll = r(3), .Shape = r(4)}
             Dim ok = True
             For i = 0 To rs.Length - 1
                 If rs(i) = "*" Then q.Opt("*") = segs(i) : Continue For
@@ -248,7 +248,7 @@ GET F/report/finance/margin/call margin - m"
         Return Nothing
     End Function
 
-    Private Function Run(q As Q) As JToken
+    Private Function Run(q As ApiRequest) As JToken
         Select Case q.Act
             Case "list" : Return New JArray(Filter(q, Store.Coll(q.Coll)).Select(Function(x) x.DeepClone()))
             Case "details" : Return New JArray(Filter(q, Store.Coll(q.Coll)).Select(Function(x) New JObject(x) From {{"currenciesPoliciesID", Store.G(x, "currencyPolicyId")}, {"genericPoliciesID", Store.G(x, "genericPolicyId")}, {"openDate", x("createdDate")}}))
@@ -283,7 +283,7 @@ GET F/report/finance/margin/call margin - m"
     End Function
 
     ''' <summary>The ids a request names: in its path, its query, or its body (the by field, the key, a field ending in ids, the rows' keys).</summary>
-    Public Function IdsOf(q As Q, body As JToken) As List(Of Long)
+    Public Function IdsOf(q As ApiRequest, body As JToken) As List(Of Long)
         Dim r As New List(Of Long)(q.Ids)
         If q.O("by") <> "" AndAlso q.Query(q.O("by")) IsNot Nothing Then r.AddRange(Nums(q.Query(q.O("by"))))
         For Each k In q.Query.AllKeys.Where(Function(x) x IsNot Nothing AndAlso x.EndsWith("Ids", StringComparison.OrdinalIgnoreCase) AndAlso x <> q.O("by"))
@@ -298,7 +298,7 @@ GET F/report/finance/margin/call margin - m"
         If ids IsNot Nothing Then Return Nums(ids.Value)
         Dim rs = Rows(body)
         If rs.Count = 1 AndAlso rs(0) Is body Then Return r
-        Return rs.SelectMany(Function(x) IdsOf(New Q With {.Coll = q.Coll, .Opt = q.Opt, .Query = New NameValueCollection}, x)).ToList()
+        Return rs.SelectMany(Function(x) IdsOf(New ApiRequest With {.Coll = q.Coll, .Opt = q.Opt, .Query = New NameValueCollection}, x)).ToList()
     End Function
 
     Public Function Item(coll As String, id As Long) As JObject
@@ -307,7 +307,7 @@ GET F/report/finance/margin/call margin - m"
         Return x
     End Function
 
-    Private Function Filter(q As Q, items As JArray) As IEnumerable(Of JObject)
+    Private Function Filter(q As ApiRequest, items As JArray) As IEnumerable(Of JObject)
         Dim r = items.OfType(Of JObject)
         If q.Users.Count > 0 Then
             Dim under = q.Users.SelectMany(Function(u) Store.Under(u)).ToList()
@@ -329,14 +329,14 @@ GET F/report/finance/margin/call margin - m"
     End Function
 
     ''' <summary>A report's row of the symbols it asks for (currencyIds; none is all) and of the type in its path (posType, an order's orderType; 0 is all).</summary>
-    Public Function Picked(q As Q, x As JObject) As Boolean
+    Public Function Picked(q As ApiRequest, x As JObject) As Boolean
         Dim ids = Nums(q.Query?("currencyIds")), field = {"posCurrencyId", "orderCurrencyId", "currencyId"}.FirstOrDefault(Function(f) Store.G(x, f) IsNot Nothing)
         If ids.Count > 0 AndAlso Not ids.Contains(CLng(Store.N(x, field))) Then Return False
         Return Val(q.O("*")) = 0 OrElse Store.N(x, If(q.Coll = "orders", "orderType", "posType")) = Val(q.O("*"))
     End Function
 
     ''' <summary>A report's rows between its fromDate and toDate, by the row's own date.</summary>
-    Public Function InRange(q As Q, x As JObject) As Boolean
+    Public Function InRange(q As ApiRequest, x As JObject) As Boolean
         Dim field = {"trxDate", "requestDate", "closeDate", "posDate", "orderDate", "loginDate", "dateTime", "createdDate"}.FirstOrDefault(Function(f) Store.G(x, f) IsNot Nothing)
         Dim d, bound As Date
         If q.Query Is Nothing OrElse field Is Nothing OrElse Not Date.TryParse(Store.S(x, field), Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d) Then Return True
@@ -345,7 +345,7 @@ GET F/report/finance/margin/call margin - m"
     End Function
 
     ''' <summary>A change, as the program's reflection handlers read it, on both the dealers' and the clients' channels.</summary>
-    Public Sub Reflect(q As Q, item As JObject, Optional token As String = Nothing, Optional affected As JToken = Nothing)
+    Public Sub Reflect(q As ApiRequest, item As JObject, Optional token As String = Nothing, Optional affected As JToken = Nothing)
         token = If(token, q.O("t"))
         If token = "" Then Return
         Dim t = token.Split(":"c)
@@ -371,13 +371,13 @@ GET F/report/finance/margin/call margin - m"
     Private Const ApiNames As String = "units 1 2 3 currencies 4 5 6 7 8 branches 9 10 11 items 13 14 15 notes 16 copier 17 18 19 20 21 agent 22 23 24 25 26 ccp 27 28 29 30 31 " &
         "cgp 32 33 34 35 dcp 36 37 0 38 39 dgp 40 41 0 42 robo 43 44 45 46 47 users 72 73 74 0 76 mails 82 83 84 settings 93 94 95 falerts 97 98 99 alerts 100 101 102"
 
-    Private Sub Journal(q As Q, action As Integer, item As JObject)
+    Private Sub Journal(q As ApiRequest, action As Integer, item As JObject)
         Dim ids = Text.RegularExpressions.Regex.Match(ApiNames, "\b" & q.Coll & " ([\d ]+)").Groups(1).Value.Split({" "c}, StringSplitOptions.RemoveEmptyEntries), i = If(q.Act = "copy", 3, If(q.Act = "move", 4, action - 1))
         If i >= ids.Length OrElse ids(i) = "0" Then Return
         Store.Coll("journal").Add(New JObject From {{"id", Store.NewId()}, {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}, {"apiNameId", CInt(ids(i))}, {"journalActionTypeId", action}, {"ipAddress", "127.0.0.1"}, {"affectedName", q.Coll & " " & Store.S(item, Store.Key(q.Coll))}})
     End Sub
 
-    Private Function Reply(q As Q, item As JObject) As JToken
+    Private Function Reply(q As ApiRequest, item As JObject) As JToken
         If q.Shape <> "r" Then Return New JArray
         If q.O("as") = "" OrElse item Is Nothing Then Return item
         Dim r = DirectCast(item.DeepClone(), JObject)
@@ -386,7 +386,7 @@ GET F/report/finance/margin/call margin - m"
     End Function
 
     ''' <summary>Stores each row as a new record under a new id, stamped with its creator and date.</summary>
-    Public Function Add(q As Q, rows As List(Of JObject)) As JToken
+    Public Function Add(q As ApiRequest, rows As List(Of JObject)) As JToken
         Dim last As JObject = Nothing
         For Each row In rows
             Dim x As New JObject From {{Store.Key(q.Coll), Store.NewId()}, {"createdBy", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")}}
@@ -404,7 +404,7 @@ GET F/report/finance/margin/call margin - m"
         Return Reply(q, last)
     End Function
 
-    Private Function [Set](q As Q) As JToken
+    Private Function [Set](q As ApiRequest) As JToken
         Dim last As JObject = Nothing
         For Each row In If(Store.G(q.Body, q.O("by")) IsNot Nothing, New List(Of JObject) From {q.Body}, Rows(q.Body))
             Dim ids = If(q.Ids.Count > 0, q.Ids, IdsOf(q, row))
@@ -422,13 +422,13 @@ GET F/report/finance/margin/call margin - m"
         Return Reply(q, last)
     End Function
 
-    Private Sub Stamp(q As Q, x As JObject)
+    Private Sub Stamp(q As ApiRequest, x As JObject)
         ' The field set goes first: a row's later fields may be read against it (an order's ticket against its type).
         If q.O("s") <> "" Then x.Remove(q.O("s").Split(":"c)(0)) : x.AddFirst(New JProperty(q.O("s").Split(":"c)(0), CInt(q.O("s").Split(":"c)(1))))
         If q.O("m") <> "" Then Trading.Book(q, CLng(Store.N(x, "userId")), CInt(q.O("m")), Store.N(x, "amount"), $"{q.Coll} {x(Store.Key(q.Coll))}")
     End Sub
 
-    Private Function Del(q As Q) As JToken
+    Private Function Del(q As ApiRequest) As JToken
         Dim ids = IdsOf(q, q.Body)
         If ids.Count = 0 Then Throw New Fail("No id given.")
         Dim failed As New JArray
@@ -449,7 +449,7 @@ GET F/report/finance/margin/call margin - m"
     End Function
 
     ''' <summary>move: a new parent; copy: a record copied under a new id; override: the account's policy given to every account under it.</summary>
-    Private Function Tree(q As Q) As JToken
+    Private Function Tree(q As ApiRequest) As JToken
         Dim x As JObject
         If q.Act = "move" Then
             x = Item(q.Coll, CLng(Store.N(q.Body, q.O("by"))))
@@ -465,7 +465,7 @@ GET F/report/finance/margin/call margin - m"
         Else
             x = Item("users", q.Ids(0))
             Dim under = Store.Under(q.Ids(0))
-            For Each u In Filter(New Q With {.Coll = "users", .User = q.User, .Opt = New Dictionary(Of String, String) From {{"w", If(q.O("w") = "", "userType:1|2|3|4", q.O("w"))}}}, Store.Coll("users")).Where(Function(y) under.Contains(y.Value(Of Long)("id")) AndAlso y IsNot x)
+            For Each u In Filter(New ApiRequest With {.Coll = "users", .User = q.User, .Opt = New Dictionary(Of String, String) From {{"w", If(q.O("w") = "", "userType:1|2|3|4", q.O("w"))}}}, Store.Coll("users")).Where(Function(y) under.Contains(y.Value(Of Long)("id")) AndAlso y IsNot x)
                 u(q.O("by")) = If(x(q.O("by"))?.DeepClone(), JValue.CreateNull())
                 Reflect(q, u)
             Next

@@ -3,12 +3,12 @@ Imports CyteTro.Store
 
 Public Module Trading
 
-    Public Function Run(q As Q) As JToken
+    Public Function Run(q As ApiRequest) As JToken
         Select Case q.Act
             Case "login" : Return Login(q)
             Case "logout"
                 ' The session's own record (its redisKey) goes out: only the program of that session takes it as its end.
-                Api.Reflect(New Q With {.Coll = "users"}, New JObject(Sessions(q.Token)) From {{"userType", q.User("userType")}}, "9:10")
+                Api.Reflect(New ApiRequest With {.Coll = "users"}, New JObject(Sessions(q.Token)) From {{"userType", q.User("userType")}}, "9:10")
                 Sessions.Remove(q.Token)
                 Return Nothing
             Case "live" : Return New JArray(Sessions.Values.Select(Function(x) x.DeepClone()))
@@ -64,7 +64,7 @@ Public Module Trading
                 For Each name In If(G(q.Body, "usernames"), New JArray).Select(Function(x) x.ToString())
                     Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "userName").ToLower() = name.ToLower())
                     If u Is Nothing Then Throw New Fail($"User {name} not found.", 404)
-                    last = Api.Add(New Q With {.Coll = q.Coll, .Shape = "r", .User = q.User, .Opt = New Dictionary(Of String, String) From {{"t", "60"}}}, New List(Of JObject) From {
+                    last = Api.Add(New ApiRequest With {.Coll = q.Coll, .Shape = "r", .User = q.User, .Opt = New Dictionary(Of String, String) From {{"t", "60"}}}, New List(Of JObject) From {
                         New JObject(DirectCast(q.Body, JObject)) From {{"toUserId", u("id")}, {"userId", u("id")}, {"senderUsername", q.User("userName")}, {"mailDate", Now.ToString("s")}, {"mailRead", False}}})
                 Next
                 Return last
@@ -190,8 +190,8 @@ Public Module Trading
                     Dim p = Item("positions", CLng(N(r, "ticketId"))), [to] = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) N(x, "accountId") = N(r, "receiverAccountId"))
                     If [to] Is Nothing Then Throw New Fail("Receiver account not found.", 404)
                     Dim amount = If(N(r, "trxAmount") > 0, N(r, "trxAmount"), Left(p))
-                    Close(New Q With {.User = q.User, .Coll = q.Coll, .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, amount, N(p, "posPrice"), S(r, "trxComment"))
-                    OpenPositions(New Q With {.User = q.User, .Coll = q.Coll, .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {{"userId", [to]("id")},
+                    Close(New ApiRequest With {.User = q.User, .Coll = q.Coll, .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, amount, N(p, "posPrice"), S(r, "trxComment"))
+                    OpenPositions(New ApiRequest With {.User = q.User, .Coll = q.Coll, .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {{"userId", [to]("id")},
                         {"posCurrencyId", p("posCurrencyId")}, {"posType", p("posType")}, {"posAmount", amount}, {"posPrice", p("posPrice")}, {"posComment", S(r, "trxComment")}})})
                 Next
                 Return New JArray
@@ -215,7 +215,7 @@ Public Module Trading
         Throw New Fail("Not served: " & q.Act, 501)
     End Function
 
-    Private Function Login(q As Q) As JToken
+    Private Function Login(q As ApiRequest) As JToken
         Dim u = Coll("users").OfType(Of JObject).FirstOrDefault(Function(x) S(x, "userName").ToLower() = S(q.Body, "userName").ToLower())
         If u Is Nothing OrElse S(u, "password") <> S(q.Body, "password") Then Throw New Fail("Invalid username or password", 401)
         If u.Value(Of Boolean?)("locked") = True Then Throw New Fail("Your account is locked", 401)
@@ -225,7 +225,7 @@ Public Module Trading
         Dim live As New JObject From {{"userId", u("id")}, {"loginTime", Now.ToString("s")}, {"ipAddress", "127.0.0.1"}, {"deviceType", S(q.Body, "deviceType")}, {"redisKey", "session:" & token}}
         Sessions(token) = live
         Coll("logins").Add(New JObject From {{"id", NewId()}, {"userID", u("id")}, {"loginDate", Now.ToString("s")}, {"userIP", "127.0.0.1"}, {"deviceType", live("deviceType")}})
-        Api.Reflect(New Q With {.Coll = "users"}, New JObject(live) From {{"userType", u("userType")}}, "7:8")
+        Api.Reflect(New ApiRequest With {.Coll = "users"}, New JObject(live) From {{"userType", u("userType")}}, "7:8")
         Dim r = New JObject(u) From {{"token", token}, {"userTypeId", u("userType")}, {"redisKey", live("redisKey")}, {"gmtOffset", 0}, {"serverGmtOffset", 0}, {"amountScaleValue", 2}, {"isMultiSession", u("allowMultiSession")}}
         For Each p In {"clientCurrency=ccp", "clientGeneric=cgp", "dealerCurrency=dcp", "dealerGeneric=dgp", "roboDealer=robo", "accountMirroring=copier", "agentCommission=agent"}
             r(p.Split("="c)(0) & "PolicyIdNodes") = New JArray(Coll(p.Split("="c)(1)).Select(Function(x) x("id")))
@@ -235,7 +235,7 @@ Public Module Trading
     End Function
 
     ''' <summary>Work done beside the generic add, set and delete of a record.</summary>
-    Public Sub Hook(q As Q, x As JObject, row As JObject)
+    Public Sub Hook(q As ApiRequest, x As JObject, row As JObject)
         Select Case q.Coll & "." & q.Act
             Case "users.add"
                 x("userId") = x("id")
@@ -277,7 +277,7 @@ Public Module Trading
     End Sub
 
     ''' <summary>One money transaction: 1 deposit, 2 withdrawal, 3 credit in, 4 credit out, 5 adjustment. Returns Nothing when booked.</summary>
-    Public Function Book(q As Q, userId As Long, type As Integer, amount As Decimal, comment As String) As JObject
+    Public Function Book(q As ApiRequest, userId As Long, type As Integer, amount As Decimal, comment As String) As JObject
         Try
             Dim u = Item("users", userId)
             If amount = 0 OrElse type < 1 OrElse type > 5 Then Throw New Fail("Invalid amount or type.")
@@ -288,14 +288,14 @@ Public Module Trading
             Coll("money").Add(t)
             History(t, 3, userId, amount, 0, comment)
             Log(q, t, 1, 5, amount, 0)
-            Api.Reflect(New Q With {.Coll = "money"}, t, "11")
+            Api.Reflect(New ApiRequest With {.Coll = "money"}, t, "11")
             Return Nothing
         Catch f As Fail
             Return New JObject From {{"userId", userId}, {"trxAmount", amount}, {"trxType", type}, {"message", f.Message}}
         End Try
     End Function
 
-    Private Function OpenPositions(q As Q) As JToken
+    Private Function OpenPositions(q As ApiRequest) As JToken
         Dim manual = q.O("t") = "35", res As New JArray
         For Each r In Api.Rows(q.Body)
             Dim msg = "Your deal has been placed"
@@ -321,7 +321,7 @@ Public Module Trading
                 Log(q, p, 1, 1, amount, price)
                 Api.Reflect(q, p)
                 If N(r, "orderSLPrice") > 0 OrElse N(r, "orderTPPrice") > 0 Then
-                    Api.Add(New Q With {.Coll = "orders", .Act = "add", .User = q.User, .Opt = New Dictionary(Of String, String) From {{"t", "50"}, {"s", "orderType:5"}}},
+                    Api.Add(New ApiRequest With {.Coll = "orders", .Act = "add", .User = q.User, .Opt = New Dictionary(Of String, String) From {{"t", "50"}, {"s", "orderType:5"}}},
                             New List(Of JObject) From {New JObject From {{"posTicketID", p("ticketID")}, {"orderAmount", amount}, {"orderSLPrice", G(r, "orderSLPrice")}, {"orderTPPrice", G(r, "orderTPPrice")}}})
                 End If
                 If manual Then Continue For
@@ -347,14 +347,14 @@ Public Module Trading
     ''' A pending order handled: accepted, its deal opens (or closes) at the price. Either way it stays with its outcome, which the
     ''' market order history reports show, and is published as handled (105).
     ''' </summary>
-    Private Sub Handled(q As Q, name As String, o As JObject, accept As Boolean, price As Decimal)
+    Private Sub Handled(q As ApiRequest, name As String, o As JObject, accept As Boolean, price As Decimal)
         If accept AndAlso name = "pendOpen" Then
-            Dim r = OpenPositions(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {
+            Dim r = OpenPositions(New ApiRequest With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(New JObject From {
                 {"userId", o("userId")}, {"posCurrencyId", o("currencyId")}, {"posType", o("marketOrderTypeId")}, {"posAmount", N(o, "amount") - N(o, "closedAmount")}, {"posPrice", price}, {"posComment", o("comment")}})})
             If r.Any() Then Throw New Fail(S(r(0), "message"))
             o("acceptedOpenPositionId") = Coll("positions").Last()("ticketID") : o("acceptedPrice") = price : o("managedAmount") = N(o, "amount") - N(o, "closedAmount")
         ElseIf accept Then
-            Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, Item("positions", CLng(N(o, "openPositionId"))), N(o, "closeAmount"), price, S(o, "closeComment"))
+            Close(New ApiRequest With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, Item("positions", CLng(N(o, "openPositionId"))), N(o, "closeAmount"), price, S(o, "closeComment"))
             o("acceptedClosedPositionId") = Coll("closed").Last()("closeTicketId") : o("acceptedClosePrice") = price
         End If
         o("handledDate") = Now.ToString("s")
@@ -374,9 +374,9 @@ Public Module Trading
                 ' An open buy (or the close of a sell) takes the ask, the others the bid.
                 Dim c = Item("currencies", CLng(N(o, "currencyId"))), atAsk = (N(o, "marketOrderTypeId") = 1) = (name = "pendOpen")
                 Try
-                    Handled(New Q, name, o, True, N(c, If(atAsk, "ask", "bid")))
+                    Handled(New ApiRequest, name, o, True, N(c, If(atAsk, "ask", "bid")))
                 Catch f As Fail
-                    Handled(New Q, name, o, False, 0)
+                    Handled(New ApiRequest, name, o, False, 0)
                 End Try
             Next
         Next
@@ -395,7 +395,7 @@ Public Module Trading
             o("policyCommissionType") = CLng(N(d, If(name = "pendOpen", "openCommissionTypeId", "closedCommissionTypeId"))) : o("policyCommissionValue") = N(d, If(name = "pendOpen", "openCommissionValue", "closedCommissionValue"))
             Coll(name).Add(o)
         End If
-        Api.Reflect(New Q With {.Coll = name, .Opt = New Dictionary(Of String, String) From {{"t", token}}},
+        Api.Reflect(New ApiRequest With {.Coll = name, .Opt = New Dictionary(Of String, String) From {{"t", token}}},
                     New JObject From {{"userId", o("userId")}, {If(name = "pendOpen", "pendingOpenPositions", "pendingClosePositions"), New JArray(o.DeepClone())}})
     End Sub
 
@@ -406,7 +406,7 @@ Public Module Trading
     ''' Published as the program's handlers read it: the progress of each step (which holds back the summaries), each close, open and money
     ''' transaction as the manual ones are, then the completion.
     ''' </summary>
-    Private Function Settle(q As Q) As JToken
+    Private Function Settle(q As ApiRequest) As JToken
         Dim kind = CInt(N(q.Body, "processType")), ids = G(q.Body, "userIds"), currencies = Api.Nums(G(q.Body, "currencyIds"))
         Dim from = Day(S(q.Body, "fromDate"), Date.MinValue), [to] = Day(S(q.Body, "toDate"), Date.MaxValue)
         Dim users = Api.Nums(ids).SelectMany(Function(i) Store.Under(i)).Distinct().Select(Function(i) Item("users", i)).
@@ -422,18 +422,18 @@ Public Module Trading
             settled.Add(New JObject From {{"userId", p("userId")}, {"posCurrencyId", p("posCurrencyId")}, {"posType", p("posType")}, {"posAmount", Left(p)},
                 {"posPrice", If(N(p, "posType") = 1, N(c, "bid"), N(c, "ask"))}, {"posComment", "Settlement Open" & If(comment = "", "", " - " & comment)}})
             progress("CLOSE_POSITION", i + 1, deals.Count)
-            Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, Left(p), N(settled(i), "posPrice"),
+            Close(New ApiRequest With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, Left(p), N(settled(i), "posPrice"),
                   If(kind = 2, "Expiry Manual Close", "Settlement Close") & If(comment = "", "", " - " & comment))
         Next
         For i = 0 To If(kind = 1 OrElse kind = 4, settled.Count - 1, -1)
             progress("REOPEN_POSITION", i + 1, settled.Count)
-            OpenPositions(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(settled(i))})
+            OpenPositions(New ApiRequest With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "35"}}, .Body = New JArray(settled(i))})
         Next
         Dim base = If(N(q.Body, "settlementType") = 2, "Assets", "Balance")
         For i = 0 To If(kind = 1 OrElse kind = 3, users.Count - 1, -1)
             Dim f = Fin(users(i)), amount = N(f, "balance") + If(base = "Assets", N(f, "currentPL"), 0)
             progress("MONEY_SETTLEMENT", i + 1, users.Count)
-            If amount <> 0 Then Book(New Q With {.User = q.User, .Coll = "money", .Opt = New Dictionary(Of String, String) From {{"t", "11"}}}, CLng(N(users(i), "id")),
+            If amount <> 0 Then Book(New ApiRequest With {.User = q.User, .Coll = "money", .Opt = New Dictionary(Of String, String) From {{"t", "11"}}}, CLng(N(users(i), "id")),
                 If(amount > 0, 2, 1), Math.Abs(amount), $"{base} Base Money Settlement ({If(amount > 0, "Withdrawal", "Deposit")})")
         Next
         Api.Reflect(q, New JObject From {{"token", "Bearer " & q.Token}, {"userIds", ids}}, affected:=q.User("id"))
@@ -441,7 +441,7 @@ Public Module Trading
     End Function
 
     ''' <summary>Closes the amount of a deal at the price (the market's when 0): its close line and log; the close is published unless publish is False. Returns the close.</summary>
-    Private Function Close(q As Q, p As JObject, amount As Decimal, price As Decimal, comment As String, Optional publish As Boolean = True, Optional commission As Decimal = 0, Optional ref As Decimal = 0) As JObject
+    Private Function Close(q As ApiRequest, p As JObject, amount As Decimal, price As Decimal, comment As String, Optional publish As Boolean = True, Optional commission As Decimal = 0, Optional ref As Decimal = 0) As JObject
         If amount <= 0 Then amount = Left(p)
         If amount > Left(p) Then Throw New Fail($"Close amount is more than the open amount of position {p("ticketID")}.")
         Dim cur = Item("currencies", CLng(N(p, "posCurrencyId")))
@@ -463,7 +463,7 @@ Public Module Trading
     ''' <summary>An eSouq order of the logged client, stored line by line: the charges (premium, making and delivery, with VAT on them) and, paid from the free margin (1),
     ''' the goods (the item's currency at the ask, times its weight) are taken from the balance; paid from open positions (2), the goods come out of the client's open
     ''' buy deals of that currency, closed at their own price. A line that can't be paid comes back with its message.</summary>
-    Private Function Checkout(q As Q) As JToken
+    Private Function Checkout(q As ApiRequest) As JToken
         Dim res As New JArray
         For Each r In Api.Rows(q.Body)
             Try
@@ -478,7 +478,7 @@ Public Module Trading
                 If failed IsNot Nothing Then Throw New Fail(S(failed, "message"))
                 For Each p In If(N(r, "paymentType") = 2, deals, New List(Of JObject))
                     Dim part = Math.Min(Left(p), weight)
-                    If part > 0 Then Close(New Q With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, part, N(p, "posPrice"), "eSouq delivery")
+                    If part > 0 Then Close(New ApiRequest With {.User = q.User, .Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "38"}}}, p, part, N(p, "posPrice"), "eSouq delivery")
                     weight -= part
                 Next
                 Coll("checkouts").Add(New JObject(r) From {{"id", NewId()}, {"userId", q.User("id")}, {"amount", goods + charges}, {"createdDate", Now.ToString("s")}})
@@ -516,7 +516,7 @@ Public Module Trading
         Return Coll("positions").OfType(Of JObject).Where(Function(p) Left(p) > 0 AndAlso under.Contains(CLng(N(p, "userId")))).ToList()
     End Function
 
-    Private Function Mine(q As Q, name As String) As IEnumerable(Of JObject)
+    Private Function Mine(q As ApiRequest, name As String) As IEnumerable(Of JObject)
         Dim under = q.Users.SelectMany(Function(u) Store.Under(u)).ToList()
         Return Coll(name).OfType(Of JObject).Where(Function(x) under.Contains(CLng(N(x, "userId")))).ToList()
     End Function
@@ -567,7 +567,7 @@ Public Module Trading
     ''' whose price is reached (filled as a market deal with their SL/TP), deals at their SL or TP (closed at the market), margin calls entered and left.
     ''' </summary>
     Public Sub Watch()
-        Dim reflect = Sub(coll As String, token As String, x As JObject) Api.Reflect(New Q With {.Coll = coll, .Opt = New Dictionary(Of String, String) From {{"t", token}}}, x)
+        Dim reflect = Sub(coll As String, token As String, x As JObject) Api.Reflect(New ApiRequest With {.Coll = coll, .Opt = New Dictionary(Of String, String) From {{"t", token}}}, x)
         For Each a In Coll("alerts").OfType(Of JObject).Concat(Coll("falerts").OfType(Of JObject)).Where(Function(x) S(x, "enable").ToLower() <> "false").ToList()
             Dim c = Store.Find("currencies", CLng(N(a, "currencyId"))), price = N(c, If(N(a, "symbolType") = 2, "ask", "bid"))
             If If(G(a, "frequency") IsNot Nothing, Now < Day(If(G(a, "hitDate"), a("createdDate")).ToString(), Now).AddMinutes(N(a, "frequency")), c Is Nothing OrElse If(N(a, "alertConditionType") = 2, price > N(a, "price"), price < N(a, "price"))) Then Continue For
@@ -588,9 +588,9 @@ Public Module Trading
             o("orderIsHit") = True : o("orderHitDate") = Now.ToString("s") : o("orderHitPrice") = price : o("orderPosTicketId") = o("posTicketID")
             reflect("orders", If(type = 5, "52", "49"), o)
             If type = 5 Then
-                Close(New Q With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, p, Math.Min(N(o, "orderAmount"), Left(p)), price, S(o, "orderComment"))
+                Close(New ApiRequest With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "42"}}}, p, Math.Min(N(o, "orderAmount"), Left(p)), price, S(o, "orderComment"))
             Else
-                OpenPositions(New Q With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "41"}}, .Body = New JArray(New JObject From {{"userId", o("userId")}, {"posCurrencyId", c("id")},
+                OpenPositions(New ApiRequest With {.Coll = "positions", .Opt = New Dictionary(Of String, String) From {{"t", "41"}}, .Body = New JArray(New JObject From {{"userId", o("userId")}, {"posCurrencyId", c("id")},
                     {"posType", If(buy, 1, 2)}, {"posAmount", o("orderAmount")}, {"posComment", S(o, "orderComment")}, {"orderSLPrice", o("orderSLPrice")}, {"orderTPPrice", o("orderTPPrice")}})})
             End If
             OrderHistory(o, "Filled")
@@ -600,7 +600,7 @@ Public Module Trading
             Dim id = CLng(N(u, "id")), inCall = InMarginCall(Fin(u))
             If inCall = marginCalls.ContainsKey(id) Then Continue For
             If inCall Then marginCalls(id) = Now.ToString("s") Else marginCalls.Remove(id)
-            Api.Reflect(New Q With {.Coll = "users", .Opt = New Dictionary(Of String, String) From {{"t", If(inCall, "92", "93")}}}, Fin(u), affected:=id)
+            Api.Reflect(New ApiRequest With {.Coll = "users", .Opt = New Dictionary(Of String, String) From {{"t", If(inCall, "92", "93")}}}, Fin(u), affected:=id)
         Next
     End Sub
 
@@ -647,7 +647,7 @@ Public Module Trading
     End Function
 
     ''' <summary>The transactions log (published on its channel): action 1 new, 2 update, 3 delete; kind 1 new position, 2 close, 3 entry order, 4 SL/TP, 5 money, 6 cash request, 7 credit loan.</summary>
-    Private Sub Log(q As Q, x As JObject, action As Integer, kind As Integer, amount As Decimal, price As Decimal)
+    Private Sub Log(q As ApiRequest, x As JObject, action As Integer, kind As Integer, amount As Decimal, price As Decimal)
         Dim e As New JObject From {{"id", NewId()}, {"ticketOrderId", If(x("closeTicketId"), If(x("ticketID"), If(x("trxId"), x(Key(q.Coll)))))}, {"userId", x("userId")}, {"amount", amount},
             {"trxLogActionTypeId", action}, {"trxLogTransTypeId", kind}, {"trxSubTypeId", If(x("trxType"), If(x("posType"), x("orderType")))}, {"ipAddress", "127.0.0.1"},
             {"comment", If(x("posComment"), If(x("closeComment"), If(x("trxComment"), If(x("orderComment"), x("comment")))))}, {"createdById", If(q.User?("id"), 0)}, {"createdDate", Now.ToString("s")},
@@ -663,7 +663,7 @@ Public Module Trading
     End Function
 
     ''' <summary>Candles built from the prices this stand-in has published: period in minutes (type names minute, hour or day).</summary>
-    Private Function Chart(q As Q) As JToken
+    Private Function Chart(q As ApiRequest) As JToken
         Dim minutes = If(IsNumeric(q.Query("period")), CInt(q.Query("period")), 1) * If((q.Query("type") & "").ToLower().StartsWith("h"), 60, If((q.Query("type") & "").ToLower().StartsWith("d"), 1440, 1))
         Dim until = Day(q.Query("offsetDate"), Date.MaxValue), limit = If(IsNumeric(q.Query("limit")), CInt(q.Query("limit")), 500)
         Dim candles = Store.TicksOf(q.Ids(0)).Where(Function(t) t.Key <= until).GroupBy(Function(t) t.Key.Date.AddMinutes(Math.Floor(t.Key.TimeOfDay.TotalMinutes / minutes) * minutes)).
