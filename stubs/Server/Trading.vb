@@ -99,8 +99,8 @@ Public Module Trading
                 Next
                 Return res
             Case "histvis"
-                Dim from = Day(q.Query("fromDate"), Date.MinValue), [to] = Day(q.Query("toDate"), Date.MaxValue)
-                For Each h As JObject In Coll("history").Where(Function(x) N(x, "userId") = q.Users(0) AndAlso Day(S(x, "dateTime"), Now) >= from AndAlso Day(S(x, "dateTime"), Now) <= [to])
+                Dim from = DateOf(q.Query("fromDate"), Date.MinValue), [to] = DateOf(q.Query("toDate"), Date.MaxValue)
+                For Each h As JObject In Coll("history").Where(Function(x) N(x, "userId") = q.Users(0) AndAlso DateOf(S(x, "dateTime"), Now) >= from AndAlso DateOf(S(x, "dateTime"), Now) <= [to])
                     h("hidden") = q.Query("visible").ToLower() <> "true"
                 Next
                 Return Nothing
@@ -370,7 +370,7 @@ Public Module Trading
         For Each name In {"pendOpen", "pendClose"}
             For Each o As JObject In Coll(name).Where(Function(x) G(x, "handledDate") Is Nothing AndAlso {2D, 3D}.Contains(N(x, "handlingModeType"))).ToList()
                 o("ticks") = N(o, "ticks") + 1
-                If If(N(o, "handlingModeType") = 2, (Now - Day(S(o, "requestedCreatedDate"), Now)).TotalSeconds, N(o, "ticks")) < N(o, "handlingValue") Then Continue For
+                If If(N(o, "handlingModeType") = 2, (Now - DateOf(S(o, "requestedCreatedDate"), Now)).TotalSeconds, N(o, "ticks")) < N(o, "handlingValue") Then Continue For
                 ' An open buy (or the close of a sell) takes the ask, the others the bid.
                 Dim c = Item("currencies", CLng(N(o, "currencyId"))), atAsk = (N(o, "marketOrderTypeId") = 1) = (name = "pendOpen")
                 Try
@@ -408,12 +408,12 @@ Public Module Trading
     ''' </summary>
     Private Function Settle(q As ApiRequest) As JToken
         Dim kind = CInt(N(q.Body, "processType")), ids = G(q.Body, "userIds"), currencies = Api.Nums(G(q.Body, "currencyIds"))
-        Dim from = Day(S(q.Body, "fromDate"), Date.MinValue), [to] = Day(S(q.Body, "toDate"), Date.MaxValue)
+        Dim from = DateOf(S(q.Body, "fromDate"), Date.MinValue), [to] = DateOf(S(q.Body, "toDate"), Date.MaxValue)
         Dim users = Api.Nums(ids).SelectMany(Function(i) Store.Under(i)).Distinct().Select(Function(i) Item("users", i)).
             Where(Function(u) N(u, "userType") = 1 AndAlso (S(q.Body, "withDemo").ToLower() = "true" OrElse S(u, "demo").ToLower() <> "true")).ToList()
         Dim deals = Coll("positions").OfType(Of JObject).Where(Function(p) Left(p) > 0 AndAlso users.Any(Function(u) N(u, "id") = N(p, "userId")) AndAlso
             (currencies.Count = 0 OrElse currencies.Contains(CLng(N(p, "posCurrencyId")))) AndAlso (N(q.Body, "posType") = 0 OrElse N(q.Body, "posType") = N(p, "posType")) AndAlso
-            Day(S(p, "posDate"), Now) >= from AndAlso Day(S(p, "posDate"), Now) <= [to]).ToList()
+            DateOf(S(p, "posDate"), Now) >= from AndAlso DateOf(S(p, "posDate"), Now) <= [to]).ToList()
         Dim progress = Sub(phase As String, index As Integer, size As Integer) Api.Reflect(q, New JObject From {{"token", "Bearer " & q.Token}, {"userIds", ids}, {"phase", phase}, {"currentIndex", index}, {"totalSize", size}}, "108", q.User("id"))
         Dim settled As New List(Of JObject)
         For i = 0 To If(kind = 3, -1, deals.Count - 1)
@@ -570,7 +570,7 @@ Public Module Trading
         Dim reflect = Sub(coll As String, token As String, x As JObject) Api.Reflect(New ApiRequest With {.Coll = coll, .Opt = New Dictionary(Of String, String) From {{"t", token}}}, x)
         For Each a In Coll("alerts").OfType(Of JObject).Concat(Coll("falerts").OfType(Of JObject)).Where(Function(x) S(x, "enable").ToLower() <> "false").ToList()
             Dim c = Store.Find("currencies", CLng(N(a, "currencyId"))), price = N(c, If(N(a, "symbolType") = 2, "ask", "bid"))
-            If If(G(a, "frequency") IsNot Nothing, Now < Day(If(G(a, "hitDate"), a("createdDate")).ToString(), Now).AddMinutes(N(a, "frequency")), c Is Nothing OrElse If(N(a, "alertConditionType") = 2, price > N(a, "price"), price < N(a, "price"))) Then Continue For
+            If If(G(a, "frequency") IsNot Nothing, Now < DateOf(If(G(a, "hitDate"), a("createdDate")).ToString(), Now).AddMinutes(N(a, "frequency")), c Is Nothing OrElse If(N(a, "alertConditionType") = 2, price > N(a, "price"), price < N(a, "price"))) Then Continue For
             If G(a, "frequency") Is Nothing Then a("enable") = False
             a("hitDate") = Now.ToString("s")
             reflect("alerts", "82", a)
@@ -657,7 +657,7 @@ Public Module Trading
         Program.Publish("transactions_log_reflection", New JObject From {{"FUNCTION_TOKEN", CInt(Val(q.O("t")))}, {"AFFECTED_ID", e("userId")}, {"success", True}, {"data", Api.Clean(e.DeepClone())}})
     End Sub
 
-    Private Function Day(text As String, fallback As Date) As Date
+    Private Function DateOf(text As String, fallback As Date) As Date
         Dim d As Date
         Return If(Date.TryParse(text, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, d), d, fallback)
     End Function
@@ -665,7 +665,7 @@ Public Module Trading
     ''' <summary>Candles built from the prices this stand-in has published: period in minutes (type names minute, hour or day).</summary>
     Private Function Chart(q As ApiRequest) As JToken
         Dim minutes = If(IsNumeric(q.Query("period")), CInt(q.Query("period")), 1) * If((q.Query("type") & "").ToLower().StartsWith("h"), 60, If((q.Query("type") & "").ToLower().StartsWith("d"), 1440, 1))
-        Dim until = Day(q.Query("offsetDate"), Date.MaxValue), limit = If(IsNumeric(q.Query("limit")), CInt(q.Query("limit")), 500)
+        Dim until = DateOf(q.Query("offsetDate"), Date.MaxValue), limit = If(IsNumeric(q.Query("limit")), CInt(q.Query("limit")), 500)
         Dim candles = Store.TicksOf(q.Ids(0)).Where(Function(t) t.Key <= until).GroupBy(Function(t) t.Key.Date.AddMinutes(Math.Floor(t.Key.TimeOfDay.TotalMinutes / minutes) * minutes)).
             Select(Function(g) New JObject From {{"localDateTime", g.Key.ToString("s")}, {"openPrice", g.First().Value}, {"highPrice", g.Max(Function(t) t.Value)}, {"lowPrice", g.Min(Function(t) t.Value)}, {"closePrice", g.Last().Value}})
         Return New JArray(candles.Reverse().Take(limit).Reverse())
