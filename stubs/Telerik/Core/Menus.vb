@@ -214,8 +214,7 @@ Namespace Telerik.WinControls.UI
             End If
         End Sub
         Public Sub OnShortcut(e As ShortcutEventArgs) Implements IShortcutProvider.OnShortcut
-            Dim menu As ToolStrip = TryCast(GetToolStripItem().Owner, ToolStrip)
-            Dim src = TryCast(menu, ContextMenuStrip)?.SourceControl
+            Dim src = TryCast(GetToolStripItem().Owner, ContextMenuStrip)?.SourceControl
             If Enabled AndAlso src IsNot Nothing AndAlso src.FindForm() IsNot Nothing AndAlso src.FindForm().ContainsFocus Then
                 PerformClick()
                 e.Handled = True

@@ -186,7 +186,7 @@ Namespace Telerik.WinControls.UI
         Public Overrides Property Text As String
             Get
                 If Not _IsWaiting Then Return MyBase.Text
-                Dim n = CInt((Environment.TickCount And Integer.MaxValue) \ 500 Mod 5)
+                Dim n = (Environment.TickCount And Integer.MaxValue) \ 500 Mod 5
                 Return String.Join(" ", Enumerable.Range(0, 5).Select(Function(i) If(i = n, "●", "○")))
             End Get
             Set(value As String)

@@ -486,7 +486,7 @@ Namespace Telerik.WinControls.UI
                 Dim b = target.Bounds
                 pos = If(p.Y < b.Top + b.Height \ 4, DropPosition.BeforeNode, If(p.Y > b.Bottom - b.Height \ 4, DropPosition.AfterNode, DropPosition.AsChildNode))
             End If
-            Return New RadTreeViewDragCancelEventArgs(TryCast(node, RadTreeNode), target, pos)
+            Return New RadTreeViewDragCancelEventArgs(node, target, pos)
         End Function
 
         Protected Overrides Sub OnDragOver(e As DragEventArgs)
