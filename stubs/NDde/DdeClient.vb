@@ -55,8 +55,7 @@ Namespace NDde.Client
         End Sub
 
         Public Sub Disconnect()
-            Dim s = Live()
-            s.Disconnect(conversation)
+            Live().Disconnect(conversation)
         End Sub
 
         Public Function Request(item As String, timeout As Integer) As String
