@@ -32,7 +32,7 @@ Public Class DealsAlertsTests
             Assert.True(TradingTests.WaitFor(Function() mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Count() = i))
         Next
         form.Close()
-        Return mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).Select(Function(k) CStr(k)).ToList()
+        Return mGeneral.vSelectedUser.OpenPositionsDic.Keys.Except(before).ToList()
     End Function
 
     Private Shared Function RowOf(grid As Telerik.WinControls.UI.RadGridView, column As String, value As String) As Telerik.WinControls.UI.GridViewRowInfo
