@@ -30,7 +30,7 @@ Public Class OrdersTests
     <Fact>
     Public Sub ACancelledEntryOrderStaysInTheHistoryForItsOrdersMode()
         ' An entry order of client3 placed and cancelled, as the ticket and the Orders panel's Cancel Checked send them.
-        Dim comment = "k8 " & Guid.NewGuid().ToString("N"), trading = mGeneral._LannoVia.TradingService
+        Dim comment = "history " & Guid.NewGuid().ToString("N"), trading = mGeneral._LannoVia.TradingService
         Task.Run(Function() trading.NewEntryOrderAsync(New NewEntryOrderModel With {.EntryOrderCreateForms = New DisposableList(Of MultiEntry) From {
             New MultiEntry With {.UserId = 5, .CurrencyId = 10, .EntryOrderType = General.OrderType_Enum.SellStop, .OrderAmount = 1, .Price = 1.02D, .Comment = comment}}})).Wait()
         Dim order = Task.Run(Function() trading.GetEntryOrdersAsync(5)).Result.Data.Single(Function(o) o.OrderComment = comment)
@@ -42,7 +42,7 @@ Public Class OrdersTests
     <Fact>
     Public Sub AClosedDealsOpenLineHoldsTheAmountClosed()
         ' A deal of client3 taken and closed in full, as frmManualNewPosition and frmManualClosePosition send them.
-        Dim comment = "k8 " & Guid.NewGuid().ToString("N"), trading = mGeneral._LannoVia.TradingService
+        Dim comment = "history " & Guid.NewGuid().ToString("N"), trading = mGeneral._LannoVia.TradingService
         Task.Run(Function() trading.ManualNewPositionAsync(New ManualNewMarketModel With {.ManualMultiNewMarketForm = New DisposableList(Of MultiManualNewPosition) From {
             New MultiManualNewPosition With {.UserId = 5, .PosCurrencyId = 10, .PosAmount = 2, .PosPrice = 1.5D, .PosType = General.NewPosition_Enum.Buy, .PosComment = comment}}})).Wait()
         Dim open As Func(Of History) = Function() Client3History().Data.Single(Function(h) h.HistoryType = General.History_Enum.Open AndAlso h.Comment = comment)

@@ -17,7 +17,7 @@ Public Class ReportCriteriaTests
 
     ''' <summary>A manual position for the user, sent as frmManualNewPosition sends it; returns its comment.</summary>
     Private Shared Function OpenPosition(userId As Long, currencyId As Long, Optional type As General.NewPosition_Enum = General.NewPosition_Enum.Buy) As String
-        Dim comment = "h17 " & Guid.NewGuid().ToString("N")
+        Dim comment = "report " & Guid.NewGuid().ToString("N")
         Dim model As New ManualNewMarketModel With {.ManualMultiNewMarketForm = New DisposableList(Of MultiManualNewPosition)}
         model.ManualMultiNewMarketForm.Add(New MultiManualNewPosition With {.UserId = userId, .PosCurrencyId = currencyId, .PosAmount = 2, .PosPrice = 1.5D,
             .PosType = type, .PosOpenCommission = -1, .PosComment = comment,
@@ -127,13 +127,13 @@ Public Class ReportCriteriaTests
     <Fact>
     Public Sub LiquidationToggleFollowsTheRulesAndNotAClick()
         Dim mdi = Forms.frmMDI
-        mGeneral.EquityRules("h17") = New LiquidationRule With {.Enabled = True, .Parameter = General.LiquidationRuleParam_Enum.Equity, .Operation = General.LiquidationRuleOperation_Enum.LessThan}
+        mGeneral.EquityRules("toggle") = New LiquidationRule With {.Enabled = True, .Parameter = General.LiquidationRuleParam_Enum.Equity, .Operation = General.LiquidationRuleOperation_Enum.LessThan}
         mdi.SetCockpitImage()
         Assert.True(mdi.btnElementLiquidationCockpit.IsChecked)
         ' A click opens the cockpit; the toggle keeps showing that a rule is on.
         mdi.btnElementLiquidationCockpit.PerformClick()
         Assert.True(mdi.btnElementLiquidationCockpit.IsChecked)
-        mGeneral.EquityRules.Remove("h17")
+        mGeneral.EquityRules.Remove("toggle")
         mdi.SetCockpitImage()
         Assert.False(mdi.btnElementLiquidationCockpit.IsChecked)
         mdi.btnElementLiquidationCockpit.PerformClick()
@@ -148,7 +148,7 @@ Public Class ReportCriteriaTests
         ' The arrow that the market watch's formatting puts on a symbol whose bid rose.
         Dim symbol = CType(grid.Rows(0).DataBoundItem, Currency)
         symbol.StatusImage = New Drawing.Bitmap(8, 8)
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "h17-" & Guid.NewGuid().ToString("N") & ".csv")
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "marketwatch-" & Guid.NewGuid().ToString("N") & ".csv")
         ' What the Export CSV menu item runs on its own thread.
         mGeneral.CallExportGridView(grid, Telerik.WinControls.Export.SpreadExportFormat.Csv, file)
         Dim lines = IO.File.ReadAllLines(file)

@@ -69,7 +69,7 @@ Public Class ReportJobsTests
     <Fact>
     Public Sub OrdersReportNamesTheOrdersMaker()
         ' An entry order of client1 placed by the dealer from elsewhere.
-        Dim comment = "k6 " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("dealer", "dealer1234")("token").ToString()
+        Dim comment = "maker " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("dealer", "dealer1234")("token").ToString()
         ServerCall("POST", "trading/api/v1/entryOrder", "{""entryOrderCreateForms"":[{""userId"":3,""currencyId"":10,""entryOrderType"":4,""orderAmount"":1,""price"":1.02,""comment"":""" & comment & """}]}", token)
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemOrdersReport, Forms.frmOrdersReport, "3", General.ReportType_Enum.OrdersReport)
@@ -103,7 +103,7 @@ Public Class ReportJobsTests
     <Fact>
     Public Sub MarketOrderHistoryListsAFilledOrderWithItsDeal()
         ' client16's market buy of GBPUSD, sent from elsewhere, waits under its Time Acceptance (two seconds), then fills.
-        Dim comment = "k8 " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("client16", "client1234")("token").ToString()
+        Dim comment = "robo " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("client16", "client1234")("token").ToString()
         ServerCall("POST", "trading/api/v1/client/trading/new/market", "[{""userId"":16,""posCurrencyId"":11,""posType"":1,""posAmount"":1,""posComment"":""" & comment & """}]", token)
         Threading.Thread.Sleep(4000)
         UsersDetails()
@@ -114,7 +114,7 @@ Public Class ReportJobsTests
 
     ''' <summary>A credit loan of client1 (account 3) sent as frmCreateUpdateCreditLoan sends it; its comment.</summary>
     Private Shared Function NewLoan() As String
-        Dim comment = "k8 " & Guid.NewGuid().ToString("N")
+        Dim comment = "loan " & Guid.NewGuid().ToString("N")
         mServer.RequestCreateCreditLoan(New NewCreditLoanModel With {.NewCreditLoanForms = New DisposableList(Of CreditLoanForm) From {New CreditLoanForm With {.Amount = 123, .Comment = comment, .UserId = 3}}}, Forms.frmCreateUpdateCreditLoan)
         Assert.True(AccountJobsTests.Until(Function() mGeneral.pendingCreditLoansDic.Values.Any(Function(l) l.Comment = comment)))
         Return comment
@@ -132,7 +132,7 @@ Public Class ReportJobsTests
     Public Sub TransactionsReportListsACreditLoanAndUnderEntryAnEntryOrderWithItsSymbol()
         Dim comment = NewLoan()
         ' An entry order of client1 on EURUSD placed by the dealer from elsewhere.
-        Dim order = "h7 " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("dealer", "dealer1234")("token").ToString()
+        Dim order = "entry " & Guid.NewGuid().ToString("N"), token = LogInElsewhere("dealer", "dealer1234")("token").ToString()
         ServerCall("POST", "trading/api/v1/entryOrder", "{""entryOrderCreateForms"":[{""userId"":3,""currencyId"":10,""entryOrderType"":4,""orderAmount"":1,""price"":1.02,""comment"":""" & order & """}]}", token)
         UsersDetails()
         Report(Forms.frmMDI.RadMenuItemTransactionsReport, Forms.frmTransactionsReport, "3", General.ReportType_Enum.LiveTransactionsReport)
@@ -150,7 +150,7 @@ Public Class ReportJobsTests
         ' A credit loan, which no journal action type names, made first.
         NewLoan()
         Forms.frmMDI.btnElementAmountUnits.PerformClick()
-        Dim name = "k8" & Date.Now.Ticks Mod 100000
+        Dim name = "Journal" & Date.Now.Ticks Mod 100000
         Forms.frmAmountUnits.txtUnitName.Text = name
         Forms.frmAmountUnits.txtUnitFactor.Text = "25"
         Forms.frmAmountUnits.btnAdd.PerformClick()

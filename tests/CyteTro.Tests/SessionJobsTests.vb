@@ -102,7 +102,7 @@ Public Class SessionJobsTests
 
     <Fact>
     Public Sub TwoFactorCodeAtLoginRefusesAWrongCodeThenTurnedOffFromTheProfile()
-        Dim user = NewName("i7otp")
+        Dim user = NewName("otp")
         Dim id = NewClient(user)
         ' 2FA on as the profile's wizard turns it on: the secret, then a code checked.
         Dim token = LogInElsewhere(user, "pass1234")("token").ToString()
@@ -141,7 +141,7 @@ Public Class SessionJobsTests
 
     <Fact>
     Public Sub ResetPasswordFromTheForgotLinkLetsTheNewPasswordIn()
-        Dim user = NewName("i7rst")
+        Dim user = NewName("reset")
         Dim id = NewClient(user)
         Land()
         ' What the login's Forgot Password link opens; its Send brings the reset form.
@@ -175,7 +175,7 @@ Public Class SessionJobsTests
 
     <Fact>
     Public Sub NewClientWhoRefusesTheTermsIsLoggedOutAndWhoAcceptsStaysIn()
-        Dim user = NewName("i7trm")
+        Dim user = NewName("terms")
         Dim id = NewClient(user, acceptTerms:=False)
         Dim asked = False
         AnswerWhenShown(Of frmAcceptTerms)(Sub(terms)
@@ -207,7 +207,7 @@ Public Class SessionJobsTests
     <Fact>
     Public Sub SessionTakenOverByAnotherLoginEndsWithTheNote()
         ' The client allows one session: its login elsewhere ends this one.
-        Dim user = NewName("i7one")
+        Dim user = NewName("single")
         Dim id = NewClient(user)
         Assert.True(LogIn(user, "pass1234", id))
         LogInElsewhere(user, "pass1234")
@@ -218,7 +218,7 @@ Public Class SessionJobsTests
 
     <Fact>
     Public Sub SessionDisconnectedByTheDealerShowsTheCountdown()
-        Dim user = NewName("i7off")
+        Dim user = NewName("dropped")
         Dim id = NewClient(user)
         Assert.True(LogIn(user, "pass1234", id))
         ' The root dealer, logged in elsewhere, disconnects the client.

@@ -15,7 +15,7 @@ Public Class SettlementTests
 
     ''' <summary>A manual position for user 4, sent as frmManualNewPosition sends it; returns its comment.</summary>
     Private Shared Function OpenPosition(type As General.NewPosition_Enum) As String
-        Dim comment = "h20b " & Guid.NewGuid().ToString("N")
+        Dim comment = "position " & Guid.NewGuid().ToString("N")
         Dim model As New ManualNewMarketModel With {.ManualMultiNewMarketForm = New DisposableList(Of MultiManualNewPosition)}
         model.ManualMultiNewMarketForm.Add(New MultiManualNewPosition With {.UserId = 4, .PosCurrencyId = 10, .PosAmount = 1, .PosPrice = 1.5D,
             .PosType = type, .PosOpenCommission = 0, .PosComment = comment,
@@ -119,7 +119,7 @@ Public Class SettlementTests
 
     <Fact>
     Public Sub EachKindOfSettlementLeavesTheSelectedAccountsDealsHistoryAndBalanceAsItMeans()
-        Dim id = JobSteps.NewClient(JobSteps.NewName("k4set"))
+        Dim id = JobSteps.NewClient(JobSteps.NewName("settle"))
         Assert.True(AccountJobsTests.Until(Function() mGeneral.usersDictionary.ContainsKey(id) AndAlso mGeneral.systemIsReady AndAlso Not mGeneral.isSelectingUser, 30))
         JobSteps.ServerCall("POST", "admin/api/v1/money/transaction", "[{""userId"":" & id & ",""trxType"":1,""trxAmount"":1000}]", mGeneral.tokenID.Replace("Bearer ", ""))
         mGeneral.SelectUser(id, False, False, Forms.frmNavigator)

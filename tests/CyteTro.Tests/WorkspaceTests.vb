@@ -139,7 +139,7 @@ Public Class WorkspaceTests
 
     <Fact>
     Public Sub DemoSignUpFromRegisterThenTheEmailTokenVerifies()
-        Dim user = NewName("i7demo")
+        Dim user = NewName("demo")
         Land()
         Forms.frmLogin.CmdRegister.PerformClick()
         Dim demo = Forms.frmDemoAccount
@@ -185,7 +185,7 @@ Public Class WorkspaceTests
 
     <Fact>
     Public Sub ProfileChangesThePasswordAfterTheMismatchAndWrongPasswordNotes()
-        Dim user = NewName("i7pwd")
+        Dim user = NewName("password")
         Dim id = NewClient(user)
         Assert.True(LogIn(user, "pass1234", id))
         mdi.btnElementChangePassword.PerformClick()
