@@ -35,7 +35,7 @@ Public Class frmClosedSummary
     ''' Replaces the grid's built-in context menu with this form's menu (periods, fonts, columns,
     ''' export).
     ''' </summary>
-    Private Sub dgrdSettled_ContextMenuOpening(sender As Object, e As ContextMenuOpeningEventArgs) Handles dgrdClosedSummary.ContextMenuOpening
+    Private Sub dgrdClosedSummary_ContextMenuOpening(sender As Object, e As ContextMenuOpeningEventArgs) Handles dgrdClosedSummary.ContextMenuOpening
 
         e.ContextMenu = RadContextMenuClosedSummary.DropDown
 

@@ -29,7 +29,7 @@ Public Class frmForgotPassword
 
     End Sub
 
-    Private Sub BtnVerify_Click(sender As Object, e As EventArgs) Handles btnSend.Click
+    Private Sub BtnSend_Click(sender As Object, e As EventArgs) Handles btnSend.Click
 
         mServer.RequestForgotPassword(txtEmail.Text, Me)
         ' Send stays disabled after a request until FreezeUnFreezeControls(False) is called or an

@@ -23,7 +23,7 @@ Public Class frmHardDelete
 
     End Sub
 
-    Private Sub okRadButton_Click_1(sender As Object, e As EventArgs) Handles btnHardDelete.Click
+    Private Sub btnHardDelete_Click(sender As Object, e As EventArgs) Handles btnHardDelete.Click
         If mGeneral.IsSuperRootUser OrElse (mGeneral.IsRootUser And mGeneral.EnableHardDelete) Then
             Dim list As List(Of Long) = mGeneral.GetCheckedClientsNodesWithoutChilds()
 

@@ -324,7 +324,7 @@ Public Class frmLogin
         txtPassword.UseSystemPasswordChar = True
     End Sub
 
-    Private Sub PictureBoxCompany_Click(sender As Object, e As EventArgs) Handles PictureBoxPoweredBy.Click
+    Private Sub PictureBoxPoweredBy_Click(sender As Object, e As EventArgs) Handles PictureBoxPoweredBy.Click
         StartProcess("www.vendor-site.example")
     End Sub
 

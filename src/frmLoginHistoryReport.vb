@@ -80,7 +80,7 @@ Public Class frmLoginHistoryReport
         iplist = Nothing
     End Sub
 
-    Private Sub frmLiveTransactionsReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmLoginHistoryReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ReportDropDownObj = New ReportCheckedDropDownList(DropDownRequiredUsers, False)
 
         FillIPs()

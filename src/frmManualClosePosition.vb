@@ -437,7 +437,7 @@ Public Class frmManualClosePosition
         ValidateData()
     End Sub
 
-    Private Sub DropDownOpenCommission_TextChanged(sender As Object, e As EventArgs) Handles DropDownCloseCommission.TextChanged
+    Private Sub DropDownCloseCommission_TextChanged(sender As Object, e As EventArgs) Handles DropDownCloseCommission.TextChanged
         ValidateData()
     End Sub
 

@@ -43,7 +43,7 @@ Public Class frmOpenedSummary
         Next
     End Sub
 
-    Private Sub dgrdFloating_Paint(sender As Object, e As PaintEventArgs) Handles dgrdOpenedSummary.Paint
+    Private Sub dgrdOpenedSummary_Paint(sender As Object, e As PaintEventArgs) Handles dgrdOpenedSummary.Paint
         ' Clear the flag before refreshing so a burst of resize or scroll events causes one
         ' rebuild on the next paint, after the grid has laid out its new visual rows.
         If DoRefreshVisibleRecords Then
@@ -53,7 +53,7 @@ Public Class frmOpenedSummary
     End Sub
 
 
-    Private Sub FrmFloatingStatus_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
+    Private Sub frmOpenedSummary_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
         DoRefreshVisibleRecords = True
     End Sub
 

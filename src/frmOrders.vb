@@ -36,7 +36,7 @@ Public Class frmOrders
   ''' Builds the menu for the current row. A row whose OrderType cell is not numeric (or no current
   ''' row) gets only the grid items, with all three order actions hidden.
   ''' </summary>
-  Private Sub dgrdOpenPositions_ContextMenuOpening(ByVal sender As Object, ByVal e As Telerik.WinControls.UI.ContextMenuOpeningEventArgs) Handles dgrdOrders.ContextMenuOpening
+  Private Sub dgrdOrders_ContextMenuOpening(ByVal sender As Object, ByVal e As Telerik.WinControls.UI.ContextMenuOpeningEventArgs) Handles dgrdOrders.ContextMenuOpening
 
     e.ContextMenu = RadContextMenuOrders.DropDown
 
@@ -105,7 +105,7 @@ Public Class frmOrders
   ''' No permission check here; the item is hidden in ContextMenuOpening when the dealer lacks the
   ''' permission for this order type.
   ''' </summary>
-  Private Sub RadMenuItemUpdateEntryOrder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadMenuItemUpdateOrder.Click
+  Private Sub RadMenuItemUpdateOrder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadMenuItemUpdateOrder.Click
 
     Dim tmpOrder As Order = Nothing
 

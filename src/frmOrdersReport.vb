@@ -126,7 +126,7 @@ Public Class frmOrdersReport
 
     End Sub
 
-    Private Sub frmLiveTransactionsReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmOrdersReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ReportDropDownObj = New ReportCheckedDropDownList(DropDownRequiredUsers, True)
         FillCurrencies()
 

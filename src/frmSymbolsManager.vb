@@ -731,7 +731,7 @@ Public Class frmSymbolsManager
 
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelClearValues.LinkClicked
+    Private Sub LinkLabelClearValues_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabelClearValues.LinkClicked
         FillDefaultSelectedSymbol()
     End Sub
 

@@ -363,7 +363,7 @@ Public Class frmTransactionsReport
 
 #End Region
 
-    Private Sub frmLiveTransactionsReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTransactionsReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' ReportDropDownObj is Nothing until the form has loaded.
         ReportDropDownObj = New ReportCheckedDropDownList(DropDownRequiredUsers, True)
