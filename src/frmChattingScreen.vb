@@ -204,13 +204,13 @@ Public Class frmChattingScreen
     End Sub
 
     Public Sub AcceptRejectChecked(isAccept As Boolean)
-        Dim pendingPositionsBLL As AcceptPendingPositionModel = Nothing
+        Dim acceptPendingPositionModel As AcceptPendingPositionModel = Nothing
         Try
             ' With no current cell, nothing is sent, even when rows are ticked.
             If dgrdItems.CurrentRow Is Nothing Or dgrdItems.CurrentColumn Is Nothing Then Exit Sub
 
-            pendingPositionsBLL = New AcceptPendingPositionModel
-            pendingPositionsBLL.AcceptPositionForms = New DisposableList(Of AcceptPendingPositionForm)()
+            acceptPendingPositionModel = New AcceptPendingPositionModel
+            acceptPendingPositionModel.AcceptPositionForms = New DisposableList(Of AcceptPendingPositionForm)()
 
             Dim cspw As New List(Of GridViewRowInfo)
             ' Ticked rows take priority. The current row is used only when none are ticked.
@@ -239,7 +239,7 @@ Public Class frmChattingScreen
                             End If
                         End If
                     End If
-                    pendingPositionsBLL.AcceptPositionForms.Add(New AcceptPendingPositionForm With {
+                    acceptPendingPositionModel.AcceptPositionForms.Add(New AcceptPendingPositionForm With {
                                                                     .PendingPositionId = i.Cells(frmPendingPositionsColumns.Id).Value,
                                                                     .Type = i.Cells(frmPendingPositionsColumns.NewOrClose).Value,
                                                                     .Accept = isAccept,
@@ -257,14 +257,14 @@ Public Class frmChattingScreen
                         End If
                     End If
                 End If
-                pendingPositionsBLL.AcceptPositionForms.Add(New AcceptPendingPositionForm With {
+                acceptPendingPositionModel.AcceptPositionForms.Add(New AcceptPendingPositionForm With {
                                                                 .PendingPositionId = dgrdItems.CurrentRow.Cells(frmPendingPositionsColumns.Id).Value,
                                                                 .Type = dgrdItems.CurrentRow.Cells(frmPendingPositionsColumns.NewOrClose).Value,
                                                                 .Accept = isAccept,
                                                                 .ReQuote = requestedPrice})
             End If
-            If pendingPositionsBLL.AcceptPositionForms.Count > 0 Then
-                RequestAcceptPendingPosition(pendingPositionsBLL, Me)
+            If acceptPendingPositionModel.AcceptPositionForms.Count > 0 Then
+                RequestAcceptPendingPosition(acceptPendingPositionModel, Me)
                 ' Frozen only after the request is handed off, so a second click cannot resend the
                 ' same batch.
                 FreezeUnFreezeTransferPositionsControls(True)
@@ -272,7 +272,7 @@ Public Class frmChattingScreen
         Catch ex As Exception
             mGeneral.AddLog(System.Reflection.MethodBase.GetCurrentMethod().Name, General.LogType_Enum._Error, ex)
         Finally
-            pendingPositionsBLL?.Dispose()
+            acceptPendingPositionModel?.Dispose()
         End Try
     End Sub
 

@@ -188,7 +188,7 @@ Public Class frmCreditLoans
             If dgrdItems.CurrentRow Is Nothing Or dgrdItems.CurrentColumn Is Nothing Then
                 Exit Sub
             End If
-            Dim lUsersToDeleteList As List(Of Int64) = New List(Of Int64)()
+            Dim lRequestIdsToDelete As List(Of Int64) = New List(Of Int64)()
 
             ' The user confirms before any rows are collected. Choosing No sends nothing.
             If mGeneral.Message(My.Resources.GeneralStrings.DoYouWantToDeleteCheckedCreditLoans, My.Resources.GeneralStrings.CreditLoans, MessageBoxButtons.YesNo, Telerik.WinControls.RadMessageIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
@@ -199,21 +199,20 @@ Public Class frmCreditLoans
 
                 If lRequestsToDelete.Count > 0 Then
                     For Each lRequestToDelete As Telerik.WinControls.UI.GridViewRowInfo In lRequestsToDelete
-                        ' The list holds RequestId values even though it is named for users.
-                        lUsersToDeleteList.Add(lRequestToDelete.Cells(frmCreditLoansColumns.RequestId).Value)
+                        lRequestIdsToDelete.Add(lRequestToDelete.Cells(frmCreditLoansColumns.RequestId).Value)
                     Next
                 Else
-                    lUsersToDeleteList.Add(dgrdItems.CurrentRow.Cells(frmCreditLoansColumns.RequestId).Value)
+                    lRequestIdsToDelete.Add(dgrdItems.CurrentRow.Cells(frmCreditLoansColumns.RequestId).Value)
                 End If
 
-                If lUsersToDeleteList.Count > 0 Then
-                    Dim cViewModel As DeleteCreditLoanModel = New DeleteCreditLoanModel() With {.RequestIds = lUsersToDeleteList}
+                If lRequestIdsToDelete.Count > 0 Then
+                    Dim cViewModel As DeleteCreditLoanModel = New DeleteCreditLoanModel() With {.RequestIds = lRequestIdsToDelete}
                     ' All ids go to the server in one request, and this form is passed along with
                     ' them.
                     mServer.RequestDeleteCreditLoan(cViewModel, Me)
                 End If
             End If
-            lUsersToDeleteList = Nothing
+            lRequestIdsToDelete = Nothing
         Catch ex As Exception
             mGeneral.AddLog(System.Reflection.MethodBase.GetCurrentMethod().Name, General.LogType_Enum._Error, ex)
         End Try

@@ -43,9 +43,9 @@ Public Class frmDemoAccount
 
         ' Without the icon file, the form keeps its designer icon.
         If IO.File.Exists(desktopIcon) Then
-            Dim tickets As System.Drawing.Icon
-            tickets = New System.Drawing.Icon(desktopIcon)
-            Me.Icon = tickets
+            Dim newIcon As System.Drawing.Icon
+            newIcon = New System.Drawing.Icon(desktopIcon)
+            Me.Icon = newIcon
         End If
     End Sub
 

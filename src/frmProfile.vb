@@ -31,7 +31,7 @@ Public Class frmProfile
             Dim user As User = mGeneral.usersDictionary(userId)
 
             ' Dealer and Department users get an empty, disabled telephone password box.
-            Dim isOriginalClient As Boolean = user.UserTypeId = [General].UsersTypes_Enum.Dealer Or user.UserTypeId = [General].UsersTypes_Enum.Department
+            Dim isDealerOrDepartment As Boolean = user.UserTypeId = [General].UsersTypes_Enum.Dealer Or user.UserTypeId = [General].UsersTypes_Enum.Department
 
             'to save original values
             vFName = firstName
@@ -51,7 +51,7 @@ Public Class frmProfile
             txtUsername.Text = username
             txtAddress.Text = address
 
-            If isOriginalClient Then
+            If isDealerOrDepartment Then
                 txtTelePass.Text = ""
                 txtTelePass.Enabled = False
             Else
@@ -96,7 +96,7 @@ Public Class frmProfile
                 txtTelePass.Enabled = False
                 txtEmail.Enabled = False
             Else
-                txtTelePass.Enabled = Not isOriginalClient
+                txtTelePass.Enabled = Not isDealerOrDepartment
                 txtEmail.Enabled = True
             End If
 

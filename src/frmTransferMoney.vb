@@ -37,7 +37,7 @@ Public Class frmTransferMoney
         ApplyCommissionAsPremium()
         ManagetransferTypesVisibility()
         ' This sets the delay used between a sender change and loading that sender's positions.
-        dt.Interval = 1000
+        senderPositionsTimer.Interval = 1000
         ' ShowHideTabs can close the form when neither tab is allowed.
         ShowHideTabs()
         If Me.TabbedFormControl Is Nothing Then Return
@@ -256,10 +256,10 @@ Public Class frmTransferMoney
                                         End If
                                     End Sub)
     End Sub
-    Dim WithEvents dt As New Timer
-    Private Sub dt_Tick(sender As Object, e As EventArgs) Handles dt.Tick
+    Dim WithEvents senderPositionsTimer As New Timer
+    Private Sub senderPositionsTimer_Tick(sender As Object, e As EventArgs) Handles senderPositionsTimer.Tick
         ' Stopping first makes each start produce a single load.
-        dt.Stop()
+        senderPositionsTimer.Stop()
         FillSenderPositions()
     End Sub
 
@@ -271,8 +271,8 @@ Public Class frmTransferMoney
         ValidateTransferPositionsData()
         ' Restarting the timer on every change means positions load only once, one interval after
         ' the last sender change.
-        dt.Stop()
-        dt.Start()
+        senderPositionsTimer.Stop()
+        senderPositionsTimer.Start()
     End Sub
     Public Sub FillCurrencies()
         DropDownCurrencies.DataSource = Nothing
