@@ -187,9 +187,9 @@ Partial Module mServer
         Else
             ' The list is captured by reference, not copied. Clearing or editing trxIds after this
             ' call changes what the worker deletes, so pass a list the caller no longer touches.
-            Dim DeleteCurrencyThread As Thread = New Thread(Sub() FrmLoading.DeleteDealersTransfers(trxIds, CallerForm))
-            DeleteCurrencyThread.IsBackground = True
-            DeleteCurrencyThread.Start()
+            Dim DeleteTransactionsThread As Thread = New Thread(Sub() FrmLoading.DeleteDealersTransfers(trxIds, CallerForm))
+            DeleteTransactionsThread.IsBackground = True
+            DeleteTransactionsThread.Start()
         End If
     End Sub
     Public Sub RequestDeleteDealerCurrenciesPolicy(ByVal PolicyID As Long, ByVal CallerForm As frmDealersPolicies, ByVal IsUpdate As Boolean)
@@ -449,9 +449,9 @@ Partial Module mServer
     Public Sub RequestDoSettlement(ByVal model As SettlementModel, ByVal CallerForm As frmSettlement)
         ' No guard exists against two settlement requests in flight at once. Each call starts its
         ' own thread, and the caller must block repeats itself.
-        Dim CreateThread As Thread = New Thread(Sub() FrmLoading.DoSettlement(model, CallerForm))
-        CreateThread.IsBackground = True
-        CreateThread.Start()
+        Dim SettlementThread As Thread = New Thread(Sub() FrmLoading.DoSettlement(model, CallerForm))
+        SettlementThread.IsBackground = True
+        SettlementThread.Start()
     End Sub
 
     Public Sub RequestCreateCashRequest(ByVal model As NewCashRequestModel, ByVal CallerForm As frmCreateUpdateCashRequest)
@@ -469,34 +469,34 @@ Partial Module mServer
     End Sub
 
     Public Sub RequestAcceptRejectCashRequest(ByVal model As AcceptRejectCashRequestModel, ByVal CallerForm As frmPendingCashRequests)
-        Dim DeleteThread As Thread = New Thread(Sub() FrmLoading.AcceptRejectCashRequest(model, CallerForm))
-        DeleteThread.IsBackground = True
-        DeleteThread.Start()
+        Dim AcceptRejectThread As Thread = New Thread(Sub() FrmLoading.AcceptRejectCashRequest(model, CallerForm))
+        AcceptRejectThread.IsBackground = True
+        AcceptRejectThread.Start()
     End Sub
     Public Sub RequestAcceptAndWitdhdrawCashRequest(ByVal model As AcceptRejectCashRequestModel, ByVal CallerForm As frmPendingCashRequests)
         ' Accepting and withdrawing travel as one request on one thread, not as two separate calls
         ' that could interleave.
-        Dim DeleteThread As Thread = New Thread(Sub() FrmLoading.AcceptAndWitdhdrawCashRequest(model, CallerForm))
-        DeleteThread.IsBackground = True
-        DeleteThread.Start()
+        Dim AcceptThread As Thread = New Thread(Sub() FrmLoading.AcceptAndWitdhdrawCashRequest(model, CallerForm))
+        AcceptThread.IsBackground = True
+        AcceptThread.Start()
     End Sub
 
     Public Sub RequestAcceptCreditLoan(ByVal model As AcceptCreditLoanModel, ByVal CallerForm As frmPendingCreditLoans)
         ' Accept, partial accept and reject each start an independent thread. Nothing here orders
         ' them if more than one is fired for the same loan.
-        Dim DeleteThread As Thread = New Thread(Sub() FrmLoading.AcceptCreditLoan(model, CallerForm))
-        DeleteThread.IsBackground = True
-        DeleteThread.Start()
+        Dim AcceptThread As Thread = New Thread(Sub() FrmLoading.AcceptCreditLoan(model, CallerForm))
+        AcceptThread.IsBackground = True
+        AcceptThread.Start()
     End Sub
     Public Sub RequestAcceptPendingPosition(ByVal model As AcceptPendingPositionModel, ByVal CallerForm As frmChattingScreen)
-        Dim DeleteThread As Thread = New Thread(Sub() FrmLoading.AcceptPendingPosition(model, CallerForm))
-        DeleteThread.IsBackground = True
-        DeleteThread.Start()
+        Dim AcceptThread As Thread = New Thread(Sub() FrmLoading.AcceptPendingPosition(model, CallerForm))
+        AcceptThread.IsBackground = True
+        AcceptThread.Start()
     End Sub
     Public Sub RequestPartialAcceptCreditLoan(ByVal model As PartialAcceptCreditLoanModel, ByVal CallerForm As frmPendingCreditLoans)
-        Dim DeleteThread As Thread = New Thread(Sub() FrmLoading.PartialAcceptCreditLoan(model, CallerForm))
-        DeleteThread.IsBackground = True
-        DeleteThread.Start()
+        Dim AcceptThread As Thread = New Thread(Sub() FrmLoading.PartialAcceptCreditLoan(model, CallerForm))
+        AcceptThread.IsBackground = True
+        AcceptThread.Start()
     End Sub
     Public Sub RequestRejectCreditLoan(ByVal model As RejectCreditLoanModel, ByVal CallerForm As frmPendingCreditLoans)
         Dim RejectThread As Thread = New Thread(Sub() FrmLoading.RejectCreditLoan(model, CallerForm))
