@@ -34,7 +34,7 @@ Public Class frmAmountSelector
     End Sub
 
     Private Sub ValidateData()
-        If Not IsNumeric(txtAmount.Text) OrElse txtAmount.Text > CDec(vCurrentAmount) Then
+        If Not IsNumeric(txtAmount.Text) OrElse txtAmount.Text > vCurrentAmount Then
             btnSubmit.Enabled = False
         Else
             btnSubmit.Enabled = True

@@ -617,7 +617,7 @@ Public Class frmOptions
 
     Private Sub element_DialogClosed(ByVal sender As Object, ByVal e As DialogClosedEventArgs)
         Try
-            If DirectCast(e.DialogResult, DialogResult) = DialogResult.OK Then
+            If e.DialogResult = DialogResult.OK Then
                 ' The dialog filter only suggests .wav, and the user can still type another file
                 ' name. That path stays in the grid cell; SaveSounds later ignores it, and this
                 ' note is the only feedback the user gets.
