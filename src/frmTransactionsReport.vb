@@ -66,7 +66,6 @@ Public Class frmTransactionsReport
         ' saved value carry whole seconds only. For example, 10:15:42.730 becomes 10:15:42.
         Dim fromDate As New Date(TPTrxFromTime.Value.Year, TPTrxFromTime.Value.Month, TPTrxFromTime.Value.Day, TPTrxFromTime.Value.Hour, TPTrxFromTime.Value.Minute, TPTrxFromTime.Value.Second)
         Dim toDate As New Date(TPTrxToTime.Value.Year, TPTrxToTime.Value.Month, TPTrxToTime.Value.Day, TPTrxToTime.Value.Hour, TPTrxToTime.Value.Minute, TPTrxToTime.Value.Second)
-        Dim GroupDropDown As ReportCheckedDropDownList = ReportDropDownObj
 
         FrmReports.SaveLayout()
 
@@ -74,7 +73,7 @@ Public Class frmTransactionsReport
         ' checkbox is ticked. The "ALL" entries are sent as "" so that they apply no filter. The
         ' method filter is tested by Text rather than SelectedValue because its keys are words,
         ' not numbers, and comparing them with 0 would force a numeric conversion.
-        mServer.RequestGetLiveTransactionsReport(GroupDropDown?.usersList,
+        mServer.RequestGetLiveTransactionsReport(ReportDropDownObj?.usersList,
                                                  IIf(chkFromBeginning.Checked, Date.MinValue, fromDate),
                                                  IIf(chkTilNow.Checked, Date.MaxValue, toDate),
                                                  IIf(DropDownTicket.Text = GeneralStrings.ALL, "", DropDownTicket.Text),
