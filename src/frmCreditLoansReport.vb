@@ -17,10 +17,10 @@ Public Class frmCreditLoansReport
         ' list.
         Dim statusList As Dictionary(Of String, String) = New Dictionary(Of String, String)
         statusList.Add(0, My.Resources.GeneralStrings.ALL)
-        statusList.Add(1, General.CashRequestCreditLoanStatus_Enum.Pending.ToString)
-        statusList.Add(2, General.CashRequestCreditLoanStatus_Enum.Accepted.ToString)
-        statusList.Add(4, General.CashRequestCreditLoanStatus_Enum.Conditional.ToString)
-        statusList.Add(3, General.CashRequestCreditLoanStatus_Enum.Rejected.ToString)
+        statusList.Add(General.CashRequestCreditLoanStatus_Enum.Pending, General.CashRequestCreditLoanStatus_Enum.Pending.ToString)
+        statusList.Add(General.CashRequestCreditLoanStatus_Enum.Accepted, General.CashRequestCreditLoanStatus_Enum.Accepted.ToString)
+        statusList.Add(General.CashRequestCreditLoanStatus_Enum.Conditional, General.CashRequestCreditLoanStatus_Enum.Conditional.ToString)
+        statusList.Add(General.CashRequestCreditLoanStatus_Enum.Rejected, General.CashRequestCreditLoanStatus_Enum.Rejected.ToString)
 
         Me.DropDownStatus.DisplayMember = "Value"
         Me.DropDownStatus.ValueMember = "Key"

@@ -124,9 +124,9 @@ Public Class frmJournalReport
         ' Keys are stored as strings, and the click handler compares SelectedValue with 0 through
         ' implicit conversion.
         DataSource.Add(0, My.Resources.GeneralStrings.ALL)
-        DataSource.Add(1, GetEnumDescription(General.TrxLogAction_Enum._New, True))
-        DataSource.Add(2, GetEnumDescription(General.TrxLogAction_Enum._Update, True))
-        DataSource.Add(3, GetEnumDescription(General.TrxLogAction_Enum._Delete, True))
+        DataSource.Add(General.TrxLogAction_Enum._New, GetEnumDescription(General.TrxLogAction_Enum._New, True))
+        DataSource.Add(General.TrxLogAction_Enum._Update, GetEnumDescription(General.TrxLogAction_Enum._Update, True))
+        DataSource.Add(General.TrxLogAction_Enum._Delete, GetEnumDescription(General.TrxLogAction_Enum._Delete, True))
 
         DropDownAction.DisplayMember = "Value"
         DropDownAction.ValueMember = "Key"

@@ -215,17 +215,17 @@ Public Class frmLegacyViewMarketTrading
             ' Keys 1 and 2 are read back with CInt into PriroVelPositionType_Enum, so they must
             ' equal the values of Market and Pending.
             If loggedDealerGenericPolicy.CanOpenCloseMarketPosition And Not ignoreThisValue.Contains(General.PriroVelPositionType_Enum.Market) Then
-                Dic.Add(1, GetEnumDescription(General.PriroVelPositionType_Enum.Market, True))
+                Dic.Add(General.PriroVelPositionType_Enum.Market, GetEnumDescription(General.PriroVelPositionType_Enum.Market, True))
             End If
             If loggedDealerGenericPolicy.CanOpenEntryOrder And Not ignoreThisValue.Contains(General.PriroVelPositionType_Enum.Pending) Then
-                Dic.Add(2, GetEnumDescription(General.PriroVelPositionType_Enum.Pending, True))
+                Dic.Add(General.PriroVelPositionType_Enum.Pending, GetEnumDescription(General.PriroVelPositionType_Enum.Pending, True))
             End If
         Else
             If Not ignoreThisValue.Contains(General.PriroVelPositionType_Enum.Market) Then
-                Dic.Add(1, GetEnumDescription(General.PriroVelPositionType_Enum.Market, True))
+                Dic.Add(General.PriroVelPositionType_Enum.Market, GetEnumDescription(General.PriroVelPositionType_Enum.Market, True))
             End If
             If Not ignoreThisValue.Contains(General.PriroVelPositionType_Enum.Pending) Then
-                Dic.Add(2, GetEnumDescription(General.PriroVelPositionType_Enum.Pending, True))
+                Dic.Add(General.PriroVelPositionType_Enum.Pending, GetEnumDescription(General.PriroVelPositionType_Enum.Pending, True))
             End If
 
         End If
@@ -249,16 +249,16 @@ Public Class frmLegacyViewMarketTrading
         ' values of BuyLimit, BuyStop, SellLimit and SellStop. Buy types appear only when canBuy
         ' is set, and sell types only when canSell is set.
         If Not ignoreThisValue.Contains(General.OrderType_Enum.BuyLimit) And canBuy Then
-            Dic.Add(1, GetEnumDescription(General.OrderType_Enum.BuyLimit, True))
+            Dic.Add(General.OrderType_Enum.BuyLimit, GetEnumDescription(General.OrderType_Enum.BuyLimit, True))
         End If
         If Not ignoreThisValue.Contains(General.OrderType_Enum.BuyStop) And canBuy Then
-            Dic.Add(2, GetEnumDescription(General.OrderType_Enum.BuyStop, True))
+            Dic.Add(General.OrderType_Enum.BuyStop, GetEnumDescription(General.OrderType_Enum.BuyStop, True))
         End If
         If Not ignoreThisValue.Contains(General.OrderType_Enum.SellLimit) And canSell Then
-            Dic.Add(3, GetEnumDescription(General.OrderType_Enum.SellLimit, True))
+            Dic.Add(General.OrderType_Enum.SellLimit, GetEnumDescription(General.OrderType_Enum.SellLimit, True))
         End If
         If Not ignoreThisValue.Contains(General.OrderType_Enum.SellStop) And canSell Then
-            Dic.Add(4, GetEnumDescription(General.OrderType_Enum.SellStop, True))
+            Dic.Add(General.OrderType_Enum.SellStop, GetEnumDescription(General.OrderType_Enum.SellStop, True))
         End If
 
         If Dic.Count <> 0 Then

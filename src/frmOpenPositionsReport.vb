@@ -169,10 +169,10 @@ Public Class frmOpenPositionsReport
         DropDownType.DataSource = Nothing
 
         Dim sources = New Dictionary(Of String, String)
-        ' The integer keys become the strings "0", "1" and "2", so SelectedValue is a string.
+        ' The keys become the strings "0", "1" and "2", so SelectedValue is a string.
         sources.Add(0, My.Resources.GeneralStrings.ALL)
-        sources.Add(1, NewPosition_Enum.Buy.ToString)
-        sources.Add(2, NewPosition_Enum.Sell.ToString)
+        sources.Add(NewPosition_Enum.Buy, NewPosition_Enum.Buy.ToString)
+        sources.Add(NewPosition_Enum.Sell, NewPosition_Enum.Sell.ToString)
 
         DropDownType.DisplayMember = "Value"
         DropDownType.ValueMember = "Key"

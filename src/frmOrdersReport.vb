@@ -76,11 +76,11 @@ Public Class frmOrdersReport
         Dim dt As New Dictionary(Of String, String)
         ' Key 0 stands for all order types. Keys 1 to 5 are the single types.
         dt.Add(0, My.Resources.GeneralStrings.ALL)
-        dt.Add(1, GetEnumDescription(General.OrderType_Enum.BuyLimit, True))
-        dt.Add(2, GetEnumDescription(General.OrderType_Enum.BuyStop, True))
-        dt.Add(3, GetEnumDescription(General.OrderType_Enum.SellLimit, True))
-        dt.Add(4, GetEnumDescription(General.OrderType_Enum.SellStop, True))
-        dt.Add(5, GetEnumDescription(General.OrderType_Enum.SLTP, True))
+        dt.Add(General.OrderType_Enum.BuyLimit, GetEnumDescription(General.OrderType_Enum.BuyLimit, True))
+        dt.Add(General.OrderType_Enum.BuyStop, GetEnumDescription(General.OrderType_Enum.BuyStop, True))
+        dt.Add(General.OrderType_Enum.SellLimit, GetEnumDescription(General.OrderType_Enum.SellLimit, True))
+        dt.Add(General.OrderType_Enum.SellStop, GetEnumDescription(General.OrderType_Enum.SellStop, True))
+        dt.Add(General.OrderType_Enum.SLTP, GetEnumDescription(General.OrderType_Enum.SLTP, True))
         DropDownOrderType.DisplayMember = "Value"
         DropDownOrderType.ValueMember = "Key"
         DropDownOrderType.DataSource = New BindingSource(dt, Nothing)

@@ -1000,7 +1000,7 @@ Public Class frmSymbolsManager
     Private Sub txtFilter_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtFilter.KeyPress
         ' Character 27 is Escape. Clearing the box also clears the tree filter through
         ' TextChanged.
-        If e.KeyChar = Convert.ToChar(27) Then
+        If e.KeyChar = Convert.ToChar(Keys.Escape) Then
             txtFilter.Clear()
         End If
     End Sub

@@ -107,9 +107,9 @@ Public Class frmTransactionsReport
         ' The integer keys become strings in this Dictionary(Of String, String). SelectedValue = 0
         ' still matches "0" through late-bound numeric comparison.
         ActionDic.Add(0, GeneralStrings.ALL)
-        ActionDic.Add(1, mGeneral.GetEnumDescription(General.TrxLogAction_Enum._New, True))
-        ActionDic.Add(2, mGeneral.GetEnumDescription(General.TrxLogAction_Enum._Update, True))
-        ActionDic.Add(3, mGeneral.GetEnumDescription(General.TrxLogAction_Enum._Delete, True))
+        ActionDic.Add(General.TrxLogAction_Enum._New, mGeneral.GetEnumDescription(General.TrxLogAction_Enum._New, True))
+        ActionDic.Add(General.TrxLogAction_Enum._Update, mGeneral.GetEnumDescription(General.TrxLogAction_Enum._Update, True))
+        ActionDic.Add(General.TrxLogAction_Enum._Delete, mGeneral.GetEnumDescription(General.TrxLogAction_Enum._Delete, True))
 
         DropDownAction.DisplayMember = "Value"
         DropDownAction.ValueMember = "Key"
@@ -128,13 +128,13 @@ Public Class frmTransactionsReport
         ' FillTypeDetails compares the selected key with TrxLogTransTypes_Enum members. Each key
         ' here must therefore equal the numeric value of the enum member whose description it
         ' carries.
-        TrxTypesDic.Add(3, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Entry, True))
-        TrxTypesDic.Add(2, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Liquidate, True))
-        TrxTypesDic.Add(5, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Money, True))
-        TrxTypesDic.Add(1, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._New, True))
-        TrxTypesDic.Add(4, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._SLTP, True))
-        TrxTypesDic.Add(6, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Cash, True))
-        TrxTypesDic.Add(7, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Loan, True))
+        TrxTypesDic.Add(General.TrxLogTransTypes_Enum._Entry, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Entry, True))
+        TrxTypesDic.Add(General.TrxLogTransTypes_Enum._Liquidate, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Liquidate, True))
+        TrxTypesDic.Add(General.TrxLogTransTypes_Enum._Money, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Money, True))
+        TrxTypesDic.Add(General.TrxLogTransTypes_Enum._New, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._New, True))
+        TrxTypesDic.Add(General.TrxLogTransTypes_Enum._SLTP, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._SLTP, True))
+        TrxTypesDic.Add(General.TrxLogTransTypes_Enum._Cash, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Cash, True))
+        TrxTypesDic.Add(General.TrxLogTransTypes_Enum._Loan, mGeneral.GetEnumDescription(General.TrxLogTransTypes_Enum._Loan, True))
         DropDownTrxType.DisplayMember = "Value"
         DropDownTrxType.ValueMember = "Key"
         DropDownTrxType.DataSource = New BindingSource(TrxTypesDic, Nothing)
@@ -210,10 +210,10 @@ Public Class frmTransactionsReport
 
             Dim EntryDic As New Dictionary(Of String, String)
             EntryDic.Add(0, GeneralStrings.ALL)
-            EntryDic.Add(1, mGeneral.GetEnumDescription(General.OrderType_Enum.BuyLimit, True))
-            EntryDic.Add(2, mGeneral.GetEnumDescription(General.OrderType_Enum.BuyStop, True))
-            EntryDic.Add(3, mGeneral.GetEnumDescription(General.OrderType_Enum.SellLimit, True))
-            EntryDic.Add(4, mGeneral.GetEnumDescription(General.OrderType_Enum.SellStop, True))
+            EntryDic.Add(General.OrderType_Enum.BuyLimit, mGeneral.GetEnumDescription(General.OrderType_Enum.BuyLimit, True))
+            EntryDic.Add(General.OrderType_Enum.BuyStop, mGeneral.GetEnumDescription(General.OrderType_Enum.BuyStop, True))
+            EntryDic.Add(General.OrderType_Enum.SellLimit, mGeneral.GetEnumDescription(General.OrderType_Enum.SellLimit, True))
+            EntryDic.Add(General.OrderType_Enum.SellStop, mGeneral.GetEnumDescription(General.OrderType_Enum.SellStop, True))
 
             DropDownTrxTypeDetail.DisplayMember = "Value"
             DropDownTrxTypeDetail.ValueMember = "Key"
@@ -226,8 +226,8 @@ Public Class frmTransactionsReport
 
             Dim LiquidDic As New Dictionary(Of String, String)
             LiquidDic.Add(0, GeneralStrings.ALL)
-            LiquidDic.Add(1, General.NewPosition_Enum.Buy.ToString)
-            LiquidDic.Add(2, General.NewPosition_Enum.Sell.ToString)
+            LiquidDic.Add(General.NewPosition_Enum.Buy, General.NewPosition_Enum.Buy.ToString)
+            LiquidDic.Add(General.NewPosition_Enum.Sell, General.NewPosition_Enum.Sell.ToString)
 
             DropDownTrxTypeDetail.DisplayMember = "Value"
             DropDownTrxTypeDetail.ValueMember = "Key"
@@ -242,11 +242,11 @@ Public Class frmTransactionsReport
 
             Dim MoneyDic As New Dictionary(Of String, String)
             MoneyDic.Add(0, GeneralStrings.ALL)
-            MoneyDic.Add(1, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Deposit, True))
-            MoneyDic.Add(2, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Withdrawal, True))
-            MoneyDic.Add(5, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Adjustment, True))
-            MoneyDic.Add(3, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Credit_In, True))
-            MoneyDic.Add(4, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Credit_Out, True))
+            MoneyDic.Add(General.MoneyTransaction_Enum.Deposit, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Deposit, True))
+            MoneyDic.Add(General.MoneyTransaction_Enum.Withdrawal, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Withdrawal, True))
+            MoneyDic.Add(General.MoneyTransaction_Enum.Adjustment, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Adjustment, True))
+            MoneyDic.Add(General.MoneyTransaction_Enum.Credit_In, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Credit_In, True))
+            MoneyDic.Add(General.MoneyTransaction_Enum.Credit_Out, mGeneral.GetEnumDescription(General.MoneyTransaction_Enum.Credit_Out, True))
 
             DropDownTrxTypeDetail.DisplayMember = "Value"
             DropDownTrxTypeDetail.ValueMember = "Key"
@@ -260,8 +260,8 @@ Public Class frmTransactionsReport
 
             Dim NewDic As New Dictionary(Of String, String)
             NewDic.Add(0, GeneralStrings.ALL)
-            NewDic.Add(1, General.NewPosition_Enum.Buy.ToString)
-            NewDic.Add(2, General.NewPosition_Enum.Sell.ToString)
+            NewDic.Add(General.NewPosition_Enum.Buy, General.NewPosition_Enum.Buy.ToString)
+            NewDic.Add(General.NewPosition_Enum.Sell, General.NewPosition_Enum.Sell.ToString)
 
             DropDownTrxTypeDetail.DisplayMember = "Value"
             DropDownTrxTypeDetail.ValueMember = "Key"
