@@ -212,13 +212,13 @@ Public Class frmChattingScreen
             acceptPendingPositionModel = New AcceptPendingPositionModel
             acceptPendingPositionModel.AcceptPositionForms = New DisposableList(Of AcceptPendingPositionForm)()
 
-            Dim cspw As New List(Of GridViewRowInfo)
+            Dim checkedRows As New List(Of GridViewRowInfo)
             ' Ticked rows take priority. The current row is used only when none are ticked.
             ' CBool(Nothing) is False, so cells that were never ticked count as unticked.
-            cspw = dgrdItems.Rows.Where(Function(T) CBool(T.Cells(frmPendingPositionsColumns.Selected).Value) = True).ToList
+            checkedRows = dgrdItems.Rows.Where(Function(T) CBool(T.Cells(frmPendingPositionsColumns.Selected).Value) = True).ToList
             Dim chattingInfo As PendingPositionItem
-            If cspw.Count > 0 Then
-                For Each i In cspw
+            If checkedRows.Count > 0 Then
+                For Each i In checkedRows
                     Dim requestedPrice As Decimal? = Nothing
                     If isAccept Then
                         ' The lookup uses the same type and Id that are sent below as Type and

@@ -300,38 +300,38 @@ Public Class frmLiquidationCockpit
 
     Public Sub FillParams()
         DropDownParams.DataSource = Nothing
-        Dim [lib] As New Dictionary(Of String, String)
+        Dim items As New Dictionary(Of String, String)
         ' The enum value is converted to a string key. With ValueMember "Key", SelectedValue is
         ' that string, e.g. the enum number as text.
-        [lib].Add(LiquidationRuleParam_Enum.Equity, GetEnumDescription(LiquidationRuleParam_Enum.Equity, True))
-        [lib].Add(LiquidationRuleParam_Enum.MarginLevel, GetEnumDescription(LiquidationRuleParam_Enum.MarginLevel, True))
-        [lib].Add(LiquidationRuleParam_Enum.Total_Pnl, GetEnumDescription(LiquidationRuleParam_Enum.Total_Pnl, True))
+        items.Add(LiquidationRuleParam_Enum.Equity, GetEnumDescription(LiquidationRuleParam_Enum.Equity, True))
+        items.Add(LiquidationRuleParam_Enum.MarginLevel, GetEnumDescription(LiquidationRuleParam_Enum.MarginLevel, True))
+        items.Add(LiquidationRuleParam_Enum.Total_Pnl, GetEnumDescription(LiquidationRuleParam_Enum.Total_Pnl, True))
         DropDownParams.DisplayMember = "Value"
         DropDownParams.ValueMember = "Key"
-        DropDownParams.DataSource = New BindingSource([lib], Nothing)
-        [lib] = Nothing
+        DropDownParams.DataSource = New BindingSource(items, Nothing)
+        items = Nothing
     End Sub
 
     Public Sub FillOperations()
         DropDownOperations.DataSource = Nothing
-        Dim [lib] As New Dictionary(Of String, String)
-        [lib].Add(LiquidationRuleOperation_Enum.MoreThan, GetEnumDescription(LiquidationRuleOperation_Enum.MoreThan, True))
-        [lib].Add(LiquidationRuleOperation_Enum.LessThan, GetEnumDescription(LiquidationRuleOperation_Enum.LessThan, True))
+        Dim items As New Dictionary(Of String, String)
+        items.Add(LiquidationRuleOperation_Enum.MoreThan, GetEnumDescription(LiquidationRuleOperation_Enum.MoreThan, True))
+        items.Add(LiquidationRuleOperation_Enum.LessThan, GetEnumDescription(LiquidationRuleOperation_Enum.LessThan, True))
         DropDownOperations.DisplayMember = "Value"
         DropDownOperations.ValueMember = "Key"
-        DropDownOperations.DataSource = New BindingSource([lib], Nothing)
-        [lib] = Nothing
+        DropDownOperations.DataSource = New BindingSource(items, Nothing)
+        items = Nothing
     End Sub
 
     Public Sub FillDirections()
         DropDownDirection.DataSource = Nothing
-        Dim [lib] As New Dictionary(Of String, String)
-        [lib].Add(CoveringDirection_Enum.Same, CoveringDirection_Enum.Same.ToString)
-        [lib].Add(CoveringDirection_Enum.Opposite, CoveringDirection_Enum.Opposite.ToString)
+        Dim items As New Dictionary(Of String, String)
+        items.Add(CoveringDirection_Enum.Same, CoveringDirection_Enum.Same.ToString)
+        items.Add(CoveringDirection_Enum.Opposite, CoveringDirection_Enum.Opposite.ToString)
         DropDownDirection.DisplayMember = "Value"
         DropDownDirection.ValueMember = "Key"
-        DropDownDirection.DataSource = New BindingSource([lib], Nothing)
-        [lib] = Nothing
+        DropDownDirection.DataSource = New BindingSource(items, Nothing)
+        items = Nothing
     End Sub
 
     ''' <summary>

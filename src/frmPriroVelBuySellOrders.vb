@@ -209,14 +209,14 @@ Public Class frmPriroVelBuySellOrders
     Public Sub ConfiigureTradingChanges()
         If Not (DropDownCurrencies.Items.Count > 0 And DropDownCurrencies.SelectedValue IsNot Nothing) Then Exit Sub
 
-        Dim chd As Currency = Nothing
-        If symbolsDic.ContainsKey(DropDownCurrencies.SelectedValue) Then chd = symbolsDic.Item(DropDownCurrencies.SelectedValue)
-        If chd Is Nothing Then Exit Sub
+        Dim currency As Currency = Nothing
+        If symbolsDic.ContainsKey(DropDownCurrencies.SelectedValue) Then currency = symbolsDic.Item(DropDownCurrencies.SelectedValue)
+        If currency Is Nothing Then Exit Sub
         ' Any open position in this currency, on either side, keeps the stop types available.
-        Dim isBuyAvailable = vSelectedUser.OpenPositionsDic.Values.Where(Function(position) position.PosCurrencyId = chd.CurrencyId And position.PosType = NewPosition_Enum.Buy).ToDictionary(Function(x) x.PosId)
-        Dim isSellAvailable = vSelectedUser.OpenPositionsDic.Values.Where(Function(position) position.PosCurrencyId = chd.CurrencyId And position.PosType = NewPosition_Enum.Sell).ToDictionary(Function(x) x.PosId)
+        Dim isBuyAvailable = vSelectedUser.OpenPositionsDic.Values.Where(Function(position) position.PosCurrencyId = currency.CurrencyId And position.PosType = NewPosition_Enum.Buy).ToDictionary(Function(x) x.PosId)
+        Dim isSellAvailable = vSelectedUser.OpenPositionsDic.Values.Where(Function(position) position.PosCurrencyId = currency.CurrencyId And position.PosType = NewPosition_Enum.Sell).ToDictionary(Function(x) x.PosId)
         ShowHideBuyStopSellStop(isBuyAvailable.Count > 0 Or isSellAvailable.Count > 0)
-        chd = Nothing
+        currency = Nothing
     End Sub
 
     Private Sub ShowHideBuyStopSellStop(hasPositions As Boolean)

@@ -138,8 +138,8 @@ Public Class frmProfile
         Dim changeSecondPassword = optSecondPassword.IsChecked
         Dim changeInvestorPassword = optInvestorPassword.IsChecked
 
-        Dim ursm As New UpdateUserProfileModel
-        With ursm
+        Dim updateProfileModel As New UpdateUserProfileModel
+        With updateProfileModel
             ' A field equal to the value passed to ShowForm is sent as Nothing, so the request
             ' carries only the edited fields.
             .Address = IIf(txtAddress.Text = vAddress, Nothing, txtAddress.Text)
@@ -165,11 +165,11 @@ Public Class frmProfile
             .ConfirmInvestorPassword = IIf(Not changeInvestorPassword OrElse confirmPassword = "", Nothing, confirmPassword)
         End With
 
-        mServer.RequestUpdateProfile(ursm, Me)
+        mServer.RequestUpdateProfile(updateProfileModel, Me)
 
         ' The model is disposed as soon as RequestUpdateProfile returns, so that call must not
         ' hold on to it.
-        ursm.Dispose()
+        updateProfileModel.Dispose()
 
         ' Submit stays disabled until FreezeUnFreezeControls(False) is called or a text change
         ' runs ValidateData again.

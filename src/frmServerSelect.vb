@@ -45,7 +45,7 @@ Public Class frmServerSelect
                 ' The Catch logs that and leaves the grid as it was.
                 gotBrokers = (From broker In brokersDictionary.Values
                     Where broker.CompanyName.ToLower.Contains(txtSearch.Text.ToLower) _
-                          Or broker.Keywords.Any(Function(ur) ur.ToLower.Contains(txtSearch.Text.ToLower))).ToDictionary(Function(x) x.CompanyName)
+                          Or broker.Keywords.Any(Function(keyword) keyword.ToLower.Contains(txtSearch.Text.ToLower))).ToDictionary(Function(x) x.CompanyName)
             End If
 
 
