@@ -16,7 +16,7 @@ Partial Module mGeneral
 
         NewsDic = New Dictionary(Of String, News)
         usersDictionary = New Dictionary(Of Long, User)
-        liveUsersDictionaryyy = New Dictionary(Of String, LiveUser)
+        liveUsersDictionary = New Dictionary(Of String, LiveUser)
         dealerGenericPoliciesDicc = New Dictionary(Of Long, DealerGenericPolicy)
         dealerCurrenciesPoliciesDicc = New Dictionary(Of Long, DealerCurrenciesPolicy)
         clientGenericPoliciesDicc = New Dictionary(Of Long, ClientGenericPolicy)
@@ -393,7 +393,7 @@ Partial Module mGeneral
         IsFinalizing = True
         NewsDic = Nothing
         usersDictionary = Nothing
-        liveUsersDictionaryyy = Nothing
+        liveUsersDictionary = Nothing
         dealerGenericPoliciesDicc = Nothing
         dealerCurrenciesPoliciesDicc = Nothing
         clientGenericPoliciesDicc = Nothing

@@ -452,13 +452,13 @@ Partial Module mGeneral
 #Region "LiveUser"
 
     ''' <summary>
-    ''' This rebinds the live users grid from liveUsersDictionaryyy through the monitored-users
+    ''' This rebinds the live users grid from liveUsersDictionary through the monitored-users
     ''' filter.
     ''' </summary>
     Public Sub BindLiveUsersGridView()
         If finalizingSystem Then Exit Sub
 
-        If liveUsersDictionaryyy.Count = 0 Then
+        If liveUsersDictionary.Count = 0 Then
             LiveUsersBindingSource.DataSource = Nothing
         Else
             ' Both branches replace this new dictionary, so it is never used.
@@ -468,11 +468,11 @@ Partial Module mGeneral
             ' with monitoredClientsLiveUsersId = 12 and monitoredDealersLiveUsersId = 0, the grid
             ' shows client-office users under 12 plus every dealer or department user.
             If monitoredClientsLiveUsersId = 0 And monitoredDealersLiveUsersId = 0 Then
-                liveUsersDic = liveUsersDictionaryyy
+                liveUsersDic = liveUsersDictionary
             Else
                 ' The ToDictionary keys cannot collide, because the source is already keyed by
                 ' RedisKey.
-                liveUsersDic = liveUsersDictionaryyy.Values.Where(Function(user) (IsClientOffice(user.UserType) And (monitoredClientsLiveUsersId = 0 OrElse UserIsChild(user.UserId, monitoredClientsLiveUsersId))) OrElse (IsDealerDepartment(user.UserType) And (monitoredDealersLiveUsersId = 0 OrElse UserIsChild(user.UserId, monitoredDealersLiveUsersId)))).ToDictionary(Function(x) x.RedisKey)
+                liveUsersDic = liveUsersDictionary.Values.Where(Function(user) (IsClientOffice(user.UserType) And (monitoredClientsLiveUsersId = 0 OrElse UserIsChild(user.UserId, monitoredClientsLiveUsersId))) OrElse (IsDealerDepartment(user.UserType) And (monitoredDealersLiveUsersId = 0 OrElse UserIsChild(user.UserId, monitoredDealersLiveUsersId)))).ToDictionary(Function(x) x.RedisKey)
             End If
 
             If liveUsersDic.Count = 0 Then
@@ -497,8 +497,8 @@ Partial Module mGeneral
     Public Sub AddLiveUserToDictionary(LiveUser As LiveUser, callerForm As Form)
         If finalizingSystem Then Exit Sub
 
-        If Not liveUsersDictionaryyy.ContainsKey(LiveUser.RedisKey) Then
-            liveUsersDictionaryyy.Add(LiveUser.RedisKey, LiveUser)
+        If Not liveUsersDictionary.ContainsKey(LiveUser.RedisKey) Then
+            liveUsersDictionary.Add(LiveUser.RedisKey, LiveUser)
 
             If usersDictionary.ContainsKey(LiveUser.UserId) Then
                 ' This filter must stay the same as the one in BindLiveUsersGridView and
@@ -516,7 +516,7 @@ Partial Module mGeneral
             ' The first session rebinds because an empty dictionary left the DataSource at
             ' Nothing. The binding source can also be empty when every earlier session was
             ' filtered out, which is why the second check below also rebinds.
-            If liveUsersDictionaryyy.Count = 1 Then
+            If liveUsersDictionary.Count = 1 Then
                 BindLiveUsersGridView()
             Else
 
@@ -549,11 +549,11 @@ Partial Module mGeneral
         Try
             If loggedUserTypeID = General.UsersTypes_Enum.Dealer OrElse loggedUserTypeID = General.UsersTypes_Enum.Department Then
                 If SessionMonitorCockpitManager.SameIPAlert Then
-                    ' The new session is already in liveUsersDictionaryyy, so it is counted.
+                    ' The new session is already in liveUsersDictionary, so it is counted.
                     ' Sessions are grouped by UserId, so several sessions of one user count once.
                     ' For example, sessions of users 7, 7 and 9 on one IP give 2 and raise the
                     ' alert; users 7 and 7 alone give 1 and raise nothing.
-                    Dim sameIPsCount = liveUsersDictionaryyy.Values.Where(Function(x) x.IpAddress = liveUser.IpAddress).GroupBy(Function(x) x.UserId).Count
+                    Dim sameIPsCount = liveUsersDictionary.Values.Where(Function(x) x.IpAddress = liveUser.IpAddress).GroupBy(Function(x) x.UserId).Count
                     If sameIPsCount > 1 Then
                         Dim sameIPmessage = String.Format("{0} {1} {2} {3} {4}", sameIPsCount, My.Resources.GeneralStrings.LiveUsers, My.Resources.GeneralStrings.AreUsing, My.Resources.GeneralStrings.IP, liveUser.IpAddress)
                         ShowPopupMessage(sameIPmessage, My.Resources.GeneralStrings.SessionMonitorCockpit, True)
@@ -613,25 +613,25 @@ Partial Module mGeneral
     Public Sub DeleteLiveUserFromDictionary(liveUser As LiveUser)
         If finalizingSystem Then Exit Sub
 
-        If liveUsersDictionaryyy.ContainsKey(liveUser.RedisKey) Then
+        If liveUsersDictionary.ContainsKey(liveUser.RedisKey) Then
             ' The binding source holds the stored instance, so it is looked up by key rather than
             ' using the argument. Sessions hidden by the monitor filter are not in the binding
             ' source and are skipped here.
-            If LiveUsersBindingSource.Contains(liveUsersDictionaryyy(liveUser.RedisKey)) Then
-                LiveUsersBindingSource.Remove(liveUsersDictionaryyy(liveUser.RedisKey))
+            If LiveUsersBindingSource.Contains(liveUsersDictionary(liveUser.RedisKey)) Then
+                LiveUsersBindingSource.Remove(liveUsersDictionary(liveUser.RedisKey))
                 ' Emptying the list sets the DataSource to Nothing, so the next
                 ' AddLiveUserToDictionary rebinds.
                 If LiveUsersBindingSource.Count = 0 Then LiveUsersBindingSource.DataSource = Nothing
 
                 SetLiveUsersText()
             End If
-            liveUsersDictionaryyy.Remove(liveUser.RedisKey)
+            liveUsersDictionary.Remove(liveUser.RedisKey)
 
             If usersDictionary.ContainsKey(liveUser.UserId) Then
                 ' Connected is cleared only after this key is removed and no other session of the
                 ' same UserId is left. For example, user 7 with two sessions who closes one stays
                 ' Connected.
-                If liveUsersDictionaryyy.Values.Where(Function(user) user.UserId = liveUser.UserId).ToDictionary(Function(x) x.RedisKey).Count = 0 Then usersDictionary(liveUser.UserId).Connected = False
+                If liveUsersDictionary.Values.Where(Function(user) user.UserId = liveUser.UserId).ToDictionary(Function(x) x.RedisKey).Count = 0 Then usersDictionary(liveUser.UserId).Connected = False
 
                 If (IsClientOffice(liveUser.UserType) And (monitoredClientsLiveUsersId = 0 OrElse UserIsChild(liveUser.UserId, monitoredClientsLiveUsersId))) OrElse (IsDealerDepartment(liveUser.UserType) And (monitoredDealersLiveUsersId = 0 OrElse UserIsChild(liveUser.UserId, monitoredDealersLiveUsersId))) Then
                     If systemSettings.showAlertWhenUserLand Then
@@ -642,7 +642,7 @@ Partial Module mGeneral
 
             ' The source is cleared when no sessions remain, even if the removed one was never in
             ' the grid.
-            If liveUsersDictionaryyy.Count = 0 Then LiveUsersBindingSource.DataSource = Nothing
+            If liveUsersDictionary.Count = 0 Then LiveUsersBindingSource.DataSource = Nothing
         End If
 
     End Sub

@@ -417,7 +417,7 @@ Partial Module mGeneral
     ''' New, such as brokersDictionary and credentialsDic, are never Nothing from the start.
     ''' </summary>
     Public usersDictionary As System.Collections.Generic.Dictionary(Of Long, User)
-    Public liveUsersDictionaryyy As System.Collections.Generic.Dictionary(Of String, LiveUser)
+    Public liveUsersDictionary As System.Collections.Generic.Dictionary(Of String, LiveUser)
     Public brokersDictionary As New Dictionary(Of String, Broker)
     Public dealerGenericPoliciesDicc As System.Collections.Generic.Dictionary(Of Long, DealerGenericPolicy)
     Public dealerCurrenciesPoliciesDicc As System.Collections.Generic.Dictionary(Of Long, DealerCurrenciesPolicy)

@@ -201,13 +201,13 @@ Partial Module mReflections
         userRow = _LannoVia.ExctractReflection(Of Row(Of LiveUser))(message)
         ' Sessions are keyed by RedisKey, so several sessions of one user are kept apart. A known
         ' key is updated in place instead of being added again.
-        If Not liveUsersDictionaryyy.ContainsKey(userRow.Data.RedisKey) Then
+        If Not liveUsersDictionary.ContainsKey(userRow.Data.RedisKey) Then
             AddLiveUserToDictionary(userRow.Data, callerForm)
         Else
-            liveUsersDictionaryyy(userRow.Data.RedisKey).UserId = userRow.Data.UserId
-            liveUsersDictionaryyy(userRow.Data.RedisKey).IpAddress = userRow.Data.IpAddress
-            liveUsersDictionaryyy(userRow.Data.RedisKey).LoginTime = userRow.Data.LoginTime
-            liveUsersDictionaryyy(userRow.Data.RedisKey).DeviceType = userRow.Data.DeviceType
+            liveUsersDictionary(userRow.Data.RedisKey).UserId = userRow.Data.UserId
+            liveUsersDictionary(userRow.Data.RedisKey).IpAddress = userRow.Data.IpAddress
+            liveUsersDictionary(userRow.Data.RedisKey).LoginTime = userRow.Data.LoginTime
+            liveUsersDictionary(userRow.Data.RedisKey).DeviceType = userRow.Data.DeviceType
         End If
         userRow.Dispose()
     End Sub
@@ -220,7 +220,7 @@ Partial Module mReflections
         Dim userRow As Row(Of UserLogoutRef)
         userRow = _LannoVia.ExctractReflection(Of Row(Of UserLogoutRef))(message)
         ' An unknown session key is ignored.
-        If liveUsersDictionaryyy.ContainsKey(userRow.Data.RedisKey) Then DeleteLiveUserFromDictionary(liveUsersDictionaryyy(userRow.Data.RedisKey))
+        If liveUsersDictionary.ContainsKey(userRow.Data.RedisKey) Then DeleteLiveUserFromDictionary(liveUsersDictionary(userRow.Data.RedisKey))
         userRow.Dispose()
     End Sub
 
@@ -255,10 +255,10 @@ Partial Module mReflections
         End If
 
         'Delete children and self
-        Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
+        Dim disconnectedUsers = liveUsersDictionary.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
 
         ' The matching sessions are first copied into their own dictionary, so deleting from
-        ' liveUsersDictionaryyy does not change the collection being looped over.
+        ' liveUsersDictionary does not change the collection being looped over.
         For Each DICUSER As LiveUser In disconnectedUsers.Values
             DeleteLiveUserFromDictionary(DICUSER)
         Next
@@ -292,7 +292,7 @@ Partial Module mReflections
 
         ' Same removal as for dealers, but it matches sessions under the client tree of the
         ' affected user.
-        Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
+        Dim disconnectedUsers = liveUsersDictionary.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
 
         For Each DICUSER As LiveUser In disconnectedUsers.Values
             DeleteLiveUserFromDictionary(DICUSER)
@@ -352,7 +352,7 @@ Partial Module mReflections
                 End If
 
                 'Remove users of this dealer tree
-                Dim disconnectedUsers = liveUsersDictionaryyy.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
+                Dim disconnectedUsers = liveUsersDictionary.Values.Where(Function(x) UserIsChild(x.UserId, affectedUserId)).ToDictionary(Function(x) x.RedisKey)
                 For Each DICUSER As LiveUser In disconnectedUsers.Values
                     DeleteLiveUserFromDictionary(DICUSER)
                 Next

@@ -72,7 +72,7 @@ Partial Module mServer
                                                         ' Keyed by RedisKey, so a duplicate key throws.
                                                         ' CDate also throws if LoginTime cannot be converted
                                                         ' to a date.
-                                                        liveUsersDictionaryyy = Result.Data.Select(Function(x) New LiveUser With {.IpAddress = x.IpAddress, .LoginTime = CDate(x.LoginTime), .DeviceType = x.DeviceType, .RedisKey = x.RedisKey, .UserId = x.UserId}).ToDictionary(Function(x) x.RedisKey)
+                                                        liveUsersDictionary = Result.Data.Select(Function(x) New LiveUser With {.IpAddress = x.IpAddress, .LoginTime = CDate(x.LoginTime), .DeviceType = x.DeviceType, .RedisKey = x.RedisKey, .UserId = x.UserId}).ToDictionary(Function(x) x.RedisKey)
                                                     End If
                                                     ' This rebinds even when Data is Nothing, so the
                                                     ' grid shows the previously loaded list.
