@@ -24,12 +24,12 @@ Partial Module mGeneral
     Public Async Sub CloseAllByHedgeForSelectedUsers(ByVal BuyPositions As Dictionary(Of String, OpenPositionClone), ByVal SellPositions As Dictionary(Of String, OpenPositionClone), ByVal comment As String, CallerForm As frmMarketTrading)
 
         'Create the operation delegate async (merge)
-        Dim tc = Await CloseAllByHedge(BuyPositions, SellPositions, comment, CallerForm, Nothing)
+        Dim hedgeResult = Await CloseAllByHedge(BuyPositions, SellPositions, comment, CallerForm, Nothing)
 
         ' Without a caller form the close still runs and only the notification is skipped.
         If CallerForm IsNot Nothing Then
             CallerForm.InvokeIfRequired(Sub()
-                                            If tc <> "" Then SetNote(CallerForm.lblCloseNote, tc, False) : CallerForm.FreezeUnFreezeExitMarketControls(False)
+                                            If hedgeResult <> "" Then SetNote(CallerForm.lblCloseNote, hedgeResult, False) : CallerForm.FreezeUnFreezeExitMarketControls(False)
                                         End Sub)
         End If
 

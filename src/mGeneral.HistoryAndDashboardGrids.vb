@@ -152,80 +152,80 @@ Partial Module mGeneral
 
             Select Case mode
                 Case General.HistoryMode_Enum.Classic
-                    For Each oo As History In vSelectedUser.HistoryDic.Values
+                    For Each historyItem As History In vSelectedUser.HistoryDic.Values
                         ' And binds tighter than Or, so each line pairs one history type with its
                         ' filter menu check. A row is shown only if the menu item for its type is
                         ' checked.
-                        If oo.HistoryType = General.History_Enum.Open And frmHistory.RadMenuItemOpenType.IsChecked Or
-                        oo.HistoryType = General.History_Enum.Close And frmHistory.RadMenuItemCloseType.IsChecked Or
-                        oo.HistoryType = General.History_Enum.Entry And frmHistory.RadMenuItemEntryType.IsChecked Or
-                        oo.HistoryType = General.History_Enum.SLTP And frmHistory.RadMenuItemSLTPType.IsChecked Or
-                        oo.HistoryType = General.History_Enum.Money And frmHistory.RadMenuItemMoneyType.IsChecked Then
+                        If historyItem.HistoryType = General.History_Enum.Open And frmHistory.RadMenuItemOpenType.IsChecked Or
+                        historyItem.HistoryType = General.History_Enum.Close And frmHistory.RadMenuItemCloseType.IsChecked Or
+                        historyItem.HistoryType = General.History_Enum.Entry And frmHistory.RadMenuItemEntryType.IsChecked Or
+                        historyItem.HistoryType = General.History_Enum.SLTP And frmHistory.RadMenuItemSLTPType.IsChecked Or
+                        historyItem.HistoryType = General.History_Enum.Money And frmHistory.RadMenuItemMoneyType.IsChecked Then
 
                             ' Dictionary.Add throws ArgumentException on a duplicate key. Rows are
                             ' keyed by both id and type, so the same id under two types gives two
                             ' rows.
-                            tRows.Add(GetHistoryKey(oo.id, oo.HistoryType), oo)
+                            tRows.Add(GetHistoryKey(historyItem.id, historyItem.HistoryType), historyItem)
                         End If
 
                     Next
                 Case General.HistoryMode_Enum.Simple
-                    For Each oo As History In vSelectedUser.HistoryDic.Values
-                        If oo.HistoryType = General.History_Enum.Open And frmHistory.RadMenuItemOpenType.IsChecked Or
-                        oo.HistoryType = General.History_Enum.Close And frmHistory.RadMenuItemCloseType.IsChecked Or
-                        oo.HistoryType = General.History_Enum.Entry And frmHistory.RadMenuItemEntryType.IsChecked Or
-                        oo.HistoryType = General.History_Enum.SLTP And frmHistory.RadMenuItemSLTPType.IsChecked Or
-                        oo.HistoryType = General.History_Enum.Money And frmHistory.RadMenuItemMoneyType.IsChecked Then
+                    For Each historyItem As History In vSelectedUser.HistoryDic.Values
+                        If historyItem.HistoryType = General.History_Enum.Open And frmHistory.RadMenuItemOpenType.IsChecked Or
+                        historyItem.HistoryType = General.History_Enum.Close And frmHistory.RadMenuItemCloseType.IsChecked Or
+                        historyItem.HistoryType = General.History_Enum.Entry And frmHistory.RadMenuItemEntryType.IsChecked Or
+                        historyItem.HistoryType = General.History_Enum.SLTP And frmHistory.RadMenuItemSLTPType.IsChecked Or
+                        historyItem.HistoryType = General.History_Enum.Money And frmHistory.RadMenuItemMoneyType.IsChecked Then
 
                             ' This writes the simple-mode fields onto the shared History object.
                             ' The Buy and Sell price columns set above read these fields.
-                            oo.SetSimpleModeFields()
+                            historyItem.SetSimpleModeFields()
 
-                            tRows.Add(GetHistoryKey(oo.id, oo.HistoryType), oo)
+                            tRows.Add(GetHistoryKey(historyItem.id, historyItem.HistoryType), historyItem)
                         End If
 
                     Next
                 Case General.HistoryMode_Enum.Positions
-                    For Each oo As History In vSelectedUser.HistoryDic.Values
-                        If oo.HistoryType = General.History_Enum.Money Then
+                    For Each historyItem As History In vSelectedUser.HistoryDic.Values
+                        If historyItem.HistoryType = General.History_Enum.Money Then
 
                             ' Positions mode remaps CloseProfit, Commission, ClosePrice and the
                             ' dates to PositionMode* fields, which are filled here.
-                            oo.SetPositionsModeFields()
+                            historyItem.SetPositionsModeFields()
 
-                            tRows.Add(GetHistoryKey(oo.id, oo.HistoryType), oo)
-                        ElseIf oo.HistoryType = General.History_Enum.Open AndAlso oo.Amount = oo.CloseAmount Then
+                            tRows.Add(GetHistoryKey(historyItem.id, historyItem.HistoryType), historyItem)
+                        ElseIf historyItem.HistoryType = General.History_Enum.Open AndAlso historyItem.Amount = historyItem.CloseAmount Then
 
-                            oo.SetPositionsModeFields()
+                            historyItem.SetPositionsModeFields()
 
-                            tRows.Add(GetHistoryKey(oo.id, oo.HistoryType), oo)
+                            tRows.Add(GetHistoryKey(historyItem.id, historyItem.HistoryType), historyItem)
                         End If
                     Next
                 Case General.HistoryMode_Enum.Deals
-                    For Each oo As History In vSelectedUser.HistoryDic.Values
-                        If oo.HistoryType = General.History_Enum.Money Or
-                        oo.HistoryType = General.History_Enum.Open Or
-                        oo.HistoryType = General.History_Enum.Close Then
+                    For Each historyItem As History In vSelectedUser.HistoryDic.Values
+                        If historyItem.HistoryType = General.History_Enum.Money Or
+                        historyItem.HistoryType = General.History_Enum.Open Or
+                        historyItem.HistoryType = General.History_Enum.Close Then
 
-                            tRows.Add(GetHistoryKey(oo.id, oo.HistoryType), oo)
+                            tRows.Add(GetHistoryKey(historyItem.id, historyItem.HistoryType), historyItem)
                         End If
 
                     Next
                 Case General.HistoryMode_Enum.Orders
-                    For Each oo As History In vSelectedUser.HistoryDic.Values
-                        ' VB Or does not short-circuit, so oo.Comment.ToLower runs for every row,
+                    For Each historyItem As History In vSelectedUser.HistoryDic.Values
+                        ' VB Or does not short-circuit, so historyItem.Comment.ToLower runs for every row,
                         ' Open and Close included; in Orders mode every history row must have a
                         ' non-Nothing Comment. Entry and SLTP rows are kept only if the comment
                         ' contains "canceled" or "filled", case-insensitively.
-                        If oo.HistoryType = General.History_Enum.Open Or oo.HistoryType = General.History_Enum.Close Or
-                            oo.HistoryType = General.History_Enum.Entry And (oo.Comment.ToLower.Contains("canceled") Or oo.Comment.ToLower.Contains("filled")) Or
-                            oo.HistoryType = General.History_Enum.SLTP And (oo.Comment.ToLower.Contains("canceled") Or oo.Comment.ToLower.Contains("filled")) Then
+                        If historyItem.HistoryType = General.History_Enum.Open Or historyItem.HistoryType = General.History_Enum.Close Or
+                            historyItem.HistoryType = General.History_Enum.Entry And (historyItem.Comment.ToLower.Contains("canceled") Or historyItem.Comment.ToLower.Contains("filled")) Or
+                            historyItem.HistoryType = General.History_Enum.SLTP And (historyItem.Comment.ToLower.Contains("canceled") Or historyItem.Comment.ToLower.Contains("filled")) Then
 
                             ' This fills OrdersModeAmount and OrdersModeDateTime, which the Orders
                             ' branch above binds.
-                            oo.SetOrdersModeFields()
+                            historyItem.SetOrdersModeFields()
 
-                            tRows.Add(GetHistoryKey(oo.id, oo.HistoryType), oo)
+                            tRows.Add(GetHistoryKey(historyItem.id, historyItem.HistoryType), historyItem)
                         End If
                     Next
             End Select
