@@ -190,9 +190,9 @@ Partial Module mGeneral
                             Dim currencyId As Long = -1
                             If columnsIndex.ContainsKey(DealerCurrenciesPoliciesColumns.cSymbolName) Then currencyId = GetCurrencyID(currentRowLine(columnsIndex(DealerCurrenciesPoliciesColumns.cSymbolName)))
                             If currencyId <> -1 AndAlso frmDealersPolicies.CurrentDic.ContainsKey(currencyId) Then
-                                Dim currentClientPolicy As DealerCurrenciesPolicyDetails = frmDealersPolicies.CurrentDic(currencyId)
+                                Dim currentDealerPolicy As DealerCurrenciesPolicyDetails = frmDealersPolicies.CurrentDic(currencyId)
 
-                                If columnsIndex.ContainsKey(DealerCurrenciesPoliciesColumns.cVisible) Then currentClientPolicy.Visible = CBool(currentRowLine(columnsIndex(DealerCurrenciesPoliciesColumns.cVisible)))
+                                If columnsIndex.ContainsKey(DealerCurrenciesPoliciesColumns.cVisible) Then currentDealerPolicy.Visible = CBool(currentRowLine(columnsIndex(DealerCurrenciesPoliciesColumns.cVisible)))
                             End If
                         End While
 

@@ -192,35 +192,35 @@ Partial Module mGeneral
 
         StatementFSHTML = ""
 
-        Dim strBalance As Decimal
-        Dim strCredit As Decimal
-        Dim strEquity As Decimal
-        Dim strCurrentPl As Decimal
+        Dim balance As Decimal
+        Dim credit As Decimal
+        Dim equity As Decimal
+        Dim currentPl As Decimal
 
-        Dim strUsedMargin As Decimal
-        Dim strFreeMargin As Decimal
-        Dim strMarginLevel As Decimal
+        Dim usedMargin As Decimal
+        Dim freeMargin As Decimal
+        Dim marginLevel As Decimal
 
         If historyData IsNot Nothing Then
-            strBalance = convertToUserBaseCurrency(historyData.Balance, -1)
-            strCredit = convertToUserBaseCurrency(historyData.Credit, -1)
-            strEquity = convertToUserBaseCurrency(historyData.Equity, -1)
+            balance = convertToUserBaseCurrency(historyData.Balance, -1)
+            credit = convertToUserBaseCurrency(historyData.Credit, -1)
+            equity = convertToUserBaseCurrency(historyData.Equity, -1)
 
-            strCurrentPl = convertToUserBaseCurrency(historyData.CurrentPL, -1)
-            strUsedMargin = convertToUserBaseCurrency(historyData.UsedMargin, -1)
-            strFreeMargin = convertToUserBaseCurrency(historyData.FreeMargin, -1)
+            currentPl = convertToUserBaseCurrency(historyData.CurrentPL, -1)
+            usedMargin = convertToUserBaseCurrency(historyData.UsedMargin, -1)
+            freeMargin = convertToUserBaseCurrency(historyData.FreeMargin, -1)
             ' Margin level is a percentage, so it is taken as is rather than converted. It is
             ' shown with two decimals and a "%" suffix.
-            strMarginLevel = historyData.MarginLevel
+            marginLevel = historyData.MarginLevel
         ElseIf fsData IsNot Nothing Then
-            strBalance = convertToUserBaseCurrency(fsData.Balance, -1)
-            strCredit = convertToUserBaseCurrency(fsData.Credit, -1)
-            strEquity = convertToUserBaseCurrency(fsData.Equity, -1)
+            balance = convertToUserBaseCurrency(fsData.Balance, -1)
+            credit = convertToUserBaseCurrency(fsData.Credit, -1)
+            equity = convertToUserBaseCurrency(fsData.Equity, -1)
 
-            strCurrentPl = convertToUserBaseCurrency(fsData.CurrentPl, -1)
-            strUsedMargin = convertToUserBaseCurrency(fsData.UsedMargin, -1)
-            strFreeMargin = convertToUserBaseCurrency(fsData.FreeMargin, -1)
-            strMarginLevel = fsData.MarginLevel
+            currentPl = convertToUserBaseCurrency(fsData.CurrentPl, -1)
+            usedMargin = convertToUserBaseCurrency(fsData.UsedMargin, -1)
+            freeMargin = convertToUserBaseCurrency(fsData.FreeMargin, -1)
+            marginLevel = fsData.MarginLevel
         End If
 
         ' With CommissionAsPremium the labels switch to the Trust/Value wording; the figures are
@@ -229,31 +229,31 @@ Partial Module mGeneral
                             <div><table class="" table table-hover table table-striped"">
                             <tr>
                             <td><strong>" & My.Resources.GeneralStrings.Balance & "</strong></td>
-                            <td><strong>" & FormatMoneyString(strBalance) & "</strong></td>
+                            <td><strong>" & FormatMoneyString(balance) & "</strong></td>
                             <td><strong>" & IIf(CommissionAsPremium, My.Resources.GeneralStrings.Trust, My.Resources.GeneralStrings.Credit) & "</strong></td>
-                            <td><strong>" & FormatMoneyString(strCredit) & "</strong></td>
+                            <td><strong>" & FormatMoneyString(credit) & "</strong></td>
                             <td>&nbsp;</td>
                             <td>&nbsp;</td>
                             </tr>
                             <tr>
                             <td><strong>" & IIf(CommissionAsPremium, My.Resources.GeneralStrings.Value, My.Resources.GeneralStrings.Equity) & "</strong></td>
-                            <td><strong>" & FormatMoneyString(strEquity) & "</strong></td>
+                            <td><strong>" & FormatMoneyString(equity) & "</strong></td>
                             <td><strong>" & IIf(CommissionAsPremium, My.Resources.GeneralStrings.TotalMarketDifference, My.Resources.GeneralStrings.TotalPnl) & "</strong></td>
-                            <td><strong>" & FormatMoneyString(strCurrentPl) & "</strong></td>
+                            <td><strong>" & FormatMoneyString(currentPl) & "</strong></td>
                             <td>&nbsp;</td>
                             <td>&nbsp;</td>
                             </tr>
                             <tr>
                             <td><strong>" & IIf(CommissionAsPremium, My.Resources.GeneralStrings.UsedValue, My.Resources.GeneralStrings.UsedMargin) & "</strong></td>
-                            <td><strong>" & FormatMoneyString(strUsedMargin) & "</strong></td>
+                            <td><strong>" & FormatMoneyString(usedMargin) & "</strong></td>
                             <td><strong>" & IIf(CommissionAsPremium, My.Resources.GeneralStrings.FreeValue, My.Resources.GeneralStrings.FreeMargin) & "</strong></td>
-                            <td><strong>" & FormatMoneyString(strFreeMargin) & "</strong></td>
+                            <td><strong>" & FormatMoneyString(freeMargin) & "</strong></td>
                             <td>&nbsp;</td>
                             <td>&nbsp;</td>
                             </tr>
                             <tr>
                             <td><strong>" & IIf(CommissionAsPremium, My.Resources.GeneralStrings.ValueLevel, My.Resources.GeneralStrings.MarginLevel) & "</strong></td>
-                            <td><strong>" & FormatCustomDigitsString(strMarginLevel, 2) & "%</strong></td>
+                            <td><strong>" & FormatCustomDigitsString(marginLevel, 2) & "%</strong></td>
                             <td>&nbsp;</td>
                             <td>&nbsp;</td>
                             </tr>

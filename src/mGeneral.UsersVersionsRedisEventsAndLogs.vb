@@ -475,11 +475,11 @@ Partial Module mGeneral
 
 		' Orders for tickets the selected user does not hold, or with no user selected, are ignored.
 		If vSelectedUser IsNot Nothing AndAlso vSelectedUser.OpenPositionsDic.ContainsKey(order.OpenTicketId) Then
-			Dim className As OpenPosition
-			className = vSelectedUser.OpenPositionsDic(order.OpenTicketId)
-            If order.OrderSlString <> "" Or isSLDelete = True Then className.SetSl(order)
-            If order.OrderTpString <> "" Or isTPDelete = True Then className.SetTp(order)
-            className = Nothing
+			Dim openPosition As OpenPosition
+			openPosition = vSelectedUser.OpenPositionsDic(order.OpenTicketId)
+            If order.OrderSlString <> "" Or isSLDelete = True Then openPosition.SetSl(order)
+            If order.OrderTpString <> "" Or isTPDelete = True Then openPosition.SetTp(order)
+            openPosition = Nothing
 		End If
 
 	End Sub
@@ -518,19 +518,19 @@ Partial Module mGeneral
 		Try
 			Dim sPath As String = LayoutsPath & "\"
 			If System.IO.Directory.Exists(sPath) = True Then
-				Dim folder As String
+				Dim filePath As String
 				' Only top-level files are removed; subfolders stay. The first failed delete stops
 				' the rest, including the states folder.
-				For Each folder In Directory.GetFiles(sPath)
-					File.Delete(folder)
+				For Each filePath In Directory.GetFiles(sPath)
+					File.Delete(filePath)
 				Next
 			End If
 
 			sPath = StatesDirectoryPath & "\"
 			If System.IO.Directory.Exists(sPath) = True Then
-				Dim folder As String
-				For Each folder In Directory.GetFiles(sPath)
-					File.Delete(folder)
+				Dim filePath As String
+				For Each filePath In Directory.GetFiles(sPath)
+					File.Delete(filePath)
 				Next
 			End If
 		Catch ex as Exception
