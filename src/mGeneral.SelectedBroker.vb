@@ -10,8 +10,6 @@ Partial Module mGeneral
 
 #Region "Variable Declarations..."
 
-    'Changes for Request #5410. PWS URLs will now be stored at the broker level.
-
     Public WithEvents connection As ConnectionMultiplexer
 
     Public Property SelectedBroker As Broker
