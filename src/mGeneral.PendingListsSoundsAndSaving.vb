@@ -481,7 +481,7 @@ Partial Module mGeneral
             ' Theme 1 gets the dark palette only outside the silver view; every other case falls
             ' through to the light palette. The two palettes swap their Blue/Red and Opposite
             ' colours.
-            If CDbl(systemSettings.vCurrentTheme) = 1 And Not (systemSettings.PriroVelType = General.PriroVelEnum.ArkSilverView) Then
+            If CDbl(systemSettings.vCurrentTheme) = General.Current_Theme_Enum.Dark And Not (systemSettings.PriroVelType = General.PriroVelEnum.ArkSilverView) Then
                 SystemColors.Blue = Color.FromArgb(255, 0, 52, 102)
                 SystemColors.Red = Color.FromArgb(255, 64, 0, 0)
                 SystemColors.LabelsBlue = Color.FromArgb(27, 107, 216)

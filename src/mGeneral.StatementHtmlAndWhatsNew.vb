@@ -440,7 +440,7 @@ Partial Module mGeneral
     Public Function isDarkMode() As Boolean
         ' When systemSettings is Nothing both comparisons yield Nothing, which is returned as
         ' False.
-        Return systemSettings?.vCurrentTheme = 1 OrElse systemSettings?.PriroVelType = PriroVelEnum.ArkSilverView
+        Return systemSettings?.vCurrentTheme = General.Current_Theme_Enum.Dark OrElse systemSettings?.PriroVelType = PriroVelEnum.ArkSilverView
     End Function
 
     Public Sub LoadChartObjects(scriptName As String, isFSCharting As Boolean, callerForm As Form)
