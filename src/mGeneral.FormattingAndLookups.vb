@@ -236,23 +236,21 @@ Partial Module mGeneral
     ''' when nothing matches.
     ''' </summary>
     Public Function GetCurrencyID(SymbolName As String) As Long
-        Dim result As Long = 0
         For Each value As Currency In symbolsDic.Values
             If value.CurrencyName = SymbolName Then
                 Return value.CurrencyId
             End If
         Next
-        Return result
+        Return 0
     End Function
     Public Function GetCurrencyIDCaseInsensitive(SymbolName As String) As Long
-        Dim result As Long = 0
         For Each value As Currency In symbolsDic.Values
             ' ToUpper uses the current culture, so matching can vary with the user's locale.
             If value.CurrencyName.ToUpper = SymbolName.ToUpper Then
                 Return value.CurrencyId
             End If
         Next
-        Return result
+        Return 0
     End Function
     Public Function GetCurrencyByNameCaseInsensitive(SymbolName As String) As Currency
         For Each value As Currency In symbolsDic.Values
