@@ -19,7 +19,7 @@ Partial Public Class AdminService
         Try
             ' The dealer and client lists share the /currency/policy endpoint and differ only by
             ' the policy type segment.
-            Dim uri As String = String.Concat(_url, $"/currency/policy/{Integer.Parse(UsersTypes_Enum.Dealer)}")
+            Dim uri As String = String.Concat(_url, $"/currency/policy/{CInt(UsersTypes_Enum.Dealer)}")
             Dim response = Await RestClient.Get(uri, False, "GetDealerCurrenciesPoliciesAsync")
             Return response.Get(Of MultiRows(Of DealerCurrenciesPolicy))()
         Catch ex As Exception
@@ -32,7 +32,7 @@ Partial Public Class AdminService
 
     Public Async Function GetClientCurrenciesPoliciesAsync() As Task(Of MultiRows(Of ClientCurrenciesPolicy)) Implements IAdminService.GetClientCurrenciesPoliciesAsync
         Try
-            Dim uri As String = String.Concat(_url, $"/currency/policy/{Integer.Parse(UsersTypes_Enum.Client)}")
+            Dim uri As String = String.Concat(_url, $"/currency/policy/{CInt(UsersTypes_Enum.Client)}")
             Dim response = Await RestClient.Get(uri, False, "GetClientCurrenciesPoliciesAsync")
             Return response.Get(Of MultiRows(Of ClientCurrenciesPolicy))()
         Catch ex As Exception
@@ -89,9 +89,9 @@ Partial Public Class AdminService
             If GetType(T) Is GetType(DealerCurrenciesPolicyDetails) Then
                 ' The details path puts the policy id before the policy type, so policyId 42 gives
                 ' /currency/policy/42/{type}. The list path carries only the type.
-                uri = String.Concat(_url, $"/currency/policy/{policyId}/{Integer.Parse(UsersTypes_Enum.Dealer)}")
+                uri = String.Concat(_url, $"/currency/policy/{policyId}/{CInt(UsersTypes_Enum.Dealer)}")
             ElseIf GetType(T) Is GetType(ClientCurrenciesPolicyDetails) Then
-                uri = String.Concat(_url, $"/currency/policy/{policyId}/{Integer.Parse(UsersTypes_Enum.Client)}")
+                uri = String.Concat(_url, $"/currency/policy/{policyId}/{CInt(UsersTypes_Enum.Client)}")
             End If
 
             ' Reached only when T matched neither branch above.

@@ -64,7 +64,7 @@ Partial Public Class AdminService
         Try
             ' Client and dealer policies use the same endpoint and differ only in the role in the
             ' path, so keep this in step with GetDealerGenericPoliciesAsync.
-            Dim path As String = $"{_url}/dealer/policy/{Integer.Parse(General.UsersTypes_Enum.Client)}{GetQueryParameters("withDetail", withDetails)}"
+            Dim path As String = $"{_url}/dealer/policy/{CInt(General.UsersTypes_Enum.Client)}{GetQueryParameters("withDetail", withDetails)}"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetClientGenericPoliciesAsync")
             Return message.Get(Of MultiRows(Of ClientGenericPolicy))()
         Catch ex As Exception
@@ -84,7 +84,7 @@ Partial Public Class AdminService
     End Function
     Async Function GetDealerGenericPoliciesAsync(withDetails As Boolean) As Task(Of MultiRows(Of DealerGenericPolicy)) Implements IAdminService.GetDealerGenericPoliciesAsync
         Try
-            Dim path As String = $"{_url}/dealer/policy/{Integer.Parse(General.UsersTypes_Enum.Dealer)}{GetQueryParameters("withDetail", withDetails)}"
+            Dim path As String = $"{_url}/dealer/policy/{CInt(General.UsersTypes_Enum.Dealer)}{GetQueryParameters("withDetail", withDetails)}"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetDealerGenericPoliciesAsync")
             Return message.Get(Of MultiRows(Of DealerGenericPolicy))()
         Catch ex As Exception
