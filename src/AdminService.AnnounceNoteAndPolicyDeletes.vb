@@ -35,7 +35,7 @@ Partial Public Class AdminService
 
             ' The trailing segment 1 is the only thing that separates this call from the
             ' dealer delete, which sends 3 to the same path. Keep the two values distinct.
-            Dim _response = Await RestClient.Delete(_url & String.Format("/client/generic/policy/{0}/{1}", policyID, Int32.Parse(CStr(1))), Nothing, False, "DeleteClientGenericPolicyAsync")
+            Dim _response = Await RestClient.Delete(_url & String.Format("/client/generic/policy/{0}/{1}", policyID, CInt(General.UsersTypes_Enum.Client)), Nothing, False, "DeleteClientGenericPolicyAsync")
             Return _response.Get(Of Row(Of Dummy))()
 
         Catch ex As Exception
@@ -66,7 +66,7 @@ Partial Public Class AdminService
 
             ' The path is the client generic-policy path. Only the trailing 3, where the
             ' client call sends 1, marks this as a dealer policy.
-            Dim _response = Await RestClient.Delete(_url & String.Format("/client/generic/policy/{0}/{1}", PolicyID, Int32.Parse(CStr(3))), Nothing, False, "DeleteDealerGenericPolicyAsync")
+            Dim _response = Await RestClient.Delete(_url & String.Format("/client/generic/policy/{0}/{1}", PolicyID, CInt(General.UsersTypes_Enum.Dealer)), Nothing, False, "DeleteDealerGenericPolicyAsync")
             Return _response.Get(Of Row(Of Dummy))()
 
         Catch ex As Exception
@@ -104,7 +104,7 @@ Partial Public Class AdminService
         Try
             ' The trailing 3 is the only difference from the client currency-policy delete,
             ' which sends 1 to the same path.
-            Dim _response = Await RestClient.Delete(_url & String.Format("/client/currency/policy/{0}/{1}", policyID, Int32.Parse(CStr(3))), Nothing, False, "DeleteDealerCurrenciesPolicyAsync")
+            Dim _response = Await RestClient.Delete(_url & String.Format("/client/currency/policy/{0}/{1}", policyID, CInt(General.UsersTypes_Enum.Dealer)), Nothing, False, "DeleteDealerCurrenciesPolicyAsync")
             Return _response.Get(Of Row(Of Dummy))()
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
@@ -114,7 +114,7 @@ Partial Public Class AdminService
 
     Public Async Function DeleteClientCurrenciesPolicyAsync(policyID As Long) As Task(Of Row(Of Dummy)) Implements IAdminService.DeleteClientCurrenciesPolicyAsync
         Try
-            Dim _response = Await RestClient.Delete(_url & String.Format("/client/currency/policy/{0}/{1}", policyID, Int32.Parse(CStr(1))), Nothing, False, "DeleteClientCurrenciesPolicyAsync")
+            Dim _response = Await RestClient.Delete(_url & String.Format("/client/currency/policy/{0}/{1}", policyID, CInt(General.UsersTypes_Enum.Client)), Nothing, False, "DeleteClientCurrenciesPolicyAsync")
             Return _response.Get(Of Row(Of Dummy))()
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)

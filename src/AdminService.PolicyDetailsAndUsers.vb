@@ -34,11 +34,11 @@ Partial Public Class AdminService
             If GetType(T) Is GetType(DealerGenericPolicy) Then
                 ' Dealer policies use 3 as the middle path segment. For example, policyId 42 gives
                 ' "/dealer/policy/3/42".
-                url = String.Concat(_url, String.Format("/dealer/policy/{0}/{1}", Int32.Parse(CStr(3)), policyId))
+                url = String.Concat(_url, String.Format("/dealer/policy/{0}/{1}", CInt(General.UsersTypes_Enum.Dealer), policyId))
             ElseIf GetType(T) Is GetType(ClientGenericPolicy) Then
                 ' Client policies hit the same route with 1 as the middle segment, so this value
                 ' must stay distinct from the dealer one.
-                url = String.Concat(_url, String.Format("/dealer/policy/{0}/{1}", Int32.Parse(CStr(1)), policyId))
+                url = String.Concat(_url, String.Format("/dealer/policy/{0}/{1}", CInt(General.UsersTypes_Enum.Client), policyId))
             End If
 
             ' url is still empty only when T matched neither type. Returning here keeps a request
