@@ -19,8 +19,7 @@ Partial Public Class AdminService
             ' no check before the request.
             Dim json As String = JsonConvert.SerializeObject(model)
             Dim response As RawApiResponse = Await Me.RestClient.Put(url, json, False, "UpdateClientCurrenciesPolicyAsync")
-            Dim res As Row(Of Dummy) = response.Get(Of Row(Of Dummy))
-            Return res
+            Return response.Get(Of Row(Of Dummy))
         Catch ex As Exception
             ' The exception is not rethrown, so this log entry is the only trace of the failure.
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
@@ -40,8 +39,7 @@ Partial Public Class AdminService
             Dim url As String = String.Concat(Me._url, "/accountMirroringPolicy")
             Dim json As String = JsonConvert.SerializeObject(model)
             Dim response As RawApiResponse = Await Me.RestClient.Post(url, json, False, "CreateAccountCopierPolicyAsync")
-            Dim res As Row(Of CreateAccountMirroringPolicyResult) = response.Get(Of Row(Of CreateAccountMirroringPolicyResult))
-            Return res
+            Return response.Get(Of Row(Of CreateAccountMirroringPolicyResult))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
         End Try
@@ -55,8 +53,7 @@ Partial Public Class AdminService
             Dim url As String = String.Concat(Me._url, "/accountMirroringPolicy")
             Dim json As String = JsonConvert.SerializeObject(model)
             Dim response As RawApiResponse = Await Me.RestClient.Put(url, json, False, "UpdateAccountCopierPolicyAsync")
-            Dim res As Row(Of Dummy) = response.Get(Of Row(Of Dummy))
-            Return res
+            Return response.Get(Of Row(Of Dummy))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
         End Try
@@ -70,8 +67,7 @@ Partial Public Class AdminService
             Dim url As String = String.Concat(Me._url, "/agentCommissionPolicy")
             Dim json As String = JsonConvert.SerializeObject(model)
             Dim response As RawApiResponse = Await Me.RestClient.Post(url, json, False, "CreateAgentCommissionPolicyAsync")
-            Dim res As Row(Of CreateAgentCommissionPolicyResult) = response.Get(Of Row(Of CreateAgentCommissionPolicyResult))
-            Return res
+            Return response.Get(Of Row(Of CreateAgentCommissionPolicyResult))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
         End Try
@@ -85,8 +81,7 @@ Partial Public Class AdminService
             Dim url As String = String.Concat(Me._url, "/agentCommissionPolicy")
             Dim json As String = JsonConvert.SerializeObject(model)
             Dim response As RawApiResponse = Await Me.RestClient.Put(url, json, False, "UpdateAgentCommissionPolicyAsync")
-            Dim res As Row(Of Dummy) = response.Get(Of Row(Of Dummy))
-            Return res
+            Return response.Get(Of Row(Of Dummy))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
         End Try
@@ -100,8 +95,7 @@ Partial Public Class AdminService
             Dim url As String = String.Concat(Me._url, "/roboDealerPolicy")
             Dim json As String = JsonConvert.SerializeObject(model)
             Dim response As RawApiResponse = Await Me.RestClient.Post(url, json, False, "CreateRoboDealerPolicyAsync")
-            Dim res As Row(Of CreateRoboDealerPolicyResult) = response.Get(Of Row(Of CreateRoboDealerPolicyResult))
-            Return res
+            Return response.Get(Of Row(Of CreateRoboDealerPolicyResult))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
         End Try
@@ -113,8 +107,7 @@ Partial Public Class AdminService
             Dim url As String = String.Concat(Me._url, "/roboDealerPolicy")
             Dim json As String = JsonConvert.SerializeObject(model)
             Dim response As RawApiResponse = Await Me.RestClient.Put(url, json, False, "UpdateRoboDealerPolicyAsync")
-            Dim res As Row(Of Dummy) = response.Get(Of Row(Of Dummy))
-            Return res
+            Return response.Get(Of Row(Of Dummy))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
         End Try
@@ -131,8 +124,7 @@ Partial Public Class AdminService
         Try
             Dim url As String = String.Concat(Me._url, "/branch")
             Dim response As RawApiResponse = Await Me.RestClient.Get(url, False, "GetSouqBranchsAsync")
-            Dim res As MultiRows(Of SouqBranchForm) = response.Get(Of MultiRows(Of SouqBranchForm))
-            Return res
+            Return response.Get(Of MultiRows(Of SouqBranchForm))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
         End Try

@@ -15,8 +15,7 @@ Partial Public Class AdminService
             ' FormatSystemDateTime arguments so the two ends of the range are formatted alike.
             Dim path As String = $"{_url}/report/money/transaction/{String.Join(",", userId)}{GetQueryParameters("fromDate", mGeneral.FormatSystemDateTime(FromDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "toDate", mGeneral.FormatSystemDateTime(ToDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "withDemo", WithDemo)}"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetMoneyTransactionsReportAsync")
-            Dim vs As MultiRows(Of MoneyTransactionsReportItem) = message.Get(Of MultiRows(Of MoneyTransactionsReportItem))()
-            Return vs
+            Return message.Get(Of MultiRows(Of MoneyTransactionsReportItem))()
         Catch ex As Exception
             mGeneral.AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -28,8 +27,7 @@ Partial Public Class AdminService
             ' missing one are both sent as Nothing, never as an empty string.
             Dim path As String = $"{_url}/report/cashRequest/report/{String.Join(",", userId)}{GetQueryParameters("fromDate", mGeneral.FormatSystemDateTime(FromDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "toDate", mGeneral.FormatSystemDateTime(ToDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "status", IIf(status = "", Nothing, status))}"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetCashRequestsReportAsync")
-            Dim vs As MultiRows(Of CashRequestReportItem) = message.Get(Of MultiRows(Of CashRequestReportItem))()
-            Return vs
+            Return message.Get(Of MultiRows(Of CashRequestReportItem))()
         Catch ex As Exception
             mGeneral.AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -42,8 +40,7 @@ Partial Public Class AdminService
             ' journalActionType and actionType as apiNameId.
             Dim path As String = $"{_url}/report/journal/report/{String.Join(",", userId)}{GetQueryParameters("fromDate", mGeneral.FormatSystemDateTime(FromDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "toDate", mGeneral.FormatSystemDateTime(ToDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "journalActionType", IIf(action = "", Nothing, action), "apiNameId", IIf(actionType = "", Nothing, actionType), "ipAddress", IIf(ip = "", Nothing, ip), "withDemo", withDemo)}"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetJournalReportAsync")
-            Dim vs As MultiRows(Of JournalReportItem) = message.Get(Of MultiRows(Of JournalReportItem))()
-            Return vs
+            Return message.Get(Of MultiRows(Of JournalReportItem))()
         Catch ex As Exception
             mGeneral.AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -53,8 +50,7 @@ Partial Public Class AdminService
         Try
             Dim path As String = $"{_url}/report/creditLoan/{String.Join(",", userId)}{GetQueryParameters("fromDate", mGeneral.FormatSystemDateTime(FromDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "toDate", mGeneral.FormatSystemDateTime(ToDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True), "status", IIf(status = "", Nothing, status))}"
             Dim message As RawApiResponse = Await RestClient.Get(path, False, "GetCreditLoansReportAsync")
-            Dim vs As MultiRows(Of CreditLoanReportItem) = message.Get(Of MultiRows(Of CreditLoanReportItem))()
-            Return vs
+            Return message.Get(Of MultiRows(Of CreditLoanReportItem))()
         Catch ex As Exception
             mGeneral.AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing

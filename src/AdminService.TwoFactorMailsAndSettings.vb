@@ -18,9 +18,7 @@ Partial Public Class AdminService
 
             ' The request carries no body; the on/off state travels only in the query string.
             Dim rawResponse As RawApiResponse = Await RestClient.Put(url, Nothing, False, "Update2FAAsync")
-            Dim res As Row(Of Update2FAResult) = rawResponse.Get(Of Row(Of Update2FAResult))
-
-            Return res
+            Return rawResponse.Get(Of Row(Of Update2FAResult))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -33,9 +31,7 @@ Partial Public Class AdminService
             Dim url As String = _url & "/user/api/v1/enabled2FA" & GetQueryParameters(
                                                   "code", otpCode)
             Dim rawResponse As RawApiResponse = Await RestClient.Post(url, Nothing, False, "VerifyUpdate2FAAsync")
-            Dim res As Row(Of Dummy) = rawResponse.Get(Of Row(Of Dummy))
-
-            Return res
+            Return rawResponse.Get(Of Row(Of Dummy))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -48,8 +44,7 @@ Partial Public Class AdminService
         Try
             Dim url As String = _url & "/amountUnit"
             Dim rawResponse As RawApiResponse = Await RestClient.Get(url, False, "GetAmountUnitsAsync")
-            Dim res As MultiRows(Of AmountUnit) = rawResponse.Get(Of MultiRows(Of AmountUnit))
-            Return res
+            Return rawResponse.Get(Of MultiRows(Of AmountUnit))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -65,9 +60,7 @@ Partial Public Class AdminService
                                                     "toDate", mGeneral.FormatSystemDateTime(ToDate, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.ToServer, False, False, True))
 
             Dim rawResponse As RawApiResponse = Await RestClient.Get(url, False, "GetMailsAsync")
-            Dim res As MultiRows(Of Mail) = rawResponse.Get(Of MultiRows(Of Mail))
-
-            Return res
+            Return rawResponse.Get(Of MultiRows(Of Mail))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -79,9 +72,7 @@ Partial Public Class AdminService
             Dim url As String = _url & String.Format("/email/{0}", mailId)
 
             Dim rawResponse As RawApiResponse = Await RestClient.Get(url, False, "GetMailBodyAsync")
-            Dim res As Row(Of Mail) = rawResponse.Get(Of Row(Of Mail))
-
-            Return res
+            Return rawResponse.Get(Of Row(Of Mail))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -93,8 +84,7 @@ Partial Public Class AdminService
             Dim url As String = _url & "/publicSettings"
             'Get the response from the server
             Dim rawResponse As RawApiResponse = Await RestClient.Get(url, False, "GetSpacestationSettingsAsync")
-            Dim res As MultiRows(Of SpacestationSetting) = rawResponse.Get(Of MultiRows(Of SpacestationSetting))
-            Return res
+            Return rawResponse.Get(Of MultiRows(Of SpacestationSetting))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -108,9 +98,7 @@ Partial Public Class AdminService
             ' No body is sent; the request only marks the current user as having accepted the
             ' terms.
             Dim rawResponse As RawApiResponse = Await RestClient.Put(url, Nothing, False, "AcceptTermsAsync")
-            Dim res As Row(Of Dummy) = rawResponse.Get(Of Row(Of Dummy))
-
-            Return res
+            Return rawResponse.Get(Of Row(Of Dummy))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
@@ -125,8 +113,7 @@ Partial Public Class AdminService
             Dim url As String = _url & String.Format("/report/users/details/{0}", String.Join(",", userId))
             'Get the response from the server
             Dim rawResponse As RawApiResponse = Await RestClient.Get(url, False, "GetUsersDetailsReportAsync")
-            Dim res As MultiRows(Of UsersDetailsReportItem) = rawResponse.Get(Of MultiRows(Of UsersDetailsReportItem))
-            Return res
+            Return rawResponse.Get(Of MultiRows(Of UsersDetailsReportItem))
         Catch ex As Exception
             AddLog(ex.Message, General.LogType_Enum._Error, ex)
             Return Nothing
