@@ -50,16 +50,16 @@ Partial Module mReflections
     End Sub
     Public Sub TransferClientCurrencyPolicyReflection(affectedPolicyId As Int64, message As String, CallerForm As Form)
         If finalizingSystem Then Exit Sub
-        Dim tow As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
+        Dim row As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
         ' This follows the same three cases as the currency transfer, applied to client currency
         ' policies. The last case also updates the logged user's permitted ids.
-        If permessionedClientCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedClientCurrenciesPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
-            permessionedClientCurrenciesPoliciesDicc(affectedPolicyId).ParentId = tow.Data.NewParentId
+        If permessionedClientCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedClientCurrenciesPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
+            permessionedClientCurrenciesPoliciesDicc(affectedPolicyId).ParentId = row.Data.NewParentId
             If frmClientsPolicies.Visible Then
                 Dim cache As String = frmClientsPolicies.txtClientCurrenciesFilter.Text
                 frmClientsPolicies.txtClientCurrenciesFilter.Text = String.Empty
                 Dim n As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewClientCurrencies.GetNodeByName(affectedPolicyId)
-                Dim np As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewClientCurrencies.GetNodeByName(tow.Data.NewParentId)
+                Dim np As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewClientCurrencies.GetNodeByName(row.Data.NewParentId)
                 If n IsNot Nothing Then
                     n.Remove()
                     If np IsNot Nothing Then
@@ -68,7 +68,7 @@ Partial Module mReflections
                 End If
                 frmClientsPolicies.txtClientCurrenciesFilter.Text = cache
             End If
-        ElseIf permessionedClientCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedClientCurrenciesPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf permessionedClientCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedClientCurrenciesPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             ' The new parent is outside this user's permitted set, so the policy leaves both the
             ' permitted dictionary and the visible tree.
             DeleteClientCurrenciesPolicyFromDictionary(affectedPolicyId, False)
@@ -81,7 +81,7 @@ Partial Module mReflections
                 End If
                 frmClientsPolicies.txtClientCurrenciesFilter.Text = cache
             End If
-        ElseIf Not permessionedClientCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedClientCurrenciesPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf Not permessionedClientCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedClientCurrenciesPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             ' This branch runs when the moved policy was not visible to this user but its new
             ' parent is. A policy found in the full dictionary is added to the logged user's id
             ' list before the reload is requested. For a group, every policy that PolicyIsChild
@@ -101,20 +101,20 @@ Partial Module mReflections
             ' missing from the full dictionary and no ids were added.
             mServer.RequestGetClientCurrenciesPolicies(CallerForm)
         End If
-        tow.Dispose()
+        row.Dispose()
     End Sub
     Public Sub TransferDealerCurrencyPolicyReflection(affectedPolicyId As Int64, message As String, CallerForm As Form)
         If finalizingSystem Then Exit Sub
-        Dim tow As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
+        Dim row As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
         ' This follows the same three cases as the client policy transfer, applied to dealer
         ' currency policies on the dealers form.
-        If permessionedDealerCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedDealerCurrenciesPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
-            permessionedDealerCurrenciesPoliciesDicc(affectedPolicyId).ParentId = tow.Data.NewParentId
+        If permessionedDealerCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedDealerCurrenciesPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
+            permessionedDealerCurrenciesPoliciesDicc(affectedPolicyId).ParentId = row.Data.NewParentId
             If frmDealersPolicies.Visible Then
                 Dim cache As String = frmDealersPolicies.txtDealerCurrenciesFilter.Text
                 frmDealersPolicies.txtDealerCurrenciesFilter.Text = String.Empty
                 Dim n As Telerik.WinControls.UI.RadTreeNode = frmDealersPolicies.TreeViewDealerCurrencies.GetNodeByName(affectedPolicyId)
-                Dim np As Telerik.WinControls.UI.RadTreeNode = frmDealersPolicies.TreeViewDealerCurrencies.GetNodeByName(tow.Data.NewParentId)
+                Dim np As Telerik.WinControls.UI.RadTreeNode = frmDealersPolicies.TreeViewDealerCurrencies.GetNodeByName(row.Data.NewParentId)
                 If n IsNot Nothing Then
                     n.Remove()
                     If np IsNot Nothing Then
@@ -123,7 +123,7 @@ Partial Module mReflections
                 End If
                 frmDealersPolicies.txtDealerCurrenciesFilter.Text = cache
             End If
-        ElseIf permessionedDealerCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedDealerCurrenciesPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf permessionedDealerCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedDealerCurrenciesPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             DeleteDealerCurrenciesPolicyFromDictionary(affectedPolicyId, False)
             If frmDealersPolicies.Visible Then
                 Dim cache As String = frmDealersPolicies.txtDealerCurrenciesFilter.Text
@@ -134,7 +134,7 @@ Partial Module mReflections
                 End If
                 frmDealersPolicies.txtDealerCurrenciesFilter.Text = cache
             End If
-        ElseIf Not permessionedDealerCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedDealerCurrenciesPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf Not permessionedDealerCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedDealerCurrenciesPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             If dealerCurrenciesPoliciesDicc.ContainsKey(affectedPolicyId) Then
                 Dim o As DealerCurrenciesPolicy = dealerCurrenciesPoliciesDicc(affectedPolicyId)
                 If o.PolicyTypeId = PolicyTypeEnum.Group Then
@@ -148,7 +148,7 @@ Partial Module mReflections
             End If
             mServer.RequestGetDealerCurrenciesPolicies(CallerForm)
         End If
-        tow.Dispose()
+        row.Dispose()
     End Sub
     ''' <summary>
     ''' Robot policies are shown on the clients policies form, in their own tree with their own
@@ -156,14 +156,14 @@ Partial Module mReflections
     ''' </summary>
     Public Sub TransferRoboPolicyReflection(affectedPolicyId As Int64, message As String, CallerForm As Form)
         If finalizingSystem Then Exit Sub
-        Dim tow As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
-        If permessionedRoboDealerPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedRoboDealerPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
-            permessionedRoboDealerPoliciesDicc(affectedPolicyId).ParentId = tow.Data.NewParentId
+        Dim row As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
+        If permessionedRoboDealerPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedRoboDealerPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
+            permessionedRoboDealerPoliciesDicc(affectedPolicyId).ParentId = row.Data.NewParentId
             If frmClientsPolicies.Visible Then
                 Dim cache As String = frmClientsPolicies.txtRoboFilter.Text
                 frmClientsPolicies.txtRoboFilter.Text = String.Empty
                 Dim n As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewRobo.GetNodeByName(affectedPolicyId)
-                Dim np As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewRobo.GetNodeByName(tow.Data.NewParentId)
+                Dim np As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewRobo.GetNodeByName(row.Data.NewParentId)
                 If n IsNot Nothing Then
                     n.Remove()
                     If np IsNot Nothing Then
@@ -172,7 +172,7 @@ Partial Module mReflections
                 End If
                 frmClientsPolicies.txtRoboFilter.Text = cache
             End If
-        ElseIf permessionedRoboDealerPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedRoboDealerPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf permessionedRoboDealerPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedRoboDealerPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             DeleteRoboDealerPolicyFromDictionary(affectedPolicyId, False)
             If frmClientsPolicies.Visible Then
                 Dim cache As String = frmClientsPolicies.txtRoboFilter.Text
@@ -183,7 +183,7 @@ Partial Module mReflections
                 End If
                 frmClientsPolicies.txtRoboFilter.Text = cache
             End If
-        ElseIf Not permessionedRoboDealerPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedRoboDealerPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf Not permessionedRoboDealerPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedRoboDealerPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             If roboDealerPoliciesDicc.ContainsKey(affectedPolicyId) Then
                 Dim o As RoboDealerPolicy = roboDealerPoliciesDicc(affectedPolicyId)
                 If o.PolicyTypeId = PolicyTypeEnum.Group Then
@@ -197,7 +197,7 @@ Partial Module mReflections
             End If
             mServer.RequestGetRoboDealerPolicies(CallerForm)
         End If
-        tow.Dispose()
+        row.Dispose()
     End Sub
     ''' <summary>
     ''' Copier policies are shown on the clients policies form, in their own tree with their own
@@ -205,14 +205,14 @@ Partial Module mReflections
     ''' </summary>
     Public Sub TransferCopierPolicyReflection(affectedPolicyId As Int64, message As String, CallerForm As Form)
         If finalizingSystem Then Exit Sub
-        Dim tow As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
-        If permessionedAccountCopierPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedAccountCopierPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
-            permessionedAccountCopierPoliciesDicc(affectedPolicyId).ParentId = tow.Data.NewParentId
+        Dim row As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
+        If permessionedAccountCopierPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedAccountCopierPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
+            permessionedAccountCopierPoliciesDicc(affectedPolicyId).ParentId = row.Data.NewParentId
             If frmClientsPolicies.Visible Then
                 Dim cache As String = frmClientsPolicies.txtCopierFilter.Text
                 frmClientsPolicies.txtCopierFilter.Text = String.Empty
                 Dim n As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewCopier.GetNodeByName(affectedPolicyId)
-                Dim np As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewCopier.GetNodeByName(tow.Data.NewParentId)
+                Dim np As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewCopier.GetNodeByName(row.Data.NewParentId)
                 If n IsNot Nothing Then
                     n.Remove()
                     If np IsNot Nothing Then
@@ -221,7 +221,7 @@ Partial Module mReflections
                 End If
                 frmClientsPolicies.txtCopierFilter.Text = cache
             End If
-        ElseIf permessionedAccountCopierPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedAccountCopierPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf permessionedAccountCopierPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedAccountCopierPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             DeleteAccountCopierPolicyFromDictionary(affectedPolicyId, False)
             If frmClientsPolicies.Visible Then
                 Dim cache As String = frmClientsPolicies.txtCopierFilter.Text
@@ -232,7 +232,7 @@ Partial Module mReflections
                 End If
                 frmClientsPolicies.txtCopierFilter.Text = cache
             End If
-        ElseIf Not permessionedAccountCopierPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedAccountCopierPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf Not permessionedAccountCopierPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedAccountCopierPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             If AccountCopierPoliciesDicc.ContainsKey(affectedPolicyId) Then
                 Dim o As AccountCopierPolicy = AccountCopierPoliciesDicc(affectedPolicyId)
                 If o.PolicyTypeId = PolicyTypeEnum.Group Then
@@ -246,7 +246,7 @@ Partial Module mReflections
             End If
             mServer.RequestGetAccountCopierPolicies(CallerForm)
         End If
-        tow.Dispose()
+        row.Dispose()
     End Sub
     ''' <summary>
     ''' Agent commission policies are shown on the clients policies form, in their own tree with
@@ -254,14 +254,14 @@ Partial Module mReflections
     ''' </summary>
     Public Sub TransferAgentPolicyReflection(affectedPolicyId As Int64, message As String, CallerForm As Form)
         If finalizingSystem Then Exit Sub
-        Dim tow As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
-        If permessionedAgentCommissionPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedAgentCommissionPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
-            permessionedAgentCommissionPoliciesDicc(affectedPolicyId).ParentId = tow.Data.NewParentId
+        Dim row As Row(Of TransferRef) = _LannoVia.ExctractReflection(Of Row(Of TransferRef))(message)
+        If permessionedAgentCommissionPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedAgentCommissionPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
+            permessionedAgentCommissionPoliciesDicc(affectedPolicyId).ParentId = row.Data.NewParentId
             If frmClientsPolicies.Visible Then
                 Dim cache As String = frmClientsPolicies.txtAgentFilter.Text
                 frmClientsPolicies.txtAgentFilter.Text = String.Empty
                 Dim n As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewAgent.GetNodeByName(affectedPolicyId)
-                Dim np As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewAgent.GetNodeByName(tow.Data.NewParentId)
+                Dim np As Telerik.WinControls.UI.RadTreeNode = frmClientsPolicies.TreeViewAgent.GetNodeByName(row.Data.NewParentId)
                 If n IsNot Nothing Then
                     n.Remove()
                     If np IsNot Nothing Then
@@ -270,7 +270,7 @@ Partial Module mReflections
                 End If
                 frmClientsPolicies.txtAgentFilter.Text = cache
             End If
-        ElseIf permessionedAgentCommissionPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedAgentCommissionPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf permessionedAgentCommissionPoliciesDicc.ContainsKey(affectedPolicyId) And Not permessionedAgentCommissionPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             DeleteAgentCommissionPolicyFromDictionary(affectedPolicyId, False)
             If frmClientsPolicies.Visible Then
                 Dim cache As String = frmClientsPolicies.txtAgentFilter.Text
@@ -281,7 +281,7 @@ Partial Module mReflections
                 End If
                 frmClientsPolicies.txtAgentFilter.Text = cache
             End If
-        ElseIf Not permessionedAgentCommissionPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedAgentCommissionPoliciesDicc.ContainsKey(tow.Data.NewParentId) Then
+        ElseIf Not permessionedAgentCommissionPoliciesDicc.ContainsKey(affectedPolicyId) And permessionedAgentCommissionPoliciesDicc.ContainsKey(row.Data.NewParentId) Then
             If AgentCommissionPoliciesDicc.ContainsKey(affectedPolicyId) Then
                 Dim o As AgentCommissionPolicy = AgentCommissionPoliciesDicc(affectedPolicyId)
                 If o.PolicyTypeId = PolicyTypeEnum.Group Then
@@ -295,16 +295,16 @@ Partial Module mReflections
             End If
             mServer.RequestGetAgentCommissionPolicies(CallerForm)
         End If
-        tow.Dispose()
+        row.Dispose()
     End Sub
 
     Public Sub AnnounceNoteReflection(affectedUserId As Int64, message As String)
         If finalizingSystem Then Exit Sub
         ' Only the addressed user sees the note. Other users exit before the message is parsed.
         If Not (affectedUserId = loggedUserID) Then Exit Sub
-        Dim tow As Row(Of AnnounceNoteForm) = _LannoVia.ExctractReflection(Of Row(Of AnnounceNoteForm))(message)
-        ShowPopupMessage(tow.Data.NoteBody, tow.Data.NoteSubject, True)
-        tow.Dispose()
+        Dim row As Row(Of AnnounceNoteForm) = _LannoVia.ExctractReflection(Of Row(Of AnnounceNoteForm))(message)
+        ShowPopupMessage(row.Data.NoteBody, row.Data.NoteSubject, True)
+        row.Dispose()
     End Sub
     Public Sub ManualOpenPositionReflection(affectedUserId As Int64, message As String)
         If finalizingSystem Then Exit Sub
@@ -314,33 +314,33 @@ Partial Module mReflections
         ' The raw message is logged before it is parsed, so the text is still recorded if
         ' extraction fails.
         AddLog("ManualNewPosition Reflection: " & vbNewLine & message, LogType_Enum._Info, Nothing)
-        Dim tow As Row(Of NewMarketRef) = _LannoVia.ExctractReflection(Of Row(Of NewMarketRef))(message)
+        Dim row As Row(Of NewMarketRef) = _LannoVia.ExctractReflection(Of Row(Of NewMarketRef))(message)
         ' The open summary is updated for any known user, not only the selected one. The currency
         ' id is passed as text.
-        mServer.AddUpdateOpenSummaryRecord(CLng(Val(affectedUserId)), tow.Data.PosType, CStr(tow.Data.PosCurrencyId), tow.Data.PosAmount, tow.Data.PosPrice, TrxLogAction_Enum._New, False)
+        mServer.AddUpdateOpenSummaryRecord(CLng(Val(affectedUserId)), row.Data.PosType, CStr(row.Data.PosCurrencyId), row.Data.PosAmount, row.Data.PosPrice, TrxLogAction_Enum._New, False)
         ' The position and history are added only when the affected user is the one currently
         ' selected on screen. Other users' details are picked up when they are selected.
         If vSelectedUser.UserId = affectedUserId Then
-            vSelectedUser.AddOpenPosition(tow.Data)
+            vSelectedUser.AddOpenPosition(row.Data)
             ' A history row is built only when the selected user's latest history range ends at
             ' Date.MaxValue. Only a range with no upper bound is sure to include a position opened
             ' now.
             If vSelectedUser.LatestHistoryToDate = Date.MaxValue Then
                 Dim historyRecord As New History
-                historyRecord.Amount = tow.Data.PosAmount
-                historyRecord.Comment = tow.Data.PosComment
-                historyRecord.Commission = tow.Data.OpenCommission
-                historyRecord.CurrencyId = tow.Data.PosCurrencyId
-                historyRecord.DateTime = CDate(tow.Data.PosDate)
+                historyRecord.Amount = row.Data.PosAmount
+                historyRecord.Comment = row.Data.PosComment
+                historyRecord.Commission = row.Data.OpenCommission
+                historyRecord.CurrencyId = row.Data.PosCurrencyId
+                historyRecord.DateTime = CDate(row.Data.PosDate)
                 historyRecord.HistoryType = History_Enum.Open
-                historyRecord.id = tow.Data.TicketId
-                historyRecord.OpenPrice = tow.Data.PosPrice
+                historyRecord.id = row.Data.TicketId
+                historyRecord.OpenPrice = row.Data.PosPrice
                 ' The position type is stored as its name, not as its numeric value.
-                historyRecord.Type = tow.Data.PosType.ToString
-                historyRecord.UserCurrencyBidPrice = tow.Data.UserCurrencyBidPrice
+                historyRecord.Type = row.Data.PosType.ToString
+                historyRecord.UserCurrencyBidPrice = row.Data.UserCurrencyBidPrice
                 vSelectedUser.AddHistory(historyRecord)
             End If
         End If
-        tow.Dispose()
+        row.Dispose()
     End Sub
 End Module
