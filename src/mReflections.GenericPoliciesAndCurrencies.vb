@@ -312,8 +312,7 @@ Partial Module mReflections
     ''' </summary>
     Public Sub CreateCurrencyReflection(affectedCurrencyId As Long, message As String)
         If finalizingSystem Then Return
-        Dim symbolExists As Boolean = symbolsDic.ContainsKey(affectedCurrencyId)
-        If symbolExists Then Return
+        If symbolsDic.ContainsKey(affectedCurrencyId) Then Return
         If loggedUserTypeID = General.UsersTypes_Enum.Client Or loggedUserTypeID = General.UsersTypes_Enum.Office Then Return
         Dim row As Row(Of Currency) = _LannoVia.ExctractReflection(Of Row(Of Currency))(message)
 
