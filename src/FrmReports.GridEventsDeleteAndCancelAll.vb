@@ -125,7 +125,7 @@ Partial Public Class FrmReports
             Dim cashRequestsTobeDeleted As New List(Of Long)
             Dim creditLoanRequestTobeDeleted As New List(Of Long)
 
-            Dim OpenPositionsLoadISuccess As Boolean = True
+            Dim noPositionDeleteSent As Boolean = True
             For Each selectedDatarow As GridViewRowInfo In dgrdReport.Rows
                 If Not selectedDatarow.Cells(SelectioncheckBoxColumnName).Value Then Continue For
                 ' Rows whose action is already a delete are skipped. The type cells hold enum
@@ -174,15 +174,15 @@ Partial Public Class FrmReports
             ' below then runs only when no position delete was sent.
             If openPositionsToBeDeleted.Count > 0 Then
                 RequestDeleteOpenPositions(openPositionsToBeDeleted, moneyTransactionsToBeDeleted, Me)
-                OpenPositionsLoadISuccess = False
+                noPositionDeleteSent = False
             End If
             If closePositionsToBeDeleted.Count > 0 Then
                 RequestDeleteClosePositions(closePositionsToBeDeleted, moneyTransactionsToBeDeleted, Me)
-                OpenPositionsLoadISuccess = False
+                noPositionDeleteSent = False
             End If
 
             If moneyTransactionsToBeDeleted.Count > 0 Then
-                If OpenPositionsLoadISuccess Then
+                If noPositionDeleteSent Then
                     RequestDeleteMoneyTransactions(moneyTransactionsToBeDeleted, Me)
                 End If
             End If
