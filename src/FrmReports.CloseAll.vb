@@ -54,18 +54,18 @@ Partial Public Class FrmReports
             openPosClone(posItem.UserId).Add(posClone.PosId, posClone)
             posClone = Nothing
         Next
-        For Each userId In openPosClone
+        For Each userPositions In openPosClone
             ' Each distinct currency the user holds gets one hedge call.
-            Dim myFilterDic = (From position In userId.Value
-                               Select position.Value.PosCurrencyId).Distinct.ToList
-            For Each ccy_id In myFilterDic
-                Dim filter1 = (From position In userId.Value
-                               Where position.Value.PosCurrencyId = ccy_id AndAlso position.Value.PosType = General.NewPosition_Enum.Buy
-                               Select position).ToDictionary(Function(p) p.Key, Function(p) p.Value)
-                Dim filter2 = (From position In userId.Value
-                               Where position.Value.PosCurrencyId = ccy_id AndAlso position.Value.PosType = General.NewPosition_Enum.Sell
-                               Select position).ToDictionary(Function(p) p.Key, Function(p) p.Value)
-                returnMessage = Await mGeneral.CloseAllByHedge(filter1, filter2, "", Nothing, Me)
+            Dim userCurrencyIds = (From position In userPositions.Value
+                                   Select position.Value.PosCurrencyId).Distinct.ToList
+            For Each ccy_id In userCurrencyIds
+                Dim buyPositions = (From position In userPositions.Value
+                                    Where position.Value.PosCurrencyId = ccy_id AndAlso position.Value.PosType = General.NewPosition_Enum.Buy
+                                    Select position).ToDictionary(Function(p) p.Key, Function(p) p.Value)
+                Dim sellPositions = (From position In userPositions.Value
+                                     Where position.Value.PosCurrencyId = ccy_id AndAlso position.Value.PosType = General.NewPosition_Enum.Sell
+                                     Select position).ToDictionary(Function(p) p.Key, Function(p) p.Value)
+                returnMessage = Await mGeneral.CloseAllByHedge(buyPositions, sellPositions, "", Nothing, Me)
                 If returnMessage = "" Then
                     messageOnFinish = "Close all by hedge finished successfully."
                 End If
