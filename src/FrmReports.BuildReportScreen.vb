@@ -575,29 +575,26 @@ Partial Public Class FrmReports
             ' liquidation and telephone-password columns. Nothing in this branch touches the money
             ' settlement item, so it stays collapsed from the top of the method.
             Case ReportType_Enum.NetFinancialStandingsReport
-                ' The variable AccountIdColumn holds the Username column in this branch. It is the
-                ' one given width 60 because Username leads here.
-                Dim AccountIdColumn = New GridViewTextBoxColumn()
-                AccountIdColumn.Name = "Username"
-                AccountIdColumn.HeaderText = My.Resources.GeneralStrings.Username
-                AccountIdColumn.FieldName = "Username"
-
-                dgrdReport.MasterTemplate.Columns.Add(AccountIdColumn)
-
-                AccountIdColumn.Width = 60
-                AccountIdColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                AccountIdColumn.TextAlignment = ContentAlignment.MiddleLeft
-
-
-                ' The variable usernameColumn holds the AccountId column here, the reverse of its
-                ' name. The Name property is what identifies the column.
+                ' Username leads here, so it is the column given width 60.
                 Dim usernameColumn = New GridViewTextBoxColumn()
-                usernameColumn.Name = "AccountId"
-                usernameColumn.HeaderText = My.Resources.GeneralStrings.AccountId
-                usernameColumn.FieldName = "AccountId"
+                usernameColumn.Name = "Username"
+                usernameColumn.HeaderText = My.Resources.GeneralStrings.Username
+                usernameColumn.FieldName = "Username"
+
                 dgrdReport.MasterTemplate.Columns.Add(usernameColumn)
+
+                usernameColumn.Width = 60
                 usernameColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
                 usernameColumn.TextAlignment = ContentAlignment.MiddleLeft
+
+
+                Dim AccountIdColumn = New GridViewTextBoxColumn()
+                AccountIdColumn.Name = "AccountId"
+                AccountIdColumn.HeaderText = My.Resources.GeneralStrings.AccountId
+                AccountIdColumn.FieldName = "AccountId"
+                dgrdReport.MasterTemplate.Columns.Add(AccountIdColumn)
+                AccountIdColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                AccountIdColumn.TextAlignment = ContentAlignment.MiddleLeft
 
 
                 Dim NameColumn = New GridViewTextBoxColumn()
@@ -872,14 +869,13 @@ Partial Public Class FrmReports
                 transactionTypeColumn.TextAlignment = ContentAlignment.MiddleLeft
 
 
-                ' The variable is detailColumn, but the Name and FieldName are "Comment".
-                Dim detailColumn = New GridViewTextBoxColumn()
-                detailColumn.Name = "Comment"
-                detailColumn.HeaderText = My.Resources.GeneralStrings.Comment
-                detailColumn.FieldName = "Comment"
-                dgrdReport.MasterTemplate.Columns.Add(detailColumn)
-                detailColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                detailColumn.TextAlignment = ContentAlignment.MiddleLeft
+                Dim commentColumn = New GridViewTextBoxColumn()
+                commentColumn.Name = "Comment"
+                commentColumn.HeaderText = My.Resources.GeneralStrings.Comment
+                commentColumn.FieldName = "Comment"
+                dgrdReport.MasterTemplate.Columns.Add(commentColumn)
+                commentColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                commentColumn.TextAlignment = ContentAlignment.MiddleLeft
 
                 ' Hidden key column, Name and FieldName "UserId".
                 Dim userIdColumn = New GridViewTextBoxColumn()
@@ -1177,24 +1173,22 @@ Partial Public Class FrmReports
                 accountIdColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
                 accountIdColumn.TextAlignment = ContentAlignment.MiddleLeft
 
-                ' The variable is UserTypeIdColumn, but the column reads the "UserType" property.
-                Dim UserTypeIdColumn = New GridViewTextBoxColumn()
-                UserTypeIdColumn.Name = "UserType"
-                UserTypeIdColumn.HeaderText = My.Resources.GeneralStrings.UserType
-                UserTypeIdColumn.FieldName = "UserType"
-                dgrdReport.MasterTemplate.Columns.Add(UserTypeIdColumn)
-                UserTypeIdColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                UserTypeIdColumn.TextAlignment = ContentAlignment.MiddleLeft
+                Dim UserTypeColumn = New GridViewTextBoxColumn()
+                UserTypeColumn.Name = "UserType"
+                UserTypeColumn.HeaderText = My.Resources.GeneralStrings.UserType
+                UserTypeColumn.FieldName = "UserType"
+                dgrdReport.MasterTemplate.Columns.Add(UserTypeColumn)
+                UserTypeColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                UserTypeColumn.TextAlignment = ContentAlignment.MiddleLeft
 
-                ' The variable adminColumn holds the CreatedBy column, with Name
-                ' "StringCreatedByName".
-                Dim adminColumn = New GridViewTextBoxColumn()
-                adminColumn.Name = "StringCreatedByName"
-                adminColumn.HeaderText = My.Resources.GeneralStrings.CreatedBy
-                adminColumn.FieldName = "StringCreatedByName"
-                dgrdReport.MasterTemplate.Columns.Add(adminColumn)
-                adminColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                adminColumn.TextAlignment = ContentAlignment.MiddleLeft
+                ' The CreatedBy column, with Name "StringCreatedByName".
+                Dim createdByColumn = New GridViewTextBoxColumn()
+                createdByColumn.Name = "StringCreatedByName"
+                createdByColumn.HeaderText = My.Resources.GeneralStrings.CreatedBy
+                createdByColumn.FieldName = "StringCreatedByName"
+                dgrdReport.MasterTemplate.Columns.Add(createdByColumn)
+                createdByColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                createdByColumn.TextAlignment = ContentAlignment.MiddleLeft
 
                 ' Name "TermsAcceptedDate" reads FormattedTermsAcceptedDate. A separate text flag,
                 ' StringTermsAccepted, is added further down.
@@ -1653,15 +1647,14 @@ Partial Public Class FrmReports
                 openPositionCreatedDateColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
                 openPositionCreatedDateColumn.TextAlignment = ContentAlignment.MiddleLeft
 
-                ' The variable AdminColumn holds the CreatedBy text, "StringCreatedBy". The raw
-                ' createdById is hidden at the end.
-                Dim AdminColumn = New GridViewTextBoxColumn()
-                AdminColumn.Name = "StringCreatedBy"
-                AdminColumn.HeaderText = My.Resources.GeneralStrings.CreatedBy
-                AdminColumn.FieldName = "StringCreatedBy"
-                dgrdReport.MasterTemplate.Columns.Add(AdminColumn)
-                AdminColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                AdminColumn.TextAlignment = ContentAlignment.MiddleLeft
+                ' The CreatedBy text, "StringCreatedBy". The raw createdById is hidden at the end.
+                Dim CreatedByColumn = New GridViewTextBoxColumn()
+                CreatedByColumn.Name = "StringCreatedBy"
+                CreatedByColumn.HeaderText = My.Resources.GeneralStrings.CreatedBy
+                CreatedByColumn.FieldName = "StringCreatedBy"
+                dgrdReport.MasterTemplate.Columns.Add(CreatedByColumn)
+                CreatedByColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                CreatedByColumn.TextAlignment = ContentAlignment.MiddleLeft
 
                 Dim methodColumn = New GridViewTextBoxColumn()
                 methodColumn.Name = "method"
@@ -1777,14 +1770,13 @@ Partial Public Class FrmReports
                 UsernameColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
                 UsernameColumn.TextAlignment = ContentAlignment.MiddleLeft
 
-                ' The variable adminColumn holds the Parent column.
-                Dim adminColumn = New GridViewTextBoxColumn()
-                adminColumn.Name = "Parent"
-                adminColumn.HeaderText = My.Resources.GeneralStrings.Parent
-                adminColumn.FieldName = "Parent"
-                dgrdReport.MasterTemplate.Columns.Add(adminColumn)
-                adminColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                adminColumn.TextAlignment = ContentAlignment.MiddleLeft
+                Dim ParentColumn = New GridViewTextBoxColumn()
+                ParentColumn.Name = "Parent"
+                ParentColumn.HeaderText = My.Resources.GeneralStrings.Parent
+                ParentColumn.FieldName = "Parent"
+                dgrdReport.MasterTemplate.Columns.Add(ParentColumn)
+                ParentColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                ParentColumn.TextAlignment = ContentAlignment.MiddleLeft
 
 
                 ' Name and FieldName "CurrencyName", with its parent script in the next column.
@@ -2143,14 +2135,13 @@ Partial Public Class FrmReports
                 End If
 
 
-                ' The variable crComment holds the posComment column.
-                Dim crComment = New GridViewTextBoxColumn()
-                crComment.Name = "posComment"
-                crComment.HeaderText = My.Resources.GeneralStrings.Comment
-                crComment.FieldName = "posComment"
-                dgrdReport.MasterTemplate.Columns.Add(crComment)
-                crComment.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                crComment.TextAlignment = ContentAlignment.MiddleLeft
+                Dim posCommentColumn = New GridViewTextBoxColumn()
+                posCommentColumn.Name = "posComment"
+                posCommentColumn.HeaderText = My.Resources.GeneralStrings.Comment
+                posCommentColumn.FieldName = "posComment"
+                dgrdReport.MasterTemplate.Columns.Add(posCommentColumn)
+                posCommentColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                posCommentColumn.TextAlignment = ContentAlignment.MiddleLeft
 
                 'HIDDEN COLUMNS
                 Dim Userid = New GridViewTextBoxColumn()
@@ -2783,15 +2774,14 @@ Partial Public Class FrmReports
                 UsernameColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
                 UsernameColumn.TextAlignment = ContentAlignment.MiddleLeft
 
-                ' The variable adminColumn holds the Parent column, placed right after Username as
-                ' in OpenPositionsReport.
-                Dim adminColumn = New GridViewTextBoxColumn()
-                adminColumn.Name = "Parent"
-                adminColumn.HeaderText = My.Resources.GeneralStrings.Parent
-                adminColumn.FieldName = "Parent"
-                dgrdReport.MasterTemplate.Columns.Add(adminColumn)
-                adminColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                adminColumn.TextAlignment = ContentAlignment.MiddleLeft
+                ' The Parent column is placed right after Username, as in OpenPositionsReport.
+                Dim ParentColumn = New GridViewTextBoxColumn()
+                ParentColumn.Name = "Parent"
+                ParentColumn.HeaderText = My.Resources.GeneralStrings.Parent
+                ParentColumn.FieldName = "Parent"
+                dgrdReport.MasterTemplate.Columns.Add(ParentColumn)
+                ParentColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                ParentColumn.TextAlignment = ContentAlignment.MiddleLeft
 
                 Dim ScriptNameColumn = New GridViewTextBoxColumn()
                 ScriptNameColumn.Name = "CurrencyName"
@@ -2890,16 +2880,15 @@ Partial Public Class FrmReports
             ' permissions.
             Case ReportType_Enum.OrdersReport
 
-                ' The variable ticketIdColumn holds the order id, with Name "orderID" under the
-                ' OrderId header, leading at width 60.
-                Dim ticketIdColumn = New GridViewTextBoxColumn()
-                ticketIdColumn.Name = "orderID"
-                ticketIdColumn.HeaderText = My.Resources.GeneralStrings.OrderId
-                ticketIdColumn.FieldName = "orderID"
-                dgrdReport.MasterTemplate.Columns.Add(ticketIdColumn)
-                ticketIdColumn.Width = 60
-                ticketIdColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                ticketIdColumn.TextAlignment = ContentAlignment.MiddleLeft
+                ' The order id, with Name "orderID" under the OrderId header, leads at width 60.
+                Dim orderIdColumn = New GridViewTextBoxColumn()
+                orderIdColumn.Name = "orderID"
+                orderIdColumn.HeaderText = My.Resources.GeneralStrings.OrderId
+                orderIdColumn.FieldName = "orderID"
+                dgrdReport.MasterTemplate.Columns.Add(orderIdColumn)
+                orderIdColumn.Width = 60
+                orderIdColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                orderIdColumn.TextAlignment = ContentAlignment.MiddleLeft
 
                 ' Script comes second here, before Account.
                 Dim currencyNameColumn = New GridViewTextBoxColumn()
@@ -2988,15 +2977,15 @@ Partial Public Class FrmReports
                 TPColumn.HeaderTextAlignment = ContentAlignment.MiddleRight
                 TPColumn.TextAlignment = ContentAlignment.MiddleRight
 
-                ' The variable AdminColumn shows MakerUsername under CreatedBy. The maker's id is
-                ' kept in the hidden orderMakerUserID column.
-                Dim AdminColumn = New GridViewTextBoxColumn()
-                AdminColumn.Name = "MakerUsername"
-                AdminColumn.HeaderText = My.Resources.GeneralStrings.CreatedBy
-                AdminColumn.FieldName = "MakerUsername"
-                dgrdReport.MasterTemplate.Columns.Add(AdminColumn)
-                AdminColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                AdminColumn.TextAlignment = ContentAlignment.MiddleLeft
+                ' MakerUsername is shown under CreatedBy. The maker's id is kept in the hidden
+                ' orderMakerUserID column.
+                Dim CreatedByColumn = New GridViewTextBoxColumn()
+                CreatedByColumn.Name = "MakerUsername"
+                CreatedByColumn.HeaderText = My.Resources.GeneralStrings.CreatedBy
+                CreatedByColumn.FieldName = "MakerUsername"
+                dgrdReport.MasterTemplate.Columns.Add(CreatedByColumn)
+                CreatedByColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                CreatedByColumn.TextAlignment = ContentAlignment.MiddleLeft
 
                 ' Name and FieldName "orderComment".
                 Dim commentColumn = New GridViewTextBoxColumn()
@@ -3557,15 +3546,13 @@ Partial Public Class FrmReports
                 CloseRefCurrencyStringColumn.HeaderTextAlignment = ContentAlignment.MiddleRight
                 CloseRefCurrencyStringColumn.TextAlignment = ContentAlignment.MiddleRight
 
-                ' Despite the variable name OpenCommissionStringColumn, this column holds
-                ' CloseCommissionString.
-                Dim OpenCommissionStringColumn = New GridViewTextBoxColumn()
-                OpenCommissionStringColumn.Name = "CloseCommissionString"
-                OpenCommissionStringColumn.HeaderText = My.Resources.GeneralStrings.Commission
-                OpenCommissionStringColumn.FieldName = "CloseCommissionString"
-                dgrdReport.MasterTemplate.Columns.Add(OpenCommissionStringColumn)
-                OpenCommissionStringColumn.HeaderTextAlignment = ContentAlignment.MiddleRight
-                OpenCommissionStringColumn.TextAlignment = ContentAlignment.MiddleRight
+                Dim CloseCommissionStringColumn = New GridViewTextBoxColumn()
+                CloseCommissionStringColumn.Name = "CloseCommissionString"
+                CloseCommissionStringColumn.HeaderText = My.Resources.GeneralStrings.Commission
+                CloseCommissionStringColumn.FieldName = "CloseCommissionString"
+                dgrdReport.MasterTemplate.Columns.Add(CloseCommissionStringColumn)
+                CloseCommissionStringColumn.HeaderTextAlignment = ContentAlignment.MiddleRight
+                CloseCommissionStringColumn.TextAlignment = ContentAlignment.MiddleRight
 
                 Dim HandlingModeTypeColumn = New GridViewTextBoxColumn()
                 HandlingModeTypeColumn.Name = "HandlingModeType"
@@ -3819,14 +3806,13 @@ Partial Public Class FrmReports
                 End If
 
 
-                ' The variable codeColumn holds the "PosComment" column.
-                Dim codeColumn = New GridViewTextBoxColumn()
-                codeColumn.Name = "PosComment"
-                codeColumn.HeaderText = My.Resources.GeneralStrings.Comment
-                codeColumn.FieldName = "PosComment"
-                dgrdReport.MasterTemplate.Columns.Add(codeColumn)
-                codeColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
-                codeColumn.TextAlignment = ContentAlignment.MiddleLeft
+                Dim PosCommentColumn = New GridViewTextBoxColumn()
+                PosCommentColumn.Name = "PosComment"
+                PosCommentColumn.HeaderText = My.Resources.GeneralStrings.Comment
+                PosCommentColumn.FieldName = "PosComment"
+                dgrdReport.MasterTemplate.Columns.Add(PosCommentColumn)
+                PosCommentColumn.HeaderTextAlignment = ContentAlignment.MiddleLeft
+                PosCommentColumn.TextAlignment = ContentAlignment.MiddleLeft
 
 
                 'HIDDEN COLUMNS
