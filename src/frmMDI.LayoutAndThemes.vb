@@ -410,9 +410,9 @@ Partial Public Class frmMDI
     Private Sub DockManager_DockWindowClosed(sender As Object, e As Docking.DockWindowEventArgs) Handles DockManager.DockWindowClosed
         ' The flag is consumed by the first closed event that sees it.
         If mGeneral.closeFromViewFlag = True Then mGeneral.closeFromViewFlag = False : Return
-        Dim hou = TryCast(e.DockWindow, HostWindow)
-        If hou IsNot Nothing Then
-            Dim frm = TryCast(hou.Content, Form)
+        Dim closedHost = TryCast(e.DockWindow, HostWindow)
+        If closedHost IsNot Nothing Then
+            Dim frm = TryCast(closedHost.Content, Form)
             If frm IsNot Nothing Then
                 ' Panels are matched by form Name. Closing a panel by its own close button
                 ' unchecks the matching ribbon toggle.
@@ -483,7 +483,7 @@ Partial Public Class frmMDI
                     Case Else
                         ' Any other form is treated as a chart window. Chart entries whose Key is
                         ' this same host window are disposed and removed from ChartsDic.
-                        Dim charts = mGeneral.ChartsDic.Where(Function(ch) ch.chartHost Is hou).ToList()
+                        Dim charts = mGeneral.ChartsDic.Where(Function(ch) ch.chartHost Is closedHost).ToList()
                         For Each ch In charts
                             ch.Dispose()
                             mGeneral.ChartsDic.Remove(ch)

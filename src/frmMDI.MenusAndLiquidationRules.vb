@@ -498,7 +498,7 @@ Partial Public Class frmMDI
         control.DropDown.MinimumSize = New Size(0, 0)
         control.DropDown.Location = New Point(control.DropDown.Location.X, MousePosition.Y)
 
-        LocalLocation = control.DropDown.Location
+        reportsDropDownLocation = control.DropDown.Location
 
         RemoveHandler control.DropDown.LocationChanged, AddressOf DropDown_LocationChanged
         AddHandler control.DropDown.LocationChanged, AddressOf DropDown_LocationChanged
@@ -515,8 +515,8 @@ Partial Public Class frmMDI
         Dim DropDown As RadDropDownMenu = TryCast(sender, RadDropDownMenu)
         ' The location is reassigned only when it differs. Setting it raises LocationChanged
         ' again, and the comparison stops that from recursing.
-        If DropDown.Location <> LocalLocation Then
-            DropDown.Location = LocalLocation
+        If DropDown.Location <> reportsDropDownLocation Then
+            DropDown.Location = reportsDropDownLocation
         End If
     End Sub
 

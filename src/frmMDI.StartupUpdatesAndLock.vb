@@ -233,7 +233,7 @@ next_function:
     End Sub
 
     ' For Lock system
-    Private LocalLocation As Point = Point.Empty
+    Private reportsDropDownLocation As Point = Point.Empty
     Public WithEvents lockTimer As Timer = New Timer
     Public Sub InitializeLockTimer()
         FinalizeLockTimer()
