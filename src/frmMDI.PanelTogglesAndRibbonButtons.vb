@@ -552,7 +552,7 @@ Partial Public Class frmMDI
             If mGeneral.vSelectedUser IsNot Nothing AndAlso mGeneral.vSelectedUser.UserId > 0 Then
                 ' Example: url "abc", username "u1" and account 7 give "abc?username=u1&id=7".
                 ' The username is escaped for the query string; the account id is inserted as returned.
-                urlNavigate = String.Format("{0}?username={1}&id={2}", url, Uri.EscapeDataString(CStr(mGeneral.GetUserUsername(mGeneral.vSelectedUser.UserId))), mGeneral.vSelectedUser.AccountId)
+                urlNavigate = String.Format("{0}?username={1}&id={2}", url, Uri.EscapeDataString(mGeneral.GetUserUsername(mGeneral.vSelectedUser.UserId)), mGeneral.vSelectedUser.AccountId)
             Else
                 urlNavigate = url
             End If

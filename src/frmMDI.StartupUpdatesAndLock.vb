@@ -263,8 +263,7 @@ next_function:
 
     Public Sub SetCompanyLogo()
         If IO.File.Exists(desktopIcon) Then
-            Dim ico As New Drawing.Icon(desktopIcon)
-            Me.Icon = ico
+            Me.Icon = New Drawing.Icon(desktopIcon)
         End If
 
         If System.IO.File.Exists(priroVelIconPath) Then
