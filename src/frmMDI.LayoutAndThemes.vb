@@ -271,7 +271,7 @@ Partial Public Class frmMDI
         Select Case newtheme
             Case General.Current_Theme_Enum.Light
                 mGeneral.ApplyTheme(VisualStudio2012LightTheme1.ThemeName)
-                mGeneral.systemSettings.vCurrentTheme = CStr(2)
+                mGeneral.systemSettings.vCurrentTheme = CStr(General.Current_Theme_Enum.Light)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Light)
                 ' Light and Dark use generalMediaPath2 for the start button image, and the other
                 ' themes use generalMediaPath1. The image is only replaced when the file exists.
@@ -279,19 +279,19 @@ Partial Public Class frmMDI
 
             Case General.Current_Theme_Enum.Blue
                 mGeneral.ApplyTheme("Default")
-                mGeneral.systemSettings.vCurrentTheme = CStr(3)
+                mGeneral.systemSettings.vCurrentTheme = CStr(General.Current_Theme_Enum.Blue)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Blue)
                 SetStartButtonImage(mGeneral.generalMediaPath1)
 
             Case General.Current_Theme_Enum.Silver
                 mGeneral.ApplyTheme(Office2007SilverTheme1.ThemeName)
-                mGeneral.systemSettings.vCurrentTheme = CStr(4)
+                mGeneral.systemSettings.vCurrentTheme = CStr(General.Current_Theme_Enum.Silver)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Silver)
                 SetStartButtonImage(mGeneral.generalMediaPath1)
 
             Case General.Current_Theme_Enum.Black
                 mGeneral.ApplyTheme(Office2007BlackTheme1.ThemeName)
-                mGeneral.systemSettings.vCurrentTheme = CStr(5)
+                mGeneral.systemSettings.vCurrentTheme = CStr(General.Current_Theme_Enum.Black)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Black)
                 SetStartButtonImage(mGeneral.generalMediaPath1)
 
@@ -300,7 +300,7 @@ Partial Public Class frmMDI
                 ' When Fluent is forced by the silver view, the user's saved theme code is left as
                 ' it was and the extra colouring is applied instead.
                 If Not silverViewProcess Then
-                    mGeneral.systemSettings.vCurrentTheme = CStr(6)
+                    mGeneral.systemSettings.vCurrentTheme = CStr(General.Current_Theme_Enum.Fluent)
                 Else
                     mGeneral.GlobalColoring()
                     ColorBar()
@@ -312,7 +312,7 @@ Partial Public Class frmMDI
             ' Dark and any unrecognised value both end up here.
             Case Else
                 mGeneral.ApplyTheme(VisualStudio2012DarkTheme1.ThemeName)
-                mGeneral.systemSettings.vCurrentTheme = CStr(1)
+                mGeneral.systemSettings.vCurrentTheme = CStr(General.Current_Theme_Enum.Dark)
                 CheckUnCheckThemesItems(General.Current_Theme_Enum.Dark)
                 SetStartButtonImage(mGeneral.generalMediaPath2)
         End Select
