@@ -129,13 +129,13 @@ Partial Public Class frmMarketTrading
                     ' The step's sign follows the quote. When Bid is above Ask the step is
                     ' negative, so the loop still walks from Bid to Ask. For example, Bid 1.10000,
                     ' Ask 1.10020 and a step of 0.00001 give 21 levels, both quotes included.
-                    Dim droparamount As Decimal = IIf(selectedCurrency.Bid <= selectedCurrency.Ask, OneClickTicks, OneClickTicks * -1)
+                    Dim priceStep As Decimal = IIf(selectedCurrency.Bid <= selectedCurrency.Ask, OneClickTicks, OneClickTicks * -1)
 
                     ' Both extremes start at Bid and are widened by every level added.
                     OneClickBiggestPrice = selectedCurrency.Bid
                     OneClickLowestPrice = selectedCurrency.Bid
 
-                    For price As Decimal = selectedCurrency.Bid To selectedCurrency.Ask Step droparamount
+                    For price As Decimal = selectedCurrency.Bid To selectedCurrency.Ask Step priceStep
 
                         Dim boundaryPrice = selectedCurrency.FormatPriceDigits(price)
                         If Not OneClickDic.ContainsKey(boundaryPrice) Then

@@ -210,8 +210,8 @@ Partial Public Class frmMarketTrading
     ''' <summary>
     ''' Stopped first so each reset produces a single fill rather than repeating fills.
     ''' </summary>
-    Private Sub dt_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dt.Tick
-        dt.Stop()
+    Private Sub OneClickFillTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OneClickFillTimer.Tick
+        OneClickFillTimer.Stop()
         FillOneClickPrices()
     End Sub
 
@@ -220,18 +220,18 @@ Partial Public Class frmMarketTrading
     ''' calls fills the ladder once.
     ''' </summary>
     Private Sub ResetOneClickFillingTimer()
-        dt.Stop()
-        dt.Start()
+        OneClickFillTimer.Stop()
+        OneClickFillTimer.Start()
     End Sub
 
-    Private Sub SLTPdt_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SLTPdt.Tick
-        SLTPdt.Stop()
+    Private Sub SLTPOneClickFillTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SLTPOneClickFillTimer.Tick
+        SLTPOneClickFillTimer.Stop()
         FillSLTPOneClickPrices()
     End Sub
 
     Private Sub ResetSLTPOneClickFillingTimer()
-        SLTPdt.Stop()
-        SLTPdt.Start()
+        SLTPOneClickFillTimer.Stop()
+        SLTPOneClickFillTimer.Start()
     End Sub
 
     Public Sub CellFormatting(sender As Object, e As CellFormattingEventArgs)

@@ -7,8 +7,8 @@ Partial Public Class frmMarketTrading
 #Region "Declarations"
 
     Private WithEvents selectedCurrency As Currency
-    Private WithEvents dt As Timer = New Timer() With {.Interval = 1000}
-    Private WithEvents SLTPdt As Timer = New Timer() With {.Interval = 1000}
+    Private WithEvents OneClickFillTimer As Timer = New Timer() With {.Interval = 1000}
+    Private WithEvents SLTPOneClickFillTimer As Timer = New Timer() With {.Interval = 1000}
     Private WithEvents OneClickVScroll As RadScrollBarElement
     Private WithEvents SLTPOneClickVScroll As RadScrollBarElement
     Private OneClickBindingSource As SafeBindingSource = New SafeBindingSource()
