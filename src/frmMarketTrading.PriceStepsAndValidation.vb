@@ -35,21 +35,17 @@ Partial Public Class frmMarketTrading
     End Sub
     Private Sub IncreasePrice(textbox As RadTextBox, IsPlus As Boolean)
         If textbox Is Nothing Or selectedCurrency Is Nothing Then Exit Sub
-        Dim flag As Boolean
         ' On an empty field, the first press only fills the suggested default and returns without
         ' stepping. Later presses step from the text already there.
         If (textbox Is txtEntryPrice) Then
-            flag = FillDefaultEntryPrice()
-            If (flag) Then Exit Sub
+            If FillDefaultEntryPrice() Then Exit Sub
 
         ElseIf (textbox Is txtTP) Then
-            flag = FillDefaultTPPrice()
-            If (flag) Then Exit Sub
+            If FillDefaultTPPrice() Then Exit Sub
 
 
         ElseIf (textbox Is txtSL) Then
-            flag = FillDefaultSLPrice()
-            If (flag) Then Exit Sub
+            If FillDefaultSLPrice() Then Exit Sub
 
         End If
 
