@@ -196,19 +196,19 @@ Partial Public Class frmNewEditClient
         Dim rootCurrency As New Currency With {.CurrencyId = SuperRootCurrencyID, .CurrencyName = String.Format("{0}", IIf(symbolsDic?.ContainsKey(1), GetCurrencyName("1"), My.Resources.GeneralStrings.BaseCurrency))}
 
         Dim minusOne As Currency = rootCurrency
-        Dim withoutR As List(Of Currency) = symbolsDic.Values.Where(Function(x) x.CurrencyTypeId = General.CurrencyType_Enum.Currency And x.Used).ToList
+        Dim currencies As List(Of Currency) = symbolsDic.Values.Where(Function(x) x.CurrencyTypeId = General.CurrencyType_Enum.Currency And x.Used).ToList
 
         ' The root entry is always first, ahead of the used currencies of Currency type.
-        withoutR.Insert(0, minusOne)
+        currencies.Insert(0, minusOne)
 
 
         DropDownCurrencies.DisplayMember = "CurrencyName"
         DropDownCurrencies.ValueMember = "CurrencyId"
-        DropDownCurrencies.DataSource = New BindingSource(withoutR, Nothing)
+        DropDownCurrencies.DataSource = New BindingSource(currencies, Nothing)
         ' With the default of 0, the currency selected is the one whose ID is 0, if any.
         DropDownCurrencies.SelectedValue = currencyId
 
-        withoutR = Nothing
+        currencies = Nothing
         minusOne = Nothing
     End Sub
 

@@ -189,11 +189,11 @@ Partial Public Class frmNewEditClient
             ' any other node type, they come from the node itself. If the node or the parent is
             ' not in usersDictionary, the defaults above stay in place.
             If usersDictionary.ContainsKey(Me.CurrentNode.Name) Then
-                Dim BlockedUser = usersDictionary(Me.CurrentNode.Name)
+                Dim nodeUser = usersDictionary(Me.CurrentNode.Name)
 
-                If BlockedUser.UserTypeId = General.UsersTypes_Enum.Client Then
-                    If usersDictionary.ContainsKey(BlockedUser.ParentId) Then
-                        Dim parentUser = usersDictionary(BlockedUser.ParentId)
+                If nodeUser.UserTypeId = General.UsersTypes_Enum.Client Then
+                    If usersDictionary.ContainsKey(nodeUser.ParentId) Then
+                        Dim parentUser = usersDictionary(nodeUser.ParentId)
                         GenericPolicy_temp = parentUser.GenericPolicyId
                         CurrencyPolicy_temp = parentUser.CurrenciesPolicyId
                         RoboDealerPolicy_temp = parentUser.RoboDealerPolicyId
@@ -209,17 +209,17 @@ Partial Public Class frmNewEditClient
                         BlockTradeSec_temp = parentUser.BlockFrequentTradesSeconds
                     End If
                 Else
-                    GenericPolicy_temp = BlockedUser.GenericPolicyId
-                    CurrencyPolicy_temp = BlockedUser.CurrenciesPolicyId
-                    RoboDealerPolicy_temp = BlockedUser.RoboDealerPolicyId
-                    AccountCopierPolicy_temp = BlockedUser.AccountCopierPolicyId
-                    AgentCommission_temp = New List(Of UserAgentCommissionPolicyAccountDTOS)(BlockedUser.UserAgentCommissionPolicyAccountDTOS)
-                    PercentageLeve1_temp = BlockedUser.PercentageLevel1
-                    PercentageLeve2_temp = BlockedUser.PercentageLevel2
-                    PercentageLeve3_temp = BlockedUser.PercentageLevel3
-                    PercentageLeve4_temp = BlockedUser.PercentageLevel4
-                    LoanPercentage_temp = BlockedUser.CreditLoanPercentage
-                    BlockTradeSec_temp = BlockedUser.BlockFrequentTradesSeconds
+                    GenericPolicy_temp = nodeUser.GenericPolicyId
+                    CurrencyPolicy_temp = nodeUser.CurrenciesPolicyId
+                    RoboDealerPolicy_temp = nodeUser.RoboDealerPolicyId
+                    AccountCopierPolicy_temp = nodeUser.AccountCopierPolicyId
+                    AgentCommission_temp = New List(Of UserAgentCommissionPolicyAccountDTOS)(nodeUser.UserAgentCommissionPolicyAccountDTOS)
+                    PercentageLeve1_temp = nodeUser.PercentageLevel1
+                    PercentageLeve2_temp = nodeUser.PercentageLevel2
+                    PercentageLeve3_temp = nodeUser.PercentageLevel3
+                    PercentageLeve4_temp = nodeUser.PercentageLevel4
+                    LoanPercentage_temp = nodeUser.CreditLoanPercentage
+                    BlockTradeSec_temp = nodeUser.BlockFrequentTradesSeconds
                 End If
             End If
 

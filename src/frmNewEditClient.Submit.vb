@@ -144,14 +144,14 @@ Partial Public Class frmNewEditClient
                 End If
             End With
 
-            Dim usrs As User = Nothing
-            Dim errmsg2 As String = ""
+            Dim mirroredUser As User = Nothing
+            Dim warnings As String = ""
 
             '' Check if logged user can copy this account
             If CreateUpdateUserModel.AccountMirroringAccountIds IsNot Nothing Then
                 For Each accountId As Long In CreateUpdateUserModel.AccountMirroringAccountIds
-                    usrs = GetUserByAccountId(accountId)
-                    If usrs Is Nothing Then
+                    mirroredUser = GetUserByAccountId(accountId)
+                    If mirroredUser Is Nothing Then
                         Exit For
                     End If
                 Next
@@ -164,17 +164,17 @@ Partial Public Class frmNewEditClient
                 For Each agentCommissionPolicyAccountDTO As UserAgentCommissionPolicyAccountDTOS In CreateUpdateUserModel.UserAgentCommissionPolicyAccountDTOS
                     Dim selecteduser = GetUserByAccountId(agentCommissionPolicyAccountDTO.AgentCommissionAccountId)
                     If selecteduser Is Nothing Then ' Is selected user out of navigator tree
-                        If errmsg2 = "" Then
-                            errmsg2 = $"- {agentCommissionPolicyAccountDTO.AgentCommissionAccountId} {My.Resources.GeneralStrings.AddedAgentAccountIdOutsideYourTree}"
+                        If warnings = "" Then
+                            warnings = $"- {agentCommissionPolicyAccountDTO.AgentCommissionAccountId} {My.Resources.GeneralStrings.AddedAgentAccountIdOutsideYourTree}"
                         Else
-                            errmsg2 += vbNewLine + vbNewLine + $"- {agentCommissionPolicyAccountDTO.AgentCommissionAccountId} {My.Resources.GeneralStrings.AddedAgentAccountIdOutsideYourTree}"
+                            warnings += vbNewLine + vbNewLine + $"- {agentCommissionPolicyAccountDTO.AgentCommissionAccountId} {My.Resources.GeneralStrings.AddedAgentAccountIdOutsideYourTree}"
                         End If
                     End If
                 Next
             End If
 
             '' Check if logged user can copy this account
-            If CreateUpdateUserModel.AccountMirroringAccountIds IsNot Nothing AndAlso CreateUpdateUserModel.AccountMirroringAccountIds.Count > 0 AndAlso usrs Is Nothing Then
+            If CreateUpdateUserModel.AccountMirroringAccountIds IsNot Nothing AndAlso CreateUpdateUserModel.AccountMirroringAccountIds.Count > 0 AndAlso mirroredUser Is Nothing Then
                 SetNote(lblNote, My.Resources.GeneralStrings.AddedMirroringAccountIdIsOutsideYourTree, False)
                 CreateUpdateUserModel.Dispose()
                 Exit Sub
@@ -195,10 +195,10 @@ Partial Public Class frmNewEditClient
 
             If CreateUpdateUserModel.IsDemo Then
                 If Not keepDemoAccounts Then
-                    If errmsg2 = "" Then
-                        errmsg2 = $"- {My.Resources.GeneralStrings.YouAreCreatingDemoUser} {msgExpiryDays} {My.Resources.GeneralStrings.DaysOfCreationDate}, {My.Resources.GeneralStrings.AreYouSure}"
+                    If warnings = "" Then
+                        warnings = $"- {My.Resources.GeneralStrings.YouAreCreatingDemoUser} {msgExpiryDays} {My.Resources.GeneralStrings.DaysOfCreationDate}, {My.Resources.GeneralStrings.AreYouSure}"
                     Else
-                        errmsg2 += vbNewLine + vbNewLine + $"- {My.Resources.GeneralStrings.YouAreCreatingDemoUser} {msgExpiryDays} {My.Resources.GeneralStrings.DaysOfCreationDate}, {My.Resources.GeneralStrings.AreYouSure}"
+                        warnings += vbNewLine + vbNewLine + $"- {My.Resources.GeneralStrings.YouAreCreatingDemoUser} {msgExpiryDays} {My.Resources.GeneralStrings.DaysOfCreationDate}, {My.Resources.GeneralStrings.AreYouSure}"
                     End If
                 End If
             End If
@@ -206,8 +206,8 @@ Partial Public Class frmNewEditClient
 
             ' Each collected warning, agent accounts and demo expiry, is shown in one Yes/No
             ' prompt. No disposes the model and sends nothing.
-            If errmsg2 <> "" Then
-                If Message(errmsg2, My.Resources.GeneralStrings.CreateNewClientOffice, MessageBoxButtons.YesNo, RadMessageIcon.Info) = DialogResult.Yes Then
+            If warnings <> "" Then
+                If Message(warnings, My.Resources.GeneralStrings.CreateNewClientOffice, MessageBoxButtons.YesNo, RadMessageIcon.Info) = DialogResult.Yes Then
                     RequestCreateUser(CreateUpdateUserModel, Me, Nothing)
                 Else
                     CreateUpdateUserModel.Dispose()
@@ -218,7 +218,7 @@ Partial Public Class frmNewEditClient
             End If
 
 
-            usrs = Nothing
+            mirroredUser = Nothing
             CreateUpdateUserModel.Dispose()
 
 
@@ -232,8 +232,8 @@ Partial Public Class frmNewEditClient
                 Exit Sub
             End If
 
-            Dim ls As List(Of Long) = GetCheckedClientsNodes()
-            If ls.Count = 0 Then
+            Dim checkedClientIds As List(Of Long) = GetCheckedClientsNodes()
+            If checkedClientIds.Count = 0 Then
                 SetNote(lblNote, My.Resources.GeneralStrings.SelectUserFromNavigator, False)
                 Exit Sub
             End If
@@ -247,7 +247,7 @@ Partial Public Class frmNewEditClient
             }
 
             ' One model is built per checked client, and each carries the same ticked values.
-            For Each Id In ls
+            For Each Id In checkedClientIds
                 Dim createModel As New CreateUpdateUserModel With {
                     .UserId = Id
                 }
@@ -418,14 +418,14 @@ Partial Public Class frmNewEditClient
                 UpdateUsersModel.AccountMirroringAccountIds = txtAccountCopierAccountId.Text.Trim().Split(",").Select(AddressOf Long.Parse).ToList()
             End If
 
-            Dim usrs As User = Nothing
-            Dim errmsg2 As String = ""
+            Dim mirroredUser As User = Nothing
+            Dim warnings As String = ""
 
             '' Check if logged user can copy this account (Don't check if 'AccountMirroringAccountIds' parameter is null or the same list)
             If UpdateUsersModel.AccountMirroringAccountIds IsNot Nothing AndAlso UpdateUsersModel.AccountMirroringAccountIds.Count > 0 Then
                 For Each accountId As Long In UpdateUsersModel.AccountMirroringAccountIds
-                    usrs = GetUserByAccountId(accountId)
-                    If usrs Is Nothing Then
+                    mirroredUser = GetUserByAccountId(accountId)
+                    If mirroredUser Is Nothing Then
                         Exit For
                     End If
                 Next
@@ -437,17 +437,17 @@ Partial Public Class frmNewEditClient
                 For Each agentCommissionPolicyAccountDTO As UserAgentCommissionPolicyAccountDTOS In UpdateUsersModel.UserAgentCommissionPolicyAccountDTOS
                     Dim selecteduser = GetUserByAccountId(agentCommissionPolicyAccountDTO.AgentCommissionAccountId)
                     If selecteduser Is Nothing Then ' Is selected user out of navigator tree
-                        If errmsg2 = "" Then
-                            errmsg2 = $"- {agentCommissionPolicyAccountDTO.AgentCommissionAccountId} {My.Resources.GeneralStrings.AddedAgentAccountIdOutsideYourTree}"
+                        If warnings = "" Then
+                            warnings = $"- {agentCommissionPolicyAccountDTO.AgentCommissionAccountId} {My.Resources.GeneralStrings.AddedAgentAccountIdOutsideYourTree}"
                         Else
-                            errmsg2 += vbNewLine + vbNewLine + $"- {agentCommissionPolicyAccountDTO.AgentCommissionAccountId} {My.Resources.GeneralStrings.AddedAgentAccountIdOutsideYourTree}"
+                            warnings += vbNewLine + vbNewLine + $"- {agentCommissionPolicyAccountDTO.AgentCommissionAccountId} {My.Resources.GeneralStrings.AddedAgentAccountIdOutsideYourTree}"
                         End If
                     End If
                 Next
             End If
 
             '' Check if logged user can copy this account
-            If UpdateUsersModel.AccountMirroringAccountIds IsNot Nothing AndAlso UpdateUsersModel.AccountMirroringAccountIds.Count > 0 AndAlso usrs Is Nothing Then
+            If UpdateUsersModel.AccountMirroringAccountIds IsNot Nothing AndAlso UpdateUsersModel.AccountMirroringAccountIds.Count > 0 AndAlso mirroredUser Is Nothing Then
                 SetNote(lblNote, My.Resources.GeneralStrings.AddedMirroringAccountIdIsOutsideYourTree, False)
                 UpdateUsersModel.Dispose()
                 Exit Sub
@@ -468,17 +468,17 @@ Partial Public Class frmNewEditClient
             ' an account is switched to demo.
             If UpdateUsersModel.IsDemo Then
                 If Not keepDemoAccounts Then
-                    If errmsg2 = "" Then
-                        errmsg2 = $"- {My.Resources.GeneralStrings.YouAreCreatingDemoUser} {msgExpiryDays} {My.Resources.GeneralStrings.DaysOfCreationDate}, {My.Resources.GeneralStrings.AreYouSure}"
+                    If warnings = "" Then
+                        warnings = $"- {My.Resources.GeneralStrings.YouAreCreatingDemoUser} {msgExpiryDays} {My.Resources.GeneralStrings.DaysOfCreationDate}, {My.Resources.GeneralStrings.AreYouSure}"
                     Else
-                        errmsg2 += vbNewLine + vbNewLine + $"- {My.Resources.GeneralStrings.YouAreCreatingDemoUser} {msgExpiryDays} {My.Resources.GeneralStrings.DaysOfCreationDate}, {My.Resources.GeneralStrings.AreYouSure}"
+                        warnings += vbNewLine + vbNewLine + $"- {My.Resources.GeneralStrings.YouAreCreatingDemoUser} {msgExpiryDays} {My.Resources.GeneralStrings.DaysOfCreationDate}, {My.Resources.GeneralStrings.AreYouSure}"
                     End If
                 End If
             End If
 
             '' Edit user
-            If errmsg2 <> "" Then
-                If Message(errmsg2, My.Resources.GeneralStrings.UpdateUser, MessageBoxButtons.YesNo, RadMessageIcon.Info) = DialogResult.Yes Then
+            If warnings <> "" Then
+                If Message(warnings, My.Resources.GeneralStrings.UpdateUser, MessageBoxButtons.YesNo, RadMessageIcon.Info) = DialogResult.Yes Then
                     ' The account being updated is identified by the current navigator node's
                     ' name.
                     RequestUpdateUser(CurrentNode.Name, UpdateUsersModel, Me, Nothing)
@@ -489,7 +489,7 @@ Partial Public Class frmNewEditClient
             Else
                 RequestUpdateUser(CurrentNode.Name, UpdateUsersModel, Me, Nothing)
             End If
-            usrs = Nothing
+            mirroredUser = Nothing
             UpdateUsersModel.Dispose()
         End If
         ' Early exits on validation failure or a No answer return before this call.
