@@ -195,11 +195,10 @@ Partial Public Class frmNewEditClient
         ' symbolsDic holds key 1, otherwise the generic base currency text.
         Dim rootCurrency As New Currency With {.CurrencyId = SuperRootCurrencyID, .CurrencyName = String.Format("{0}", IIf(symbolsDic?.ContainsKey(1), GetCurrencyName("1"), My.Resources.GeneralStrings.BaseCurrency))}
 
-        Dim minusOne As Currency = rootCurrency
         Dim currencies As List(Of Currency) = symbolsDic.Values.Where(Function(x) x.CurrencyTypeId = General.CurrencyType_Enum.Currency And x.Used).ToList
 
         ' The root entry is always first, ahead of the used currencies of Currency type.
-        currencies.Insert(0, minusOne)
+        currencies.Insert(0, rootCurrency)
 
 
         DropDownCurrencies.DisplayMember = "CurrencyName"
@@ -209,7 +208,6 @@ Partial Public Class frmNewEditClient
         DropDownCurrencies.SelectedValue = currencyId
 
         currencies = Nothing
-        minusOne = Nothing
     End Sub
 
     Public Sub FillGenericPolicies(selectedPolicyId As Long)

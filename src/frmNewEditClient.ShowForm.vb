@@ -60,12 +60,9 @@ Partial Public Class frmNewEditClient
 
         mGeneral.ShowFormNewEditClientFormInProccess = True
 
-        Dim note = ""
-
         ' The creation-date note is set only when the caller supplies a date.
         If createdDate IsNot Nothing Then
-            note = String.Format("{0}: {1}", My.Resources.GeneralStrings.CreationDate, mGeneral.FormatSystemDateTime(createdDate.Value, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.FromServer))
-            mGeneral.SetNote(lblNote, note, True)
+            mGeneral.SetNote(lblNote, String.Format("{0}: {1}", My.Resources.GeneralStrings.CreationDate, mGeneral.FormatSystemDateTime(createdDate.Value, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.FromServer)), True)
         End If
 
         Me.Text = Text
