@@ -514,7 +514,7 @@ Partial Public Class frmNewEditClient
             If vNewOrUpdate <> General.New_Update_Enum._MultiUpdate Then Exit Sub
             ' e.Location and each child's Bounds are both in the panel's client coordinates. The
             ' first child containing the point wins, and a click on empty space matches nothing.
-            Dim selectedCheckbox As Control = CType(FPCheckboxes.Controls.Cast(Of Object).Select(Of Control)(Function(control) CType(control, Control)).Where(Function(c) c.Bounds.Contains(e.Location)).FirstOrDefault, Control)
+            Dim selectedCheckbox As Control = FPCheckboxes.Controls.Cast(Of Object).Select(Of Control)(Function(control) CType(control, Control)).Where(Function(c) c.Bounds.Contains(e.Location)).FirstOrDefault
             If selectedCheckbox IsNot Nothing Then EnableDisableControlOnDoubleClick(selectedCheckbox)
 
         Catch ex As Exception
