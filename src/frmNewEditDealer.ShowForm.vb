@@ -71,11 +71,9 @@ Partial Public Class frmNewEditDealer
         FillDLRGenericPoliciesCanControl()
         FillCLTGenericPoliciesCanControl()
         FillCurrencies(userCurrencyId)
-        Dim noteText = ""
 
         If createdDate.HasValue Then
-            noteText = $"{My.Resources.GeneralStrings.CreationDate}: {FormatSystemDateTime(createdDate.Value, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.FromServer)}"
-            SetNote(Me.lblNote, noteText)
+            SetNote(Me.lblNote, $"{My.Resources.GeneralStrings.CreationDate}: {FormatSystemDateTime(createdDate.Value, General.DateTimeFormat_Enum.DateTime, General.Format_Enum.FromServer)}")
         End If
 
         Me.Text = Text
