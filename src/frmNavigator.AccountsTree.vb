@@ -386,10 +386,10 @@ Partial Public Class frmNavigator
                 End If
 
                 ''GET ROOT USER NODE
-                Dim separatUserNode As RadTreeNode = TreeViewAccounts.GetNodeByName(CStr(vUser.ParentId))
+                Dim parentUserNode As RadTreeNode = TreeViewAccounts.GetNodeByName(CStr(vUser.ParentId))
 
                 'FAIL - ROOT USRE NODE NOT FOUND
-                If separatUserNode Is Nothing Then
+                If parentUserNode Is Nothing Then
                     'CHECK IF USER IS ROOT USER
                     If vUser.ParentId = vUser.Id Then
                         'THIS IS A ROOT USER
@@ -424,7 +424,7 @@ Partial Public Class frmNavigator
                     End If
                 Else
                     'SUCCESS - GO RECURSIVE AND ADD CURRENT SEPARAT USER AS WELL AS ALL CHILD USERS UNDER SAME PARENT USER NODE
-                    Filled = FillNode(separatUserNode, vUser, False)
+                    Filled = FillNode(parentUserNode, vUser, False)
                 End If
         End Select
 

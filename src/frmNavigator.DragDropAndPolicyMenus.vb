@@ -146,7 +146,7 @@ Partial Public Class frmNavigator
             ' Clearing the search box fires TextChanged and removes the tree filter while the node
             ' is inserted. Restoring the text re-applies the filter, and the caret goes back to
             ' the end so typing can continue.
-            Dim tmp As String = txtSelectAccount.Text
+            Dim searchText As String = txtSelectAccount.Text
             txtSelectAccount.Text = String.Empty
 
             Dim ParentNode As RadTreeNode = TreeViewAccounts.GetNodeByName(User.ParentId)
@@ -161,7 +161,7 @@ Partial Public Class frmNavigator
                 End If
             End If
 
-            txtSelectAccount.Text = tmp
+            txtSelectAccount.Text = searchText
             If txtSelectAccount.Text.Length > 0 Then txtSelectAccount.SelectionStart = txtSelectAccount.Text.Length
 
         Catch ex As Exception
@@ -171,14 +171,14 @@ Partial Public Class frmNavigator
 
     Sub DeleteUserNodeFromUsersTree(ByVal UserID As String)
         ' Same clear-and-restore of the filter as when adding. An id with no node is ignored.
-        Dim tmp As String = txtSelectAccount.Text
+        Dim searchText As String = txtSelectAccount.Text
         txtSelectAccount.Text = String.Empty
 
         Dim mUserNode As RadTreeNode = TreeViewAccounts.GetNodeByName(UserID)
 
         If mUserNode IsNot Nothing Then mUserNode.Remove()
 
-        txtSelectAccount.Text = tmp
+        txtSelectAccount.Text = searchText
         If txtSelectAccount.Text.Length > 0 Then txtSelectAccount.SelectionStart = txtSelectAccount.Text.Length
     End Sub
 
