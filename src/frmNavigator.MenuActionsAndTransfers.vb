@@ -342,10 +342,10 @@ Partial Public Class frmNavigator
                     ' The four percentages are copied into locals now, before the thread starts.
                     ' mOfficeUser is captured by the Where lambda above and is set to Nothing at
                     ' the end of this handler, so the thread must not read it.
-                    Dim mToBeUpdatedCommissionsBetTypesPercentage As Decimal = mOfficeUser.PercentageLevel1
-                    Dim mToBeUpdatedSportsBetTypesPercentage As Decimal = mOfficeUser.PercentageLevel2
-                    Dim mToBeUpdatedCasinoLiveBetTypesPercentage As Decimal = mOfficeUser.PercentageLevel3
-                    Dim mToBeUpdatedGamingLotteryKenoBingoDigitsBetTypesPercentage As Decimal = mOfficeUser.PercentageLevel4
+                    Dim mPercentageLevel1 As Decimal = mOfficeUser.PercentageLevel1
+                    Dim mPercentageLevel2 As Decimal = mOfficeUser.PercentageLevel2
+                    Dim mPercentageLevel3 As Decimal = mOfficeUser.PercentageLevel3
+                    Dim mPercentageLevel4 As Decimal = mOfficeUser.PercentageLevel4
 
                     ' This is a plain Thread whose body is an Async Sub, so the thread ends at the
                     ' first Await. The remaining updates run as continuations off the UI thread,
@@ -354,7 +354,7 @@ Partial Public Class frmNavigator
                     Dim mUpdateThread As New Thread(Async Sub()
                                                         Try
                                                         For Each childUser In mChildClientsDictionary.Values
-                                                            Dim mClientModelToUpdate As CreateUpdateUserModel = New CreateUpdateUserModel With {.PercentageLevel1 = mToBeUpdatedCommissionsBetTypesPercentage, .PercentageLevel2 = mToBeUpdatedSportsBetTypesPercentage, .PercentageLevel3 = mToBeUpdatedCasinoLiveBetTypesPercentage, .PercentageLevel4 = mToBeUpdatedGamingLotteryKenoBingoDigitsBetTypesPercentage}
+                                                            Dim mClientModelToUpdate As CreateUpdateUserModel = New CreateUpdateUserModel With {.PercentageLevel1 = mPercentageLevel1, .PercentageLevel2 = mPercentageLevel2, .PercentageLevel3 = mPercentageLevel3, .PercentageLevel4 = mPercentageLevel4}
                                                             ' Updates are awaited one at a time, in dictionary
                                                             ' order, so each child is sent only after the
                                                             ' previous call completes.
