@@ -213,7 +213,7 @@ Partial Public Class frmNewEditDealer
     ''' Takes the answer to a multi-user update (CallUpdateUsers). Each row names a user the server
     ''' did not update and why; with none the form closes, otherwise they stay in the note.
     ''' </summary>
-    Public Sub HandleSuccessfulLoad(result As MultiRows(Of UserIdMessageResult))
+    Public Sub HandleUpdateUsersResult(result As MultiRows(Of UserIdMessageResult))
         If result IsNot Nothing Then
             Dim errMsgs As String = ""
             If result.Success AndAlso result.Data IsNot Nothing Then

@@ -21,9 +21,9 @@ Partial Module mServer
         ' goes through InvokeIfRequired.
         Dim result = Await _LannoVia.AdminService.UpdateUsersAsync(model)
         If (ClientForm IsNot Nothing) Then
-            ClientForm.InvokeIfRequired(Sub() ClientForm.HandleSuccessfulLoad(result))
+            ClientForm.InvokeIfRequired(Sub() ClientForm.HandleUpdateUsersResult(result))
         ElseIf DealerForm IsNot Nothing Then
-            DealerForm.InvokeIfRequired(Sub() DealerForm.HandleSuccessfulLoad(result))
+            DealerForm.InvokeIfRequired(Sub() DealerForm.HandleUpdateUsersResult(result))
         End If
     End Function
 
