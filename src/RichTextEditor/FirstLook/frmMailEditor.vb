@@ -74,18 +74,18 @@ Public Class frmMailEditor
                     txtUsernames.Text = String.Empty
                 End If
             Else
-                Dim usernmae As String = ""
-                For Each cturn In selectedNodes
-                    Dim cuTurnUsrnm = mGeneral.GetUserUsername(cturn)
-                    If Not cuTurnUsrnm = cGeneralStrings.Stars Then
-                        If usernmae = "" Then
-                            usernmae = cuTurnUsrnm
+                Dim usernames As String = ""
+                For Each nodeUserId In selectedNodes
+                    Dim nodeUsername = mGeneral.GetUserUsername(nodeUserId)
+                    If Not nodeUsername = cGeneralStrings.Stars Then
+                        If usernames = "" Then
+                            usernames = nodeUsername
                         Else
-                            usernmae = usernmae & "," & cuTurnUsrnm
+                            usernames = usernames & "," & nodeUsername
                         End If
                     End If
                 Next
-                txtUsernames.Text = usernmae
+                txtUsernames.Text = usernames
             End If
         End If
         ' Shows the window only once, so later calls such as Reply reuse the open window.
