@@ -43,10 +43,10 @@ Public Class HttpProcessor
     Public Async Function HttpRequestAsync(url As String, method As HttpMethod, data As String, Optional CheckEmptyBody As Boolean = False, Optional Attempt As Long = 1, <Runtime.CompilerServices.CallerMemberName> Optional propertyName As String = "") As Task(Of RawApiResponse)
         Dim responseCustom As New RawApiResponse
 
-        Dim sws As New System.Diagnostics.Stopwatch
+        Dim stopwatch As New System.Diagnostics.Stopwatch
         Dim exHappened As Exception = Nothing
         Dim statusCode As HttpStatusCode
-        sws.Start()
+        stopwatch.Start()
         Try
             'when sending an update from kendo, if no change was made of value sending an empty {},
             'so if request contain empty body there is no reason to send request becauae no change was done.
@@ -87,17 +87,17 @@ Public Class HttpProcessor
         ' exception. Status code stays 0 when no reply was read.
         If exHappened IsNot Nothing Then
             If Attempt < 3 Then
-                sws.Stop()
-                mGeneral.AddLog(String.Format("Request({0}) {1} {2} Took {3} By {4} Result:{5}", Attempt, method, propertyName, sws.Elapsed, mGeneral.loggedUserRedisKey, statusCode), General.LogType_Enum._Info, Nothing)
+                stopwatch.Stop()
+                mGeneral.AddLog(String.Format("Request({0}) {1} {2} Took {3} By {4} Result:{5}", Attempt, method, propertyName, stopwatch.Elapsed, mGeneral.loggedUserRedisKey, statusCode), General.LogType_Enum._Info, Nothing)
                 Return Await HttpRequestAsync(url, method, data, CheckEmptyBody, Attempt + 1, propertyName)
             Else
                 mGeneral.AddLog(exHappened.Message, General.LogType_Enum._Error, exHappened)
                 responseCustom.Failed = True
             End If
         End If
-        sws.Stop()
+        stopwatch.Stop()
         ' Logged once per call, so a retried request logs one line per nested attempt.
-        mGeneral.AddLog(String.Format("Request({0}) {1} {2} Took {3} By {4} Result:{5}", Attempt, method, propertyName, sws.Elapsed, mGeneral.loggedUserRedisKey, statusCode), General.LogType_Enum._Info, Nothing)
+        mGeneral.AddLog(String.Format("Request({0}) {1} {2} Took {3} By {4} Result:{5}", Attempt, method, propertyName, stopwatch.Elapsed, mGeneral.loggedUserRedisKey, statusCode), General.LogType_Enum._Info, Nothing)
         Return responseCustom
     End Function
 End Class
