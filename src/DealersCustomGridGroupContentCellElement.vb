@@ -53,11 +53,11 @@ Public Class DealersCustomGridGroupContentCellElement
         For i = 0 To Me.RowInfo.ChildRows.Count - 1
             Dim row = Me.RowInfo.ChildRows(i)
 
-            Dim scroupRow As GridViewGroupRowInfo = TryCast(row, GridViewGroupRowInfo)
+            Dim groupChildRow As GridViewGroupRowInfo = TryCast(row, GridViewGroupRowInfo)
 
             ' Nested groups are updated recursively, so an outer header also reaches scripts in
             ' inner groups.
-            If scroupRow IsNot Nothing Then Toggle(scroupRow, isChecked)
+            If groupChildRow IsNot Nothing Then Toggle(groupChildRow, isChecked)
 
             ChangeScriptRecordSelection(row.Cells.Item("cSymbolID")?.Value, isChecked)
 
@@ -99,8 +99,8 @@ Public Class DealersCustomGridGroupContentCellElement
         groupRow.Tag = state
 
         For Each row In groupRow.ChildRows
-            Dim scroupRow As GridViewGroupRowInfo = TryCast(row, GridViewGroupRowInfo)
-            If scroupRow IsNot Nothing Then Toggle(scroupRow, state)
+            Dim groupChildRow As GridViewGroupRowInfo = TryCast(row, GridViewGroupRowInfo)
+            If groupChildRow IsNot Nothing Then Toggle(groupChildRow, state)
             ChangeScriptRecordSelection(row.Cells.Item("cSymbolID")?.Value, state)
         Next
     End Sub
