@@ -51,7 +51,7 @@ Public Class AccountCopierCustomGridGroupContentCellElement
         ' The checked state lives in the row's Tag, not the element, so SetContent can restore it
         ' when the element is bound to a row again.
         currentRow.Tag = checkBoxElement.Checked
-        Dim AllTrue As Boolean = checkBoxElement.Checked
+        Dim isChecked As Boolean = checkBoxElement.Checked
         Dim VScrollBarValue = Me.GridControl.TableElement.VScrollBar.Value
         ' Expansion and scroll position are saved here and restored after the loop so the view
         ' stays where the user left it.
@@ -62,9 +62,9 @@ Public Class AccountCopierCustomGridGroupContentCellElement
             Dim g As GridViewGroupRowInfo = TryCast(r, GridViewGroupRowInfo)
             ' Nested group rows get the same state recursively.
             If g IsNot Nothing Then
-                Toggle(g, AllTrue)
+                Toggle(g, isChecked)
             End If
-            ChangeScriptRecordSelection(r.Cells("cSymbolID")?.Value, AllTrue)
+            ChangeScriptRecordSelection(r.Cells("cSymbolID")?.Value, isChecked)
         Next
         currentRow.IsExpanded = State
         frmClientsPolicies.GrpAccountCopierMultieditDgrd.Visible = CheckAccountCopierMultiEditVisibility()
