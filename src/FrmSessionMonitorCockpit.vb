@@ -69,7 +69,7 @@ Public Class FrmSessionMonitorCockpit
 
             ' Keys are the enum values as strings and values are their descriptions; SelectedValue
             ' therefore returns the key string.
-            Dim directionDataSource As Dictionary(Of String, String) = New Dictionary(Of String, String) From {
+            Dim actionsDataSource As Dictionary(Of String, String) = New Dictionary(Of String, String) From {
             {CStr(General.SessionMonitorAction_Enum.AnnounceMessage), GetEnumDescription(General.SessionMonitorAction_Enum.AnnounceMessage, True)},
             {CStr(General.SessionMonitorAction_Enum.DisconnectSession), GetEnumDescription(General.SessionMonitorAction_Enum.DisconnectSession, True)},
             {CStr(General.SessionMonitorAction_Enum.Both), GetEnumDescription(General.SessionMonitorAction_Enum.Both, True)}
@@ -77,7 +77,7 @@ Public Class FrmSessionMonitorCockpit
 
             DropDownActions.DisplayMember = "Value"
             DropDownActions.ValueMember = "Key"
-            DropDownActions.DataSource = New BindingSource(directionDataSource, Nothing)
+            DropDownActions.DataSource = New BindingSource(actionsDataSource, Nothing)
         Catch ex As Exception
             AddLog("Error in " + System.Reflection.MethodBase.GetCurrentMethod().Name + ": " + ex.Message, LogType_Enum._Error, ex)
         End Try
