@@ -42,7 +42,7 @@ Public Class FrmNews
                 If SplitedProvider.Length >= 2 Then
                     Dim ProviderItem As New Telerik.WinControls.UI.RadListDataItem()
                     ProviderItem.Text = SplitedProvider(0)
-                    ProviderItem.Tag = CStr(SplitedProvider(1))
+                    ProviderItem.Tag = SplitedProvider(1)
                     DropDownNewsProvider.Items.Add(ProviderItem)
                 End If
             Next
@@ -197,7 +197,7 @@ Public Class FrmNews
             Dim CurrentProviderTitle As String = ""
             If DropDownNewsProvider.SelectedItem IsNot Nothing Then
                 CurrentProviderURL = CStr(DropDownNewsProvider.SelectedItem.Tag)
-                CurrentProviderTitle = CStr(DropDownNewsProvider.SelectedItem.Text)
+                CurrentProviderTitle = DropDownNewsProvider.SelectedItem.Text
             End If
             Dim ProviderVersion As Integer = NewsProviderVersion
             Dim t As Thread = New Thread(

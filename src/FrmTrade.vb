@@ -532,7 +532,7 @@ Public Class FrmTrade
             ' same way.
             If System.IO.File.Exists(vLayoutUrl) Then
                 '' Set grid layout
-                dgrdOpenPositions.LoadLayout(CStr(vLayoutUrl))
+                dgrdOpenPositions.LoadLayout(vLayoutUrl)
             End If
         Catch ex As Exception
             'Reserved for future purposes.
