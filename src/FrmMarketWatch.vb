@@ -159,7 +159,6 @@ Public Class FrmMarketWatch
         Dim updateEnded As Boolean = False
         Try
             dragGrid.BeginUpdate()
-            Dim hostRow = TryCast(dragRow, GridViewRowInfo)
             If TypeOf dragRow Is GridViewSummaryRowInfo Then
                 Return
             End If
@@ -170,18 +169,18 @@ Public Class FrmMarketWatch
                 Dim dataList = DirectCast(dragGrid.DataSource, IList)
                 ' The item is removed before it is inserted, so a target below its old place moves
                 ' up by one. For example, row 2 dropped below row 4 (target 5) is inserted at 4.
-                If hostRow.Index < index Then
+                If dragRow.Index < index Then
                     index -= 1
                 End If
 
-                dataList.Remove(hostRow.DataBoundItem)
-                dataList.Insert(index, hostRow.DataBoundItem)
+                dataList.Remove(dragRow.DataBoundItem)
+                dataList.Insert(index, dragRow.DataBoundItem)
                 ' The new order is saved straight away, so a reorder is kept like any other change
                 ' to the shown list.
                 SaveShownCurrencies("")
 
-                If Not symbolsDic Is Nothing AndAlso symbolsDic.ContainsKey(CLng(hostRow.Cells(frmMarketWatchColumns.CurrencyId).Value)) Then
-                    ApplySingleScriptColor(symbolsDic.Item(CLng(hostRow.Cells(frmMarketWatchColumns.CurrencyId).Value)), False)
+                If Not symbolsDic Is Nothing AndAlso symbolsDic.ContainsKey(CLng(dragRow.Cells(frmMarketWatchColumns.CurrencyId).Value)) Then
+                    ApplySingleScriptColor(symbolsDic.Item(CLng(dragRow.Cells(frmMarketWatchColumns.CurrencyId).Value)), False)
                 End If
                 ' Summary grids are rebound only for screens the logged dealer's policy allows.
                 If Not loggedDealerGenericPolicy Is Nothing Then
@@ -204,8 +203,8 @@ Public Class FrmMarketWatch
             dragGrid.EndUpdate(True)
             updateEnded = True
 
-            hostRow.IsCurrent = True
-            hostRow.IsSelected = True
+            dragRow.IsCurrent = True
+            dragRow.IsSelected = True
 
             Dim newRow As GridViewRowInfo = dgrdSymbols.Rows.ElementAt(index)
             If newRow IsNot Nothing Then
