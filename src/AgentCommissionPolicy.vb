@@ -115,9 +115,7 @@ Imports Newtonsoft.Json.JsonConvert
     ''' </summary>
     Public Function Clone() As Object Implements ICloneable.Clone
         Dim json As String = SerializeObject(Me)
-        Dim myClone = DeserializeObject(Of AgentCommissionPolicy)(json)
-
-        Return myClone
+        Return DeserializeObject(Of AgentCommissionPolicy)(json)
     End Function
 
     Private _disposed As Boolean

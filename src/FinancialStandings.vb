@@ -131,9 +131,7 @@ Public Class FinancialStandings
         Get
             ' Unlike Equity, this leaves out TotalPnL and runs no liquidation rules. Example: 1000
             ' + 200 - 300 = 900.00.
-            Dim val As Decimal = mGeneral.MathRound(Me.Balance + Me.Credit - Me.UsedMargin, 2, False)
-
-            Return val
+            Return mGeneral.MathRound(Me.Balance + Me.Credit - Me.UsedMargin, 2, False)
         End Get
     End Property
     Public ReadOnly Property FundBalanceString As String
