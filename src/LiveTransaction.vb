@@ -613,30 +613,30 @@ Public Class LiveTransaction
         Select Case trxLogTransTypeId
             Case TrxLogTransTypes_Enum._New
                 Select Case trxSubTypeId
-                    Case 1 : StringTypeDetail = "Buy"
-                    Case 2 : StringTypeDetail = "Sell"
+                    Case NewPosition_Enum.Buy : StringTypeDetail = "Buy"
+                    Case NewPosition_Enum.Sell : StringTypeDetail = "Sell"
                 End Select
             Case TrxLogTransTypes_Enum._Liquidate
                 Select Case trxSubTypeId
-                    Case 1 : StringTypeDetail = "Buy"
-                    Case 2 : StringTypeDetail = "Sell"
+                    Case NewPosition_Enum.Buy : StringTypeDetail = "Buy"
+                    Case NewPosition_Enum.Sell : StringTypeDetail = "Sell"
                 End Select
             Case TrxLogTransTypes_Enum._Entry
                 Select Case trxSubTypeId
-                    Case 1 : StringTypeDetail = "Buy Limit"
-                    Case 2 : StringTypeDetail = "Buy Stop"
-                    Case 3 : StringTypeDetail = "Sell Limit"
-                    Case 4 : StringTypeDetail = "Sell Stop"
+                    Case OrderType_Enum.BuyLimit : StringTypeDetail = "Buy Limit"
+                    Case OrderType_Enum.BuyStop : StringTypeDetail = "Buy Stop"
+                    Case OrderType_Enum.SellLimit : StringTypeDetail = "Sell Limit"
+                    Case OrderType_Enum.SellStop : StringTypeDetail = "Sell Stop"
                 End Select
             Case TrxLogTransTypes_Enum._SLTP
                 StringTypeDetail = "SLTP"
             Case TrxLogTransTypes_Enum._Money
                 Select Case trxSubTypeId
-                    Case 1 : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Deposit, True)
-                    Case 2 : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Withdrawal, True)
-                    Case 5 : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Adjustment, True)
-                    Case 3 : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Credit_In, True)
-                    Case 4 : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Credit_Out, True)
+                    Case MoneyTransaction_Enum.Deposit : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Deposit, True)
+                    Case MoneyTransaction_Enum.Withdrawal : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Withdrawal, True)
+                    Case MoneyTransaction_Enum.Adjustment : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Adjustment, True)
+                    Case MoneyTransaction_Enum.Credit_In : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Credit_In, True)
+                    Case MoneyTransaction_Enum.Credit_Out : StringTypeDetail = GetEnumDescription(MoneyTransaction_Enum.Credit_Out, True)
                 End Select
             Case TrxLogTransTypes_Enum._Cash : StringTypeDetail = GetEnumDescription(TrxLogTransTypes_Enum._Cash, True)
             Case TrxLogTransTypes_Enum._Loan : StringTypeDetail = GetEnumDescription(TrxLogTransTypes_Enum._Loan, True)
