@@ -138,7 +138,7 @@ Public Class AccountsTreeViewDropDown
         End If
     End Sub
 
-    Private Sub txtCopierFilter_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtFilter.KeyPress
+    Private Sub txtFilter_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtFilter.KeyPress
         ' Clearing the text also clears the tree filter through TextChanged.
         If e.KeyChar = Convert.ToChar(Keys.Escape) Then
             Me.txtFilter.Clear()

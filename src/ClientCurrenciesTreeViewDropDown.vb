@@ -100,7 +100,7 @@ Public Class ClientCurrenciesTreeViewDropDown
         End If
     End Sub
 
-    Private Sub txtCopierFilter_KeyPress(ByVal sender As Object, e As KeyPressEventArgs) Handles txtFilter.KeyPress
+    Private Sub txtFilter_KeyPress(ByVal sender As Object, e As KeyPressEventArgs) Handles txtFilter.KeyPress
         ' Clearing the text also clears the tree filter through TextChanged.
         If e.KeyChar = Convert.ToChar(Keys.Escape) Then
             txtFilter.Clear()
