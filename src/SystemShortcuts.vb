@@ -14,7 +14,7 @@ Public Class SystemShortcuts
     ''' <summary>
     ''' The collection is created with this provider as its owner, so it is tied to this instance.
     ''' </summary>
-    Private shortcuts_Renamed As RadShortcutCollection = New Telerik.WinControls.RadShortcutCollection(Me)
+    Private _shortcuts As RadShortcutCollection = New Telerik.WinControls.RadShortcutCollection(Me)
     ''' <summary>
     ''' Records whether this instance is in RadShortcutManager, so it is added or removed only once.
     ''' </summary>
@@ -187,7 +187,7 @@ Public Class SystemShortcuts
     Public Sub OnShortcutsChanged() Implements IShortcutProvider.OnShortcutsChanged
         ' Registers while the collection has shortcuts and unregisters when it empties, so an
         ' empty provider is never left in the manager.
-        If Me.shortcuts_Renamed.Count > 0 Then
+        If Me._shortcuts.Count > 0 Then
             If Not Me.registered Then
                 RadShortcutManager.Instance.AddShortcutProvider(Me)
                 Me.registered = True
@@ -207,7 +207,7 @@ Public Class SystemShortcuts
     Public ReadOnly Property Shortcuts() As Telerik.WinControls.RadShortcutCollection Implements Telerik.WinControls.IShortcutProvider.Shortcuts
         Get
             ' Returns the live collection, so shortcuts added by callers go straight into it.
-            Return Me.shortcuts_Renamed
+            Return Me._shortcuts
         End Get
     End Property
 
