@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The work that the Request* subs of mServer start on their own threads: each hands its
 ''' arguments to the matching Call* of mServer (directly, or through the argument holders of
-''' mServer.4.vb), which puts the answer back on the form.
+''' mServer.QueuedCalls.vb), which puts the answer back on the form.
 ''' </summary>
 Partial Module mGeneral
 
@@ -54,7 +54,7 @@ Partial Module mGeneral
 
     ''' <summary>
     ''' Receives the messages of the subscribed channels on Redis' own threads and hands them to
-    ''' the actions of mGeneral.3.vb with the form that subscribed.
+    ''' the actions of mGeneral.DefaultUIAndChannelActions.vb with the form that subscribed.
     ''' </summary>
     Friend NotInheritable Class Manager
         Public Shared CallerForm As Form
@@ -322,7 +322,7 @@ Partial Module mGeneral
         CallGetClosedSummary(UserId, fromDate, toDate, CallerForm)
     End Sub
 
-    'The overload of mServer.17.vb handles the opened summary, for the user RequestGetOpenedSummary stored
+    'The overload of mServer.PolicyOverridesLoginHistoryAndOpenedSummary.vb handles the opened summary, for the user RequestGetOpenedSummary stored
     Public Sub GetOpenedSummary(UserId As Long, CallerForm As Form)
         CallGetOpenedSummary(Nothing)
     End Sub

@@ -1,4 +1,4 @@
-''' <summary>The live feeds that mGeneral.5.vb subscribes to, as their handlers read them.</summary>
+''' <summary>The live feeds that mGeneral.LoginUIAndRedisChannels.vb subscribes to, as their handlers read them.</summary>
 Public Class LiveTests
 
     Public Sub New()
