@@ -31,7 +31,7 @@ Public Class frmProfile
             Dim user As User = mGeneral.usersDictionary(userId)
 
             ' Dealer and Department users get an empty, disabled telephone password box.
-            Dim isOriginalClient As Boolean = user.UserTypeId = [General].UsersTypes_Enum.Dealer Or user.UserTypeId = [General].UsersTypes_Enum.Department
+            Dim isDealerOrDepartment As Boolean = user.UserTypeId = [General].UsersTypes_Enum.Dealer Or user.UserTypeId = [General].UsersTypes_Enum.Department
 
             'to save original values
             vFName = firstName
@@ -51,7 +51,7 @@ Public Class frmProfile
             txtUsername.Text = username
             txtAddress.Text = address
 
-            If isOriginalClient Then
+            If isDealerOrDepartment Then
                 txtTelePass.Text = ""
                 txtTelePass.Enabled = False
             Else
@@ -96,7 +96,7 @@ Public Class frmProfile
                 txtTelePass.Enabled = False
                 txtEmail.Enabled = False
             Else
-                txtTelePass.Enabled = Not isOriginalClient
+                txtTelePass.Enabled = Not isDealerOrDepartment
                 txtEmail.Enabled = True
             End If
 
@@ -138,8 +138,8 @@ Public Class frmProfile
         Dim changeSecondPassword = optSecondPassword.IsChecked
         Dim changeInvestorPassword = optInvestorPassword.IsChecked
 
-        Dim ursm As New UpdateUserProfileModel
-        With ursm
+        Dim updateProfileModel As New UpdateUserProfileModel
+        With updateProfileModel
             ' A field equal to the value passed to ShowForm is sent as Nothing, so the request
             ' carries only the edited fields.
             .Address = IIf(txtAddress.Text = vAddress, Nothing, txtAddress.Text)
@@ -165,11 +165,11 @@ Public Class frmProfile
             .ConfirmInvestorPassword = IIf(Not changeInvestorPassword OrElse confirmPassword = "", Nothing, confirmPassword)
         End With
 
-        mServer.RequestUpdateProfile(ursm, Me)
+        mServer.RequestUpdateProfile(updateProfileModel, Me)
 
         ' The model is disposed as soon as RequestUpdateProfile returns, so that call must not
         ' hold on to it.
-        ursm.Dispose()
+        updateProfileModel.Dispose()
 
         ' Submit stays disabled until FreezeUnFreezeControls(False) is called or a text change
         ' runs ValidateData again.
