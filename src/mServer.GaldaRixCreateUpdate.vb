@@ -35,6 +35,7 @@ Partial Module mServer
                 End Sub)
         Catch ex As Exception
             AddLog(System.Reflection.MethodInfo.GetCurrentMethod.Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            CallerForm.InvokeIfRequired(Sub() CallerForm.FreezeUnFreezeControls(False))
         End Try
 
     End Sub
@@ -71,6 +72,7 @@ Partial Module mServer
                 End Sub)
         Catch ex As Exception
             AddLog(System.Reflection.MethodInfo.GetCurrentMethod.Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            CallerForm.InvokeIfRequired(Sub() CallerForm.FreezeUnFreezeControls(False))
         End Try
 
     End Sub
@@ -124,6 +126,7 @@ Partial Module mServer
                 End Sub)
         Catch ex As Exception
             AddLog(System.Reflection.MethodInfo.GetCurrentMethod.Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            CallerForm.InvokeIfRequired(Sub() CallerForm.FreezeUnFreezeControls(False))
         End Try
 
     End Sub
@@ -175,6 +178,7 @@ Partial Module mServer
                 End Sub)
         Catch ex As Exception
             AddLog(System.Reflection.MethodInfo.GetCurrentMethod.Name & ": " & ex.Message, General.LogType_Enum._Error, ex)
+            CallerForm.InvokeIfRequired(Sub() CallerForm.FreezeUnFreezeControls(False))
         End Try
 
     End Sub
