@@ -58,6 +58,7 @@ Partial Module mServer
                                                     End Sub)
         Catch ex As Exception
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub() CallerForm.FreezeUnFreezeControls(False))
         End Try
 
     End Sub
@@ -103,10 +104,12 @@ Partial Module mServer
                                                             CallerForm.FreezeUnFreezeControls(False)
                                                         Catch ex As Exception
                                                             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, LogType_Enum._Error, ex)
+                                                            CallerForm.FreezeUnFreezeControls(False)
                                                         End Try
                                                     End Sub)
         Catch ex As Exception
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub() CallerForm.FreezeUnFreezeControls(False))
         End Try
     End Sub
 
@@ -194,6 +197,7 @@ Partial Module mServer
                                                     End Sub)
         Catch ex As Exception
             AddLog(String.Format("{0}: ", System.Reflection.MethodBase.GetCurrentMethod().Name) & ex.Message, LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub() CallerForm.FreezeUnFreezeCheckoutControls(False))
         End Try
     End Sub
 
