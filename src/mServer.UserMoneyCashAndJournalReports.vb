@@ -65,6 +65,11 @@ Partial Module mServer
                                                         CallerForm.FreezeUnFreezeControls(False)
                                                     End Sub)
         Catch ex As Exception
+            AddLog($"{MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        SetNote(CallerForm.lblNote, "Unable To Get Users Details Report, Please Try Again Later.", False)
+                                                        CallerForm.FreezeUnFreezeControls(False)
+                                                    End Sub)
         End Try
     End Sub
 
@@ -110,6 +115,11 @@ Partial Module mServer
                                                         CallerForm.FreezeUnFreezeControls(False)
                                                     End Sub)
         Catch ex As Exception
+            AddLog($"{MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        SetNote(CallerForm.lblNote, "Unable To Get Money Transactions Report, Please Try Again Later.", False)
+                                                        CallerForm.FreezeUnFreezeControls(False)
+                                                    End Sub)
         End Try
     End Sub
 

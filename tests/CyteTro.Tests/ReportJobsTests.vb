@@ -82,6 +82,34 @@ Public Class ReportJobsTests
         Report(Forms.frmMDI.RadMenuItemMoneyTransactionsReport, Forms.frmMoneyTransactionsReport, "3", General.ReportType_Enum.MoneyTransactionReport)
     End Sub
 
+    ''' <summary>An admin service whose every call throws, as a call cut off on the way does.</summary>
+    Private Class FailingAdminService
+        Inherits Runtime.Remoting.Proxies.RealProxy
+        Public Sub New()
+            MyBase.New(GetType(IAdminService))
+        End Sub
+        Public Overrides Function Invoke(msg As Runtime.Remoting.Messaging.IMessage) As Runtime.Remoting.Messaging.IMessage
+            Return New Runtime.Remoting.Messaging.ReturnMessage(New Net.Http.HttpRequestException("cut off"), DirectCast(msg, Runtime.Remoting.Messaging.IMethodCallMessage))
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub MoneyTransactionsReportWhoseCallThrowsReleasesTheForm()
+        Forms.frmMDI.RadMenuItemMoneyTransactionsReport.PerformClick()
+        Dim form = Forms.frmMoneyTransactionsReport
+        If Not form.ReportDropDownObj.usersList.Contains(3) Then form.ReportDropDownObj.usersList.Add(3)
+        Dim service = mGeneral._LannoVia.AdminService
+        mGeneral._LannoVia.AdminService = DirectCast(New FailingAdminService().GetTransparentProxy(), IAdminService)
+        Try
+            form.btnRequestReport.PerformClick()
+            Assert.True(AccountJobsTests.Until(Function() form.btnRequestReport.Enabled), form.lblNote.Text)
+        Finally
+            mGeneral._LannoVia.AdminService = service
+        End Try
+        Assert.Equal("Unable To Get Money Transactions Report, Please Try Again Later.", form.lblNote.Text)
+        form.Close()
+    End Sub
+
     <Fact>
     Public Sub FinancialStandingReportsAreBuilt()
         UsersDetails()
