@@ -161,6 +161,10 @@ Partial Module mServer
             ' Errors thrown before or after the Await are logged with the method name and the
             ' exception itself.
             AddLog($"{MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        SetNote(CallerForm.lblNote, "Unable To Get Withdraw Requests Report, Please Try Again Later.", False)
+                                                        CallerForm.FreezeUnFreezeControls(False)
+                                                    End Sub)
         End Try
     End Sub
 
@@ -200,6 +204,10 @@ Partial Module mServer
                                                     End Sub)
         Catch ex As Exception
             AddLog($"{MethodBase.GetCurrentMethod.Name}: " & ex.Message, General.LogType_Enum._Error, ex)
+            Extensions.InvokeIfRequired(CallerForm, Sub()
+                                                        SetNote(CallerForm.lblNote, "Unable To Get Journal Report, Please Try Again Later.", False)
+                                                        CallerForm.FreezeUnFreezeControls(False)
+                                                    End Sub)
         End Try
     End Sub
 
