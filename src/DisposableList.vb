@@ -20,19 +20,17 @@ Public Class DisposableList(Of T As IDisposable)
     End Sub
 
     ''' <summary>
-    ''' Items are disposed on a thread-pool task, so Dispose returns before they finish. Nothing
-    ''' entries are skipped, and repeat calls do nothing.
+    ''' Items are disposed on the calling thread, so all are released when Dispose returns.
+    ''' Nothing entries are skipped, and repeat calls do nothing.
     ''' </summary>
     Private Sub Dispose(ByVal disposing As Boolean)
         If Not Me._disposed Then
             If disposing Then
-                Task.Run(Sub()
-                             For Each item As T In Me
-                                 If item IsNot Nothing Then
-                                     item.Dispose()
-                                 End If
-                             Next
-                         End Sub)
+                For Each item As T In Me
+                    If item IsNot Nothing Then
+                        item.Dispose()
+                    End If
+                Next
             End If
             Me._disposed = True
         End If

@@ -112,6 +112,25 @@ Public Class DealsAlertsTests
         Assert.Matches("^Every \d+ Minutes$", CStr(row.Cells("Condition").Value))
     End Sub
 
+    ''' <summary>An alert model's form list, as the Add button disposes it, has released its items when Dispose returns.</summary>
+    <Fact>
+    Public Sub DisposedFormListHasReleasedItsItems()
+        Dim items = {New SlowDisposable, New SlowDisposable}
+        Dim list As New DisposableList(Of SlowDisposable)(items)
+        list.Dispose()
+        list.Clear()
+        Assert.All(items, Sub(item) Assert.True(item.Disposed))
+    End Sub
+
+    Private Class SlowDisposable
+        Implements IDisposable
+        Public Disposed As Boolean
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Threading.Thread.Sleep(50)
+            Disposed = True
+        End Sub
+    End Class
+
     <Fact>
     Public Sub CashRequestShowsPendingInTheCashRequestsPanel()
         Forms.frmCashRequests.RadMenuItemNewRequest.PerformClick()
