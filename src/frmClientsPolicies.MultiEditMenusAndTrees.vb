@@ -282,8 +282,9 @@ Partial Public Class frmClientsPolicies
         ' tree.
         Dim Policies As Dictionary(Of Long, ClientCurrenciesPolicy) = If(selectedPolicyId = 0, permessionedClientCurrenciesPoliciesDicc, (From x As ClientCurrenciesPolicy In permessionedClientCurrenciesPoliciesDicc.Values Where x.PolicyId = selectedPolicyId).ToDictionary(Function(x) x.PolicyId))
         ' This must run before FillPoliciesTree because it sets ClientCurrenciesRootNode, which is
-        ' passed in next.
-        InitializeClientCurrenciesNodes()
+        ' passed in next. It sets controls, so it runs on the UI thread when ShowForm runs this
+        ' fill (and the robo, copier and agent fills below) on a thread-pool thread.
+        Me.InvokeIfRequired(AddressOf InitializeClientCurrenciesNodes)
         PolicyGrouping.FillPoliciesTree(Me.TreeViewClientCurrencies, Policies, False, False, False, ClientCurrenciesRootNode, txtClientCurrenciesFilter, Me)
     End Sub
 
@@ -294,7 +295,7 @@ Partial Public Class frmClientsPolicies
         ' Zero means every permitted robo policy. Otherwise only the matching permitted policy is
         ' kept, or none.
         Dim Policies As Dictionary(Of Long, RoboDealerPolicy) = If(selectedPolicyId = 0, permessionedRoboDealerPoliciesDicc, (From x As RoboDealerPolicy In permessionedRoboDealerPoliciesDicc.Values Where x.PolicyId = selectedPolicyId).ToDictionary(Function(x) x.PolicyId))
-        InitializeRoboNodes()
+        Me.InvokeIfRequired(AddressOf InitializeRoboNodes)
         PolicyGrouping.FillPoliciesTree(Me.TreeViewRobo, Policies, False, False, False, RoboRootNode, txtRoboFilter, Me)
     End Sub
 
@@ -305,7 +306,7 @@ Partial Public Class frmClientsPolicies
         ' Zero means every permitted copier policy. Otherwise only the matching permitted policy
         ' is kept, or none.
         Dim Policies As Dictionary(Of Long, AccountCopierPolicy) = If(selectedPolicyId = 0, permessionedAccountCopierPoliciesDicc, (From x As AccountCopierPolicy In permessionedAccountCopierPoliciesDicc.Values Where x.PolicyId = selectedPolicyId).ToDictionary(Function(x) x.PolicyId))
-        InitializeCopierNodes()
+        Me.InvokeIfRequired(AddressOf InitializeCopierNodes)
         PolicyGrouping.FillPoliciesTree(Me.TreeViewCopier, Policies, False, False, False, CopierRootNode, txtCopierFilter, Me)
     End Sub
 
@@ -321,7 +322,7 @@ Partial Public Class frmClientsPolicies
         ' are not in the permitted dictionary are ignored. For example, the list {3, 9} with only
         ' 3 permitted shows policy 3 alone.
         Dim Policies As Dictionary(Of Long, AgentCommissionPolicy) = If(selectedPolicyId Is Nothing, permessionedAgentCommissionPoliciesDicc, (From x As AgentCommissionPolicy In permessionedAgentCommissionPoliciesDicc.Values Where selectedPolicyId.Contains(x.PolicyId)).ToDictionary(Function(x) x.PolicyId))
-        InitializeAgentNodes()
+        Me.InvokeIfRequired(AddressOf InitializeAgentNodes)
         PolicyGrouping.FillPoliciesTree(Me.TreeViewAgent, Policies, False, False, False, AgentRootNode, txtAgentFilter, Me)
     End Sub
 

@@ -209,7 +209,9 @@ Partial Public Class frmDealersPolicies
             filteredList = permessionedDealerCurrenciesPoliciesDicc.Values.Where(Function(x) x.PolicyId <> selectedPolicyId).ToDictionary(Function(x) x.PolicyId)
         End If
 
-        InitializeDealerCurrenciesNodes()
+        ' The filter box and the root node are controls, so they are set on the UI thread when
+        ' ShowForm runs this fill on a thread-pool thread.
+        Me.InvokeIfRequired(AddressOf InitializeDealerCurrenciesNodes)
 
         'Fill Groups and Policies
         PolicyGrouping.FillPoliciesTree(TreeViewDealerCurrencies, filteredList, False, False, False, DealerCurrenciesRootNode, txtDealerCurrenciesFilter, Me)

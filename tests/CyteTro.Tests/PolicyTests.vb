@@ -183,6 +183,38 @@ Public Class PolicyTests
         form.Close()
     End Sub
 
+    ''' <summary>
+    ''' Dealers Policies and Clients Policies opened again from the ribbon while shown, with a filter typed: the trees are
+    ''' filled again and each filter box is changed on the form's own thread only, and keeps the filter.
+    ''' </summary>
+    <Fact>
+    Public Sub PoliciesOpenedAgainWhileShownChangeTheirFiltersOnTheFormsThread()
+        Dim offThread = False
+        Forms.frmMDI.btnElementDealersPolicies.PerformClick()
+        Dim dealers = Forms.frmDealersPolicies
+        Assert.True(Wait(Function() dealers.Visible AndAlso Not mGeneral.ShowFormDealerCurrenciesFormInProccess))
+        dealers.txtDealerCurrenciesFilter.Text = "Root"
+        AddHandler dealers.txtDealerCurrenciesFilter.TextChanged, Sub() offThread = offThread Or dealers.InvokeRequired
+        Forms.frmMDI.btnElementDealersPolicies.PerformClick()
+        Assert.True(Wait(Function() Not mGeneral.ShowFormDealerCurrenciesFormInProccess))
+        Assert.False(offThread)
+        Assert.Equal("Root", dealers.txtDealerCurrenciesFilter.Text)
+        Assert.NotNull(NodeOf(dealers.TreeViewDealerCurrencies, "Root dealers currencies"))
+        dealers.Close()
+
+        Dim clients = OpenClientsPolicies("TabClientCurrenciesPolicies")
+        Assert.True(Wait(Function() Not mGeneral.ShowFormClientCurrenciesFormInProccess))
+        For Each box In {clients.txtClientCurrenciesFilter, clients.txtRoboFilter}
+            box.Text = "e"
+            AddHandler box.TextChanged, Sub() offThread = offThread Or clients.InvokeRequired
+        Next
+        Forms.frmMDI.btnElementClientsPolicies.PerformClick()
+        Assert.True(Wait(Function() Not mGeneral.ShowFormClientCurrenciesFormInProccess))
+        Assert.False(offThread)
+        Assert.NotNull(NodeOf(clients.TreeViewClientCurrencies, "Default clients currencies"))
+        clients.Close()
+    End Sub
+
     <Fact>
     Public Sub NavigatorEditPolicyItemsOpenTheAccountsPolicy()
         Dim tree = Forms.frmNavigator.TreeViewAccounts
