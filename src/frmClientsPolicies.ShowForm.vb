@@ -195,8 +195,13 @@ Partial Public Class frmClientsPolicies
         End If
 
         ' The UI thread is released here. The in-process flag stays set, so re-entry is still
-        ' blocked until the end.
-        Await Task.WhenAll(taskList)
+        ' blocked until the end. A load that throws is logged here, so the form is still shown and
+        ' the flag cleared below.
+        Try
+            Await Task.WhenAll(taskList)
+        Catch ex As Exception
+            AddLog(String.Format("Error in {0}: ", System.Reflection.MethodInfo.GetCurrentMethod.Name) & ex.Message, General.LogType_Enum._Error, ex)
+        End Try
 
         ' These run only after every queued load has finished.
         Me.ChangeEnableGroupingBtnText()
