@@ -145,8 +145,13 @@ Partial Public Class frmDealersPolicies
 
         ' FillDealerCurrenciesTree runs on a thread-pool thread. The steps after the Await run
         ' only once it has finished, because the dropdown, multi-edit row and validation below
-        ' read the filled data.
-        Await Task.WhenAll(New List(Of Task) From {Task.Run(Sub() FillDealerCurrenciesTree(selectedCurrenciesPolicyId))})
+        ' read the filled data. A fill that throws is logged here, so the form is still shown and
+        ' the flag cleared below.
+        Try
+            Await Task.WhenAll(New List(Of Task) From {Task.Run(Sub() FillDealerCurrenciesTree(selectedCurrenciesPolicyId))})
+        Catch ex As Exception
+            AddLog(String.Format("Error in {0}: ", System.Reflection.MethodInfo.GetCurrentMethod.Name) & ex.Message, General.LogType_Enum._Error, ex)
+        End Try
 
         FillDefaultSelectedCurrenciesPolicy(selectedCurrenciesPolicyId)
         PolicyGrouping.FillParentsInsideDropDown(DropDownParent, permessionedDealerCurrenciesPoliciesDicc.Where(Function(item) item.Value.PolicyTypeId = General.PolicyTypeEnum.Group).ToDictionary(Function(p) p.Key, Function(p) p.Value))
