@@ -9,9 +9,9 @@ Partial Public Class frmMarketTrading
             ' Picks the closing side of the position: a buy is closed in the sell column and a
             ' sell in the buy column.
             Dim columnName As String = CStr(IIf(SLTPOneClickOpenPosition.PosType = General.NewPosition_Enum.Buy, OneClickColumns.SellTrade, OneClickColumns.BuyTrade))
-            ' Only the first matching row is selected. Nothing happens if no row matches the
-            ' position's rate.
-            Dim row = dgrdSLTPOneClick.Rows.Where(Function(x) x.Cells(columnName).Value = SLTPOneClickOpenPosition.PosPrice).FirstOrDefault()
+            ' The market row is the one whose closing-side cell reads Close at Market, the row
+            ' priced at Bid (buy) or Ask (sell). Nothing happens if that row is not in the ladder.
+            Dim row = dgrdSLTPOneClick.Rows.Where(Function(x) x.Cells(columnName).Value = My.Resources.GeneralStrings.CloseAtMarket).FirstOrDefault()
             If row IsNot Nothing Then
                 row.IsCurrent = True
                 row.EnsureVisible()

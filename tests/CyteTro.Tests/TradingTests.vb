@@ -328,6 +328,20 @@ Public Class TradingTests
         ticket.Close()
     End Sub
 
+    <Fact>
+    Public Sub CloseTicketsSLTPLadderExpandedGoesToTheCloseAtMarketRow()
+        Dim position = BuyFromTicket(10)
+        ' The ticket a double click on the deal's row in the Trade panel opens to close it, its one-click ladder expanded.
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, position.PosId, General.NewOrClose_Enum._Close, 0)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        Assert.True(WaitFor(Function() ticket.dgrdSLTPOneClick.Rows.Count > 0))
+        ' The ladder folded and opened again: a buy closes in the sell column, at the row priced at Bid, which reads Close at Market.
+        ticket.PanelCloseMode.Collapse()
+        ticket.PanelCloseMode.Expand()
+        Assert.Equal(Global.CyteTro.My.Resources.GeneralStrings.CloseAtMarket, CStr(ticket.dgrdSLTPOneClick.CurrentRow?.Cells(OneClickColumns.SellTrade).Value))
+        ticket.Close()
+    End Sub
+
     ''' <summary>Closes the deal whole from Manual Close and gives what finds its close line in the History panel.</summary>
     Private Shared Function ClosedManually(position As OpenPosition) As Func(Of Telerik.WinControls.UI.GridViewRowInfo)
         Forms.frmManualClosePosition.ShowForm(position.PosId, mGeneral.lastSelectedUserName, General.New_Update_Enum._New, position.PosCurrencyId, "")
