@@ -195,12 +195,15 @@ Partial Module mServer
     Public Async Function CallGetOpenPositions(UserId As Long, CallerForm As System.Windows.Forms.Form) As Task
         Try
             ' A reload requested while another is in progress is skipped without any reload or
-            ' message. The flag is cleared on success and in the catch so later calls are not
-            ' blocked.
+            ' message; one for a user selected meanwhile is made once the pending one ends. The
+            ' flag is cleared on success and in the catch so later calls are not blocked.
             If CallingOpenPosition = False Then
                 CallingOpenPosition = True
                 Dim oReturn As MultiRows(Of GetOpenPositionsResult) = Await _LannoVia.TradingService.GetOpenPositionsAsync(UserId)
                 CallerForm.InvokeIfRequired(Sub()
+                                                ' An answer for a user no longer selected leaves
+                                                ' the selected user's positions and standings alone.
+                                                If Not mGeneral.vSelectedUser Is Nothing AndAlso mGeneral.vSelectedUser.UserId <> UserId Then Exit Sub
                                                 ' Balance and credit are read before
                                                 ' FinancialStandings is replaced and copied into the
                                                 ' new instance. Every other standing starts from a
@@ -218,10 +221,8 @@ Partial Module mServer
                                                 mGeneral.PositionNotifyEnabled = False
                                                 If Not oReturn Is Nothing Then
                                                     If oReturn.Success = True Then
-                                                        ' The selected user may change while the request is
-                                                        ' awaited. Positions are applied only if the same
-                                                        ' UserId is still selected; otherwise the user is
-                                                        ' left with the cleared positions.
+                                                        ' Positions are applied only if the same UserId is
+                                                        ' still selected.
                                                         If Not mGeneral.vSelectedUser Is Nothing AndAlso mGeneral.vSelectedUser.UserId = UserId AndAlso Not oReturn.Data Is Nothing Then
                                                             ' A refCurrencyPrice of 0 is stored as 1, so a price
                                                             ' of 0 becomes 1 and a price of 1.25 stays 1.25. IIf
@@ -248,6 +249,8 @@ Partial Module mServer
                 ' Cleared only after InvokeIfRequired returns, so the guard covers both the
                 ' service call and the UI rebuild.
                 CallingOpenPosition = False
+                ' The reload of a user selected while this one was pending was skipped above.
+                If Not mGeneral.vSelectedUser Is Nothing AndAlso mGeneral.vSelectedUser.UserId > 0 AndAlso mGeneral.vSelectedUser.UserId <> UserId Then Await CallGetOpenPositions(mGeneral.vSelectedUser.UserId, CallerForm)
             End If
         Catch ex As Exception
             CallingOpenPosition = False

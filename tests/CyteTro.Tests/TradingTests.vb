@@ -132,6 +132,16 @@ Public Class TradingTests
     End Sub
 
     <Fact>
+    Public Sub DealsReloadOfTheAccountSelectedBeforeLeavesTheSelectedAccountsDeals()
+        Dim position = BuyFromTicket(10)
+        ' The reload that a deleted close asks for, of account 100003's deals, answered once 100004 is selected.
+        Dim reload = mServer.CallGetOpenPositions(3, Forms.frmMDI)
+        Assert.True(WaitFor(Function() reload.IsCompleted AndAlso Not mServer.CallingOpenPosition))
+        Assert.True(mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(position.PosId))
+        Assert.Contains(Forms.FrmTrade.dgrdOpenPositions.Rows, Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+    End Sub
+
+    <Fact>
     Public Sub ManualCloseStartsAtTheCurrentPriceAndClosesThePosition()
         Dim position = BuyFromTicket(13)
         ' What Manual Close in the Trade panel's menu opens.
