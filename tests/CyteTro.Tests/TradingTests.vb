@@ -132,6 +132,16 @@ Public Class TradingTests
     End Sub
 
     <Fact>
+    Public Sub DealsReloadOfTheAccountSelectedBeforeLeavesTheSelectedAccountsDeals()
+        Dim position = BuyFromTicket(10)
+        ' The reload that a deleted close asks for, of account 100003's deals, answered once 100004 is selected.
+        Dim reload = mServer.CallGetOpenPositions(3, Forms.frmMDI)
+        Assert.True(WaitFor(Function() reload.IsCompleted AndAlso Not mServer.CallingOpenPosition))
+        Assert.True(mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(position.PosId))
+        Assert.Contains(Forms.FrmTrade.dgrdOpenPositions.Rows, Function(r) CStr(r.Cells(frmTradeColumns.TicketID).Value) = position.PosId)
+    End Sub
+
+    <Fact>
     Public Sub ManualCloseStartsAtTheCurrentPriceAndClosesThePosition()
         Dim position = BuyFromTicket(13)
         ' What Manual Close in the Trade panel's menu opens.
@@ -325,6 +335,20 @@ Public Class TradingTests
         ticket.btnCloseAllByHedge.PerformClick()
         Assert.True(WaitFor(Function() Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(sold) AndAlso buys.Where(Function(k) Not mGeneral.vSelectedUser.OpenPositionsDic.ContainsKey(k)).Count() = 1))
         Assert.Equal("Positions closed by hedge successfully.", ticket.lblCloseNote.Text)
+        ticket.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CloseTicketsSLTPLadderExpandedGoesToTheCloseAtMarketRow()
+        Dim position = BuyFromTicket(10)
+        ' The ticket a double click on the deal's row in the Trade panel opens to close it, its one-click ladder expanded.
+        mGeneral.CreateMarketTradingInstance(General.New_Update_Enum._New, position.PosId, General.NewOrClose_Enum._Close, 0)
+        Dim ticket = Windows.Forms.Application.OpenForms.OfType(Of frmMarketTrading)().Last()
+        Assert.True(WaitFor(Function() ticket.dgrdSLTPOneClick.Rows.Count > 0))
+        ' The ladder folded and opened again: a buy closes in the sell column, at the row priced at Bid, which reads Close at Market.
+        ticket.PanelCloseMode.Collapse()
+        ticket.PanelCloseMode.Expand()
+        Assert.Equal(Global.CyteTro.My.Resources.GeneralStrings.CloseAtMarket, CStr(ticket.dgrdSLTPOneClick.CurrentRow?.Cells(OneClickColumns.SellTrade).Value))
         ticket.Close()
     End Sub
 
