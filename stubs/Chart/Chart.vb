@@ -67,6 +67,7 @@ Namespace Charting
         Inherits TextBox
 
         Private _view As ChartView
+        Private ReadOnly ownThread As Threading.Thread = Threading.Thread.CurrentThread
 
         Public Sub New()
             Name = "ChartView"
@@ -91,7 +92,13 @@ Namespace Charting
         Private Sub OnViewChanged(sender As Object, e As EventArgs)
             If _view Is Nothing OrElse IsDisposed Then Return
             Dim text = _view.Shown()
-            If IsHandleCreated AndAlso InvokeRequired Then BeginInvoke(Sub() Me.Text = text) Else Me.Text = text
+            ' The program's chart code changes the view from its own tasks. From another thread the control is touched only
+            ' once its handle is made, through its own thread; before that, OnHandleCreated shows the view.
+            If Threading.Thread.CurrentThread Is ownThread Then
+                Me.Text = text
+            ElseIf IsHandleCreated Then
+                BeginInvoke(Sub() Me.Text = text)
+            End If
         End Sub
 
         Protected Overrides Sub OnHandleCreated(e As EventArgs)
